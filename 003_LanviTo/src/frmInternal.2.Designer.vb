@@ -1,0 +1,61 @@
+Partial Class frmInternal
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents _chkBillRefNoInMemo_0 As System.Windows.Forms.CheckBox
+    Public WithEvents optBPAutoApplyByAmt As System.Windows.Forms.RadioButton
+    Public WithEvents optBPApplyByTrans As System.Windows.Forms.RadioButton
+    Public WithEvents chkDoPartialPayments As System.Windows.Forms.CheckBox
+    Public WithEvents fraBillPmt As System.Windows.Forms.GroupBox
+    Public WithEvents txtBankForced As System.Windows.Forms.TextBox
+    Public WithEvents txtCustomerIfNeeded As System.Windows.Forms.TextBox
+    Public WithEvents txtVendorIfNeeded As System.Windows.Forms.TextBox
+    Public WithEvents cboItemBlank As System.Windows.Forms.ComboBox
+    Public WithEvents cboTaxVendorBlank As System.Windows.Forms.ComboBox
+    Public WithEvents _cboAccntIfBlank_0 As System.Windows.Forms.ComboBox
+    Public WithEvents _cboAccntIfBlank_2 As System.Windows.Forms.ComboBox
+    Public WithEvents _cboAccntIfBlank_1 As System.Windows.Forms.ComboBox
+    Public WithEvents cboItemTypeBlank As System.Windows.Forms.ComboBox
+    Public WithEvents _Label10_6 As System.Windows.Forms.Label
+    Public WithEvents _Label10_1 As System.Windows.Forms.Label
+    Public WithEvents _Label10_0 As System.Windows.Forms.Label
+    Public WithEvents _fraAccntsMissing_1 As System.Windows.Forms.GroupBox
+    Public WithEvents chkBPNegPayWriteAndIgnore As System.Windows.Forms.CheckBox
+    Public WithEvents _chkBPAutoLUAlpha_0 As System.Windows.Forms.CheckBox
+    Public WithEvents _chkBPAutoLUAlpha_1 As System.Windows.Forms.CheckBox
+    Public WithEvents chkBPMakeJEforUnApplied As System.Windows.Forms.CheckBox
+    Public WithEvents fraBPApply As System.Windows.Forms.GroupBox
+    Public WithEvents _Label10_3 As System.Windows.Forms.Label
+    Public WithEvents _Frame1_0 As System.Windows.Forms.GroupBox
+    Public WithEvents _SSTab1_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents chkRPAutoLUAlpha As System.Windows.Forms.CheckBox
+    Public WithEvents chkRPAlphaLUCust As System.Windows.Forms.CheckBox
+    Public WithEvents chkRPAA As System.Windows.Forms.CheckBox
+    Public WithEvents optTrnsBoth As System.Windows.Forms.RadioButton
+    Public WithEvents optTrnsAlpha As System.Windows.Forms.RadioButton
+    Public WithEvents optTrnsNumeric As System.Windows.Forms.RadioButton
+    Public WithEvents fraTransIDTypes As System.Windows.Forms.GroupBox
+    Public WithEvents chkRPAAifErr As System.Windows.Forms.CheckBox
+    Public WithEvents _Frame6_1 As System.Windows.Forms.GroupBox
+    Public WithEvents optDoAutoApply As System.Windows.Forms.RadioButton
+    Public WithEvents optCustLookUP As System.Windows.Forms.RadioButton
+    Public WithEvents optAlphaLookUp As System.Windows.Forms.RadioButton
+    Public WithEvents _Frame1_1 As System.Windows.Forms.GroupBox
+    Public WithEvents Frame2 As System.Windows.Forms.GroupBox
+    Public WithEvents _SSTab1_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents _SSTab1_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents SSTab1 As System.Windows.Forms.TabControl
+    Public WithEvents Frame1 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents Frame11 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents Frame6 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents Label10 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents Label18 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents cboAccntIfBlank As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents chkBPAutoLUAlpha As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents chkBillRefNoInMemo As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents chks As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents fraAccntsMissing As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents fraBase As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents fras As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents lbl As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+#End Region
+End Class

@@ -1,0 +1,70 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _cboCFCust_5 As ComboBox
+    Public WithEvents _cboCFCust_4 As ComboBox
+    Public WithEvents _cboCFCust_3 As ComboBox
+    Public WithEvents _cboCFCust_2 As ComboBox
+    Public WithEvents _cboCFCust_1 As ComboBox
+    Public WithEvents _cboCFCust_0 As ComboBox
+    Public WithEvents _Frame2_0 As GroupBox
+    Public WithEvents _optCFCustomerUpdate_3 As RadioButton
+    Public WithEvents _optCFCustomerUpdate_0 As RadioButton
+    Public WithEvents _optCFCustomerUpdate_1 As RadioButton
+    Public WithEvents _optCFCustomerUpdate_2 As RadioButton
+    Public WithEvents _cboColCFCust_1 As ComboBox
+    Public WithEvents _cboColCFCust_0 As ComboBox
+    Public WithEvents _cboColCFCust_2 As ComboBox
+    Public WithEvents _cboColCFCust_3 As ComboBox
+    Public WithEvents _cboColCFCust_4 As ComboBox
+    Public WithEvents _cboColCFCust_5 As ComboBox
+    Public WithEvents _cboColCFCust_6 As ComboBox
+    Public WithEvents _Line1_0 As Label
+    Public WithEvents cmdClear As Button
+    Public WithEvents Label91 As Label
+    Public WithEvents Label92 As Label
+    Friend WithEvents Label94 As Label
+    Friend WithEvents Label93 As Label
+    Friend WithEvents Label95 As Label
+    Friend WithEvents Label96 As Label
+    Friend WithEvents grpMarkUps As GroupBox
+    Friend WithEvents txtBaseURL As TextBox
+    Friend WithEvents mnuSeeDownloadPagePack As ToolStripMenuItem
+    Friend WithEvents Label97 As Label
+    Public WithEvents cboClassOther As ComboBox
+    Public WithEvents cboItemOther As ComboBox
+    Friend WithEvents Label98 As Label
+    Friend WithEvents SeeReleaseNotesFromOurWebSiteToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents PayForRenewalToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ViewToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NvigationToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents IncreaseFontToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents DecreaseFontToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator4 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator5 As ToolStripSeparator
+    Friend WithEvents ToolStripSeparator3 As ToolStripSeparator
+    Friend WithEvents grpItemsColorQube As GroupBox
+    Friend WithEvents cmdCreateCustomers As Button
+    Friend WithEvents lblDBMsg As Label
+    Friend WithEvents grpFileType As GroupBox
+    Friend WithEvents optFileTypeAccessment As RadioButton
+    Friend WithEvents optFileTypeNotColorQube As RadioButton
+    Friend WithEvents optFileTypeColorQube As RadioButton
+    Friend WithEvents lblNonColorQubeCol As Label
+    Friend WithEvents txtNonColorQubeCol As TextBox
+    Friend WithEvents optItemsAreDeviceSuffix As RadioButton
+    Friend WithEvents optItemsAreDevicePrefixed As RadioButton
+    Friend WithEvents txtItemPreSuffix As TextBox
+    Friend WithEvents GroupBox7 As GroupBox
+    Public WithEvents Frame13 As GroupBox
+    Protected Friend WithEvents chkExternalPgmInvoke As CheckBox
+    Public WithEvents chkExternalFileWrite As CheckBox
+    Public WithEvents lblExternalPgmInvokeFFn As Label
+    Public WithEvents lblExternFileFolder As Label
+    Friend WithEvents FolderBrowserDialog1 As FolderBrowserDialog
+    Protected Friend WithEvents chkExternalPgmShow As CheckBox
+    Friend WithEvents grpExternalOutputEarly As GroupBox
+    Friend WithEvents Label100 As Label
+End Class
