@@ -1,4 +1,5 @@
 using System;
+using System.Linq;
 using System.Text;
 using System.IO;
 using MySql.Data.MySqlClient;
@@ -45,7 +46,7 @@ namespace MiscSupport
         //---------------------------------------------------------------------------
         private void AssignParameters(MySqlCommand cmd, object[] parameterValues)
         {
-            if ((cmd.Parameters.Count - 1) != parameterValues.Length)
+            if (cmd.Parameters.Cast<MySqlParameter>().Count(p => p.Direction != ParameterDirection.Output && p.Direction != ParameterDirection.ReturnValue) != parameterValues.Length)
             {
                 throw new ApplicationException("Stored procedure's parameters and parameter values does not match.");
             }
@@ -62,6 +63,15 @@ namespace MiscSupport
                     }
                 }
             }
+        }
+
+        // returnValue: a stored function's return value, else a procedure's first OUT parameter (MySQL has no return-value parameter).
+        private static object ReturnParameterValue(MySqlCommand cmd)
+        {
+            foreach (MySqlParameter parameter in cmd.Parameters)
+                if (parameter.Direction != ParameterDirection.Input)
+                    return parameter.Value;
+            return null;
         }
 
         //---------------------------------------------------------------------------
@@ -128,7 +138,7 @@ namespace MiscSupport
                 trans = conn.BeginTransaction();
                 sqlcmd.Transaction = trans;
                 result = sqlcmd.ExecuteNonQuery();
-                returnValue = Conversions.ToInteger(sqlcmd.Parameters[0].Value);
+                returnValue = Conversions.ToInteger(ReturnParameterValue(sqlcmd));
                 trans.Commit();
             }
             catch (Exception ex)
@@ -217,7 +227,7 @@ namespace MiscSupport
                 trans = conn.BeginTransaction();
                 sqlcmd.Transaction = trans;
                 result = sqlcmd.ExecuteScalar();
-                returnValue = Conversions.ToInteger(sqlcmd.Parameters[0].Value);
+                returnValue = Conversions.ToInteger(ReturnParameterValue(sqlcmd));
                 trans.Commit();
             }
             catch (Exception ex)
@@ -286,7 +296,11 @@ namespace MiscSupport
                 MySqlCommandBuilder.DeriveParameters(sqlcmd);
                 AssignParameters(sqlcmd, parameterValues);
                 result = sqlcmd.ExecuteReader(CommandBehavior.CloseConnection);
-                returnValue = Conversions.ToInteger(sqlcmd.Parameters[0].Value);
+                DataTable rows = new DataTable();   // OUT parameters are filled only once the reader is closed
+                rows.Load(result);
+                result.Close();
+                returnValue = Conversions.ToInteger(ReturnParameterValue(sqlcmd));
+                return rows.CreateDataReader();
 
             }
             catch (Exception ex)

@@ -113,7 +113,9 @@ namespace MiscSupport
             var plainTextBytes = new byte[cipherTextBytes.Length];
 
             // Start decrypting.
-            int decryptedByteCount = cryptoStream.Read(plainTextBytes, 0, plainTextBytes.Length);
+            int decryptedByteCount = 0, n;   // Read may return fewer bytes than are left: read until it gives 0
+            while ((n = cryptoStream.Read(plainTextBytes, decryptedByteCount, plainTextBytes.Length - decryptedByteCount)) > 0)
+                decryptedByteCount += n;
 
             memoryStream.Close();
             cryptoStream.Close();
