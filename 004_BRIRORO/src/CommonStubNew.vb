@@ -600,6 +600,13 @@ ERH:
     End Function
 
 
+    ''' <summary>
+    ''' Reports an error the same way as DoErrorsNoReturn (logged; the caller is never told to stop).
+    ''' </summary>
+    Public Function fnErr(ByRef pMsg1 As String, ByRef pMsg2 As String, Optional ByRef pMsgYesNo As String = MsgYesNo, Optional ByRef pVbYesNo As Short = vbYesNo, Optional ByRef pTermOn As Short = vbNo) As Boolean
+        Return DoErrorsNoReturn(pMsg1, pMsg2, pMsgYesNo, pVbYesNo, pTermOn)
+    End Function
+
     Public Function DoErrorsNoReturnStd(ByRef pMsg As String, ByRef pErrCode As String, Optional ByRef pMsgYesNo As String = MsgYesNo, Optional ByRef pVbYesNo As Short = vbYesNo, Optional ByRef pTermOn As Short = vbNo,
                          Optional ByRef pForce As Boolean = False, Optional ByRef pUseMyBox As Boolean = False, Optional ByRef pDoDontAsk As Boolean = True,
                          Optional ByRef pRetBDefault As Short = 1, Optional ByRef pSetSkip As Boolean = True, Optional ByRef pForm As Object = Nothing) As Boolean

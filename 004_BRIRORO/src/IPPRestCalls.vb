@@ -8,6 +8,7 @@ Imports Intuit.Ipp.Security
 Imports Intuit.Ipp.QueryFilter
 Imports Intuit.Ipp.Core
 Imports Intuit.Ipp.Exception
+Imports DevDefined.OAuth.Consumer
 Imports System.Net
 Imports System.Web
 Imports System.IO

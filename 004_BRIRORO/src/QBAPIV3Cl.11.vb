@@ -442,9 +442,8 @@ Partial Public Class QBAPIV3Cl
                     pClassId = ClassIDAR(Ndx) '3.0.0
                 End If
             End If
-            ' A ClassRef is made whenever pClassId is not Nothing, so an empty string from the
-            ' caller still produces one.
-            If pClassId IsNot Nothing Then
+            ' A ClassRef is made only when a class id is known.
+            If Not String.IsNullOrEmpty(pClassId) Then
                 pOutInCommonSalesAddObj.ClassRef = New Intuit.Ipp.Data.ReferenceType With {.Value = pClassId, .name = pClass} ' '3.0.0 '3.3.1d 3.3.4 '3.5.8 '3.6.3i
             End If
 

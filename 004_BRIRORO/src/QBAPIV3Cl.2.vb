@@ -180,7 +180,7 @@ ErrorHandler:
                 Resume Next
             End If
         End If
-        DoErrorsNoReturnStd(pOutReason)
+        DoErrorsNoReturnStd(pOutReason, "ERROR")
 
         ' Resume clears the error state before returning, so the caller sees False plus pOutReason
         ' instead of an exception.
@@ -337,7 +337,7 @@ ErrorHandler:
                 Resume Next
             End If
         End If
-        DoErrorsNoReturnStd(pOutReason)
+        DoErrorsNoReturnStd(pOutReason, "ERROR")
 
         Resume TheExit
 

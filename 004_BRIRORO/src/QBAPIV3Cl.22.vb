@@ -56,7 +56,7 @@ Partial Public Class QBAPIV3Cl
         Try
             If pName = "" Then
                 ent = QueryService.ExecuteIdsQuery(Querystr)
-                For Each item In ent
+                For Each item As Object In ent
                     retObjAR.Add(DirectCast(item, Employee))
                 Next
             End If

@@ -270,7 +270,7 @@ Partial Public Class QBAPIV3Cl
                 .name = pClass,
                 .Value = pClassID
                 }
-        ElseIf pClass = "" OrElse pClassID <> "" Then
+        ElseIf pClass = "" AndAlso pClassID <> "" Then
             pItem.ClassRef = New ReferenceType With {
                 .Value = pTaxCodeId
                 }

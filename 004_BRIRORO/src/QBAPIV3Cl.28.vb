@@ -185,7 +185,7 @@ Partial Public Class QBAPIV3Cl
 				' record of the last batch.
 				For Each retObj In objRe
 					If pPaidStatus = enPaidStatus.psNotPaidOnly Then
-						Dim lt As List(Of Intuit.Ipp.Data.LinkedTxn) = retObj.LinkedTxn
+						Dim lt As Intuit.Ipp.Data.LinkedTxn() = retObj.LinkedTxn
 					End If
 
 					QBAPIEstimateQuerySub.Add(retObj)
@@ -430,7 +430,7 @@ fini:
 				End If
 				For Each retObj In objRe
 					If pPaidStatus = enPaidStatus.psNotPaidOnly Then
-						Dim lt As List(Of Intuit.Ipp.Data.LinkedTxn) = retObj.LinkedTxn
+						Dim lt As Intuit.Ipp.Data.LinkedTxn() = retObj.LinkedTxn
 					End If
 
 					' Records are kept by default. Starting-with mode replaces this with a prefix

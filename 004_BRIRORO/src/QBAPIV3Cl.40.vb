@@ -20,7 +20,6 @@ Partial Public Class QBAPIV3Cl
 
     'Divisions
     'classes 
-    Public Shared ClassListOf As List(Of Intuit.Ipp.Data.[Class])
 
     'accounts
 

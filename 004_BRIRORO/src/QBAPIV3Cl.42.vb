@@ -12,7 +12,6 @@ Imports Intuit.Ipp.Security
 Imports Intuit.Ipp.DataService
 Partial Public Class QBAPIV3Cl
 #Region "Items"
-    Public Const qbErrNotInVer = -2147220725
 
 
 

@@ -20,7 +20,6 @@ Partial Public Class QBAPIV3Cl
     ''' Evaluates to 31. The custom field arrays use CustFldsMax - 1 = 30 as their upper bound,
     ''' which gives 31 slots (0..30) per customer.
     ''' </summary>
-    Public Const CustFldsMax As Integer = 4 * 8 - 1
 
 
 

@@ -38,7 +38,6 @@ Partial Public Class QBAPIV3Cl
 
   ''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
 
-    Public Const qbErrNotInVer = -2147220725
 
 #Region "Item"
 

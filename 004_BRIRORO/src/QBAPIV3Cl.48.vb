@@ -25,7 +25,6 @@ Imports Intuit.Ipp.LinqExtender
 
 Partial Public Class QBAPIV3Cl
 
-    Public Const qbErrNotInVer As Integer = -2147220725 'Feature issue - not available in your version
 
     ''' <summary>
     ''' Resolves an account name that may begin with an account number, such as "6000 Rent", and

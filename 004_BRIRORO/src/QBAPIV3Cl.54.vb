@@ -439,7 +439,7 @@ Partial Public Class QBAPIV3Cl
                             End If
                             ' pOutRetObj gets the first rate returned.
                             If QBAPIExchangeRateQuerySub.Count = 1 Then
-                                pOutRetObj = QBAPIExchangeRateQuerySub(0)
+                                pOutRetObj = QBAPIExchangeRateQuerySub.Item(0)
                             End If
                         End If
 

@@ -19,10 +19,12 @@ Partial Public Class QBAPIV3Cl
         mcStartsWith
         mcContains
         mcEndsWith
+        enDefault = -4
     End Enum
 
     Public Enum enPaidStatus
         psAll
+        All = psAll
         psPaidOnly
         psNotPaidOnly
     End Enum

@@ -9,7 +9,6 @@ Imports System.Web.Services
 
 Imports System.Xml
 Imports System.Xml.XPath
-Imports Interop.QBXMLRP2
 
 Partial Public Class QBCommonCL
 

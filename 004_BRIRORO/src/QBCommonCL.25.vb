@@ -11,7 +11,6 @@ Partial Public Class QBCommonCL
     ''' Written in hex, this is a negative Integer; SalesTaxCodeQuerySub compares it with Err.Number
     ''' and leaves without a prompt or a reason when they match.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     '---------------------------------------------------------------------------------------
     ' Procedure : ItemNonInventoryModSub

@@ -18,7 +18,6 @@ Imports System.Web.SessionState
 Partial Public Class QBCommonCL
 
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
 
     Public VendorQuery As Intuit.Ipp.Data.Vendor

@@ -8,7 +8,6 @@ Imports Intuit.Ipp.Security
 Partial Public Class QBCommonCL
 
 
-       Public Const qbErrNotInVer As Int32 = &H8004030B  '-2147220725
 
      
     Public TermsQuery As Intuit.Ipp.Data.Term

@@ -12,7 +12,6 @@ Imports Intuit.Ipp.Core
 Partial Public Class QBCommonCL
 
     Public Const CreditCard As String = "CREDIT CARD"
-    Public Const qbErrNotInVer As Int32 = -2147220725
     Public Const qbErrStringTooLong As Int32 = -2147220732
 
 

@@ -14,7 +14,6 @@ Imports BRIRORO.CommonStubNew
 Partial Public Class QBCommonCL
 
     Public Const CreditCardCredit As String = "CREDITCARDCREDIT"
-    Public Const qbErrStringTooLong As Integer = -2147220732
 
     Dim af As Boolean
      ''' <summary>

@@ -70,7 +70,7 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
         If sarCnt > 0 Then
             ParentJustItem = sAR(sarCnt)
             ReDim Preserve sAR(sarCnt - 1)
-            Parent = Join(sAR, ":")
+            Parent = Strings.Join(sAR, ":")
 
         Else
             ParentJustItem = pItem

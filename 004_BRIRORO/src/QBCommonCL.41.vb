@@ -5,7 +5,6 @@ Imports BRIRORO.CommonStubNew
 
 Partial Public Class QBCommonCL
 
-    Public Const qbErrNotInVer As Integer = &H8004030B
 
     Public Function StandardTermsAddSub3(ByRef pName As String,
          Optional ByRef pDueDays As String = "0", Optional ByRef pDiscDays As String = "",
@@ -276,6 +275,7 @@ G:
 
     Public Enum ENActiveStatus
         asActiveOnly
+        ActiveOnly = asActiveOnly
         asAll
         asInActiveOnly
     End Enum
@@ -284,6 +284,9 @@ G:
         mcStartsWith
         mcContains
         mcEndsWith
+        mcStarts = mcStartsWith
+        mcExact = -1
+        qbDefault = -4
     End Enum
 
     Public Structure ENQuickBooksEdition

@@ -131,7 +131,7 @@ Partial Public Class QBCommonCL
 
         QBSetVal(SalesReceiptMod.PrivateNote, pMemo, pBlanksOK)
         QBSetVal(SalesReceiptMod.PONumber, pPO, pBlanksOK)
-        SalesReceiptModSub = QBDoRequest("SalesReceipt Mod", True, False, DoneOK:=True)
+        SalesReceiptModSub = QBDoRequest("SalesReceipt Mod", True, False)
 L0:
         fnDebug("SalesReceipt Mod sub Exit " & SalesReceiptModSub & " " & pOutReason, 5)
         Exit Function
@@ -201,7 +201,7 @@ L1:
         ' With pDoNow False, the mod stays queued in RequestMsgSet and True is returned without
         ' sending. The next ClearRequests call discards it.
         If pDoNow Then
-            InvoiceModSub = QBDoRequest("Invoice Mod", True, False, DoneOK:=True)
+            InvoiceModSub = QBDoRequest("Invoice Mod", True, False)
         Else : InvoiceModSub = True
         End If
 L0:

@@ -17,7 +17,6 @@ Partial Public Class QBCommonCL
     ''' <summary>
     ''' This hex literal becomes a negative Int32, which lets it compare directly with Err.Number.
     ''' </summary>
-    Public Const qbErrNotInVer As Int32 = &H8004030B
 
     Public CreditMemoRetList As List(Of Intuit.Ipp.Data.CreditMemo)
 

@@ -195,6 +195,13 @@ Partial Public Class QBCommonCL
 
             End If
 
+            ' The housekeeper's context and data service are this connection's from now on.
+            theContext = TheServiceContext
+            TheDataService = pDataService
+            QBOpened = True
+            fnDebug("QuickBooks Open " & True & " Inventory Site=" & IsInventorySitesSupported, 5, False, True, True, False, False)
+            Return True
+
         Catch E As System.Exception
             ' The reason gathers the message, inner message and stack trace so the critical log
             ' shows the full cause.

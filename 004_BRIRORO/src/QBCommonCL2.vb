@@ -10,7 +10,6 @@ Imports Intuit.Ipp.QueryFilter
 Partial Public Class QBCommonCL
 
     Public Doing As String
-    Public Const qbErrNotInVer As Integer = -2147220725
     Public TrnsAddObj As Object
 
     '******************************************************

@@ -13,12 +13,7 @@ Imports Intuit.Ipp.Security
 Imports System.DateTime
 Imports EDI.Constants
 Partial Public Class QBCommonCL
-    Public TaxCode As String
-    Public State As String
-    Public City As String
-    Public PostalCode As String
     Public VendorMod As Vendor
-    Public Vendor As String
 
 #Region "QuickBooks Vendor"
 

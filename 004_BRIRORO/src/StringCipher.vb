@@ -138,4 +138,17 @@ Public NotInheritable Class StringCipher
         Decrypt = plainText
     End Function
 
+    ' Decrypts as above; a failure (bad key or text) gives "" and a reason with "Decrypt Err=",
+    ' which is also logged when pReportErr is set.
+    Public Shared Function Decrypt(cipherText As String, passPhrase As String, pReportErr As Boolean, Optional ByRef pOutReason As String = "") As String
+        pOutReason = ""
+        Try
+            Return Decrypt(cipherText, passPhrase)
+        Catch ex As Exception
+            pOutReason = "Decrypt Err=" & ex.Message
+            If pReportErr Then fnDebug(pOutReason, 5, False, True, True, False, False)
+            Return ""
+        End Try
+    End Function
+
 End Class

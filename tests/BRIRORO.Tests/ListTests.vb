@@ -1,0 +1,133 @@
+Imports BRIRORO
+Imports Intuit.Ipp.Data
+
+Public Class ListTests
+  Implements IClassFixture(Of OnlineCompany)
+
+  Private ReadOnly aQBCom As QBCommonCL
+
+  Public Sub New(pCompany As OnlineCompany)
+    Dim sReason As String = ""
+    aQBCom = pCompany.Connect(sReason)
+    Assert.True(aQBCom IsNot Nothing, sReason)
+  End Sub
+
+  <Fact>
+  Public Sub GetCustomerNdx_QueriesACustomerNotInTheCache()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing, sId As String = "", sST As String = ""
+    Dim sName As String = "Meter Customer " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sName, pEmail:="meter@example.com", pOutCustomer:=cust, pOutListID:=sId, pOutEditSequence:=sST, pAddToARandCol:=False, pOutReason:=sReason), sReason)
+
+    ' As LanviTo's invoice add looks the customer up.
+    Dim tStr As String = "", tEmp As String = "", ThisCustomer As Customer = Nothing, cMsg As String = "", bIsProject As Boolean
+    Dim ndx = QBAPIV3Cl.GetCustomerNdx(sName, True, False, "", True, tStr, tEmp, ThisCustomer, cMsg, "", False, "", bIsProject, sReason)
+
+    Assert.True(ndx > -1, sReason)
+    Assert.Equal(sId, QBAPIV3Cl.CustomerIDAR(ndx))
+    Assert.Equal("meter@example.com", QBAPIV3Cl.CustomerEmailAR(ndx))
+    Assert.Equal(sId, tStr)
+  End Sub
+
+  <Fact>
+  Public Sub GetCustomerNdx_UnknownCustomer_IsNotFound()
+    Dim sReason As String = ""
+    Dim ndx = QBAPIV3Cl.GetCustomerNdx("Nobody " & Guid.NewGuid().ToString("N"), True, False, "", True, "", "", Nothing, "", "", False, "", False, sReason)
+    Assert.True(ndx < 0)
+  End Sub
+
+  <Fact>
+  Public Sub ItemServiceAdd_ThenGetThisItemNdx_FindsItsPrice()
+    Dim sReason As String = ""
+    Dim sAccnt = "Meter Income " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sItem = "Water " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub(sItem, "Water use", "2.50", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Dim ndx = QBAPIV3Cl.GetThisItemNdx(sItem, -4, "", True, Nothing, Nothing, Nothing, False, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, sReason)
+
+    Assert.True(ndx > -1, sReason)
+    Assert.Equal(sId, QBAPIV3Cl.ItemXIDAR(ndx))
+    Assert.Equal(2.5, CDbl(QBAPIV3Cl.ItemXPriceAR(ndx)))
+  End Sub
+
+  <Fact>
+  Public Sub GetThisItemNdx_UnknownItem_IsNotFound()
+    Dim sReason As String = ""
+    Dim ndx = QBAPIV3Cl.GetThisItemNdx("No such item " & Guid.NewGuid().ToString("N"), -4, "", True, Nothing, Nothing, Nothing, False, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, sReason)
+    Assert.True(ndx < 0)
+  End Sub
+
+  <Fact>
+  Public Sub ItemServiceMod_WithStaleSyncToken_Fails()
+    Dim sReason As String = ""
+    Dim sAccnt = "Meter Income " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sItem = "Sewer " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub(sItem, "Sewer use", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Dim modRet As Item = Nothing
+    Assert.True(aQBCom.ItemServiceModSub(sId, sST, sItem, "Sewer use 2", "1.25", pOutItemRet:=modRet, pOutReason:=sReason), sReason)
+    Assert.Equal(1.25D, modRet.UnitPrice)
+
+    ' The first SyncToken is stale now.
+    Assert.False(aQBCom.ItemServiceModSub(sId, sST, sItem, "Sewer use 3", "1.50", pOutItemRet:=modRet, pOutReason:=sReason))
+    Assert.Contains("Stale", sReason)
+  End Sub
+
+  <Fact>
+  Public Sub ItemServiceAdd_SubItem_AddsItsParentFirst()
+    Dim sReason As String = ""
+    Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim sAccnt = "Meter Income " & sTag
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+
+    Assert.True(aQBCom.ItemServiceAddSub("Meters " & sTag & ":Water " & sTag, "Water use", "2.50", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pUseNewSubItems:=True, pOutReason:=sReason), sReason)
+
+    Assert.Equal("Water " & sTag, itm.Name)
+    Dim parent = New Intuit.Ipp.QueryFilter.QueryService(Of Item)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Item WHERE Id = '" & itm.ParentRef.Value & "'")(0)
+    Assert.Equal("Meters " & sTag, parent.Name)
+    Assert.Equal("Meters " & sTag & ":Water " & sTag, itm.FullyQualifiedName)
+  End Sub
+
+  <Fact>
+  Public Sub ItemQuerySub_AsLanviToCallsIt_ReturnsTheItem()
+    Dim sReason As String = ""
+    Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim sAccnt = "Meter Income " & sTag
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub("Trash " & sTag, "Trash pickup", "9.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Dim pOutObj As Item = Nothing, pCol As New Collection
+    Assert.True(aQBCom.ItemQuerySub("Trash " & sTag,
+                                    QBCommonCL.ENActiveStatus.ActiveOnly, "", "", "", "", -9, "", Nothing, "", False, True, 100, "",
+                                    pOutObj, Nothing, -3, False, "", "", pCol, True, "", "", QBCommonCL.ENMatchCriterion.qbDefault, True,
+                                    -5,
+                                    "", "", Nothing, Nothing, Nothing, -33,
+                                    Nothing, Nothing, False, 0, False, False,
+                                    "",
+                                    True, False, False,
+                                    Nothing, False, False,
+                                    sReason), sReason)
+    Assert.Equal(sId, pOutObj.Id)
+  End Sub
+
+  <Fact>
+  Public Sub CustomerQuerySub_AsLanviToCallsIt_ReturnsTheCustomer()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Dim sName As String = "Owner " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Dim pOutRet As Customer = Nothing, pCol As New Collection, sListId As String = ""
+    Assert.True(aQBCom.CustomerQuerySub(sName, "", "", "", "", "", "", "", True, 500,
+                pCol, False, "", False, sListId, "", pOutRet, False, "", "", False, "",
+                Date.MinValue, Date.MinValue, "", False, sReason), sReason)
+    Assert.Equal(cust.Id, pOutRet.Id)
+  End Sub
+
+End Class

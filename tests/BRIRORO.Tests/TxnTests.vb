@@ -1,0 +1,162 @@
+Imports BRIRORO
+Imports Intuit.Ipp.Data
+
+Public Class TxnTests
+  Implements IClassFixture(Of OnlineCompany)
+
+  Private ReadOnly aQBCom As QBCommonCL
+  Private ReadOnly aQB As New QBAPIV3Cl
+  Private ReadOnly Tag As String = Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+
+  Public Sub New(pCompany As OnlineCompany)
+    Dim sReason As String = ""
+    aQBCom = pCompany.Connect(sReason)
+    Assert.True(aQBCom IsNot Nothing, sReason)
+  End Sub
+
+  Private Function AddAccount(pName As String, pType As AccountTypeEnum) As String
+    Dim sReason As String = "", sId As String = ""
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(pName, pType, pOutID:=sId, pOutReason:=sReason), sReason)
+    Return sId
+  End Function
+
+  <Fact>
+  Public Sub ListQueries_FillTheCaches()
+    Dim sReason As String = ""
+    ' Seeded straight through the SDK, so only the queries can put them in the caches.
+    QBAPIV3Cl.TheDataService.Add(New Vendor With {.DisplayName = "Power Co " & Tag})
+    QBAPIV3Cl.TheDataService.Add(New Account With {.Name = "Utilities " & Tag, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True})
+    QBAPIV3Cl.TheDataService.Add(New [Class] With {.Name = "Building " & Tag})
+    QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 30 " & Tag})
+    QBAPIV3Cl.TheDataService.Add(New TaxCode With {.Name = "TAX" & Tag})
+
+    Dim vCol As Collection = Nothing, vAR() As String = Nothing
+    Assert.True(aQBCom.VendorQuerySub("", "", "", 1, vCol, vAR, True, 100, "", "", "", "", Nothing, "", "", True, True, "", "", Nothing, sReason), sReason)
+    Assert.True(QBAPIV3Cl.GetVendorNdx("Power Co " & Tag, False, False) > -1)
+
+    Assert.True(aQBCom.AccountQuerySub(New Collection, "", "", "", "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID", True, True, "", True, "", "", "true", sReason), sReason)
+    Assert.Contains("UTILITIES " & Tag, QBAPIV3Cl.AccountFNAR.Select(Function(s) UCase(s)))
+
+    Dim fnAR() As String = Nothing, nameAR() As String = Nothing
+    Assert.True(aQBCom.ClassQuerySub(New Collection, "", "", "", "", Nothing, Nothing, Nothing, "", Nothing, fnAR, nameAR, sReason), sReason)
+    Assert.Contains("BUILDING " & Tag, fnAR.Select(Function(s) UCase(s)))
+
+    Dim tCol As New Collection, terms As List(Of Term) = Nothing
+    aQBCom.TermsQuerySub(tCol, "", "", "", terms, "", "", sReason)
+    Assert.Contains("Net 30 " & Tag, terms.Select(Function(t) t.Name))
+
+    Dim taxAR() As String = Nothing, taxCol As New Collection
+    Assert.True(aQBCom.SalesTaxCodeQuerySub("", "", taxAR, taxCol, , , , , sReason), sReason)
+    Assert.Contains("TAX" & Tag, taxCol.Cast(Of TaxCode).Select(Function(t) t.Name))
+  End Sub
+
+  Private Function AddServiceItem(pName As String, pIncome As String) As String
+    Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub(pName, pName, "2.50", pIncome, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+    Return sId
+  End Function
+
+  ' As LanviTo adds an invoice: the customer looked up, the header, the lines, then the post its
+  ' qbDoRequestV3 makes with the SDK.
+  Private Function AddInvoice(pCustomer As String, pItem As String, ByRef pOutReason As String) As Invoice
+    Dim inv As Invoice = Nothing, sCustId As String = ""
+    Dim ndx = QBAPIV3Cl.GetCustomerNdx(pCustomer, True, False, "", True, sCustId, "", Nothing, "", "", False, "", False, pOutReason)
+    If ndx < 0 Then Return Nothing
+    If Not aQBCom.InvoiceAddSub(pCustomer, "2026-12-01", "Meter read " & Tag, "", "", sCustId, pOutAddObj:=inv, pOutReason:=pOutReason) Then Return Nothing
+    Dim lines As New List(Of Line), sItemId As Object = ""
+    If Not aQBCom.InvoiceLineAddSub(pCustomer, lines, "2026-12-01", "", "", "", pItem, False, "3", "2.50", "7.50", "Water use", pOutInItemListID:=sItemId, pOutReason:=pOutReason) Then Return Nothing
+    inv.Line = lines.ToArray
+    Return QBAPIV3Cl.TheDataService.Add(inv)
+  End Function
+
+  <Fact>
+  Public Sub InvoiceWithLines_IsAddedForTheCustomer()
+    Dim sReason As String = ""
+    Dim sIncome = "Water Sales " & Tag
+    AddAccount(sIncome, AccountTypeEnum.Income)
+    Dim sItemId = AddServiceItem("Water " & Tag, sIncome)
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Tenant " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Dim ret = AddInvoice("Tenant " & Tag, "Water " & Tag, sReason)
+
+    Assert.True(ret IsNot Nothing, sReason)
+    Assert.Equal(cust.Id, ret.CustomerRef.Value)
+    Dim detail = CType(ret.Line(0).AnyIntuitObject, SalesItemLineDetail)
+    Assert.Equal(sItemId, detail.ItemRef.Value)
+    Assert.Equal(7.5D, ret.Line(0).Amount)
+  End Sub
+
+  <Fact>
+  Public Sub InvoiceLine_UnknownItem_Fails()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Renter " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim inv As Invoice = Nothing, sCustId As String = ""
+    QBAPIV3Cl.GetCustomerNdx("Renter " & Tag, True, False, "", True, sCustId, "", Nothing, "", "", False, "", False, sReason)
+    Assert.True(aQBCom.InvoiceAddSub("Renter " & Tag, "2026-12-01", "", "", "", sCustId, pOutAddObj:=inv, pOutReason:=sReason), sReason)
+    Dim lines As New List(Of Line)
+    Assert.False(aQBCom.InvoiceLineAddSub("Renter " & Tag, lines, "2026-12-01", "", "", "", "No such item " & Tag, False, "1", "1.00", "1.00", "x", pOutReason:=sReason))
+    Assert.Contains("No such item " & Tag, sReason)
+    Assert.Empty(lines)
+  End Sub
+
+  <Fact>
+  Public Sub BillWithExpenseLine_IsAdded()
+    Dim sReason As String = "", sId As String = "", sST As String = ""
+    AddAccount("Accounts Payable " & Tag, AccountTypeEnum.AccountsPayable)
+    AddAccount("Meter Reading " & Tag, AccountTypeEnum.Expense)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Reader Co " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim bill As Bill = Nothing
+    Assert.True(aQBCom.BillAddSub(bill, "Reader Co " & Tag, "", "2026-12-01", "B-" & Tag, "Reads", pAccntPayable:="Accounts Payable " & Tag, pOutReason:=sReason), sReason)
+    Dim lines As New List(Of Line)
+    Assert.True(aQBCom.PurchaseLineAddSub(lines, "Reader Co " & Tag, "2026-12-01", "", "", "", "", "12.00", "Reads", pAccnt:="Meter Reading " & Tag, pOutReason:=sReason), sReason)
+    bill.Line = lines.ToArray
+    Dim ret = QBAPIV3Cl.TheDataService.Add(bill)
+
+    Assert.Equal(vend.Id, ret.VendorRef.Value)
+    Assert.Equal(12D, ret.TotalAmt)
+  End Sub
+
+  <Fact>
+  Public Sub CheckWithExpenseLine_IsAdded()
+    Dim sReason As String = ""
+    AddAccount("Checking " & Tag, AccountTypeEnum.Bank)
+    AddAccount("Repairs " & Tag, AccountTypeEnum.Expense)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Plumber " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim chk As Purchase = Nothing
+    Assert.True(aQBCom.CheckAddSub("Plumber " & Tag, "2026-12-01", "", "Vendor", "101", Nothing, "Repair", "", "", "Checking " & Tag, pOutCheckAdd:=chk, pOutReason:=sReason), sReason)
+    Dim lines As New List(Of Line)
+    Assert.True(aQBCom.PurchaseLineAddSub(lines, "Plumber " & Tag, "2026-12-01", "", "", "", "", "40.00", "Repair", pAccnt:="Repairs " & Tag, pOutReason:=sReason), sReason)
+    chk.Line = lines.ToArray
+    Dim ret = QBAPIV3Cl.TheDataService.Add(chk)
+
+    Assert.Equal(vend.Id, ret.EntityRef.Value)
+    Assert.Equal(40D, ret.TotalAmt)
+  End Sub
+
+  <Fact>
+  Public Sub Deletes_RemoveTheInvoiceAndMakeTheCustomerInactive()
+    Dim sReason As String = ""
+    Dim sIncome = "Gas Sales " & Tag
+    AddAccount(sIncome, AccountTypeEnum.Income)
+    AddServiceItem("Gas " & Tag, sIncome)
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Leaver " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim inv = AddInvoice("Leaver " & Tag, "Gas " & Tag, sReason)
+    Assert.True(inv IsNot Nothing, sReason)
+
+    Dim done() As Boolean = Nothing, nDone As Integer, nErr As Integer
+    Assert.True(aQB.QBAPIDeleteFromTxnSub(New List(Of Object) From {inv}, , , done, nDone, nErr, , sReason), sReason)
+    Assert.Empty(New Intuit.Ipp.QueryFilter.QueryService(Of Invoice)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Invoice WHERE Id = '" & inv.Id & "'"))
+
+    Dim custNow = New Intuit.Ipp.QueryFilter.QueryService(Of Customer)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Customer WHERE Id = '" & cust.Id & "'")(0)
+    aQB.QBAPIDeleteFromListSub(New List(Of Object) From {custNow}, , , done, nDone, nErr, Nothing, sReason)
+    Assert.Empty(New Intuit.Ipp.QueryFilter.QueryService(Of Customer)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Customer WHERE Id = '" & cust.Id & "'"))
+  End Sub
+
+End Class
