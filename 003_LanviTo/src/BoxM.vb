@@ -53,7 +53,20 @@ Module BoxM
     End Function
 
 #Region "WIN32"
-    Declare Function SetWindowPos Lib "user32" (ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags_ As Integer) As Integer
+    ''' <summary>
+    ''' The user32 call on the framework: hWndInsertAfter -1 puts the form above all windows, -2
+    ''' takes that away; position and size change unless the SWP flags say not to. Returns 0 when
+    ''' hwnd is not a form.
+    ''' </summary>
+    Function SetWindowPos(ByVal hwnd As Integer, ByVal hWndInsertAfter As Integer, ByVal x As Integer, ByVal y As Integer, ByVal cx As Integer, ByVal cy As Integer, ByVal wFlags_ As Integer) As Integer
+        Dim F As Form = TryCast(Control.FromHandle(New IntPtr(hwnd)), Form)
+        If F Is Nothing Then Return 0
+        If hWndInsertAfter = conHwndTopmost Then F.TopMost = True
+        If hWndInsertAfter = conHwndNoTopmost Then F.TopMost = False
+        If (wFlags_ And conSwpNoMove) = 0 Then F.Location = New Point(x, y)
+        If (wFlags_ And conSwpNoSize) = 0 Then F.Size = New Size(cx, cy)
+        Return 1
+    End Function
 
     ''' <summary>
     ''' These are hWndInsertAfter values for SetWindowPos. -1 puts the window on top of all windows,

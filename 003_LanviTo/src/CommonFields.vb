@@ -1,4 +1,3 @@
-Imports System.String
 
 Module CommonFields
    Public TheHdrFldsAR() As String

@@ -85,6 +85,7 @@ ErrorHandler:
         Dim FormName As String = ""
         Static pLastCtlName As String = ""
         Static pDepth As Integer = 0
+        Static pLastCompileN As Integer = 0
         Dim LastCollecFormCct As Integer = -3
         Dim pFormNdx2 As Int16 = -9391
 
@@ -352,7 +353,8 @@ ErrorHandler:
             FormMain.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
         End If
-        FormMain.cmdGo.Enabled = pTF
+        ' Go stays off while the licence checks have disabled the controls (DisableCtls).
+        FormMain.cmdGo.Enabled = pTF And Not aLanviToM.DisableCtls
         FormMain.cmdSaveSettings.Enabled = pTF
 
     End Function

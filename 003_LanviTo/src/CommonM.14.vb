@@ -8,7 +8,6 @@ Partial Module CommonM
 
 #End Region
 
-    Public Const NL As String = vbCrLf
 
     Public Sub DoWriteLogQBO(Optional ByVal pName As String = "", Optional ByVal pDate As String = "", Optional ByVal pAmt As String = "",
         Optional ByVal pRefNo As String = "", Optional ByVal pType As String = "TRNS", Optional ByVal pID As String = "", Optional ByVal pRetObj As Object = Nothing, Optional ByVal pAdded As String = "Added")

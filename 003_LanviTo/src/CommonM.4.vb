@@ -13,9 +13,6 @@ Partial Module CommonM
     ''' <summary>
     ''' These are two quote characters, the escaped form of one quote inside a quoted CSV field.
     ''' </summary>
-    Public Const DDQ As String = """" & """"
-    Public Const NL As String = vbNewLine
-    Public Const Ts2 As String = t & t
     Private w As Short
 
 

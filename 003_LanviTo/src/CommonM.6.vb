@@ -9,8 +9,6 @@ Partial Module CommonM
 
 #Region "globals"
 
-    Public Const NL As String = vbNewLine
-    Public Const Ts4 As String = t & t & t & t
 
 #End Region
 #Region "Forms"

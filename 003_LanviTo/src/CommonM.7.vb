@@ -10,7 +10,6 @@ Imports System.Web.Configuration
 
 Partial Friend Module CommonM
 
-    Public Const NL As String = vbCrLf
 
     Public Function OpenRedo() As Boolean
         On Error GoTo ERH

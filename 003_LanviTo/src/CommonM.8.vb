@@ -1,7 +1,6 @@
 Imports VB = Microsoft.VisualBasic
 
 Partial Module CommonM
-    Public Const NL = vbCrLf
 
     Public Function DeleteOldFiles(
                             Optional ByVal pPath As String = "", Optional ByVal pFn As String = "",

@@ -6,7 +6,6 @@ Imports Microsoft.VisualBasic.FileIO.FileSystem
 Imports Microsoft.Win32
 
 Partial Module CommonM
-    Public Const NL = vbCrLf
     Private r As Boolean
     Private ar As Boolean
 

@@ -523,26 +523,56 @@ Partial Module CommonM
     Public CBO As System.Windows.Forms.ComboBox
     Public CHK As System.Windows.Forms.CheckBox
     ''' <summary>
-    ''' ANSI entry point, so strings pass through the system code page and characters outside it
-    ''' arrive altered. A return value above 32 means success; 32 or less is an error code.
+    ''' Opens lpFile (a document, log, folder or web page) with the program the system has for it,
+    ''' as the shell32 call did. Above 32 means success; 2 is file not found, 31 no program for it.
     ''' </summary>
-    Public Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Public Function ShellExecute(ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+        Try
+            Dim P As New ProcessStartInfo(lpFile & "", lpParameters & "")
+            P.UseShellExecute = True
+            If lpOperation <> "" Then P.Verb = lpOperation
+            If lpDirectory <> "" Then P.WorkingDirectory = lpDirectory
+            Process.Start(P)
+            Return 33
+        Catch ex As System.ComponentModel.Win32Exception
+            If ex.NativeErrorCode = SE_ERR_FNF Then Return SE_ERR_FNF
+            Return SE_ERR_NOASSOC
+        Catch ex As Exception
+            Return SE_ERR_FNF
+        End Try
+    End Function
+    Public Const SW_NORMAL As Integer = 1
     Public Const SW_SHOWNORMAL As Short = 1
 
     ''' <summary>
     ''' Blocks the calling thread. On the UI thread, forms don't repaint or take input while it
     ''' waits.
     ''' </summary>
-    Public Declare Sub Sleep Lib "Kernel32" (ByVal dwMilliseconds As Integer)
+    Public Sub Sleep(ByVal dwMilliseconds As Integer)
+        System.Threading.Thread.Sleep(dwMilliseconds)
+    End Sub
     ''' <summary>
     ''' Returns zero on failure, for example when the file doesn't exist or access is denied.
     ''' </summary>
-    Public Declare Function SetFileAttributes Lib "kernel32.dll" Alias "SetFileAttributesA" (ByVal lpFileName As String, ByVal dwFileAttributes As Integer) As Integer
+    Public Function SetFileAttributes(ByVal lpFileName As String, ByVal dwFileAttributes As Integer) As Integer
+        Try
+            System.IO.File.SetAttributes(lpFileName, CType(dwFileAttributes, System.IO.FileAttributes))
+            Return 1
+        Catch ex As Exception
+            Return 0
+        End Try
+    End Function
     ''' <summary>
     ''' Returns a bit mask to test against the fa constants with And. A missing file or bad path
     ''' gives -1, which has every bit set and so passes any And test unless it is checked first.
     ''' </summary>
-    Public Declare Function GetFileAttributes Lib "Kernel32" Alias "GetFileAttributesA" (ByVal lpFileName As String) As Integer
+    Public Function GetFileAttributes(ByVal lpFileName As String) As Integer
+        Try
+            Return CInt(System.IO.File.GetAttributes(lpFileName))
+        Catch ex As Exception
+            Return -1
+        End Try
+    End Function
     Public FRM As System.Windows.Forms.Form
     Public txt As System.Windows.Forms.TextBox
     Public lblCtl As System.Windows.Forms.Label

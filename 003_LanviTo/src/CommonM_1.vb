@@ -8,7 +8,6 @@ Imports Microsoft.Win32
 Imports System.Xml
 
 Partial Module CommonM
-    Public Const NL As String = vbNewLine
 
 #Region "FixDate"
     ''' <summary>
@@ -43,7 +42,7 @@ Partial Module CommonM
             jDate = x
             y = CStr(Year(jDate))
             If Len(y) = 2 Then y = "20" & y
-            x = Format(Month(jDate), "00") & "/" & Format(Day(jDate), "00") & "/" & y
+            x = Format(Month(jDate), "00") & "/" & Format(DateAndTime.Day(jDate), "00") & "/" & y
             pTo = x
             Return True
         End If

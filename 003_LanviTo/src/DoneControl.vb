@@ -321,13 +321,13 @@ TheEnd:
         ElseIf FileNameDoneFFn = "" Then
             GoTo TheEnd
         End If
-        FileNameFull = CTLPath & FileNameDoneFFn
+        FileNameFull = FileNameDoneFFn
         If My.Computer.FileSystem.FileExists(FileNameFull & ".OLD") Then
             fnDebug("Write Done Array Killing " & FileNameFull & "." & pFileExtOld, 5, False, True, True, False)
             Kill(FileNameFull & "." & pFileExtOld)
         End If
         If My.Computer.FileSystem.FileExists(FileNameFull) Then
-            My.Computer.FileSystem.RenameFile(FileNameFull, FileNameDoneFFn & "." & pFileExtOld)
+            My.Computer.FileSystem.RenameFile(FileNameFull, DoneCtlFnCon & "." & pFileExtOld)
         End If
         If My.Computer.FileSystem.FileExists(FileNameDoneFFn) Then
             ' A failed delete of the old copy is ignored so the copy below still runs.
@@ -365,7 +365,7 @@ TheEnd:
             End If
         Next i
         ' When every entry is too old or empty, the file is not rewritten and its previous
-        ' contents stay on disk.
+        ' contents stay in the renamed copy.
         If Lst.Count > 0 Then My.Computer.FileSystem.WriteAllText(FileNameDoneFFn, Join(Lst.ToArray, vbCrLf), False)
 
         WriteDoneArray = True

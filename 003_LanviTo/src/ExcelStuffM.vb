@@ -165,7 +165,7 @@ ErrorHandler:
 
         ' Keeps at least 5 seconds between opening and quitting; e.g. closing 2 seconds after open
         ' sleeps 3000 ms.
-        D = Timer - TimerOpened
+        D = DateAndTime.Timer - TimerOpened
         If D < 5 Then
             D2 = 5 - D
             Sleep(D2 * 1000)
@@ -296,7 +296,7 @@ SetVisible:
 
             D = ExcelAppObj.Version
             ' Starts the 5 second minimum that closeSS enforces.
-            If ssOpened Then TimerOpened = Timer
+            If ssOpened Then TimerOpened = DateAndTime.Timer
 
         Catch ex As Exception
 

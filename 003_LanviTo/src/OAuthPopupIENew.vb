@@ -150,4 +150,11 @@ Public Class OAuthPopupIENew
         End Try
         CommonM.fnDebug("Update Main Form Exit " & blnError & ", Reason=" & pOutReason & " DiagResult=" & DialogResult, 5, False, True, True, False)
     End Sub
+    ''' <summary>
+    ''' The sign-in runs in the outside browser and this form waits for it; when the login
+    ''' process could not start there is nothing to wait for, so the form closes.
+    ''' </summary>
+    Private Sub OAuthPopupIE_Load(ByVal sender As Object, ByVal e As EventArgs)
+        If CurrOAuthDelegate Is Nothing Then Me.Close()
+    End Sub
 End Class

@@ -95,6 +95,8 @@ Module ODBCm
     Public ODBCRsPools As ADODB.Recordset = Nothing
     Public ODBCConnString As String = ""
     Public ODBCConnStringCoded As String = ""
+    ''' <summary>Set when the connection settings changed, so the next SQL rebuilds the connection string.</summary>
+    Public YesRestart As Boolean
     Public ODBCRS As ADODB.Recordset
     Public ODBCRS2 As ADODB.Recordset
     Public ODBCRS3 As ADODB.Recordset

@@ -310,7 +310,7 @@ Module OSCommon
             ' of the folder the program runs from.
             If MyTesting OrElse MyComputer Then
                 AaaTeXEXEPath = ProgramFiles & "LorveTor" & BackSlash
-                AppPath = AaaTeXEXEPath & "LanviTo" & BackSlash & "'"
+                AppPath = AaaTeXEXEPath & "LanviTo" & BackSlash
             End If
             S = LorveTorProgramFiles
             SharedPath = AllUsersProfile & "Documents" & BackSlash
@@ -568,7 +568,7 @@ Module OSCommon
             Dim objWMIService = GetObject("WinMgmts:")
             Dim strVolNumber As String = ""
             Dim items = objWMIService.InstancesOf("Win32_BaseBoard")
-            For Each item In items
+            For Each item As Object In items
                 strVolNumber = strVolNumber & (", " & item.SerialNumber)
             Next
             If strVolNumber.Length > 0 Then strVolNumber = strVolNumber.Substring(2)
@@ -687,7 +687,7 @@ derrTrap:
         End If
         If S <> "" Then
             WhereAT = "OSSC, not ts nothing "
-            SystemParmsAR = Split(S, vbCrLf)
+            SystemParmsAR = Split(SVRSys, vbCrLf)
 
             S = Replace(Replace(Replace(S, vbCrLf, ""), vbCr, ""), vbLf, "")
             ' Path keeps the working folder as it was before any WF or WFBASE entry, so DF=[WF]

@@ -454,4 +454,15 @@ Err_Renamed:
         Exit Function
 
     End Function
+    ''' <summary>
+    ''' Readies the transaction report cache that the duplicate reference check reads (QBCommon.54),
+    ''' when it is enabled: the saved copy is loaded, or, when there is none, the report is read
+    ''' from the company and saved.
+    ''' </summary>
+    Public Sub QBReportHouseKeeper()
+        If My.Forms.frmSettingsBase.chkCacheTransReportEnabled.CheckState <> CheckState.Checked Then Exit Sub
+        If CacheTransRptLoadedBol Then Exit Sub
+        If CacheTransRptFileLoad() > 0 Then Exit Sub
+        If My.Forms.frmSettingsBase.chkCacheTransReportEnabled.CheckState = CheckState.Checked AndAlso CacheTransRptLoadReport() Then CacheTransRptFileWrite()
+    End Sub
 End Module

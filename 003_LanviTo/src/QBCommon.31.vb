@@ -4,7 +4,6 @@ Imports Interop.QBFC16
 Imports System.IO
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer = -2147220725
 
 #Region "new Inventory Adjustment/asset"
     ''' <summary>
@@ -153,7 +152,7 @@ ERH:
                                   Optional ByRef pClass As String = "",
                                   Optional ByRef pDoBothAndQB As Boolean = True,
                                   Optional ByRef pDoNow As Boolean = True,
-                                  Optional ByRef pOutTxnID = Nothing) As Boolean
+                                  Optional ByRef pOutTxnID As Object = Nothing) As Boolean
         Dim ResID As String
         JournalEntryAddSubFromIIFI = False
         On Error GoTo ERH

@@ -4,7 +4,6 @@ Imports DevDefined.OAuth.Consumer
 Imports DevDefined.OAuth.Framework
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Partial Module qbCommon
-	Public Const qbErrNotInVer As Integer = -2147220725
 
     Private cb As Integer
     Private cc As Boolean

@@ -6,8 +6,6 @@ Partial Module qbCommon
     ''' the handler resume at the next statement, and qbErrXML adds a missing-account hint to the
     ''' message.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
-    Public Const qbErrXML As Integer = -2147220480
 
     ''' <summary>
     ''' Module-level depth count shared by the recursive parent adds. It goes up once per call and

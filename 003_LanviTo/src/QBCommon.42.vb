@@ -8,14 +8,14 @@ Partial Module qbCommon
     ''' code is nonzero. Each output (pAR, pCol, pTaxableAR, pActiveAR) is filled only when the
     ''' caller passes a non-Nothing value.
     ''' </summary>
-    Public Function SalesTaxCodeQuerySub(Optional ByRef pName = "",
-                                         Optional ByRef pListID = "",
-                                         Optional ByRef pAR = Nothing,
-                                         Optional ByRef pCol = Nothing,
-                                         Optional ByRef pTaxableAR = Nothing,
-                                         Optional ByRef pActiveAR = Nothing,
-                                         Optional ByRef pActive = "",
-                                         Optional ByRef pActiveStr = "",
+    Public Function SalesTaxCodeQuerySub(Optional ByRef pName As Object = "",
+                                         Optional ByRef pListID As Object = "",
+                                         Optional ByRef pAR As Object = Nothing,
+                                         Optional ByRef pCol As Object = Nothing,
+                                         Optional ByRef pTaxableAR As Object = Nothing,
+                                         Optional ByRef pActiveAR As Object = Nothing,
+                                         Optional ByRef pActive As Object = "",
+                                         Optional ByRef pActiveStr As Object = "",
                                          Optional ByRef pOutReason As String = "") As Boolean
         ' pActive Empty="B"= All tax codes, T=True, F=False
         ' pActiveStr = "1", "true", "yes"= Yes, "0", "false", "no" = No, Else All tax codes

@@ -5,7 +5,6 @@ Imports Interop.QBFC16
 Imports System.Diagnostics
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Function PurchaseOrderQuerySub(Optional ByRef pName As String = "",
           Optional ByRef pRefNo As String = "",

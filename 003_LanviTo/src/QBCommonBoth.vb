@@ -7,7 +7,6 @@ Imports Microsoft.Office.Interop
 Imports VB = Microsoft.VisualBasic
 Imports System.Runtime.InteropServices
 Partial Module qbCommon
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Function CustomerAddFromCheckSub(ByRef pName As Object, Optional ByVal pParent As Object = "", Optional ByRef pOutNewName As Object = Nothing, Optional ByRef pOutListID As Object = Nothing) As Boolean
         Dim mRet As Boolean = False, mLen As Short, mI As Short, mWk As String, mWk1 As String

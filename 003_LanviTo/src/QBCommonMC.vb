@@ -30,7 +30,7 @@ Partial Module qbCommon
             s = "Terms Query Sub Entered " & pName & ", " & pListID
             fnDebug(s, 5, False, True, True, False)
             If DoingQBOE Then
-                Dim myQBCom As QBCommonCL = BRIRORO.qbCommonQBOV3.aQBCom
+                Dim myQBCom As QBCommonCL = LanviTo.qbCommonQBOV3.aQBCom
                 Dim myError As String = ""
                 Dim myName As String = ""
                 Dim myListID As String = ""

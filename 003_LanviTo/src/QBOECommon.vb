@@ -35,7 +35,7 @@ Module QBOECommon
 		On Error GoTo ErrorHandler
 		Dim bOK As Boolean
 		'if cbo is tripped this will be the company selected
-		QBClose()
+		qbCommon.QBClose()
 		' The named company's ticket and install id become the active ones; the company is not
 		' reopened here.
 		SwapQBOERegistryEntries("LanviTo", "", pCompany, True, True)
@@ -122,14 +122,14 @@ ErrorHandler:
 		Cursor.Current = Cursors.Default
 		If QBCompanySelectedFromForm = "" Then
 			If retB = vbCancel Then
-				QBClose()
+				qbCommon.QBClose()
 			Else
 				If retB = vbYes Then
 					fm.lblMsg.Text = "No Company Selected - Last opened company will be used "
 					fm.lblMsg.Refresh()
 				Else
 					If retB = vbAbort Then
-						QBClose()
+						qbCommon.QBClose()
 						fm.lblMsg.Text = "Different Company to be opened "
 						fm.lblMsg.Refresh()
 					End If
@@ -153,7 +153,7 @@ ErrorHandler:
 			Exit Function
 GotQBCompanyNm:
 			'get connticket from list to use as the current CompanyConnTkt
-			QBClose()
+			qbCommon.QBClose()
 			SwapQBOERegistryEntries("LanviTo", "", QBCompanySelectedFromForm, True, True)
 			fm.cboCompanyCurr.Text = QBCompanySelectedFromForm
 			QBOpen("", ENOpenMode.omDontCare, "", "")

@@ -141,8 +141,6 @@ Module SecurityIncludeM
     Public AntiPOldExists As Boolean
     Public AntiPNewExists As Boolean
 
-    Public Declare Function SetFileAttributes Lib "kernel32.dll" Alias "SetFileAttributesA" (ByVal lpFileName As String, ByVal dwFileAttributes As Integer) As Integer
-    Public Declare Function GetFileAttributes Lib "Kernel32" Alias "GetFileAttributesA" (ByVal lpFileName As String) As Integer
 
     Public ActRegFn As String = "ActReg.dat"
     Public sKey62Coded As String = Space(62)
@@ -1079,7 +1077,7 @@ BadData:
         WhereAT = "SUK, Entry rrrrrr " & ASK
 
         sMM = VB6.Format(Month(UseTodaysDate), "00")
-        sDD = VB6.Format(Day(UseTodaysDate), "00")
+        sDD = VB6.Format(DateAndTime.Day(UseTodaysDate), "00")
         YY = Year(UseTodaysDate)
         If YY > 2000 Then
             YY = YY - 2000

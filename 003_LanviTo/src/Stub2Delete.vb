@@ -59,7 +59,7 @@ Module Stub2Delete
                     Else
 
                         Msg = "The date field is not a date for YYYYmmDD conversion" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
                         Exit Function
                     End If
                 Case "yyyyMMddHHmmss"
@@ -73,7 +73,7 @@ Module Stub2Delete
 
                     Else
                         Msg = "The date field is not a date for YYYYmmDD Time conversion" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
                         Exit Function
                     End If
                 Case "UUTC"
@@ -88,7 +88,7 @@ Module Stub2Delete
 
                     Else
                         Msg = "The date field is not a date for UTC conversion pDT=" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
                         Exit Function
                     End If
                 Case "UTC"
@@ -98,7 +98,7 @@ Module Stub2Delete
 
                     Else
                         Msg = "The date field is not a date for UTC conversion pDT=" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
                         Exit Function
                     End If
                 Case "VAR"
@@ -110,7 +110,7 @@ Module Stub2Delete
                         strRet = " Convert (smalldatetime, '" & pDt & "') "
                     Else
                         Msg = "The date field is not a date for UTC conversion pDT=" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
                         Exit Function
                     End If
 
@@ -122,7 +122,7 @@ Module Stub2Delete
                     Else
 
                         Msg = "The date field is not a date for DB Date conversion pDT=" & pDt
-                        DoErrorsNoReturnStdCancel(Msg)
+                        DoErrorsNoReturnStdCancel(Msg, "ERROR")
 
                     End If
 

@@ -10,7 +10,6 @@ Imports Microsoft.VisualBasic.FileIO
 
 Partial Module aLanviToM
 
-    Public FormMain As frmMain
 
 
     Function DoCommandArgs(Optional ByRef pDoActionNow As Boolean = True) As Boolean ' These are CTRL_1_1 Line args process
@@ -26,7 +25,7 @@ Partial Module aLanviToM
         ' With no "/", the whole command line is taken as the file path.
         If InStr(MyCommand, "/") = 0 Then
             ' no keywords are used
-            FileToImport = MyCommand
+            If UCase(Left(MyCommand, Len("Import="))) <> UCase("Import=") Then FileToImport = MyCommand
 
         Else
             ' process with keywords
@@ -85,7 +84,9 @@ Partial Module aLanviToM
 
                     ElseIf UCase(ArgAR(j)) = "DOWNLOAD_ALL" Then
 
-                    ElseIf UCase(ArgAR(j)) = "TIMER" Or UCase(ArgAR(j)) = "MONITOR" And pDoActionNow Then
+                    ElseIf UCase(ArgAR(j)) = "SERVER" Then ' taken in Main (SystemIsServerBol)
+
+                    ElseIf (UCase(ArgAR(j)) = "TIMER" Or UCase(ArgAR(j)) = "MONITOR") And pDoActionNow Then
 
                         frmSettings.chkFolderMonitoringActive.Checked = True
                         frmMain.mnuFolderMonitorStart.Enabled = False
@@ -101,6 +102,7 @@ Partial Module aLanviToM
                         TimerRunningLng = -1
                         frmMain.Timer1.Enabled = True
 
+                    ElseIf UCase(ArgAR(j)) = "TIMER" Or UCase(ArgAR(j)) = "MONITOR" Then ' acted on only with pDoActionNow
                     ElseIf UCase(ArgAR(j)) = "" Then ' dummy
                     Else
                         CloseWmsg("Unknown line command " + ArgAR(j))
@@ -384,14 +386,6 @@ ErrorHandlerS:
 
         Return True
     End Function
-
-    Enum InFileType
-        NA = 0
-        Axess
-        Xerox
-        SuppliesNetwork
-        PrintAudit
-    End Enum
 
     Function GetInFileType(Optional ByRef pWS As Excel.Worksheet = Nothing, Optional ByRef pFlds() As String = Nothing, Optional ByRef pOutReason As String = "") As InFileType ' merge sorts etc
         ' gets the file type from the first file, uses tempchk sheet

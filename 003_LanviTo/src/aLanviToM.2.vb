@@ -2,7 +2,7 @@ Imports System.Configuration
 Imports Microsoft.VisualBasic.FileIO
 Imports System.Security.Permissions
 Imports QuickBooksPOSConnect.qbCommon
-Imports BRIRORO.qbCommonQBOV3
+Imports LanviTo.qbCommonQBOV3
 Imports MiscSupport.clsMisc
 Imports MiscSupport.FTPSupport
 

@@ -30,6 +30,7 @@ Partial Module aLanviToM
         Dim CreditRemAmt() As Double
         Dim TxnIds() As String
         Dim I As Short
+        Dim D As Double ' the module's d() array (aLanviToM.6) would hide CommonM.D here
         If pCreate Then
             TmpAmt = 0
             j = 0

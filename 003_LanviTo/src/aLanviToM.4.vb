@@ -18,6 +18,7 @@ Partial Module aLanviToM
 
         Dim PayAmtDbl As Double = 0
         Dim Diff As Double = 0
+        Dim D As Double = 0 ' the module's d() array (aLanviToM.6) would hide CommonM.D here
         Dim RemainingAmountAmt As Double = 0
         Dim ApplyCreditsAmt As Double = 0
         Dim nStr As String = ""

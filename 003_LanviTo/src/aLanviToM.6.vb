@@ -100,7 +100,7 @@ DoAutoApply_Error:
 
             '20210622
             If IsDate(pDt) Then
-                YearStr = Format(Year(pDt), "0000") & "-" & Format(Month(pDt), MaxQBVer) & "-" & Format(Day(pDt), MaxQBVer)
+                YearStr = Format(Year(pDt), "0000") & "-" & Format(Month(pDt), MaxQBVer) & "-" & Format(DateAndTime.Day(pDt), MaxQBVer)
             End If
         End If
 

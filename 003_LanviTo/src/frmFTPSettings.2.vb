@@ -10,14 +10,9 @@ Partial Public Class frmFTPSettings
     Public WithEvents cmdReturn As System.Windows.Forms.Button
     Public WithEvents cmdTest As System.Windows.Forms.Button
 
-    ''' <summary>
-    ''' Name of the control file under OSCommon.CTLPath that holds the last file and dates between
-    ''' sessions.
-    ''' </summary>
-    Const CtlFN$ = "FTPControls.ctl"
-    Public Ern&, Erd$
+    Public Ern&
     Public Msg$
-    Public sAR() As String, sarCnt%
+    Public sAR() As String
 
     Public Function Logical_Form_Load() As Boolean
         Const ThisFm& = 0

@@ -10,4 +10,6 @@ Partial Friend Class frmInternal
     ''' something in this class sets it.
     ''' </summary>
     Dim iniRead As Boolean
+    ''' <summary>Set once Form_Terminate_Renamed has run from Dispose.</summary>
+    Private bd As Boolean
 End Class

@@ -505,7 +505,12 @@ Partial Public Class frmMain
                     filInput.Refresh()
                     fnDebug("Load Doing Files " & filInput.Path & "\" & sE0)
                     Fn = ""
-                    CloseEnd()
+                    ' The matching files are selected here and imported with the other command
+                    ' line imports below, once the load is complete.
+                    If thisPV >= 7 Then filInput.SelectionMode = SelectionMode.MultiExtended
+                    For QA = 0 To filInput.Items.Count - 1
+                        filInput.SetSelected(QA, True)
+                    Next
                 End If
             End If
 
@@ -575,6 +580,7 @@ Partial Public Class frmMain
                 fnDebug("Main Disabling controls ")
                 Me.SSTab1.Enabled = False
                 cmdGo.Enabled = False
+                filInput.Enabled = False
                 Me.mnuEdit.Enabled = False
                 Me.mnuFile.Enabled = False
                 mnuFolderMonitorStart.Enabled = False
@@ -614,10 +620,10 @@ Partial Public Class frmMain
             On Error GoTo L2
 
             If Len(MyCommand) > 0 Then
-                ' A command with no "/" imports FileToImport directly. One with a "/" is parsed
+                ' A command with no "/" imports FileToImport, or the files Import= selected. One with a "/" is parsed
                 ' again only for edition 5 and up. Below edition 5 it is ignored.
                 nIP = InStr(MyCommand, "/")
-                If nIP = 0 And FileToImport <> "" Then
+                If nIP = 0 And (FileToImport <> "" Or UCase(VB.Left(MyCommand, Len("Import="))) = UCase("Import=")) Then
                     If DoTheFile(pOutReason) = False Then
                         i = i
                     End If

@@ -223,6 +223,7 @@ Partial Public Class frmMain
 					SSTab1.Enabled = False
 					mnuFile.Enabled = False
 					cmdGo.Enabled = False
+					DisableCtls = True
 					GoTo SkipAP
 				End If
 				' The free level 1 is refused for product editions whose name starts with "E".

@@ -146,7 +146,7 @@ ERH:
         FormSplash.lblMsg.Text = "Getting Vendors from " & AccntAP & " " & QBCompanyName
         FormSplash.lblMsg.Refresh()
         On Error GoTo ERH
-        If chkBypassVendorQueryLogical = True Then
+        If chkBypassVendorQueryLogical = False Then
             If GetVendorsPopulateCBOs("") = False Then i = i
         End If
         fnDebug("GL after Vendors", 5, False, True, True, False)

@@ -334,6 +334,8 @@ ErrPaneHandler:
             If Not PreDoIt("") Then
                 lblMsg.Text = "Errors - monitoring stopped "
                 FormSettings.chkFolderMonitoringActive.Checked = False ' dis-active is
+            Else
+                DoInputFileDisposition()
             End If
 
         End If

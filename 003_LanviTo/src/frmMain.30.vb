@@ -367,7 +367,7 @@ ERH:
         ' With several selected, lblMsg ends up holding the last selected name.
         For i = 0 To filInput.Items.Count - 1 'GLOBALPrf
             If filInput.GetSelected(i) Then
-                cmdGo.Enabled = True
+                cmdGo.Enabled = Not DisableCtls
                 thisCount = thisCount + 1
                 lblMsg.Text = filInput.Items(i) 'GLOBALPrf
             End If

@@ -8,6 +8,9 @@ Partial Public Class frmMain
     Private TemplatePurchase As String
     Private sTrnsDate As String
     Private sRefNo As String
+    Private TemplateSales As String
+    Private PORef As String = ""
+    Private ShipDateStr As String = ""
 
     Private Function GetHdrData(Optional ByRef pInOutName As String = "", Optional ByRef pShipMethod As String = "", Optional ByRef pType As String = "Sales", Optional ByRef pTrnsType As String = "", Optional ByRef pOutNxtName As String = "", Optional ByRef pOutMsg As String = "") As Boolean
         On Error GoTo label

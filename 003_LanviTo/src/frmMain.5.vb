@@ -93,7 +93,7 @@ Partial Public Class frmMain
                             InputFFn = filInput.Path
                             ' Add a separator only when the folder path lacks one, so the joined
                             ' path never has a doubled backslash.
-                            If Right(InputFFn, 1) <> "\" Then InputFFn = InputFFn & "\"
+                            If Strings.Right(InputFFn, 1) <> "\" Then InputFFn = InputFFn & "\"
                             InputFFn = InputFFn & InputFN
                         End If
                         B = True

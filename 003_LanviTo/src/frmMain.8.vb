@@ -8,7 +8,7 @@ Imports System.Security.Cryptography
 Imports Microsoft.VisualBasic.Compatibility
 Imports Intuit.Ipp.Data
 Imports Intuit.Ipp.Exception
-Imports BRIRORO.qbCommonQBOV3
+Imports LanviTo.qbCommonQBOV3
 Imports Intuit.Ipp.Core
 Imports DevDefined.OAuth.Logging
 Imports System.Security.Policy

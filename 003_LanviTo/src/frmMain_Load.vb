@@ -547,7 +547,7 @@ derr:
 			' The spreadsheet and the accounting session are closed before the new instance is
 			' launched, so it can open them.
 			closeSS()
-			QBClose()
+			qbCommon.QBClose()
 			fnDebug("chk Online Edition Shelling " & s & " restarting", 5, False, True, True, False)
 			' The "restarting" argument is passed on the new instance's command line.
 			Shell(s & " restarting", AppWinStyle.MinimizedFocus)
@@ -599,21 +599,21 @@ derr:
 		DoFormScreenChanged(Me, LastSize)
 	End Sub
 
-	Private Sub OptFileTypeAccessment_CheckedChanged(sender As Object, e As EventArgs)
+	Private Sub OptFileTypeAccessment_CheckedChanged(sender As Object, e As EventArgs) Handles optFileTypeAccessment.CheckedChanged
 		' The item group is hidden while this file type is selected.
 		grpItemsColorQube.Visible = Not optFileTypeAccessment.Checked
 	End Sub
-	Private Sub optFileTypeAxess_CheckedChange(sender As Object, e As EventArgs)
+	Private Sub optFileTypeAxess_CheckedChange(sender As Object, e As EventArgs) Handles optFileTypeAxess.CheckedChanged
 		grpItemsColorQube.Visible = Not optFileTypeAxess.Checked
 	End Sub
-	Private Sub OptFileTypePrintAudit_CheckedChanged(sender As Object, e As EventArgs)
+	Private Sub OptFileTypePrintAudit_CheckedChanged(sender As Object, e As EventArgs) Handles optFileTypePrintAudit.CheckedChanged
 		grpItemsColorQube.Visible = Not optFileTypePrintAudit.Checked
 	End Sub
-	Private Sub OptFileTypeDistributionManagement_CheckedChanged(sender As Object, e As EventArgs)
-		grpItemsColorQube.Visible = Not optFileTypePrintAudit.Checked
+	Private Sub OptFileTypeDistributionManagement_CheckedChanged(sender As Object, e As EventArgs) Handles optFileTypeDistributionManagement.CheckedChanged
+		grpItemsColorQube.Visible = Not optFileTypeDistributionManagement.Checked
 	End Sub
-	Private Sub OptFileTypeSuppliesNetwork_CheckedChanged(sender As Object, e As EventArgs)
-		grpItemsColorQube.Visible = Not optFileTypePrintAudit.Checked
+	Private Sub OptFileTypeSuppliesNetwork_CheckedChanged(sender As Object, e As EventArgs) Handles optFileTypeSuppliesNetwork.CheckedChanged
+		grpItemsColorQube.Visible = Not optFileTypeSuppliesNetwork.Checked
 	End Sub
 
 	Private Sub cmdCreateCustomers_Click(ByVal sender As Object, ByVal e As EventArgs) Handles cmdCreateCustomers.Click

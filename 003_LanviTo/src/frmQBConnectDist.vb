@@ -617,7 +617,7 @@ L2:
 
 				fnDebug("cmd Manage Connection Disconnect - disconnected now closing", 5, False)
 				' Called after DoConnDisconn has already run aQBCom.QBClose during the disconnect.
-				QBClose()
+				qbCommonQBOV3.QBClose()
 
 			Else
 				fnDebug("cmd Manage Connection Disconnect DoConnDisconn failed " & pOutReason)
@@ -637,5 +637,26 @@ L2:
 	Private Sub cmdTest_Click(sender As Object, e As EventArgs) Handles cmdTest.Click
 		Dim TestVal As Integer ' for testing only
 		TestVal = TestVal
+	End Sub
+	' Error severity (DoErrorsNoReturn pTermOn) and the retB answer this form uses by name.
+	Private Enum enmESev As Short
+		Critical = 7
+	End Enum
+	Private Enum enmRetB
+		LeaveMe = 0 ' no answer: the caller keeps what it had
+	End Enum
+	''' <summary>Company records of an earlier connection, used when a reconnect gets no name.</summary>
+	Private _theCompInfo As List(Of Intuit.Ipp.Data.Company) = Nothing
+
+	''' <summary>
+	''' Runs on ScriptsThrd: answers the browser's script error prompts for the user by having
+	''' WebBrowser1 suppress them.
+	''' </summary>
+	Private Sub ScriptErrs()
+		Try
+			Me.Invoke(Sub() WebBrowser1.ScriptErrorsSuppressed = True)
+		Catch ex As Exception
+			fnDebug("Script Errs " & ex.Message, 5, False, True, True, False)
+		End Try
 	End Sub
 End Class

@@ -36,5 +36,7 @@ Partial Friend Class frmSettings
 	''' fresh instance resets it.
 	''' </summary>
 	Private iniRead As Boolean
+	''' <summary>Set once Form_Terminate_Renamed has run from Dispose.</summary>
+	Private bj As Boolean
 
 End Class

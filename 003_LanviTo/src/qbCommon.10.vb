@@ -7,8 +7,6 @@ Imports Interop.QBFC16
 Partial Module qbCommon
 
     'QB Error Constants
-    Public Const qbErrNotInVer As Int32 = &H8004030B
-    Public Const qbErrFldNotSupported As Int32 = 438
 
     '+++++ qb common  QB SDK 16 each project +++++++++++++++++++++++++
 

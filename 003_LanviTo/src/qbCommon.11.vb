@@ -11,7 +11,6 @@ Partial Module qbCommon
     ''' ChargeAddSub logs and skips the field on this error or on 438, so a field the SDK version
     ''' lacks is left unset while the rest of the charge is still built.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
 #End Region
 #Region "Shared Variables"
 

@@ -8,7 +8,6 @@ Imports ErrorMsgProcessing
 Imports MiscSupport
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725 ' From 7.5 release Not in version
 
     Public Function ChargeLineAddSub(pName As String, ByRef pItem As String,
         ByRef pQty As String, Optional ByRef pPrice As String = "",

@@ -6,7 +6,6 @@ Partial Module qbCommon
     ''' Any error with this number resumes at the next statement, so that one field is skipped and
     ''' the rest are still set.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
     Function SalesOrderAddSub(Optional ByRef pName As Object = "",
                                Optional ByRef pDate As Object = "",
                                Optional ByRef pMemo As Object = "",

@@ -3,7 +3,6 @@ Imports Interop.QBFC16
 
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Public Function SalesOrderLineAddSub(ByVal pName As String, Optional ByRef pDate As String = "", Optional ByRef pItem As String = "", _
                                          Optional ByRef pItemListID As String = "", Optional ByRef pQty As String = "", Optional ByRef pPrice As String = "", _

@@ -6,7 +6,6 @@ Imports System.Text.RegularExpressions
 
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer = -2147220725
 
     ''' <summary>
     ''' Adds one line to the sales receipt in SalesReceiptAdd. Returns False when QBFC is off or the

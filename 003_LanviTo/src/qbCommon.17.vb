@@ -1,8 +1,6 @@
 Imports Interop.QBFC16
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer As Integer = -2147220725
-    Public Const qbErrXML As Integer = -2147220480
 
 #Region "INVENTORY ITEMS ADD"
     ''' <summary>

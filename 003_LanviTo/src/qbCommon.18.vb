@@ -9,7 +9,6 @@ Partial Module qbCommon
     ''' <summary>
     ''' Both of these error numbers are treated as skippable by the error handlers below.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
     '
     'For Most stuff
 #Disable Warning IDE0079 ' Unnecessary suppression

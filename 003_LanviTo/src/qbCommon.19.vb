@@ -14,7 +14,6 @@ Partial Module qbCommon
     ''' Error number that both handlers skip past with Resume Next, leaving only the failing field
     ''' unset.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
 
 #Region "QBReceivePayment"
     ''' <summary>

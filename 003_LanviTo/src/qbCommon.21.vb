@@ -3,7 +3,6 @@ Imports Interop.QBFC16
 
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     ''' <summary>
     ''' Returns True once at least one customer record has been processed. The online edition's

@@ -5,7 +5,6 @@ Partial Module qbCommon
     ''' Raised when a field is not available in the SDK version in use; handlers skip the field and
     ''' carry on.
     ''' </summary>
-    Public Const qbErrNotInVer = -2147220725
 
     ''' <summary>
     ''' Only builds the PriceLevelMod request; nothing is sent here. Returns False on every path.

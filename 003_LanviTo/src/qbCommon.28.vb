@@ -4,7 +4,6 @@ Option Explicit On
 Partial Module qbCommon
 
 
-    Public Const qbErrNotInVer = -2147220725
 
     ''' <summary>
     ''' Adds a customer, creating each colon-separated level as its own customer under the levels

@@ -3,7 +3,6 @@ Imports Interop.QBFC16
 Imports LanviTo.aLanviToM
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Function CreditMemoLineAddSub(Optional ByRef pItem As Object = "", Optional ByRef pAmt As Object = "",
                        Optional ByRef pQty As Object = "", Optional ByRef pAccnt As Object = "",

@@ -13,7 +13,6 @@ Imports LanviTo.QBCommonBoth
 Imports System.Web.UI.WebControls
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     ''' <summary>
     ''' Appends one debit line to the JournalEntryAdd already created by the caller. If it is

@@ -1,7 +1,6 @@
 Imports Interop.QBFC16
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Public Function AccountQuerySub(Optional ByVal pAccnt As String = "", Optional ByVal pType As String = "", Optional ByVal pIncludedElements As String = "FullName,Name,Desc,AccountType,IsActive,ParentRef", Optional ByVal pUseIncludedElements As Boolean = True, Optional ByRef pOutAccnt As Object = Nothing, Optional ByRef pOutAccntType As Object = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         'All accounts if pAccnt empty

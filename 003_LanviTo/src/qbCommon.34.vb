@@ -60,6 +60,7 @@ Partial Module qbCommon
         Dim pLinkedTxn As ILinkedTxn
 
         SalesOrderQuerySub = False
+        Dim Rpty As String
         On Error GoTo ERH
 
         fnDebug("SalesOrder Query Sub " & pCust & ", " & pRefNo & ", " & pFromDate & "-" & pToDate & ", " & MyTesting)

@@ -277,5 +277,4 @@ ItemLineAddError:
     ''' qbErrNotInVer is the SDK error for a field not in this version. 438 is the VB error "object
     ''' doesn't support this property or method".
     ''' </summary>
-    Public Const qbErrNotInVer = -2147220725
 End Module

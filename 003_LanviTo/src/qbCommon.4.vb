@@ -7,7 +7,6 @@ Partial Module qbCommon
     ''' ParseCompanyRet's handler treats this number like error 438: the failing statement is
     ''' skipped and parsing goes on.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
     ''' <summary>
     ''' Teardown runs under Resume Next so each step is still attempted when an earlier one fails,
     ''' for example when no session was ever begun.

@@ -16,8 +16,6 @@ Imports System.Web
 
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
-    Public Const qbErrOENoConn As Integer = -2147220448
 
 #Region "DataExt"
 #End Region

@@ -14,15 +14,12 @@ Partial Module qbCommon
     ''' <summary>
     ''' These negative values are compared against Err.Number in the error handlers below.
     ''' </summary>
-    Public Const qbErrNotInVer = -2147220725
 #End Region ' Resolvable Errors
 
 #Region "Problem Errors"
-    Public Const qbErrCommErr = -2147220477
 #End Region ' Problem Errors
 
 #Region "Trouble Errors"
-    Public Const qbErrOENoConn = -2147220448
 #End Region '  Trouble Errors
 #End Region ' Constants
 

@@ -5,7 +5,6 @@ Imports Microsoft.VisualBasic.Compatibility
 
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     ''' <summary>
     ''' Adds one item or expense line to the credit card credit in CreditCardCreditAdd. Returns True
@@ -66,7 +65,7 @@ ErrorHandler:   '  Err.Number
         Exit Function
     End Function
 
-    Public Function BillPaymentLineAddSub(ByRef pAmtStr As String, Optional ByRef pTxnID = "", Optional ByRef pLineTxnID = "",
+    Public Function BillPaymentLineAddSub(ByRef pAmtStr As String, Optional ByRef pTxnID As Object = "", Optional ByRef pLineTxnID As Object = "",
         Optional ByRef pAutoApply As Boolean = False, Optional ByRef pSetCredit As Object = False, Optional ByRef pJustSet As Object = False,
         Optional ByRef pCreditAR As Object = Nothing, Optional ByRef pByCreditCard As Object = Nothing) As Boolean
 
@@ -79,7 +78,7 @@ ErrorHandler:   '  Err.Number
         End If
     End Function
 
-    Public Function BillPaymentCheckLineAddSub(ByRef pAmtStr As Object, Optional ByRef pTxnID = "", Optional ByRef pLineTxnID = "",
+    Public Function BillPaymentCheckLineAddSub(ByRef pAmtStr As Object, Optional ByRef pTxnID As Object = "", Optional ByRef pLineTxnID As Object = "",
         Optional ByRef pAutoApply As Boolean = False, Optional ByRef pSetCredit As Object = False, Optional ByRef pJustSet As Object = False,
         Optional ByRef pCreditAR As Object = Nothing) As Boolean
         On Error GoTo ErrorHandler
@@ -134,8 +133,8 @@ ErrorHandler:   '  Err.Number
         Msg = "Unable to process Bill Payment " & vbCrLf & vbCrLf & Msg : ErrorMsgProcessing.DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCnt & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
 
-    Public Function BillPaymentCreditCardLineAddSub(ByRef pAmtStr As String, Optional ByRef pTxnID = "", Optional ByRef pLineTxnID = "",
-        Optional ByRef pAutoApply = False, Optional ByRef pSetCredit = False, Optional ByRef pJustSet = False, Optional ByRef pCreditAR = Nothing) As Boolean
+    Public Function BillPaymentCreditCardLineAddSub(ByRef pAmtStr As String, Optional ByRef pTxnID As Object = "", Optional ByRef pLineTxnID As Object = "",
+        Optional ByRef pAutoApply As Object = False, Optional ByRef pSetCredit As Object = False, Optional ByRef pJustSet As Object = False, Optional ByRef pCreditAR As Object = Nothing) As Boolean
         On Error GoTo ErrorHandler
         WhichRequestMsgSet = RequestMsgSetPayments
         Dim amt As Double 'V2.0.0.1 I22 qb expects positive amounts

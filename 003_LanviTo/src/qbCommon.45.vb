@@ -5,7 +5,6 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports Interop.QBFC16
 Partial Module qbCommon
 
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     Public Function CheckVendorBounds(Optional ByRef pNew As Object = False, Optional ByRef pInitVal As Object = 500, Optional ByRef pIncrVal As Object = 100, Optional ByRef pVal As Object = Nothing, Optional ByRef pForceReDim As Object = False) As Boolean
         CheckVendorBounds = True

@@ -9,7 +9,6 @@ Partial Module qbCommon
     ''' Error numbers treated as a missing field rather than a failure; the add handler resumes past
     ''' both.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725 'ControlNotInVersionErr  '#card does not have xx in vers XX.0
     'VendorAdd
     'ox AddObj is either CompAdd or IndivAdd  -  IT MUST BE SECOND
     'QB Vendor - pass AppendVendorAddRq

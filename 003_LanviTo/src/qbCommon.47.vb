@@ -15,7 +15,6 @@ Partial Module qbCommon
     ''' Error numbers that ErrExit resumes past, so a field the connected SDK version rejects is
     ''' left unset and the rest of the record is still filled.
     ''' </summary>
-    Public Const qbErrNotInVer As Integer = -2147220725
 
     ''' <summary>
     ''' Fills the add or modify request in pVendorAddModObj, sends RequestMsgSetV, and returns True

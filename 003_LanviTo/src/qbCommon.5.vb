@@ -157,7 +157,7 @@ Partial Module qbCommon
                     ' hour:minute:second, each zero padded. For example, month 3 becomes "03" and
                     ' minute 4 becomes "04".
                     SrchDate = Year(pFromModDate) & "-" & VB6.Format(Month(pFromModDate), "00") & "-" &
-                               VB6.Format(Day(pFromModDate), "00") & " " & VB6.Format(Hour(pFromModTime), "00") & ":" &
+                               VB6.Format(DateAndTime.Day(pFromModDate), "00") & " " & VB6.Format(Hour(pFromModTime), "00") & ":" &
                                VB6.Format(Minute(pFromModTime), "00") & ":" & VB6.Format(Second(pFromModTime), "00")
                     ItemQuery.ORListQuery.ListFilter.FromModifiedDate.SetValue(SrchDate, False)
                 Else
@@ -166,7 +166,7 @@ Partial Module qbCommon
 
                 If pToModTime <> "" Then
                     SrchDate = Year(pToModDate) & "-" & VB6.Format(Month(pToModDate), "00") & "-" &
-                               VB6.Format(Day(pToModDate), "00") & " " & VB6.Format(Hour(pToModTime), "00") & ":" &
+                               VB6.Format(DateAndTime.Day(pToModDate), "00") & " " & VB6.Format(Hour(pToModTime), "00") & ":" &
                                VB6.Format(Minute(pToModTime), "00") & ":" & VB6.Format(Second(pToModTime), "00")
                     ItemQuery.ORListQuery.ListFilter.ToModifiedDate.SetValue(SrchDate, False)
                 Else
@@ -412,7 +412,7 @@ Partial Module qbCommon
 
                                 AccountName = ""
                                 num = InStr(Item, ":")
-                                If num > 0 Then AccountName = Left(Item, num - 1)
+                                If num > 0 Then AccountName = Strings.Left(Item, num - 1)
 
                                 QBGetVal(ItemInventoryRet.TimeCreated, BDate, False, False, False)
                                 If Len(pFromCreatedDate) > 0 Then

@@ -26,7 +26,7 @@ Partial Module qbCommon
     ''' Hides or shows one list entry. Returns True only when QuickBooks reports status 0. An empty
     ''' pListID returns False and sends nothing.
     ''' </summary>
-    Function ListDisplayModSub(ByRef pListID As String, ByRef pType As Object, Optional ByRef pReqMsgSet As String = "", Optional ByRef pResMsgSet As String = "") As Boolean
+    Function ListDisplayModSub(ByRef pListID As String, ByRef pType As Object, Optional ByRef pReqMsgSet As Object = Nothing, Optional ByRef pResMsgSet As Object = Nothing) As Boolean
         Dim I As Object
 
         On Error GoTo ErrHand
@@ -34,9 +34,9 @@ Partial Module qbCommon
         'Create the ListDisplayMod request
         Dim ListDisplayModRq As Interop.QBFC16.IListDisplayMod
         Dim pReqMsgSetX As IMsgSetRequest = RequestMsgSetX
-        If Len(pReqMsgSet) > 0 Then pReqMsgSetX = pReqMsgSet
+        If pReqMsgSet IsNot Nothing Then pReqMsgSetX = pReqMsgSet
         Dim pResMsgSetX As IMsgSetResponse = ResponseMsgSet
-        If Len(pResMsgSet) > 0 Then pResMsgSetX = pResMsgSet
+        If pResMsgSet IsNot Nothing Then pResMsgSetX = pResMsgSet
 
         If pListID = "" Then Return ListDisplayModSub
         ListDisplayModSub = False
@@ -106,7 +106,7 @@ ErrHand:
     ''' pReportErr False, failures are only logged, and the text goes back in pOutReason.
     ''' </summary>
     Function TxnDisplayModSub(ByRef pTxnID As String, ByRef pType As Interop.QBFC16.ENTxnDisplayModType, _
-                            Optional ByRef pReqMsgSet As String = "", Optional ByRef pResMsgSet As String = "", _
+                            Optional ByRef pReqMsgSet As Object = Nothing, Optional ByRef pResMsgSet As Object = Nothing, _
                             Optional ByVal pReportErr As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
 
         On Error GoTo ErrHand
@@ -116,9 +116,9 @@ ErrHand:
         Dim I As Integer
 
         Dim pReqMsgSetX As IMsgSetRequest = RequestMsgSetX
-        If Len(pReqMsgSet) > 0 Then pReqMsgSetX = pReqMsgSet
+        If pReqMsgSet IsNot Nothing Then pReqMsgSetX = pReqMsgSet
         Dim pResMsgSetX As IMsgSetResponse = ResponseMsgSet
-        If Len(pResMsgSet) > 0 Then pResMsgSetX = pResMsgSet
+        If pResMsgSet IsNot Nothing Then pResMsgSetX = pResMsgSet
 
         pReqMsgSetX.ClearRequests()
         pReqMsgSetX.Attributes.OnError = Interop.QBFC16.ENRqOnError.roeContinue

@@ -6,7 +6,6 @@ Imports MiscSupport.VB6CommonM
 Imports Interop.QBFC16
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer As Integer = -2147220725
     ''' <summary>
     ''' Decides whether the eleven UOM arrays need sizing. They are always resized together, so one
     ''' index is valid in all of them. Returns False only when reading the bound fails with an error

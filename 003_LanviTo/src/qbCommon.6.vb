@@ -1,7 +1,6 @@
 Imports Interop.QBFC16
 
 Partial Module qbCommon
-	Public Const QBErrQBOENotInVer = -2147220734
 
 	Public Sub QBGetValFN(ByVal pObj As Object, ByRef pDat As Object, Optional ByVal pDoSpec As Boolean = False,
                           Optional ByVal pUCase As Boolean = False)

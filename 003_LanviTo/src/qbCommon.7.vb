@@ -9,7 +9,6 @@ Imports Microsoft.Win32
 Imports Interop
 
 Partial Module qbCommon
-    Public Const qbErrNotInVer = -2147220725
 
     ''' <summary>
     ''' Scans only the first request in pRequestMsgSet. It returns True once the scan finishes,
@@ -253,9 +252,9 @@ ShipMethodAddSubHdrErr:
     ''' The result is True on success and Nothing otherwise, including empty pData, so callers
     ''' should test it with = True.
     ''' </summary>
-    Public Function DataExtModListSub(ByVal pField, ByRef pData, ByRef pListID, _
-                                    Optional ByRef pType = 1, _
-                                    Optional ByRef pOwner = "0", _
+    Public Function DataExtModListSub(ByVal pField As Object, ByRef pData As Object, ByRef pListID As Object, _
+                                    Optional ByRef pType As Object = 1, _
+                                    Optional ByRef pOwner As Object = "0", _
                                     Optional ByRef pDoAddIfFails As Boolean = False) As Object
         ' Func to mod a ExtData field for a defined list obj
         '
@@ -311,9 +310,9 @@ ShipMethodAddSubHdrErr:
     ''' This mirrors DataExtModListSub. The result is True on success and Nothing or False
     ''' otherwise.
     ''' </summary>
-    Public Function DataExtAddListSub(ByVal pField, ByRef pData, ByRef pListID, _
-                                    Optional ByRef pType = 1, _
-                                    Optional ByRef pOwner = "0", _
+    Public Function DataExtAddListSub(ByVal pField As Object, ByRef pData As Object, ByRef pListID As Object, _
+                                    Optional ByRef pType As Object = 1, _
+                                    Optional ByRef pOwner As Object = "0", _
                                     Optional ByRef pDoModIfFails As Boolean = False) As Object
         ' Func to add a ExtData field for a defined list obj
         '
@@ -366,9 +365,9 @@ ShipMethodAddSubHdrErr:
 
     End Function
 
-    Public Function DataExtAddSub(ByVal pField, ByRef pData, ByRef pTxnID, Optional ByRef pLineTxnID = "", _
-                                            Optional ByRef pTxnType = 13, _
-                                             Optional ByRef pOwner = "0", _
+    Public Function DataExtAddSub(ByVal pField As Object, ByRef pData As Object, ByRef pTxnID As Object, Optional ByRef pLineTxnID As Object = "", _
+                                            Optional ByRef pTxnType As Object = 13, _
+                                             Optional ByRef pOwner As Object = "0", _
                                               Optional ByRef pDoModIfFails As Boolean = False) As Object
         ' revised 3/2008 to set the Owner to "0"
         ' Func to add a ExtData field for a defined list obj

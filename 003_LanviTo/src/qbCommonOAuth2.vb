@@ -1,4 +1,4 @@
-Imports LanviTo.StringCipher
+Imports BRIRORO.StringCipher
 Imports LanviTo.OSCommon
 Imports RestSharp
 Imports BRIRORO
@@ -682,7 +682,7 @@ get_out:
 
         If retB = vbNo Then    ' v7.3.1
 
-            QBClose()  ' disconnect from curr company
+            qbCommonQBOV3.QBClose()  ' disconnect from curr company
             I = I
             QBConnectionState = "N"
             My.Forms.frmQBConnectDist.ShowDialog()  'v7.9.9

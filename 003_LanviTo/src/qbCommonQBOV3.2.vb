@@ -750,7 +750,7 @@ L0:
             If pItem = "" Then
                 Exit Function   'No item to get unit price from
             End If
-            i = GetThisItemNdx(pItem, -4, "", True, Nothing, Nothing, Nothing, True, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, "")      'Uses QBName for not doing to much
+            i = QBAPIV3Cl.GetThisItemNdx(pItem, -4, "", True, Nothing, Nothing, Nothing, True, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, "")      'Uses QBName for not doing to much
             If i < 0 Then Exit Function
             pOutAmtStr = ItemXCostAR(i)
             If pOutAmtStr = "" Then Exit Function
@@ -919,6 +919,9 @@ L1:
                 FormMain.tmrKeepQBOAlive.Enabled = True
 
             End If
+            ' The idle logoff counts down from the Base Settings minutes (tmrLogoff_Tick).
+            TimerIdleLogoff = Val(FormSettingsBase.nupQBLogoff.Value) * 60 * 1000
+            FormMain.tmrLogoff.Enabled = True
         End If
 
 L2:
@@ -1369,11 +1372,11 @@ QBDone:
                 If qbDoRequestV3Old Then pOutRetObj = CheckRetV3
 
             Case "Invoice"
-                qbCommon.InvoiceAdd.Line = IPPLineAR.ToArray
-                result = qbCommon.InvoiceAdd
-                qbCommon.InvoiceRet = TheDataService.Add(Of Invoice)(InvoiceAddV3)
-                qbDoRequestV3Old = qbCommon.InvoiceRet IsNot Nothing
-                If qbDoRequestV3Old Then pOutRetObj = qbCommon.InvoiceRet
+                InvoiceAddV3.Line = IPPLineAR.ToArray
+                result = InvoiceAddV3
+                InvoiceRetV3 = TheDataService.Add(Of Invoice)(InvoiceAddV3)
+                qbDoRequestV3Old = InvoiceRetV3 IsNot Nothing
+                If qbDoRequestV3Old Then pOutRetObj = InvoiceRetV3
 
             Case "CreditMemo", "CREDIT MEMO"
 

@@ -1,0 +1,133 @@
+Imports System.Data.Common
+Imports System.Reflection
+Imports LanviTo
+
+' The customer price database (J1 pricing and last-reading write-back, the DB tab's Test) as the
+' program reaches it through ADODB, on a database file made from 003's LanviToDB.sql.
+<Collection("CustomerDatabase")>
+Public Class DatabaseTests
+  Implements IDisposable
+
+  Private ReadOnly Dir As String
+  Private ReadOnly DbFile As String
+
+  Public Sub New()
+    Dir = Path.Combine(Path.GetTempPath(), "lvt-db-" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(Dir)
+    DbFile = Path.Combine(Dir, "PagePack2Books.mdb")
+    Using cn = OpenDb()
+      Using cmd = cn.CreateCommand()
+        cmd.CommandText = File.ReadAllText(SchemaFile())
+        cmd.ExecuteNonQuery()
+      End Using
+      Insert(cn, "INSERT INTO Customers (CustomerName, Active) VALUES (@p0, @p1)", "Bayside Dental", "Y")
+      Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, MonoOverPrice, ColorOverPrice, MonoInclQty, DateEffective, DateEnd) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
+             "XRX100", "Bayside Dental", 45.0, 0.0125, 0.085, 1000, "2025-01-01", "2025-12-31")
+      Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3)",
+             "XRX200", "Bayside Dental", 20.0, 0.011)
+      Insert(cn, "INSERT INTO Pools (PoolName, CustomerName, Active, MonoInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3, @p4)",
+             "Dental pool", "Bayside Dental", "Y", 5000, 0.01)
+    End Using
+    Dim f As frmMain = aLanviToM.FormMain
+    f.optDBAccess.Checked = True
+    f.optPriceDB.Checked = True
+    f.txtBaseURL.Text = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source='" & DbFile & "';User Id=%user%;Password=%password%;"
+    ODBCm.DBTabNameCustomers = "Customers"
+    ODBCm.DBTabNameCustomerItems = "CustomerItems"
+    ODBCm.DBTabNamePools = "Pools"
+    ODBCm.ODBCConnString = ""
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    ODBCm.ODBCDBClose("")
+    Directory.Delete(Dir, True)
+  End Sub
+
+  ''' <summary>LanviToDB.sql beside the program, else 003_LanviTo/src/LanviToDB.sql found upwards.</summary>
+  Private Shared Function SchemaFile() As String
+    If File.Exists(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanviToDB.sql")) Then Return Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "LanviToDB.sql")
+    For Each start As String In New String() {AppDomain.CurrentDomain.BaseDirectory, Environment.CurrentDirectory}
+      Dim d As DirectoryInfo = New DirectoryInfo(start)
+      Do While d IsNot Nothing
+        Dim f As String = Path.Combine(d.FullName, "003_LanviTo", "src", "LanviToDB.sql")
+        If File.Exists(f) Then Return f
+        d = d.Parent
+      Loop
+    Next
+    Throw New FileNotFoundException("LanviToDB.sql")
+  End Function
+
+  Private Function OpenDb() As DbConnection
+    Dim cn As DbConnection = DbProviderFactories.GetFactory("Mono.Data.Sqlite").CreateConnection()
+    cn.ConnectionString = "Data Source=" & DbFile & ";Version=3"
+    cn.Open()
+    Return cn
+  End Function
+
+  Private Shared Sub Insert(ByVal pCn As DbConnection, ByVal pSql As String, ByVal ParamArray pValues() As Object)
+    Using cmd = pCn.CreateCommand()
+      cmd.CommandText = pSql
+      For i As Integer = 0 To pValues.Length - 1
+        Dim p = cmd.CreateParameter()
+        p.ParameterName = "@p" & i
+        p.Value = pValues(i)
+        cmd.Parameters.Add(p)
+      Next
+      cmd.ExecuteNonQuery()
+    End Using
+  End Sub
+
+  Private Function ReadOne(ByVal pSql As String, ByVal ParamArray pValues() As Object) As Object
+    Using cn = OpenDb()
+      Using cmd = cn.CreateCommand()
+        cmd.CommandText = pSql
+        For i As Integer = 0 To pValues.Length - 1
+          Dim p = cmd.CreateParameter()
+          p.ParameterName = "@p" & i
+          p.Value = pValues(i)
+          cmd.Parameters.Add(p)
+        Next
+        Return cmd.ExecuteScalar()
+      End Using
+    End Using
+  End Function
+
+  <Fact>
+  Public Sub TestConnectionCountsTheThreeTables()
+    Dim f As frmMain = aLanviToM.FormMain
+    GetType(frmMain).GetMethod("cmdTestDBConn_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdTestDBConn, EventArgs.Empty})
+    Assert.Contains("Database connection successful, Records CustomerItems=2", f.lblMsg.Text)
+    Assert.Contains("Customers=1 Pools=1", f.lblMsg.Text)
+  End Sub
+
+  <Fact>
+  Public Sub DevicePricesComeFromItsCustomerItemsRow()
+    Dim f As frmMain = aLanviToM.FormMain
+    ' The column list GetPrices checks optional columns against; nothing in 003 fills it yet for
+    ' CustomerItems, so it is loaded here the way Pooling.vb loads the Pools list.
+    Dim rs As ADODB.Recordset = Nothing, reason As String = ""
+    Assert.True(ODBCm.ODBCSQLExec(ODBCm.ODBCCon, "SELECT * FROM CustomerItems", -1, rs, 2, -1, True, reason), reason)
+    Assert.True(DataBaseM.DBLoadNamesIntoArray(rs, aLanviToM.CustomerItemsFieldNmsAR, Nothing, aLanviToM.CustomerItemsFieldsNdx, reason), reason)
+    ' The current billing row, laid out by the program's default mapping; its own LocID and
+    ' period cells are empty, so the database row supplies everything.
+    Assert.True(CommonHeadingsM.MappingHouseKeeper())
+    CommonM.Flds = New String(UBound(CommonHeadingsM.TheNdxAR)) {}
+    Dim args As Object() = {"Bayside Dental", "XRX100", New Double(5) {}, Nothing, "XRX100", "12/1/2025", "12/31/2025", CShort(0), CShort(-4), "", "", Nothing, ""}
+    Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("GetPrices", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
+    Assert.True(ok, CStr(args(12)))
+    Dim prices As Double() = DirectCast(args(3), Double())
+    Assert.Equal(0.0125, prices(0))
+    Assert.Equal(0.085, prices(1))
+    Assert.Equal(45.0, prices(5))
+    Assert.Equal("1000", aLanviToM.InclQtyStrAR(0))
+  End Sub
+
+  <Fact>
+  Public Sub LastReadingsAreWrittenBackToTheDevice()
+    Dim reason As String = ""
+    Assert.True(aLanviToM.UpdateLastServices(New String() {"15230", "", "842", "", ""}, "XRX100", "LastBilledReading", reason), reason)
+    Assert.Equal(15230L, ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
+    Assert.Equal(842L, ReadOne("SELECT Color1LastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
+    Assert.IsType(Of DBNull)(ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX200"))
+  End Sub
+End Class

@@ -1,0 +1,83 @@
+Imports System.Xml.Linq
+Imports LanviTo
+
+' The desktop company (J4 connect, J1 invoice post, J6 back-out) through qbCommon, as the program
+' drives it, against a company store file seeded with one customer, one service item and an
+' income account.
+<Collection("DesktopCompany")>
+Public Class DesktopCompanyTests
+  Implements IDisposable
+
+  Private ReadOnly Dir As String
+  Private ReadOnly CompanyFile As String
+
+  Public Sub New()
+    Dir = Path.Combine(Path.GetTempPath(), "lvt-qbd-" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(Dir)
+    CompanyFile = Path.Combine(Dir, "Harbor Office Supply.qbw")
+    File.WriteAllText(CompanyFile,
+      "<QBCompany>" &
+      "<CompanyRet><CompanyName>Harbor Office Supply</CompanyName></CompanyRet>" &
+      "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
+      "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
+      "<ItemServiceRet><Name>Copies</Name><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ItemServiceRet>" &
+      "</QBCompany>")
+    QBCommonBoth.QBOpened = False
+    qbCommon.QBCountry = "US"
+    QBCommonBoth.DoingQBOE = False
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    qbCommon.QBClose()
+    Directory.Delete(Dir, True)
+  End Sub
+
+  ' As the program's list loading does right after the company is opened.
+  Private Shared Sub OpenCompany(ByVal pFile As String)
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, pFile, ""))
+    qbCommon.CheckCustomerBounds(True, 100, 100, -4, "")
+    qbCommon.CheckItemXBounds(True, 0, 1000, -33)
+  End Sub
+
+  Private Function StoreRecords(ByVal pName As String) As List(Of XElement)
+    Return XDocument.Load(CompanyFile).Root.Elements(pName).ToList()
+  End Function
+
+  <Fact>
+  Public Sub OpenReadsCompanyThenInvoiceIsPostedAndBackedOut()
+    OpenCompany(CompanyFile)
+    Assert.Equal("Harbor Office Supply", QBCommonBoth.QBCompanyName)
+    Assert.False(QBCommonBoth.IsSampleCompany)
+
+    Dim found As Object = Nothing
+    aLanviToM.FormSettingsBase.txtMaxDecPrice.Text = "4"
+    Assert.True(qbCommon.CustomerQuerySub(found, "Bayside Dental"))
+    Assert.Equal("Bayside Dental", found.FullName.GetValue)
+
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31", "March meter read"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pDesc:="B/W copies", pDoTax:=False))
+    Dim txnId As String = "", retObj As Object = Nothing, reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, retObj, reason), reason)
+    Assert.Equal(18.0, CDbl(retObj.Subtotal.GetValue))
+    Dim inv As XElement = StoreRecords("InvoiceRet").Single()
+    Assert.Equal(txnId, inv.Element("TxnID").Value)
+    Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
+
+    Assert.True(qbCommon.TxnDelSub(txnId, qbCommonQBOV3.ENTxnDelType.tdtInvoice, Nothing))
+    Assert.Empty(StoreRecords("InvoiceRet"))
+  End Sub
+
+  <Fact>
+  Public Sub InvoiceForCustomerNotInCompanyIsRefused()
+    OpenCompany(CompanyFile)
+    Dim found As Object = Nothing
+    Assert.False(qbCommon.CustomerQuerySub(found, "Nobody Inc"))
+
+    Assert.True(qbCommon.InvoiceAddSub("Nobody Inc", "2025-03-31"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Nobody Inc", pItem:="Copies", pQty:="10", pPrice:="1", pDoTax:=False))
+    Dim reason As String = ""
+    Assert.False(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason))
+    Assert.Equal(3140, QBCommonBoth.StatusCode)
+    Assert.Empty(StoreRecords("InvoiceRet"))
+  End Sub
+End Class

@@ -1,0 +1,84 @@
+Imports System.Reflection
+Imports LanviTo
+Imports NPOI.SS.UserModel
+
+' J1's first steps on a billing workbook: the file is opened through the Excel interop the
+' program uses (DoTheFileOpen), its type found (DetermineFileType) and its rows read by pass 1.
+<Collection("CustomerDatabase")>
+Public Class ExcelInputTests
+  Implements IDisposable
+
+  Private ReadOnly Dir As String
+
+  Public Sub New()
+    Dir = Path.Combine(Path.GetTempPath(), "lvt-xls-" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(Dir)
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    Directory.Delete(Dir, True)
+  End Sub
+
+  ''' <summary>An XPPS export: title, "XPPS" in B4, the heading row in row 6 and two devices.</summary>
+  Private Function WriteBillingFile(ByVal pBook As IWorkbook, ByVal pName As String) As String
+    Dim sh As ISheet = pBook.CreateSheet("Billing")
+    sh.CreateRow(0).CreateCell(0).SetCellValue("Monthly meter billing")
+    sh.CreateRow(3).CreateCell(1).SetCellValue("XPPS")
+    Dim heads As String() = {"Invoice Number", "Customer", "Make", "Model", "Serial Number"}
+    Dim rows As Object()() = {
+      New Object() {"INV-501", "Bayside Dental", "Xerox", "WC7855", "XRX100"},
+      New Object() {"INV-502", "Harbor Clinic", "Xerox", "B8045", "XRX200"}}
+    Dim hr As IRow = sh.CreateRow(5)
+    For c As Integer = 0 To heads.Length - 1
+      hr.CreateCell(c).SetCellValue(heads(c))
+    Next
+    For r As Integer = 0 To rows.Length - 1
+      Dim dr As IRow = sh.CreateRow(6 + r)
+      For c As Integer = 0 To rows(r).Length - 1
+        dr.CreateCell(c).SetCellValue(CStr(rows(r)(c)))
+      Next
+    Next
+    Dim ffn As String = Path.Combine(Dir, pName)
+    Using fs As New FileStream(ffn, FileMode.Create)
+      pBook.Write(fs)
+    End Using
+    Return ffn
+  End Function
+
+  Private Shared Function CallForm(ByVal pName As String, ByVal pArgs As Object()) As Boolean
+    Return CBool(GetType(frmMain).GetMethod(pName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain, pArgs))
+  End Function
+
+  Private Sub ReadThroughPass1(ByVal pFFn As String)
+    Dim f As frmMain = aLanviToM.FormMain
+    CommonM.FExt = Path.GetExtension(pFFn).TrimStart("."c).ToLower
+    f.txtRowStart.Text = "1"
+    f.optDBNone.Checked = True
+    f.cboSort.Items.Clear()
+    Dim open As Object() = {pFFn, CShort(0), ""}
+    Assert.True(CallForm("DoTheFileOpen", open), CStr(open(2)))
+    Assert.Equal(8, ExcelStuffM.lUsedRows - 1)
+    Dim typ As Object() = {""}
+    Assert.True(CallForm("DetermineFileType", typ), CStr(typ(0)))
+    Assert.False(aLanviToM.FileIsNotXPPSLike)
+
+    Dim recs As String() = New String(ExcelStuffM.lUsedRows + 1) {}
+    Dim args As Object() = {False, New Double(ExcelStuffM.lUsedRows + 1) {}, 0, 0, "", "", "", recs, "", ""}
+    Assert.True(CallForm("ProcessTheFileRowsPass1", args), CStr(args(9)))
+    recs = DirectCast(args(7), String())
+    Assert.Equal(2, CInt(args(3)))
+    Assert.StartsWith(vbTab & "INV-501" & vbTab & "Bayside Dental" & vbTab & "Xerox" & vbTab & "WC7855" & vbTab & "XRX100", recs(0))
+    Assert.StartsWith(vbTab & "INV-502" & vbTab & "Harbor Clinic", recs(1))
+    Assert.Equal(2, f.cboSort.Items.Count)
+  End Sub
+
+  <Fact>
+  Public Sub XlsxBillingFileIsReadByPass1()
+    ReadThroughPass1(WriteBillingFile(New NPOI.XSSF.UserModel.XSSFWorkbook(), "March.xlsx"))
+  End Sub
+
+  <Fact>
+  Public Sub XlsBillingFileIsReadByPass1()
+    ReadThroughPass1(WriteBillingFile(New NPOI.HSSF.UserModel.HSSFWorkbook(), "March.xls"))
+  End Sub
+End Class
