@@ -371,6 +371,15 @@ xReOpen:
         ' The first write creates the file in Output mode, which replaces any file of that name.
         ' Under MyTesting the name has no timestamp, so "Debug.Log" is overwritten each run.
         If Not DebugIsOpen Then
+            ' A line logged before CommonHousekeeper has made ProdPath (DoEnviron's WMI lookups) is
+            ' kept with the REDO lines and written right after the header when the log opens.
+            If Not My.Computer.FileSystem.DirectoryExists(ProdPath) Then
+                If AddedDebugFlds Is Nothing Then ReDim AddedDebugFlds(0) : AddedDebugFldsCnt = 0
+                If AddedDebugFldsCnt > UBound(AddedDebugFlds) Then ReDim Preserve AddedDebugFlds(AddedDebugFldsCnt + 1)
+                AddedDebugFlds(AddedDebugFldsCnt) = Now.ToString(FormatDateTimeYYYY) & vbTab & pID
+                AddedDebugFldsCnt = AddedDebugFldsCnt + 1
+                Exit Function
+            End If
             If Not MyTesting Then
                 s = "_" & GetDateTimeString(Nothing, Nothing, "", Nothing)
             End If

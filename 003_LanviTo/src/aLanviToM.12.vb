@@ -29,10 +29,11 @@ Partial Module aLanviToM
     ''' <summary>Level of the external output file and program (the Platinum features).</summary>
     Public Const PVQBPro As Short = PVersion.Enterprise
 
-    ''' <summary>The product's title, from the assembly information.</summary>
+    ''' <summary>The product's title, from the assembly information, else the Product name.</summary>
     Public ReadOnly Property ProductTitle As String
         Get
-            Return My.Application.Info.Title
+            If My.Application.Info.Title <> "" Then Return My.Application.Info.Title
+            Return Product
         End Get
     End Property
 

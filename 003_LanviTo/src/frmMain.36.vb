@@ -16,6 +16,20 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub DesignerExtension()
         PopulateListOFs()
+        CommonM.MakeCtlArray("cboCustomer", cboCustomer, 1, Me)
+        CommonM.MakeCtlArray("cboAccnt", cboAccnt, 4, Me)
+        CommonM.MakeCtlArray("cboDynaTemplate", cboDynaTemplate, 5, Me)
+        CommonM.MakeCtlArray("cboDynaTrnsClass", cboDynaTrnsClass, 5, Me)
+        CommonM.MakeCtlArray("cboSpecAccnt1", cboSpecAccnt1, 2, Me)
+        CommonM.MakeCtlArray("cboSpecAccnt2", cboSpecAccnt2, 2, Me)
+        CommonM.MakeCtlArray("optCFCustomerUpdate", optCFCustomerUpdate, 3, Me)
+        CommonM.MakeCtlArray("optCFItemUpdate", optCFItemUpdate, 2, Me)
+        CommonM.MakeCtlArray("chkPaymentARAccnt", chkPaymentARAccnt, 1, Me)
+        CommonM.MakeCtlArray("chks", chks, 18, Me)
+        CommonM.MakeCtlArray(_cboCFCust_0, cboCFCust, 15, Me)
+        CommonM.MakeCtlArray(_cboColCFCust_0, cboColCFCust, 15, Me)
+        CommonM.MakeCtlArray(_cboCFItem_0, cboCFItem, 15, Me)
+        CommonM.MakeCtlArray(_cboColCFItem_0, CBOColCFItem, 15, Me)
     End Sub
 
     ''' <summary>The grouped item, class and text box lists the import reads by index (frmMain.4).</summary>
@@ -38,21 +52,22 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The customer the database holds for a device: the CustomerName of the CustomerItems row of
-    ''' serial pSerial (from pFlds when pSerial is empty). "" when there is none; pOutReason says why.
+    ''' serial pSerial (from pFlds when pSerial is empty); "" when there is none, the reason going to
+    ''' the debug log. The callers' variables in the last places are left as they are.
     ''' </summary>
     Private Function GetCustomer(ByVal pName As String, ByVal pSerial As String, ByRef pFlds() As String, ByVal pPoolName As String, ByVal pShipTo As String,
-                                 ByVal pPtr As Integer, ByVal pClass As String, ByRef pOutInfo As String, ByVal pReportErrs As Boolean, Optional ByRef pOutReason As String = "") As String
+                                 ByVal pPtr As Integer, ByVal pClass As String, ByVal pInfo As String, ByVal pReportErrs As Boolean, Optional ByVal pInfo2 As String = "") As String
         Dim Nm As String = ""
-        pOutReason = ""
+        Dim Reason As String = ""
         If pSerial = "" AndAlso pFlds IsNot Nothing Then GetFldIfThere(pSerial, pgmFSerialNo, False, 0, pFlds)
         If pSerial = "" Then
-            pOutReason = "Serial is blank"
-        ElseIf GetCustomerBySerial(pSerial, pOutReason) Then
-            Nm = DBGetIfThere("CustomerName", ODBCRSCustomerItems, drCustomerItemsCurrent, DBTabNameCustomerItems, True, False, True, pOutReason)
+            Reason = "Serial is blank"
+        ElseIf GetCustomerBySerial(pSerial, Reason) Then
+            Nm = DBGetIfThere("CustomerName", ODBCRSCustomerItems, drCustomerItemsCurrent, DBTabNameCustomerItems, True, False, True, Reason)
         Else
-            pOutReason = "No database record for serial " & pSerial & " " & pOutReason
+            Reason = "No database record for serial " & pSerial & " " & Reason
         End If
-        fnDebug("Get Customer " & pSerial & "=" & Nm & " " & pOutReason, 5, False, True, True, False)
+        fnDebug("Get Customer " & pSerial & "=" & Nm & " " & Reason, 5, False, True, True, False)
         Return Nm
     End Function
 

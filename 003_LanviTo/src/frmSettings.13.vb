@@ -35,7 +35,7 @@ Partial Friend Class frmSettings
         cboReset()
     End Sub
     Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SSTab1.SelectedIndexChanged
-        lblMsg.Text = ""
+        If lblMsg IsNot Nothing Then lblMsg.Text = ""
     End Sub
 
     Private Sub chkHeaderDetailFillIgnore_CheckStateChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles _chkHeaderDetailFillIgnore_0.CheckStateChanged, _chkHeaderDetailFillIgnore_1.CheckStateChanged

@@ -246,6 +246,8 @@ Namespace Interop.QBFC16
               SetEl(rec, "ClearedStatus", FieldText(pRq, "ClearedStatus"))
               resp.DetailObj = QBObj.FromXml(New XElement("ClearedStatusRet", New XElement("TxnID", id), New XElement("ClearedStatus", FieldText(pRq, "ClearedStatus"))), True)
             End If
+          Case nm = "CustomDetailReportQuery"
+            resp.DetailObj = TxnReport(pRq)
           Case nm.EndsWith("Query")
             Query(pRq, resp, nm.Substring(0, nm.Length - 5))
           Case nm.EndsWith("Add")
@@ -593,6 +595,96 @@ Namespace Interop.QBFC16
       Return QBObj.FromXml(c, True)
     End Function
 
+    ' ---- custom transaction detail report ----
+    ''' <summary>One row per stored transaction in the report period (and of the types and names asked for), with the columns asked for.</summary>
+    Private Function TxnReport(ByVal pRq As QBObj) As QBObj
+      Dim cols As New List(Of ENIncludeColumn)
+      For Each v As String In Values(FindDeep(pRq, "IncludeColumnList"))
+        Dim c As ENIncludeColumn
+        If IsNumeric(v) Then c = CType(CInt(v), ENIncludeColumn) Else If Not [Enum].TryParse(v, True, c) Then Continue For
+        If [Enum].IsDefined(GetType(ENIncludeColumn), c) AndAlso Not cols.Contains(c) Then cols.Add(c)
+      Next
+      Dim types As List(Of String) = Values(FindDeep(pRq, "TxnTypeFilterList")).Select(Function(t) If(t.StartsWith("tt"), t.Substring(2), t)).ToList
+      Dim names As List(Of String) = Values(FindDeep(pRq, "FullNameList"))
+      Dim fromD As String = FieldText(pRq, "FromReportDate"), toD As String = FieldText(pRq, "ToReportDate")
+      Dim fromM As String = FieldText(pRq, "FromReportModifiedDate"), toM As String = FieldText(pRq, "ToReportModifiedDate")
+      Dim rows As New List(Of XElement)
+      For Each r As XElement In Records(TxnNames).OrderBy(Function(x) CDate(PathText(x, "TxnDate")))
+        Dim typ As String = r.Name.LocalName.Substring(0, r.Name.LocalName.Length - 3)
+        If types.Count > 0 AndAlso Not types.Contains("All") AndAlso Not types.Any(Function(t) String.Equals(t, typ, StringComparison.OrdinalIgnoreCase)) Then Continue For
+        If fromD <> "" AndAlso CDate(PathText(r, "TxnDate")).Date < CDate(fromD).Date Then Continue For
+        If toD <> "" AndAlso CDate(PathText(r, "TxnDate")).Date > CDate(toD).Date Then Continue For
+        If fromM <> "" AndAlso CDate(PathText(r, "TimeModified")) < CDate(fromM) Then Continue For
+        If toM <> "" AndAlso CDate(PathText(r, "TimeModified")) > CDate(toM) Then Continue For
+        Dim who As String = TxnName(r)
+        If names.Count > 0 AndAlso Not names.Any(Function(n) String.Equals(n, who, StringComparison.OrdinalIgnoreCase)) Then Continue For
+        Dim row As New XElement("DataRow", New XElement("RowData", New XElement("rowType", New XAttribute("t", "e:ENrowType"), "rtTxn"), New XElement("value", typ)),
+                                New XElement("rowNumber", New XAttribute("t", "i"), rows.Count + 1))
+        Dim cl As New XElement("ColDataList")
+        For i As Integer = 0 To cols.Count - 1
+          cl.Add(New XElement("ColData", New XElement("colID", New XAttribute("t", "i"), i + 1), New XElement("value", ColValue(r, typ, who, cols(i))),
+                              New XElement("dataType", New XAttribute("t", "e:ENdataType"), ColDataType(cols(i)))))
+        Next
+        row.Add(cl)
+        rows.Add(New XElement("ORReportData", row))
+      Next
+      Dim desc As New XElement("ColDescList")
+      For i As Integer = 0 To cols.Count - 1
+        desc.Add(New XElement("ColDesc", New XElement("ColTitleList", New XElement("ColTitle", New XElement("titleRow", New XAttribute("t", "i"), 1), New XElement("value", ColTitle(cols(i))))),
+                              New XElement("ColType", New XAttribute("t", "e:ENColType"), "ct" & cols(i).ToString.Substring(2)),
+                              New XElement("colID", New XAttribute("t", "i"), i + 1), New XElement("dataType", New XAttribute("t", "e:ENdataType"), ColDataType(cols(i)))))
+      Next
+      Dim rep As New XElement("ReportRet", New XElement("ReportTitle", "Custom Transaction Detail Report"),
+                              New XElement("ReportSubtitle", If(fromD <> "" OrElse toD <> "", fromD & " through " & toD, "All Dates")),
+                              New XElement("NumRows", New XAttribute("t", "i"), rows.Count), New XElement("NumColumns", New XAttribute("t", "i"), cols.Count),
+                              New XElement("NumColTitleRows", New XAttribute("t", "i"), 1), desc,
+                              New XElement("ReportData", New XElement("ORReportDataList", rows)))
+      Return QBObj.FromXml(rep, True)
+    End Function
+
+    Private Shared Function TxnName(ByVal pRec As XElement) As String
+      For Each refName As String In {"CustomerRef", "VendorRef", "PayeeEntityRef", "EntityRef"}
+        Dim e As XElement = ElementCI(pRec, refName)
+        If e IsNot Nothing Then Return PathText(e, "FullName")
+      Next
+      Return ""
+    End Function
+
+    Private Shared Function ColTitle(ByVal pCol As ENIncludeColumn) As String
+      Select Case pCol
+        Case ENIncludeColumn.icTxnType : Return "Type"
+        Case ENIncludeColumn.icDate : Return "Date"
+        Case ENIncludeColumn.icRefNumber : Return "Num"
+        Case ENIncludeColumn.icName : Return "Name"
+        Case ENIncludeColumn.icAmount : Return "Amount"
+        Case Else : Return "Trans #"
+      End Select
+    End Function
+
+    Private Shared Function ColDataType(ByVal pCol As ENIncludeColumn) As String
+      Select Case pCol
+        Case ENIncludeColumn.icAmount : Return "dtAMTTYPE"
+        Case ENIncludeColumn.icDate : Return "dtDATETYPE"
+        Case ENIncludeColumn.icTxnNumber : Return "dtINTTYPE"
+        Case Else : Return "dtSTRTYPE"
+      End Select
+    End Function
+
+    Private Shared Function ColValue(ByVal pRec As XElement, ByVal pType As String, ByVal pName As String, ByVal pCol As ENIncludeColumn) As String
+      Select Case pCol
+        Case ENIncludeColumn.icTxnType : Return pType
+        Case ENIncludeColumn.icDate : Return PathText(pRec, "TxnDate")
+        Case ENIncludeColumn.icRefNumber : Return PathText(pRec, "RefNumber")
+        Case ENIncludeColumn.icName : Return pName
+        Case ENIncludeColumn.icTxnNumber : Return PathText(pRec, "TxnNumber")
+        Case Else
+          For Each n As String In {"TotalAmount", "Amount", "AmountDue", "DepositTotal", "CreditAmount", "Subtotal"}
+            If pRec.Element(n) IsNot Nothing Then Return pRec.Element(n).Value
+          Next
+          Return ""
+      End Select
+    End Function
+
     ' ---- queries ----
     Private Sub Query(ByVal pRq As QBObj, ByVal pResp As ResponseObj, ByVal pEnt As String)
       Dim ents As String()
@@ -662,6 +754,7 @@ Namespace Interop.QBFC16
           SetStatus(pResp, 1, "A query request did not find a matching object in the company.")
           Return
         End If
+        If Not txn Then found = found.OrderBy(Function(r) PathText(r, "FullName"), StringComparer.OrdinalIgnoreCase).ToList
         more = found.Select(Function(r) QueryRet(r, pRq, txn, wrap)).ToList
       End If
 

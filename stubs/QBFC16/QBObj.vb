@@ -48,10 +48,37 @@ Namespace Interop.QBFC16
       Return Nothing
     End Function
 
+    Friend TypeOwner As QBObj
+    Friend Shown As String
+
     Protected Function Child(ByVal pName As String) As Object
       Dim k As QBObj = FindKid(pName)
+      If k Is Nothing AndAlso String.Equals(pName, "Type", StringComparison.OrdinalIgnoreCase) Then Return ObjectType()
       If k Is Nothing AndAlso Not IsRet Then k = NewKid(pName)
       Return k
+    End Function
+
+    ''' <summary>
+    ''' An object's Type when it has no Type field of its own: the object's type name (GetAsString
+    ''' gives e.g. "InvoiceRet", GetValue the ENObjectType value where there is one). Setting it makes
+    ''' it a field of the object.
+    ''' </summary>
+    Private Function ObjectType() As QBObj
+      Dim t As New QBObj
+      t.NodeName = "Type"
+      t.IsRet = IsRet
+      t.TypeOwner = Me
+      Dim b As String = NodeName
+      For Each suf As String In {"RetList", "Ret", "List"}
+        If b.EndsWith(suf) AndAlso b.Length > suf.Length Then
+          b = b.Substring(0, b.Length - suf.Length)
+          Exit For
+        End If
+      Next
+      If [Enum].GetNames(GetType(ENObjectType)).Contains("ot" & b) Then t.Val = [Enum].Parse(GetType(ENObjectType), "ot" & b) Else t.Val = NodeName
+      t.HasVal = True
+      t.Shown = NodeName
+      Return t
     End Function
 
     Friend Function NewKid(ByVal pName As String) As QBObj
@@ -109,6 +136,9 @@ Namespace Interop.QBFC16
     Public Sub SetValue(ByVal pValue As Object) Implements IQBBase.SetValue
       Val = pValue
       HasVal = True
+      Shown = Nothing
+      If TypeOwner IsNot Nothing AndAlso TypeOwner.FindKid("Type") Is Nothing Then TypeOwner.Kids.Add(Me)
+      TypeOwner = Nothing
     End Sub
 
     Public Function GetValue() As Object Implements IQBBase.GetValue
@@ -134,6 +164,7 @@ Namespace Interop.QBFC16
     End Sub
 
     Public Function GetAsString() As String Implements IQBBase.GetAsString
+      If Shown IsNot Nothing Then Return Shown
       If Not HasVal Then Return ""
       Return ValueText(Val)
     End Function

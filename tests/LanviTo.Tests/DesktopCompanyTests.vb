@@ -4,15 +4,28 @@ Imports LanviTo
 ' The desktop company (J4 connect, J1 invoice post, J6 back-out) through qbCommon, as the program
 ' drives it, against a company store file seeded with one customer, one service item and an
 ' income account.
-<Collection("DesktopCompany")>
 Public Class DesktopCompanyTests
-  Implements IDisposable
+  Implements IClassFixture(Of DesktopCompanyTests.WorkFolder), IDisposable
+
+  ' The program's working folder (error log) for the whole class: the log's path is kept once set.
+  Public Class WorkFolder
+    Implements IDisposable
+    Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "lvt-qbd-" & Guid.NewGuid().ToString("N"))
+    Public Sub New()
+      Directory.CreateDirectory(Dir)
+      OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
+    End Sub
+    Public Sub Dispose() Implements IDisposable.Dispose
+      ErrorMsgProcessing.CloseErrLog()
+      Directory.Delete(Dir, True)
+    End Sub
+  End Class
 
   Private ReadOnly Dir As String
   Private ReadOnly CompanyFile As String
 
-  Public Sub New()
-    Dir = Path.Combine(Path.GetTempPath(), "lvt-qbd-" & Guid.NewGuid().ToString("N"))
+  Public Sub New(ByVal pWork As WorkFolder)
+    Dir = Path.Combine(pWork.Dir, Guid.NewGuid().ToString("N"))
     Directory.CreateDirectory(Dir)
     CompanyFile = Path.Combine(Dir, "Harbor Office Supply.qbw")
     File.WriteAllText(CompanyFile,
@@ -20,11 +33,17 @@ Public Class DesktopCompanyTests
       "<CompanyRet><CompanyName>Harbor Office Supply</CompanyName></CompanyRet>" &
       "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
       "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
-      "<ItemServiceRet><Name>Copies</Name><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ItemServiceRet>" &
+      "<ItemServiceRet><Name>Copies</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
       "</QBCompany>")
     QBCommonBoth.QBOpened = False
     qbCommon.QBCountry = "US"
     QBCommonBoth.DoingQBOE = False
+    ' As the import sets up: counters dimmed, the error log open in the working folder, and
+    ' "Stop on: None" so a rejected request is logged rather than asked about.
+    ReDim CommonM.TheCountsAR(20)
+    ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
+    aLanviToM.FormMain.optStopOnNone.Checked = True
+    aLanviToM.FormSettingsBase.txtMaxDecPrice.Text = "4"
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
@@ -50,7 +69,6 @@ Public Class DesktopCompanyTests
     Assert.False(QBCommonBoth.IsSampleCompany)
 
     Dim found As Object = Nothing
-    aLanviToM.FormSettingsBase.txtMaxDecPrice.Text = "4"
     Assert.True(qbCommon.CustomerQuerySub(found, "Bayside Dental"))
     Assert.Equal("Bayside Dental", found.FullName.GetValue)
 
