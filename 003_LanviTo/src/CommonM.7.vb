@@ -278,6 +278,25 @@ ERH:        '__________________________________________
             Optional ByRef pCBOCOL As Object = Nothing, Optional ByRef pFlds() As String = Nothing,
             Optional ByRef pDoPgmF As Boolean = False,
             Optional ByRef pOutItExists As Boolean = False, Optional ByRef pOutSource As String = "") As Boolean
+        ' Reads column pColEn of the record pFlds (Flds when Nothing): with pDoPgmF, program field
+        ' pColEn through TheNdxAR; otherwise the column named in a mapping combo, that is pCBOCOL
+        ' itself, entry pColEn of the combo array pCBOCOL, or frmMain's _cboCol_<pColEn>. Column
+        ' ColNames(n) is record element n. pOutSource names the mapping used.
+        Dim tFlds() As String = If(pFlds Is Nothing, Flds, pFlds), CB As Object = pCBOCOL, Col As Integer
+        pTo = "" : pOutItExists = False : pOutSource = ""
+        If pDoPgmF Then pOutSource = "pgmF" : Return GetIfThere(pTo, TheNdxAR, CInt(pColEn), tFlds, pUCase, 0, pOutItExists)
+        Try
+            If CB Is Nothing Then CB = aLanviToM.FormMain.Controls.Find("_cboCol_" & pColEn, True).FirstOrDefault() Else If Not TypeOf CB Is Control Then CB = CB(pColEn)
+            If CB Is Nothing OrElse tFlds Is Nothing Then Return False
+            Col = Array.IndexOf(ColNames, UCase(Trim(CB.Text)))
+            If Col < 1 OrElse Col > UBound(tFlds) Then Return False
+        Catch ex As Exception
+            Return False
+        End Try
+        pOutSource = CB.Name : pOutItExists = True
+        pTo = Trim(tFlds(Col))
+        If pUCase Then pTo = UCase(pTo)
+        Return True
     End Function
 
 End Module

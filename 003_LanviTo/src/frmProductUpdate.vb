@@ -245,6 +245,9 @@ Friend Class frmProductUpdate
             Dim ts As Boolean = True
             Sleep(500)
             System.Windows.Forms.Application.DoEvents()
+            ' A browser control with no engine behind it (Mono without one) stays Uninitialized with no
+            ' document after Navigate: nothing will load, so there is nothing to wait for.
+            If WB.ReadyState = WebBrowserReadyState.Uninitialized AndAlso WB.Document Is Nothing Then Exit Do
 
             If WB.Document Is Nothing OrElse WB.Document.DomDocument Is Nothing Then
                 'we know the document is not valid

@@ -14,12 +14,11 @@ Namespace Interop.QBFC16
   ''' </summary>
   Public Class CompanyStore
 
-    Public Const FileSetting As String = "QBFC16_COMPANY_FILE"
+    Friend Const FileSetting As String = "QBFC16_COMPANY_FILE"
 
     Friend ReadOnly FileName As String
     Private Doc As XDocument
     Private Shared ReadOnly Iterators As New Dictionary(Of String, List(Of QBObj))
-    Private Shared IteratorSeq As Integer
 
     Private Shared ReadOnly TxnNames As String() = {"Invoice", "Bill", "Check", "Charge", "SalesReceipt", "SalesOrder", "Estimate",
       "CreditMemo", "PurchaseOrder", "ReceivePayment", "JournalEntry", "Deposit", "BillPaymentCheck", "BillPaymentCreditCard",
@@ -123,6 +122,14 @@ Namespace Interop.QBFC16
       Next
       If e Is Nothing Then Return ""
       Return e.Value
+    End Function
+
+    ''' <summary>A stored date, or the earliest date when the record has none.</summary>
+    Private Shared Function DateOf(ByVal pEl As XElement, ByVal pName As String) As Date
+      Dim d As Date
+      If Date.TryParse(PathText(pEl, pName), CultureInfo.InvariantCulture, DateTimeStyles.None, d) Then Return d
+      If Date.TryParse(PathText(pEl, pName), d) Then Return d
+      Return Date.MinValue
     End Function
 
     Private Shared Function ElementCI(ByVal pEl As XElement, ByVal pName As String) As XElement
@@ -609,13 +616,13 @@ Namespace Interop.QBFC16
       Dim fromD As String = FieldText(pRq, "FromReportDate"), toD As String = FieldText(pRq, "ToReportDate")
       Dim fromM As String = FieldText(pRq, "FromReportModifiedDate"), toM As String = FieldText(pRq, "ToReportModifiedDate")
       Dim rows As New List(Of XElement)
-      For Each r As XElement In Records(TxnNames).OrderBy(Function(x) CDate(PathText(x, "TxnDate")))
+      For Each r As XElement In Records(TxnNames).OrderBy(Function(x) DateOf(x, "TxnDate"))
         Dim typ As String = r.Name.LocalName.Substring(0, r.Name.LocalName.Length - 3)
         If types.Count > 0 AndAlso Not types.Contains("All") AndAlso Not types.Any(Function(t) String.Equals(t, typ, StringComparison.OrdinalIgnoreCase)) Then Continue For
-        If fromD <> "" AndAlso CDate(PathText(r, "TxnDate")).Date < CDate(fromD).Date Then Continue For
-        If toD <> "" AndAlso CDate(PathText(r, "TxnDate")).Date > CDate(toD).Date Then Continue For
-        If fromM <> "" AndAlso CDate(PathText(r, "TimeModified")) < CDate(fromM) Then Continue For
-        If toM <> "" AndAlso CDate(PathText(r, "TimeModified")) > CDate(toM) Then Continue For
+        If fromD <> "" AndAlso DateOf(r, "TxnDate").Date < CDate(fromD).Date Then Continue For
+        If toD <> "" AndAlso DateOf(r, "TxnDate").Date > CDate(toD).Date Then Continue For
+        If fromM <> "" AndAlso DateOf(r, "TimeModified") < CDate(fromM) Then Continue For
+        If toM <> "" AndAlso DateOf(r, "TimeModified") > CDate(toM) Then Continue For
         Dim who As String = TxnName(r)
         If names.Count > 0 AndAlso Not names.Any(Function(n) String.Equals(n, who, StringComparison.OrdinalIgnoreCase)) Then Continue For
         Dim row As New XElement("DataRow", New XElement("RowData", New XElement("rowType", New XAttribute("t", "e:ENrowType"), "rtTxn"), New XElement("value", typ)),
@@ -740,10 +747,10 @@ Namespace Interop.QBFC16
             If (act = "" OrElse act = "asActiveOnly") AndAlso Not isAct Then Continue For
             If act = "asInactiveOnly" AndAlso isAct Then Continue For
           End If
-          If fromMod <> "" AndAlso CDate(PathText(r, "TimeModified")) < CDate(fromMod) Then Continue For
-          If toMod <> "" AndAlso CDate(PathText(r, "TimeModified")) > CDate(toMod) Then Continue For
-          If fromTxn <> "" AndAlso CDate(PathText(r, "TxnDate")).Date < CDate(fromTxn).Date Then Continue For
-          If toTxn <> "" AndAlso CDate(PathText(r, "TxnDate")).Date > CDate(toTxn).Date Then Continue For
+          If fromMod <> "" AndAlso DateOf(r, "TimeModified") < CDate(fromMod) Then Continue For
+          If toMod <> "" AndAlso DateOf(r, "TimeModified") > CDate(toMod) Then Continue For
+          If fromTxn <> "" AndAlso DateOf(r, "TxnDate").Date < CDate(fromTxn).Date Then Continue For
+          If toTxn <> "" AndAlso DateOf(r, "TxnDate").Date > CDate(toTxn).Date Then Continue For
           If paid = "psPaidOnly" AndAlso LCase(PathText(r, "IsPaid")) <> "true" Then Continue For
           If paid = "psNotPaidOnly" AndAlso LCase(PathText(r, "IsPaid")) = "true" Then Continue For
           If acctType.Count > 0 AndAlso Not acctType.Contains(PathText(r, "AccountType")) Then Continue For
@@ -762,7 +769,6 @@ Namespace Interop.QBFC16
       Dim rest As List(Of QBObj) = more.Skip(take.Count).ToList
       If itr = "itStart" OrElse itr = "itContinue" Then
         If itr = "itStart" Then
-          IteratorSeq += 1
           itId = "{" & Guid.NewGuid.ToString & "}"
         End If
         If rest.Count > 0 Then Iterators(itId) = rest Else Iterators.Remove(itId)

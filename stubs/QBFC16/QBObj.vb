@@ -6,12 +6,6 @@ Imports System.Xml.Linq
 
 Namespace Interop.QBFC16
 
-  ''' <summary>
-  ''' A node of a request or response. It is a field (SetValue/GetValue), a record whose members
-  ''' are child nodes reached by name (typed properties in the I* classes, any other name
-  ''' late-bound), a list (Append/Add/GetAt/Count) or an OR choice (ortype). On the request side an
-  ''' absent member is made on first use; on the response side (IsRet) it is Nothing.
-  ''' </summary>
   ''' <summary>The field, list and OR-choice protocol every request/response object has.</summary>
   Public Interface IQBBase
     Sub SetValue(ByVal pValue As Object)
@@ -30,6 +24,12 @@ Namespace Interop.QBFC16
     ReadOnly Property ortype As Integer
   End Interface
 
+  ''' <summary>
+  ''' A node of a request or response. It is a field (SetValue/GetValue), a record whose members
+  ''' are child nodes reached by name (typed properties in the I* classes, any other name
+  ''' late-bound), a list (Append/Add/GetAt/Count) or an OR choice (ortype). On the request side an
+  ''' absent member is made on first use; on the response side (IsRet) it is Nothing.
+  ''' </summary>
   Public Class QBObj
     Inherits DynamicObject
     Implements IQBBase, IConvertible
@@ -95,16 +95,11 @@ Namespace Interop.QBFC16
       Return k
     End Function
 
-    Friend Sub RemoveKid(ByVal pName As String)
-      Dim k As QBObj = FindKid(pName)
-      If k IsNot Nothing Then Kids.Remove(k)
-    End Sub
-
-    ''' <summary>The class name+Obj (behind the interface I+name) when this assembly has one, else a plain node.</summary>
     ''' <summary>Members whose interface is not named after them.</summary>
     Private Shared ReadOnly NodeAlias As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
       {"SupportedQBXMLVersionList", "BSTRList"}, {"AssignToObjectList", "ENAssignToObjectList"}}
 
+    ''' <summary>The class name+Obj (behind the interface I+name) when this assembly has one, else a plain node.</summary>
     Friend Shared Function MakeNode(ByVal pName As String) As QBObj
       Dim cls As String = Nothing
       If Not NodeAlias.TryGetValue(pName, cls) Then cls = pName
@@ -427,10 +422,6 @@ Namespace Interop.QBFC16
         If list Then n.Items.Add(FromXml(c, pIsRet)) Else n.Kids.Add(FromXml(c, pIsRet))
       Next
       Return n
-    End Function
-
-    Friend Function Clone(ByVal pIsRet As Boolean) As QBObj
-      Return FromXml(ToXml(), pIsRet, NodeName)
     End Function
   End Class
 

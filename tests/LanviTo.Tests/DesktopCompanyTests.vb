@@ -11,12 +11,17 @@ Public Class DesktopCompanyTests
   Public Class WorkFolder
     Implements IDisposable
     Public ReadOnly Dir As String = Path.Combine(Path.GetTempPath(), "lvt-qbd-" & Guid.NewGuid().ToString("N"))
+    Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
     Public Sub New()
       Directory.CreateDirectory(Dir)
+      ErrorMsgProcessing.CloseErrLog()
+      CommonM.TheErrFn = ""
       OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
     End Sub
     Public Sub Dispose() Implements IDisposable.Dispose
       ErrorMsgProcessing.CloseErrLog()
+      CommonM.TheErrFn = ""
+      OSCommon.ProdPath = SavedProdPath
       Directory.Delete(Dir, True)
     End Sub
   End Class

@@ -55,6 +55,7 @@ Public Class ExcelInputTests
     f.txtRowStart.Text = "1"
     f.optDBNone.Checked = True
     f.cboSort.Items.Clear()
+    aLanviToM.FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked = True 'TEMP
     Dim open As Object() = {pFFn, CShort(0), ""}
     Assert.True(CallForm("DoTheFileOpen", open), CStr(open(2)))
     Assert.Equal(8, ExcelStuffM.lUsedRows - 1)

@@ -1,0 +1,172 @@
+Imports System.Reflection
+Imports System.Windows.Forms
+Imports LanviTo
+
+' The start (issue 14): frmMain shown the way the application framework shows its main form, on a
+' fresh machine laid out as start.sh lays it out (Windows folder variables pointing into a temp
+' folder, the program and its App.Config in Program Files\LorveTor\LanviTo). Its Load runs
+' aLanviToM.Main, Timer1 then runs Logical_Form_Load: the trial is created, the desktop company
+' opens, the lists load and the title shows the trial.
+<Collection("ProgramState")>
+Public Class StartupTests
+  Implements IDisposable
+
+  Private ReadOnly Home As String
+  Private ReadOnly SavedEnv As New Dictionary(Of String, String)
+  Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
+  Private ReadOnly SavedCTLPath As String = OSCommon.CTLPath
+  Private ReadOnly SavedDataPath As String = OSCommon.DataPath
+  Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
+
+  Public Sub New()
+    Home = Path.Combine(Path.GetTempPath(), "lvt-start-" & Guid.NewGuid().ToString("N"))
+    Dim inst As String = Path.Combine(Home, "Program Files", "LorveTor", "LanviTo")
+    For Each d As String In {inst, Path.Combine(Home, "ProgramData", "Documents"), Path.Combine(Home, "Users", "Public", "Documents"),
+                             Path.Combine(Home, "Users", "user", "AppData", "Roaming"), Path.Combine(Home, "Users", "user", "AppData", "Local"),
+                             Path.Combine(Home, "Program Files", "Common Files"), Path.Combine(Home, "Windows")}
+      Directory.CreateDirectory(d)
+    Next
+    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.Config"), Path.Combine(inst, "App.Config"))
+    ' The variables as start.sh exports them (Linux names are case-sensitive: spelt as the program reads them).
+    SetEnv("ALLUSERSPROFILE", Path.Combine(Home, "ProgramData"))
+    SetEnv("ProgramData", Path.Combine(Home, "ProgramData"))
+    SetEnv("Public", Path.Combine(Home, "Users", "Public"))
+    SetEnv("USERPROFILE", Path.Combine(Home, "Users", "user"))
+    SetEnv("APPDATA", Path.Combine(Home, "Users", "user", "AppData", "Roaming"))
+    SetEnv("LOCALAPPDATA", Path.Combine(Home, "Users", "user", "AppData", "Local"))
+    SetEnv("ProgramFiles", Path.Combine(Home, "Program Files"))
+    SetEnv("CommonProgramFiles", Path.Combine(Home, "Program Files", "Common Files"))
+    SetEnv("windir", Path.Combine(Home, "Windows"))
+    SetEnv("WinDir", Path.Combine(Home, "Windows"))
+    SetEnv("SystemDrive", Home)
+    SetEnv("HomeDrive", Home)
+    SetEnv("HomePath", "/Users/user")
+    SetEnv("OS", "Windows_NT")
+    SetEnv("COMPUTERNAME", "lvt-test")
+    SetEnv("UserName", "user")
+    SetEnv("QBFC16_COMPANY_FILE", Path.Combine(Home, "Users", "user", "AppData", "Local", "QBFC16", "Company.xml"))
+    ' A fresh process: no load done yet, no logs open.
+    ErrorMsgProcessing.CloseErrLog()
+    CommonM.TheErrFn = ""
+    CommonM.DebugIsOpen = False
+    CommonM.NoDebugging = False
+    CommonM.MyTesting = False
+    CommonM.MainComplete = False
+    QBCommonBoth.QBOpened = False
+    QBCommonBoth.DoingQBOE = False
+  End Sub
+
+  Private Sub SetEnv(ByVal pName As String, ByVal pValue As String)
+    SavedEnv(pName) = Environment.GetEnvironmentVariable(pName)
+    Environment.SetEnvironmentVariable(pName, pValue)
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    qbCommon.QBClose()
+    ErrorMsgProcessing.CloseErrLog()
+    CommonM.TheErrFn = ""
+    CommonM.DebugIsOpen = False
+    For Each kv As KeyValuePair(Of String, String) In SavedEnv
+      Environment.SetEnvironmentVariable(kv.Key, kv.Value)
+    Next
+    OSCommon.ProdPath = SavedProdPath
+    OSCommon.CTLPath = SavedCTLPath
+    OSCommon.DataPath = SavedDataPath
+    OSCommon.LorveTorProdExePath = SavedExePath
+    Try
+      Directory.Delete(Home, True)
+    Catch
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub FirstStartOpensTheMainWindowAsATrial()
+    Dim answers As New PromptAnswerer(Function(pText) If(pText.Contains("run as a different edition"), "No", ""))
+    Dim f As frmMain = LanviTo.My.MyProject.Forms.frmMain
+    ' Command() is the test runner's command line here; the start command passes no arguments, so
+    ' they are cleared once Main has read them (before Timer1 runs Logical_Form_Load).
+    AddHandler f.Load, Sub()
+                         CommonM.MyCommand = ""
+                         CommonM.ArgAR = Split("", "/")
+                         CommonM.ArgCnt = 0
+                       End Sub
+    Dim deadline As Date = Now.AddSeconds(90)
+    Try
+      f.Show()
+      Do Until CommonM.MainComplete OrElse Now > deadline
+        Application.DoEvents()
+        Threading.Thread.Sleep(20)
+      Loop
+      Application.DoEvents()
+
+      Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
+      Assert.Same(f, aLanviToM.FormMain)
+      ' The only box of a new user's first start: the offer to try another edition.
+      Assert.Equal(1, answers.Seen.Count)
+      Assert.Contains("Days left in trial=10", answers.Seen(0))
+      Assert.True(CommonM.pvTrial)
+      Assert.Equal(7, CInt(CommonM.thisPV))
+      Assert.Contains("Gold Trial for", f.Text)
+      ' The program's folders landed under the fresh home, with its logs and CTL files.
+      Dim prod As String = Path.Combine(Home, "ProgramData", "Documents", "LorveTor", "LanviTo")
+      Assert.Equal(prod & "/", OSCommon.ProdPath.Replace("\"c, "/"c))
+      Assert.NotEmpty(Directory.GetFiles(prod, "Debug_*.Log"))
+      Assert.NotEmpty(Directory.GetFiles(prod, "Err_*.Log"))
+      Assert.True(File.Exists(Path.Combine(prod, "CTL", "LanviToLastStarted.ctl")))
+      Assert.True(File.Exists(Path.Combine(Home, "Users", "Public", "MSqbSystek1mbmp01.sys")))
+      ' The main window: its tabs usable, the input file list on the working folder, Go Import on.
+      Assert.True(f.Visible)
+      Assert.True(f.SSTab1.Enabled)
+      Assert.Equal("General", f.SSTab1.TabPages(0).Text)
+      Assert.Equal(OSCommon.ProdPath, f.filInput.Path)
+      Assert.True(f.cmdGo.Enabled)
+    Finally
+      answers.Dispose()
+      f.Hide()
+    End Try
+  End Sub
+End Class
+
+''' <summary>
+''' Answers the program's message boxes the way a user at the screen would, so a test never waits
+''' on one. A WinForms timer started on the test's thread ticks inside the box's own modal loop;
+''' each box (MsgBox/MessageBox) is noted in Seen and the button pAnswer names for its text is
+''' clicked ("" or an unknown name: the box's default button, i.e. Enter). Any other modal form
+''' the program opens (frmBox ...) is noted and cancelled.
+''' </summary>
+Public Class PromptAnswerer
+  Implements IDisposable
+
+  Public ReadOnly Seen As New List(Of String)
+  Private ReadOnly Answer As Func(Of String, String)
+  Private WithEvents Tmr As New System.Windows.Forms.Timer With {.Interval = 100}
+  Private Shared ReadOnly BoxType As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.MessageBox+MessageBoxForm")
+
+  Public Sub New(Optional ByVal pAnswer As Func(Of String, String) = Nothing)
+    Answer = If(pAnswer, Function(s) "")
+    Tmr.Start()
+  End Sub
+
+  Private Sub Tmr_Tick(sender As Object, e As EventArgs) Handles Tmr.Tick
+    For Each frm As Form In Application.OpenForms.Cast(Of Form).ToList()
+      If Not frm.Modal OrElse frm.IsDisposed Then Continue For
+      If BoxType IsNot Nothing AndAlso BoxType.IsInstanceOfType(frm) Then
+        Dim text As String = CStr(BoxType.GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(frm))
+        Seen.Add(text)
+        Dim want As String = Answer(text)
+        Dim buttons As List(Of Button) = frm.Controls.OfType(Of Button).ToList()
+        Dim b As Button = buttons.FirstOrDefault(Function(x) x.Text.Replace("&", "") = want)
+        If b Is Nothing Then b = If(TryCast(frm.AcceptButton, Button), buttons.FirstOrDefault())
+        If b IsNot Nothing Then b.PerformClick() Else frm.Close()
+      Else
+        Seen.Add(frm.Name & ": " & frm.Text)
+        frm.DialogResult = DialogResult.Cancel
+      End If
+    Next
+  End Sub
+
+  Public Sub Dispose() Implements IDisposable.Dispose
+    Tmr.Stop()
+    Tmr.Dispose()
+  End Sub
+End Class
