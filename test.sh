@@ -14,8 +14,9 @@ mkdir -p testresults
 passed=0; failed=0
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  # The program's forms need a display: run each test assembly under Xvfb.
-  xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "testresults/$name.xml"
+  # The program's forms need a display: run each test assembly under Xvfb. A test left
+  # waiting on a message box is stopped by the timeout and counted as failed.
+  timeout 900 xvfb-run -a -s "-screen 0 1280x1024x24" mono "$runner" "$dll" -noshadow -parallel none -xml "testresults/$name.xml"
   if [ -f "testresults/$name.xml" ]; then
     p=$(grep -o 'passed="[0-9]*"' "testresults/$name.xml" | head -1 | tr -dc 0-9)
     f=$(grep -o 'failed="[0-9]*"' "testresults/$name.xml" | head -1 | tr -dc 0-9)

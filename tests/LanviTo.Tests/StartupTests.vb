@@ -118,7 +118,7 @@ Public Class StartupTests
       Assert.True(f.Visible)
       Assert.True(f.SSTab1.Enabled)
       Assert.Equal("General", f.SSTab1.TabPages(0).Text)
-      Assert.Equal(OSCommon.ProdPath, f.filInput.Path)
+      Assert.Equal(OSCommon.ProdPath, VB6CommonM.SlashAdd(f.filInput.Path))
       Assert.True(f.cmdGo.Enabled)
     Finally
       answers.Dispose()
