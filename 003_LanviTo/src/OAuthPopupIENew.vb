@@ -152,9 +152,10 @@ Public Class OAuthPopupIENew
     End Sub
     ''' <summary>
     ''' The sign-in runs in the outside browser and this form waits for it; when the login
-    ''' process could not start there is nothing to wait for, so the form closes.
+    ''' process could not start, or has already ended (Complete set url), there is nothing to
+    ''' wait for, so the form closes.
     ''' </summary>
     Private Sub OAuthPopupIE_Load(ByVal sender As Object, ByVal e As EventArgs)
-        If CurrOAuthDelegate Is Nothing Then Me.Close()
+        If CurrOAuthDelegate Is Nothing OrElse url IsNot Nothing Then Me.Close()
     End Sub
 End Class

@@ -119,6 +119,8 @@ Friend Class frmQBConnectDist
 					GoTo Out
 				End If
 				WhereAT = "LFL after manage Profile "
+				' Without tokens from the sign-in service, the profile saved by an earlier sign-in is used.
+				If _ippRealmOAuthProfile Is Nothing Then _ippRealmOAuthProfile = readProfileFromDisk("", pOutReason)
 
 				If _ippRealmOAuthProfile IsNot Nothing Then
 					lblExpirationDate.Text = "QuickBooks Authorization Token Expiration Date=" & _ippRealmOAuthProfile.expirationDateTime
@@ -217,7 +219,7 @@ Out:
 
 					' With more than one stored profile, another one is selected instead of
 					' deleting the user.
-					If Oauth2Profiles.Count > 1 Then
+					If Oauth2Profiles IsNot Nothing AndAlso Oauth2Profiles.Count > 1 Then
 						manageProfile()
 					Else
 						Deleteuser()

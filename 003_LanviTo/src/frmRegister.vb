@@ -449,6 +449,9 @@ L0:
 				If RegWB.ReadyState = WebBrowserReadyState.Complete Then Exit Do
 				If waitTime > 0 Then Sleep(waitTime)
 				Application.DoEvents()
+				' A browser control with no engine behind it (Mono without one) stays Uninitialized with no
+				' document after Navigate: nothing will load, so there is nothing to wait for.
+				If RegWB.ReadyState = WebBrowserReadyState.Uninitialized AndAlso RegWB.Document Is Nothing Then Exit Do
 				If RegWB.Document Is Nothing OrElse RegWB.Document.DomDocument Is Nothing Then
 					fnDebug("Get Web retry it, document is nothing, status =" & RegWB.ReadyState, 5, False, True, True, False)
 					lblMsg.Text = "Document was nothing, Time=" & egap & ", status=" & RegWB.ReadyState

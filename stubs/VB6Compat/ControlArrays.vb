@@ -62,10 +62,9 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
     End Sub
 
     ' A new member at Index, made like the lowest member and placed beside it, not yet visible.
+    ' A member the designer already placed at Index is kept as it is (frmBox loads its buttons so).
     Public Sub Load(ByVal Index As Short)
-      If mControls.ContainsKey(Index) Then
-        Throw New ArgumentException("Control array element " & Index & " already exists")
-      End If
+      If mControls.ContainsKey(Index) Then Exit Sub
       If mControls.Count = 0 Then Throw New InvalidOperationException("The control array has no member to copy")
       Dim tpl As T = mControls.Values.First()
       Dim c As T = DirectCast(Activator.CreateInstance(tpl.GetType()), T)

@@ -18,9 +18,8 @@ Public Class DesktopCompanyTests
       CommonM.TheErrFn = ""
       OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
     End Sub
+    ' The log stays open, as in the program, so a later error is written rather than announced.
     Public Sub Dispose() Implements IDisposable.Dispose
-      ErrorMsgProcessing.CloseErrLog()
-      CommonM.TheErrFn = ""
       OSCommon.ProdPath = SavedProdPath
       Directory.Delete(Dir, True)
     End Sub

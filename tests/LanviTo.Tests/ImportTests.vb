@@ -42,10 +42,18 @@ Public Class ImportTests
     aLanviToM.HouseKeeper()
     ExcelStuffM.ExcelHouseKeeper()
     CommonHeadingsM.MappingHouseKeeper()
+    ReDim CommonM.TheCountsAR(20)
+    ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     QBCommonBoth.DoingQBOE = False
     QBCommonBoth.QBOpened = False
     qbCommon.QBCountry = "US"
     Dim f As frmMain = aLanviToM.FormMain
+    ' The form's own set-up from its Load: control lists and the status label.
+    CommonM.CreateCtlCollection(f, -3)
+    CallForm("DesignerExtension")
+    f.cboTerms = New List(Of System.Windows.Forms.ComboBox) From {f._cboTerms_0, f._cboTerms_1}
+    CallForm("LoadControlsIntoListOf")
+    aLanviToM.lblMsgCurr = f.lblMsg
     f.optStopOnNone.Checked = True
     ' The licence step as the load runs it: host opened, then the company name checked.
     CommonM.pvTrial = True
@@ -54,6 +62,10 @@ Public Class ImportTests
     Assert.Equal(7, CInt(CommonM.thisPV))
     CommonM.MainComplete = True
   End Sub
+
+  Private Shared Function CallForm(ByVal pName As String, ByVal ParamArray pArgs As Object()) As Object
+    Return GetType(frmMain).GetMethod(pName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain, pArgs)
+  End Function
 
   Public Sub Dispose() Implements IDisposable.Dispose
     qbCommon.QBClose()
