@@ -76,6 +76,7 @@ WhatRetry:
             fnDebug(pOutReason, 5, False, True, True, False)
             GoTo qbDoRequestExit
         End If
+        ResponseList = MyResponseMsgSet.ResponseList
         For r = 0 To MyResponseMsgSet.ResponseList.Count - 1
             Response = MyResponseMsgSet.ResponseList.GetAt(r)
             StatusCode = Response.StatusCode

@@ -441,9 +441,11 @@ Namespace Interop.QBFC16
           SetEl(pRec, "AmountDue", total)
           SetEl(pRec, "OpenAmount", total)
           SetEl(pRec, "IsPaid", total = 0)
-        Case "Check", "CreditCardCharge", "CreditCardCredit", "Charge", "Deposit"
-          If Not Has(pRec, "Amount") OrElse pEnt <> "Charge" Then SetEl(pRec, If(pEnt = "Deposit", "DepositTotal", "Amount"), total)
-          If pEnt = "Charge" Then SetEl(pRec, "BalanceRemaining", Num(pRec, "Amount"))
+        Case "Check", "CreditCardCharge", "CreditCardCredit", "Deposit"
+          SetEl(pRec, If(pEnt = "Deposit", "DepositTotal", "Amount"), total)
+        Case "Charge"
+          If pRec.Element("Amount") Is Nothing Then SetEl(pRec, "Amount", Math.Round(If(Has(pRec, "Quantity"), Num(pRec, "Quantity"), 1) * Num(pRec, "Rate"), 2))
+          SetEl(pRec, "BalanceRemaining", Num(pRec, "Amount"))
         Case "VendorCredit"
           SetEl(pRec, "CreditAmount", total)
         Case "PurchaseOrder"
@@ -473,6 +475,10 @@ Namespace Interop.QBFC16
         TxnTotals(rec, pEnt)
       Else
         Dim name As String = PathText(rec, "Name")
+        If name = "" AndAlso pEnt = "Employee" Then
+          name = Trim(Trim(PathText(rec, "FirstName") & " " & PathText(rec, "MiddleName")) & " " & PathText(rec, "LastName"))
+          If name <> "" Then SetEl(rec, "Name", name)
+        End If
         If name = "" Then Throw New StoreError(3080, "The " & pEnt & " has no name.")
         Dim par As String = PathText(rec, "ParentRef/FullName")
         Dim full As String = If(par <> "", par & ":", "") & name
@@ -574,7 +580,7 @@ Namespace Interop.QBFC16
       If Not pAdd AndAlso de Is Nothing Then Throw New StoreError(3120, "The custom field """ & name & """ specified in the request cannot be found.")
       If de Is Nothing Then
         de = New XElement("DataExtRet", New XElement("OwnerID", owner), New XElement("DataExtName", name),
-                          New XElement("DataExtType", If(def IsNot Nothing, PathText(def, "DataExtType"), "STR255TYPE")), New XElement("DataExtValue", value))
+                          New XElement("DataExtType", New XAttribute("t", "e:ENDataExtType"), If(def IsNot Nothing, PathText(def, "DataExtType"), "STR255TYPE")), New XElement("DataExtValue", value))
         lst.Add(de)
       Else
         de.Element("DataExtValue").Value = value

@@ -9,6 +9,16 @@ Namespace Interop.QBFC16
     atCostOfGoodsSold = 3
     atExpense = 4
     atOtherCurrentAsset = 5
+    atCreditCard = 6
+    atEquity = 7
+    atFixedAsset = 8
+    atIncome = 9
+    atLongTermLiability = 10
+    atNonPosting = 11
+    atOtherAsset = 12
+    atOtherCurrentLiability = 13
+    atOtherExpense = 14
+    atOtherIncome = 15
   End Enum
 
   Public Enum ENActiveStatus

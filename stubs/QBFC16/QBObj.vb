@@ -161,6 +161,7 @@ Namespace Interop.QBFC16
     Public Function GetAsString() As String Implements IQBBase.GetAsString
       If Shown IsNot Nothing Then Return Shown
       If Not HasVal Then Return ""
+      If TypeOf Val Is [Enum] Then Return ShortName(Val.ToString)
       Return ValueText(Val)
     End Function
 
@@ -222,7 +223,7 @@ Namespace Interop.QBFC16
 
     Public Function GetAtAsString(ByVal pIndex As Integer) As String Implements IQBBase.GetAtAsString
       Dim n As QBObj = Items(pIndex)
-      If n.HasVal Then Return ValueText(n.Val)
+      If n.HasVal Then Return n.GetAsString()
       Return n.NodeName
     End Function
 
@@ -353,6 +354,25 @@ Namespace Interop.QBFC16
       Return v.ToString
     End Function
 
+    ''' <summary>The member named pText, as written or without its lower-case prefix ("atBank" or "Bank").</summary>
+    Friend Shared Function EnumName(ByVal pType As Type, ByVal pText As String) As String
+      Dim t As String = Trim(pText)
+      For Each n As String In [Enum].GetNames(pType)
+        If String.Equals(n, t, StringComparison.OrdinalIgnoreCase) OrElse String.Equals(ShortName(n), t, StringComparison.OrdinalIgnoreCase) Then Return n
+      Next
+      Return Nothing
+    End Function
+
+    ''' <summary>An enum member's name as the company writes it: without the lower-case prefix.</summary>
+    Friend Shared Function ShortName(ByVal pName As String) As String
+      Dim i As Integer = 0
+      While i < pName.Length AndAlso Char.IsLower(pName(i))
+        i += 1
+      End While
+      If i = 0 OrElse i >= pName.Length Then Return pName
+      Return pName.Substring(i).TrimStart("_"c)
+    End Function
+
     Friend Shared Function ValueKind(ByVal v As Object) As String
       If TypeOf v Is [Enum] Then Return "e:" & v.GetType.Name
       If TypeOf v Is Date Then Return "d"
@@ -376,7 +396,9 @@ Namespace Interop.QBFC16
           Dim et As Type = GetType(QBObj).Assembly.GetType("Interop.QBFC16." & pKind.Substring(2), False, True)
           If et Is Nothing Then Return pText
           If IsNumeric(pText) Then Return [Enum].ToObject(et, CInt(pText))
-          Return [Enum].Parse(et, Trim(pText), True)
+          Dim en As String = EnumName(et, pText)
+          If en Is Nothing Then Return pText
+          Return [Enum].Parse(et, en)
         Case Else
           Return pText
       End Select
@@ -411,9 +433,9 @@ Namespace Interop.QBFC16
         If list Then Return n
         Dim kind As String = If(CStr(pEl.Attribute("t")), "")
         If kind = "" Then
-          ' An enum field written by hand without t="e:..." (e.g. <AccountType>atBank</AccountType>).
+          ' An enum field written by hand without t="e:..." (<AccountType>atBank</AccountType> or Bank).
           Dim et As Type = GetType(QBObj).Assembly.GetType("Interop.QBFC16.EN" & n.NodeName, False, True)
-          If et IsNot Nothing AndAlso [Enum].GetNames(et).Contains(Trim(pEl.Value)) Then kind = "e:" & et.Name
+          If et IsNot Nothing AndAlso EnumName(et, pEl.Value) IsNot Nothing Then kind = "e:" & et.Name
         End If
         n.SetValue(ParseValue(pEl.Value, kind))
         Return n

@@ -35,7 +35,11 @@ Namespace Interop.QBFC16
       Dim fn As String = qbFile
       If fn = "" Then fn = CompanyStore.OpenCompanyFile()
       If fn = "" OrElse (qbFile <> "" AndAlso Not IO.File.Exists(fn)) Then Throw New COMException("Could not open the company file """ & qbFile & """.", &H80040408)
-      Store = New CompanyStore(fn)
+      Try
+        Store = New CompanyStore(fn)
+      Catch ex As Xml.XmlException
+        Throw New COMException("The file """ & fn & """ is not a company store (" & ex.Message & ").", &H80040408)
+      End Try
     End Sub
 
     Public Sub EndSession() Implements QBSessionManager.EndSession

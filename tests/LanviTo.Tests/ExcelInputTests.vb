@@ -20,7 +20,7 @@ Public Class ExcelInputTests
   End Sub
 
   ''' <summary>An XPPS export: title, "XPPS" in B4, the heading row in row 6 and two devices.</summary>
-  Private Function WriteBillingFile(ByVal pBook As IWorkbook, ByVal pName As String) As String
+  Private Sub WriteBillingFile(ByVal pBook As IWorkbook, ByVal pName As String)
     Dim sh As ISheet = pBook.CreateSheet("Billing")
     sh.CreateRow(0).CreateCell(0).SetCellValue("Monthly meter billing")
     sh.CreateRow(3).CreateCell(1).SetCellValue("XPPS")
@@ -42,16 +42,19 @@ Public Class ExcelInputTests
     Using fs As New FileStream(ffn, FileMode.Create)
       pBook.Write(fs)
     End Using
-    Return ffn
-  End Function
+  End Sub
 
   Private Shared Function CallForm(ByVal pName As String, ByVal pArgs As Object()) As Boolean
     Return CBool(GetType(frmMain).GetMethod(pName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain, pArgs))
   End Function
 
-  Private Sub ReadThroughPass1(ByVal pFFn As String)
+  Private Sub ReadThroughPass1(ByVal pFn As String)
     Dim f As frmMain = aLanviToM.FormMain
-    CommonM.FExt = Path.GetExtension(pFFn).TrimStart("."c).ToLower
+    ' As ProcessTheFile names it: the file chosen in the input list, in its folder.
+    f.filInput.Path = Dir
+    f.filInput.SelectedIndex = 0
+    Dim pFFn As String = VB6CommonM.SlashAdd(f.filInput.Path) & f.filInput.Items(0)
+    CommonM.FExt = Path.GetExtension(pFn).TrimStart("."c).ToLower
     f.txtRowStart.Text = "1"
     f.optDBNone.Checked = True
     f.cboSort.Items.Clear()
@@ -75,11 +78,13 @@ Public Class ExcelInputTests
 
   <Fact>
   Public Sub XlsxBillingFileIsReadByPass1()
-    ReadThroughPass1(WriteBillingFile(New NPOI.XSSF.UserModel.XSSFWorkbook(), "March.xlsx"))
+    WriteBillingFile(New NPOI.XSSF.UserModel.XSSFWorkbook(), "March.xlsx")
+    ReadThroughPass1("March.xlsx")
   End Sub
 
   <Fact>
   Public Sub XlsBillingFileIsReadByPass1()
-    ReadThroughPass1(WriteBillingFile(New NPOI.HSSF.UserModel.HSSFWorkbook(), "March.xls"))
+    WriteBillingFile(New NPOI.HSSF.UserModel.HSSFWorkbook(), "March.xls")
+    ReadThroughPass1("March.xls")
   End Sub
 End Class

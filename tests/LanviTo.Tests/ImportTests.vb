@@ -49,12 +49,12 @@ Public Class ImportTests
     qbCommon.QBCountry = "US"
     Dim f As frmMain = aLanviToM.FormMain
     ' The form's own set-up from its Load: control lists and the status label.
-    CommonM.CreateCtlCollection(f, -3)
     CallForm("DesignerExtension")
     f.cboTerms = New List(Of System.Windows.Forms.ComboBox) From {f._cboTerms_0, f._cboTerms_1}
     CallForm("LoadControlsIntoListOf")
     aLanviToM.lblMsgCurr = f.lblMsg
     f.optStopOnNone.Checked = True
+    aLanviToM.FormInternal.chkReadXLS.Checked = False ' text files read as text, not through Excel
     ' The licence step as the load runs it: host opened, then the company name checked.
     CommonM.pvTrial = True
     CommonM.thisPV = -339
@@ -118,6 +118,7 @@ Public Class ImportTests
   ''' unattended run names it, so no confirmation is asked.</summary>
   Private Function Import(ByVal pFFn As String, Optional ByRef pOutReason As String = "") As Boolean
     Dim f As frmMain = aLanviToM.FormMain
+    f.filInput.Pattern = "*.*"
     f.filInput.Path = InDir
     f.filInput.Refresh()
     f.filInput.ClearSelected()

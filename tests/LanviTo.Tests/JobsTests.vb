@@ -36,6 +36,8 @@ Public Class JobsTests
     aLanviToM.FormMain.optStopOnNone.Checked = True
     ' As Main makes it.
     If CommonM.SysFileObj Is Nothing Then CommonM.SysFileObj = CreateObject("Scripting.FileSystemObject")
+    ' As frmMain's Load sets it.
+    aLanviToM.lblMsgCurr = aLanviToM.FormMain.lblMsg
     ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     Answers = New PromptAnswerer()
   End Sub
@@ -188,11 +190,132 @@ Public Class JobsTests
       Assert.True(f.chkExternalFileWrite.Checked)
       Assert.Equal(New Date(2025, 3, 31), f.dtpTrnsDate.Value.Date)
       Assert.True(f.optStopOnNone.Checked)
-      Console.WriteLine("DBG5 " & String.Join("|", lines.Where(Function(l) l.StartsWith("dtp"))) & " h=" & f.dtpTrnsDate.IsHandleCreated & " " & CommonM.Msg)
       Assert.Empty(Answers.Seen)
     Finally
       CommonM.FormsAR = savedForms
       CommonM.CtlCollectionAR = savedCtls
+    End Try
+  End Sub
+  <Fact>
+  Public Sub ProfileSelectsItsIniFile()
+    Dim savedForms As Form() = CommonM.FormsAR, savedCtls As Object() = CommonM.CtlCollectionAR
+    Dim savedProfile As String = CommonM.ProfileName
+    Try
+      CommonM.iniFn = "LanviTo.ini"
+      CommonM.iniFFn = OSCommon.ProdPath & CommonM.iniFn
+      File.WriteAllLines(InDir("LanviTo.ini"), {"[frmMain]", "optStopOnWarning=True", "[]"})
+      File.WriteAllLines(InDir("Water.Apf"), {"INI=Water"})
+      File.WriteAllLines(InDir("Water.ini"), {"[frmMain]", "optStopOnError=True", "txtPattern=*.xyz", "[]"})
+      GatherSettingsForms()
+      Dim f As frmMain = aLanviToM.FormMain
+      f.txtPattern.Text = "*.tdt"
+      ' As the load does for /PROFILE=Water: profiles first, then the first ReadIni of the
+      ' start-up keys.
+      CommonM.ProfileName = "Water"
+      aLanviToM.DoNewProfile = True
+      f.filProfiles.Path = OSCommon.ProdPath
+      Dim ctls As String() = {"OptStop*", ""}
+      Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {ctls}))
+      Assert.True(ok)
+      Assert.Equal(OSCommon.ProdPath & "Water.ini", CommonM.iniFFn)
+      Assert.True(CommonM.ReadIni(f, False, True, ctls))
+      Assert.True(f.optStopOnError.Checked)
+      Assert.Equal("*.tdt", f.txtPattern.Text)
+      Assert.Equal("Water", f.cboProfiles.Text)
+      Assert.Empty(Answers.Seen)
+    Finally
+      CommonM.ProfileName = savedProfile
+      CommonM.FormsAR = savedForms
+      CommonM.CtlCollectionAR = savedCtls
+    End Try
+  End Sub
+
+  ' ---- J9 ----
+  <Fact>
+  Public Sub ImportWithExternalFileWritesItsRows()
+    Dim savedCompany As String = Environment.GetEnvironmentVariable("QBFC16_COMPANY_FILE")
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim outDir As String = Directory.CreateDirectory(InDir("Out")).FullName
+    Dim inDirName As String = Directory.CreateDirectory(InDir("in")).FullName
+    Try
+      ' A company of the program's Platinum test customers, where the external file is offered.
+      Dim company As String = InDir("Testing LorveTor Platinum Copiers.qbw")
+      File.WriteAllText(company,
+        "<QBCompany>" &
+        "<CompanyRet><CompanyName>Testing LorveTor Platinum Copiers</CompanyName></CompanyRet>" &
+        "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
+        "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
+        "</QBCompany>")
+      Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", company)
+      aLanviToM.HouseKeeper()
+      ExcelStuffM.ExcelHouseKeeper()
+      CommonHeadingsM.MappingHouseKeeper()
+      QBCommonBoth.DoingQBOE = False
+      QBCommonBoth.QBOpened = False
+      qbCommon.QBCountry = "US"
+      CommonM.pvTrial = True
+      CommonM.thisPV = -339
+      Dim ap As Boolean = f.SetUpAndDOAntiPiracy()
+      Assert.True(ap)
+      Assert.Equal(8, CInt(CommonM.thisPV))
+      ' Settings tab: "Write Invoices data to file" on, its folder picked (as the folder picker
+      ' leaves it: with a trailing backslash).
+      f.lblExternFileFolder.Text = VB6CommonM.SlashAdd(outDir.Replace("/"c, "\"c))
+      f.chkExternalFileWrite.Checked = True
+      f.chkExternalPgmInvoke.Checked = False
+      ' Internal settings: the tab-delimited meter file is read as text, not through Excel.
+      LanviTo.My.MyProject.Forms.frmInternal.chkReadXLS.Checked = False
+      CommonM.MainComplete = True
+
+      ' A meter file in the layout the program reads by default: a title line, the heading line,
+      ' one device.
+      Dim heads As String() = ("Invoice Number,Customer,Make,Model,Serial Number,Contract ID,Contract Type,Month,Year,Invoice Period Begin,Invoice Period End,Base -Svc,Base- Sppl,Entitlement Charge,Other-Charge-Description,Other-Charge-Amount," &
+        "Mono-Beg,Mono-End,Mono-Adj,Mono-Usage,Mono-Include,Mono-Overage,Color-Beg,Color-End,Color-Adj,Color-Usage,Color-Include,Color-Overage," &
+        "MonoColor1-Beg,MonoColor1-End,MonoColor1-Adj,MonoColor1-Usage,MonoColor1-Include,MonoColor1-Overage,ColorLevel2-Beg,ColorLevel2-End,ColorLevel2-Adj,ColorLevel2-Usage,ColorLevel2-Include,ColorLevel2-Overage," &
+        "ColorLevel3-Beg,ColorLevel3-End,ColorLevel3-Adj,ColorLevel3-Usage,ColorLevel3-Include,ColorLevel3-Overage,Mono-CPC,Color-CPC,MonoColor1-CPC,ColorLevel2-CPC,ColorLevel3-CPC," &
+        "Mono-Total,Color-Total,MonoColor1-Total,ColorLevel2-Total,ColorLevel3-Total,Device Total,Address,Second Address,Third Address,City,State/Province,Zip/Postal,Code,Country").Split(","c)
+      Dim row(heads.Length - 1) As String
+      row(0) = "1001" : row(1) = "Bayside Dental" : row(2) = "Xerox" : row(3) = "WC7855" : row(4) = "XRX100"
+      row(7) = "3" : row(8) = "2025" : row(9) = "03/01/2025" : row(10) = "03/31/2025" : row(11) = "50.00"
+      row(16) = "1000" : row(17) = "3000" : row(18) = "0" : row(19) = "2000" : row(20) = "1000" : row(21) = "1000"
+      row(46) = "0.01" : row(51) = "60.00" : row(56) = "60.00"
+      Dim ffn As String = Path.Combine(inDirName, "March.tdt")
+      File.WriteAllLines(ffn, {"Monthly meter billing", String.Join(vbTab, heads), String.Join(vbTab, row)})
+
+      ' Go Import on the file picked in the input list, named as an unattended run names it.
+      f.txtPattern.Text = "*.tdt"
+      f.filInput.Pattern = f.txtPattern.Text
+      f.filInput.Path = inDirName
+      f.filInput.Refresh()
+      f.filInput.ClearSelected()
+      f.filInput.SetSelected(f.filInput.Items.IndexOf("March.tdt"), True)
+      aLanviToM.FileToImport = ffn
+      Dim args As Object() = {""}
+      Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("DoTheFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
+      ErrorMsgProcessing.CloseErrLog()
+      Console.WriteLine("DBGI " & f.lblMsg.Text & vbLf & File.ReadAllText(CommonM.TheErrFFN) & vbLf & String.Join("|", Answers.Seen))
+      Assert.True(ok, CStr(args(0)))
+
+      Dim outs As String() = Directory.GetFiles(outDir, "LorveTorLanviTo_*.tdt")
+      Assert.Single(outs)
+      Dim lines As String() = File.ReadAllLines(outs(0))
+      Dim hdr As String() = lines(0).Split(CChar(vbTab))
+      Assert.Equal("TypeID", hdr(0))
+      Assert.Equal("CustName", hdr(Array.IndexOf(hdr, "CustName")))
+      Assert.True(lines.Length >= 2, String.Join(vbLf, lines))
+      Dim h As String() = lines.Skip(1).Select(Function(l) l.Split(CChar(vbTab))).First(Function(c) c(0) = "H")
+      Assert.Equal(hdr.Length, h.Length)
+      Assert.Equal("1001", h(Array.IndexOf(hdr, "RefNo")))
+      Assert.Equal("XRX100", h(Array.IndexOf(hdr, "Ser")))
+      Assert.Empty(Answers.Seen)
+    Finally
+      qbCommon.QBClose()
+      aLanviToM.FileToImport = ""
+      CommonM.MainComplete = False
+      f.chkExternalFileWrite.Checked = False
+      f.lblExternFileFolder.Text = ""
+      LanviTo.My.MyProject.Forms.frmInternal.chkReadXLS.Checked = True
+      Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", savedCompany)
     End Try
   End Sub
 End Class

@@ -33,10 +33,11 @@ Public Class OnlineCompanyTests
 
     OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
     ' QBOpenIt reads the online library's version beside the program.
-    OSCommon.LorveTorProdExePath = AppDomain.CurrentDomain.BaseDirectory
+    OSCommon.LorveTorProdExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
     CommonM.MyTesting = False
+    CommonM.DebugLevel = 9 : CommonM.DebugIsOpen = False 'DIAG
     ReDim CommonM.TheCountsAR(20)
     ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     aLanviToM.FormMain.optStopOnNone.Checked = True
