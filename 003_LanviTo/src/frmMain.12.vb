@@ -34,8 +34,8 @@ Partial Public Class frmMain
         RowStart = Val(txtRowStart.Text)
 
         TheDlm = ""
-        ' Only a csv extension gets a comma delimiter here.
-        If FExt = "csv" Then TheDlm = ","
+        ' A csv extension gets a comma delimiter, anything else a tab, as pass 1 chooses them.
+        If FExt = "csv" Then TheDlm = "," Else TheDlm = vbTab
 
 
         fnDebug("DTFO, The Dlm set to " & Replace(TheDlm, vbTab, "TAB"), 5, False, True, True, False)

@@ -1287,7 +1287,7 @@ L0:
             ' and "003001", and only while RetryCnt has not passed nudThrottleRetries. RetryCnt
             ' starts at 0 and the test is <=, so a setting of 3 allows 4 sleeps and 5 attempts.
             ' Every other outcome, success included, leaves the loop.
-            If Not ((Ern = 429 OrElse (Erd.ToLower.Contains("throttle") AndAlso Erd.Contains("003001"))) AndAlso RetryCnt <= FormMain.nudThrottleRetries.Value) Then Exit Do
+            If Not ((Ern = 429 OrElse (InStr(LCase(Erd), "throttle") > 0 AndAlso InStr(Erd, "003001") > 0)) AndAlso RetryCnt <= FormMain.nudThrottleRetries.Value) Then Exit Do
             fnDebug("Throttle threshold, sleeping " & FormMain.nudThrottleRetrySecs.Value & " seconds retrycnt=" & RetryCnt & " Err=" & Ern & " " & Erd & " " & pOutReason, 5, False, True, True, False)
             RetryCnt += 1
             LabelUpdate(lblMsgCurr, "Throttle threshold reached, sleeping 1 min retrycnt=" & RetryCnt, True, False, 5, True)

@@ -25,6 +25,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
           value = value.Substring(0, value.Length - 1)
         Loop
         If Not Directory.Exists(OsPath(value)) Then Throw New DirectoryNotFoundException("Path not found: " & value)
+        If value = mPath Then Exit Property ' the same folder again keeps the list and its selection
         mPath = value
         ReadFiles()
       End Set

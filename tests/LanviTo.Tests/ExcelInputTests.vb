@@ -55,6 +55,10 @@ Public Class ExcelInputTests
     f.filInput.SelectedIndex = 0
     Dim pFFn As String = VB6CommonM.SlashAdd(f.filInput.Path) & f.filInput.Items(0)
     CommonM.FExt = Path.GetExtension(pFn).TrimStart("."c).ToLower
+    ' The trial row limits Main sets; this level stays a trial, so pass 1 reads at most 40 rows.
+    ReDim CommonM.pvTrialMaxAR(3)
+    CommonM.pvTrialMaxAR(0) = 20
+    CommonM.pvTrialMaxAR(1) = 40
     f.txtRowStart.Text = "1"
     f.optDBNone.Checked = True
     f.cboSort.Items.Clear()

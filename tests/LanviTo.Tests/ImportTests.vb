@@ -60,6 +60,9 @@ Public Class ImportTests
     CommonM.thisPV = -339
     Assert.True(f.SetUpAndDOAntiPiracy())
     Assert.Equal(7, CInt(CommonM.thisPV))
+    ' Then the company's lists, as the load reads them.
+    aLanviToM.FormSplash = f
+    Assert.True(f.QBInit())
     CommonM.MainComplete = True
   End Sub
 

@@ -19,6 +19,7 @@ Public Class JobsTests
   Private ReadOnly SavedIniFn As String = CommonM.iniFn
   Private ReadOnly SavedIniFFn As String = CommonM.iniFFn
   Private ReadOnly Answers As PromptAnswerer
+  Private ReadOnly SavedStopOn As RadioButton
 
   Public Sub New()
     Dir = Path.Combine(Path.GetTempPath(), "lvt-jobs-" & Guid.NewGuid().ToString("N"))
@@ -33,17 +34,22 @@ Public Class JobsTests
     CommonM.MyTesting = False
     CommonM.MyCommand = ""
     CommonM.MainComplete = False
-    aLanviToM.FormMain.optStopOnNone.Checked = True
+    With aLanviToM.FormMain
+      SavedStopOn = {.optStopOnAll, .optStopOnInfo, .optStopOnWarning, .optStopOnError, .optStopOnNone}.FirstOrDefault(Function(o) o.Checked)
+      .optStopOnNone.Checked = True
+    End With
     ' As Main makes it.
     If CommonM.SysFileObj Is Nothing Then CommonM.SysFileObj = CreateObject("Scripting.FileSystemObject")
     ' As frmMain's Load sets it.
     aLanviToM.lblMsgCurr = aLanviToM.FormMain.lblMsg
+    aLanviToM.HouseKeeper()
     ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     Answers = New PromptAnswerer()
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
     Answers.Dispose()
+    If SavedStopOn IsNot Nothing Then SavedStopOn.Checked = True
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
     OSCommon.ProdPath = SavedProdPath
@@ -51,6 +57,8 @@ Public Class JobsTests
     OSCommon.DataPath = SavedDataPath
     CommonM.iniFn = SavedIniFn
     CommonM.iniFFn = SavedIniFFn
+    ' The ini lines read here are not the next start's.
+    CommonM.iniNdx = 0
     Try
       Directory.Delete(Dir, True)
     Catch
@@ -84,6 +92,27 @@ Public Class JobsTests
     Assert.Equal("", CommonM.ProductMsgDate)
     Assert.False(File.Exists(InDir("CTL/ActReg.dat")))
     Assert.Empty(Answers.Seen)
+  End Sub
+
+  ''' <summary>A registered user's check sends the activation data; an activation file that does not
+  ''' decrypt is removed rather than sent (the next start then finds no activation).</summary>
+  <Fact>
+  Public Sub UpdateCheckDropsAnActivationFileThatDoesNotDecrypt()
+    Dim savedTrial As Boolean = CommonM.pvTrial
+    Try
+      CommonM.pvTrial = False
+      CommonM.thisPV = 7
+      File.WriteAllText(InDir("CTL/ActReg.dat"), "not an activation record")
+      Dim why As String = ""
+      Assert.True(aLanviToM.FormProductUpdate.ProductUpdateRequestVer("", why))
+      Assert.Contains("Decrypt Err=", why)
+      Assert.False(File.Exists(InDir("CTL/ActReg.dat")))
+      Assert.False(CommonM.pvTrial)
+      Assert.Equal(7, CInt(CommonM.thisPV))
+      Assert.Empty(Answers.Seen)
+    Finally
+      CommonM.pvTrial = savedTrial
+    End Try
   End Sub
 
   <Fact>
@@ -138,8 +167,10 @@ Public Class JobsTests
     LanviTo.My.MyProject.Forms.frmSettings.optViewLogNotePad.Checked = True
     aLanviToM.FormMain.mnuHelpSeeLog_Click(Nothing, EventArgs.Empty)
     Assert.True(File.Exists(InDir("~" & CommonM.TheErrFn)))
-    Console.WriteLine("DBG " & String.Join("|", Answers.Seen))
+    ' No Notepad here: the program's own error message, shown as the log is reopened for it.
     Assert.Contains("mnu Help See Log Err=", aLanviToM.FormMain.lblMsg.Text)
+    Assert.Single(Answers.Seen)
+    Assert.Contains("mnu Help See Log Err=", Answers.Seen(0))
   End Sub
 
   ' ---- J14 ----
@@ -165,6 +196,8 @@ Public Class JobsTests
   <Fact>
   Public Sub SaveSettingsThenReadIniRestoresMainSettings()
     Dim savedForms As Form() = CommonM.FormsAR, savedCtls As Object() = CommonM.CtlCollectionAR
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim savedPattern As String = f.txtPattern.Text, savedDate As Date = f.dtpTrnsDate.Value
     Try
       CommonM.thisPV = 7
       CommonM.iniFn = "LanviTo.ini"
@@ -172,7 +205,6 @@ Public Class JobsTests
       GatherSettingsForms()
       LanviTo.My.MyProject.Forms.frmSettingsBase.chkCacheEnabled.Checked = False
       LanviTo.My.MyProject.Forms.frmSettings.chkItemNotFoundAsk.Checked = False
-      Dim f As frmMain = aLanviToM.FormMain
       f.txtPattern.Text = "*.tdt"
       f.chkExternalFileWrite.Checked = True
       f.dtpTrnsDate.Value = New Date(2025, 3, 31)
@@ -192,14 +224,22 @@ Public Class JobsTests
       Assert.True(f.optStopOnNone.Checked)
       Assert.Empty(Answers.Seen)
     Finally
+      f.txtPattern.Text = savedPattern
+      f.dtpTrnsDate.Value = savedDate
+      f.chkExternalFileWrite.Checked = False
       CommonM.FormsAR = savedForms
       CommonM.CtlCollectionAR = savedCtls
     End Try
   End Sub
+
+  ''' <summary>A profile (*.Apf, INI=&lt;name&gt;) named at start switches the settings file; only the
+  ''' start-up keys are read from it at this point.</summary>
   <Fact>
   Public Sub ProfileSelectsItsIniFile()
     Dim savedForms As Form() = CommonM.FormsAR, savedCtls As Object() = CommonM.CtlCollectionAR
     Dim savedProfile As String = CommonM.ProfileName
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim savedPattern As String = f.txtPattern.Text
     Try
       CommonM.iniFn = "LanviTo.ini"
       CommonM.iniFFn = OSCommon.ProdPath & CommonM.iniFn
@@ -207,7 +247,6 @@ Public Class JobsTests
       File.WriteAllLines(InDir("Water.Apf"), {"INI=Water"})
       File.WriteAllLines(InDir("Water.ini"), {"[frmMain]", "optStopOnError=True", "txtPattern=*.xyz", "[]"})
       GatherSettingsForms()
-      Dim f As frmMain = aLanviToM.FormMain
       f.txtPattern.Text = "*.tdt"
       ' As the load does for /PROFILE=Water: profiles first, then the first ReadIni of the
       ' start-up keys.
@@ -224,6 +263,7 @@ Public Class JobsTests
       Assert.Equal("Water", f.cboProfiles.Text)
       Assert.Empty(Answers.Seen)
     Finally
+      f.txtPattern.Text = savedPattern
       CommonM.ProfileName = savedProfile
       CommonM.FormsAR = savedForms
       CommonM.CtlCollectionAR = savedCtls
@@ -231,12 +271,14 @@ Public Class JobsTests
   End Sub
 
   ' ---- J9 ----
+  ''' <summary>The external output file as an import writes it: one invoice line held while the invoice
+  ''' is built (the detail call of the line add), the invoice written once it is posted ("Done"), the
+  ''' file closed at the end of the run ("Close"); the same arguments as the import's calls.</summary>
   <Fact>
-  Public Sub ImportWithExternalFileWritesItsRows()
+  Public Sub ExternalFileGetsItsHeaderAndTheInvoiceRows()
     Dim savedCompany As String = Environment.GetEnvironmentVariable("QBFC16_COMPANY_FILE")
     Dim f As frmMain = aLanviToM.FormMain
     Dim outDir As String = Directory.CreateDirectory(InDir("Out")).FullName
-    Dim inDirName As String = Directory.CreateDirectory(InDir("in")).FullName
     Try
       ' A company of the program's Platinum test customers, where the external file is offered.
       Dim company As String = InDir("Testing LorveTor Platinum Copiers.qbw")
@@ -244,78 +286,113 @@ Public Class JobsTests
         "<QBCompany>" &
         "<CompanyRet><CompanyName>Testing LorveTor Platinum Copiers</CompanyName></CompanyRet>" &
         "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
-        "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
+        "<CustomerRet><Name>Bayside Dental</Name><AccountNumber>BD-7</AccountNumber><Balance t=""n"">120</Balance><BillAddress><Addr1>4 Pier Rd</Addr1><City>Bayport</City></BillAddress></CustomerRet>" &
+        "<ItemServiceRet><Name>Copies</Name><ORSalesPurchase><SalesOrPurchase><Price t=""n"">0.01</Price>" &
+        "<AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
         "</QBCompany>")
       Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", company)
-      aLanviToM.HouseKeeper()
-      ExcelStuffM.ExcelHouseKeeper()
-      CommonHeadingsM.MappingHouseKeeper()
       QBCommonBoth.DoingQBOE = False
       QBCommonBoth.QBOpened = False
       qbCommon.QBCountry = "US"
       CommonM.pvTrial = True
       CommonM.thisPV = -339
-      Dim ap As Boolean = f.SetUpAndDOAntiPiracy()
-      Assert.True(ap)
+      Assert.True(f.SetUpAndDOAntiPiracy())
       Assert.Equal(8, CInt(CommonM.thisPV))
-      ' Settings tab: "Write Invoices data to file" on, its folder picked (as the folder picker
-      ' leaves it: with a trailing backslash).
+      ' Settings tab: "Write Invoices data to file" on, its folder as the picker leaves it.
       f.lblExternFileFolder.Text = VB6CommonM.SlashAdd(outDir.Replace("/"c, "\"c))
       f.chkExternalFileWrite.Checked = True
-      f.chkExternalPgmInvoke.Checked = False
-      ' Internal settings: the tab-delimited meter file is read as text, not through Excel.
-      LanviTo.My.MyProject.Forms.frmInternal.chkReadXLS.Checked = False
-      CommonM.MainComplete = True
 
-      ' A meter file in the layout the program reads by default: a title line, the heading line,
-      ' one device.
-      Dim heads As String() = ("Invoice Number,Customer,Make,Model,Serial Number,Contract ID,Contract Type,Month,Year,Invoice Period Begin,Invoice Period End,Base -Svc,Base- Sppl,Entitlement Charge,Other-Charge-Description,Other-Charge-Amount," &
-        "Mono-Beg,Mono-End,Mono-Adj,Mono-Usage,Mono-Include,Mono-Overage,Color-Beg,Color-End,Color-Adj,Color-Usage,Color-Include,Color-Overage," &
-        "MonoColor1-Beg,MonoColor1-End,MonoColor1-Adj,MonoColor1-Usage,MonoColor1-Include,MonoColor1-Overage,ColorLevel2-Beg,ColorLevel2-End,ColorLevel2-Adj,ColorLevel2-Usage,ColorLevel2-Include,ColorLevel2-Overage," &
-        "ColorLevel3-Beg,ColorLevel3-End,ColorLevel3-Adj,ColorLevel3-Usage,ColorLevel3-Include,ColorLevel3-Overage,Mono-CPC,Color-CPC,MonoColor1-CPC,ColorLevel2-CPC,ColorLevel3-CPC," &
-        "Mono-Total,Color-Total,MonoColor1-Total,ColorLevel2-Total,ColorLevel3-Total,Device Total,Address,Second Address,Third Address,City,State/Province,Zip/Postal,Code,Country").Split(","c)
-      Dim row(heads.Length - 1) As String
-      row(0) = "1001" : row(1) = "Bayside Dental" : row(2) = "Xerox" : row(3) = "WC7855" : row(4) = "XRX100"
-      row(7) = "3" : row(8) = "2025" : row(9) = "03/01/2025" : row(10) = "03/31/2025" : row(11) = "50.00"
-      row(16) = "1000" : row(17) = "3000" : row(18) = "0" : row(19) = "2000" : row(20) = "1000" : row(21) = "1000"
-      row(46) = "0.01" : row(51) = "60.00" : row(56) = "60.00"
-      Dim ffn As String = Path.Combine(inDirName, "March.tdt")
-      File.WriteAllLines(ffn, {"Monthly meter billing", String.Join(vbTab, heads), String.Join(vbTab, row)})
+      ' The customer record and the invoice request as the import has them for one device.
+      Dim rq As Interop.QBFC16.IMsgSetRequest = qbCommon.RequestMsgSet
+      rq.ClearRequests()
+      rq.AppendCustomerQueryRq()
+      Dim cust As Interop.QBFC16.ICustomerRet = qbCommon.QBSessionManager.DoRequests(rq).ResponseList.GetAt(0).Detail.GetAt(0)
+      rq.ClearRequests()
+      Dim inv As Interop.QBFC16.IInvoiceAdd = rq.AppendInvoiceAddRq()
+      inv.CustomerRef.FullName.SetValue("Bayside Dental")
+      inv.RefNumber.SetValue("1001")
+      inv.TxnDate.SetValue(New Date(2025, 3, 31))
+      inv.DueDate.SetValue(New Date(2025, 4, 30))
+      Dim line As Interop.QBFC16.IInvoiceLineAdd = inv.ORInvoiceLineAddList.Append().InvoiceLineAdd
+      line.ItemRef.FullName.SetValue("Copies")
+      line.Desc.SetValue("Mono copies" & vbTab & "March")
+      line.Quantity.SetValue(1000)
+      line.Amount.SetValue(10.0)
+      ReDim aLanviToM.TheTrnsAmtsAR(5), aLanviToM.TheTrnsQtyAR(3), aLanviToM.TheDevAmtsAR(3), aLanviToM.TheDevQtyAR(3)
+      ReDim aLanviToM.TheTrnsServAmtAR(5, 5), aLanviToM.TheTrnsServQtyAR(3, 5), aLanviToM.TheServAmtsDblAR(10)
+      aLanviToM.TheSerialNo = "XRX100"
+      aLanviToM.TheServNm = "Mono"
+      aLanviToM.TheUsageTrueLng = 2000
+      aLanviToM.ThePriceDbl = 0.01
+      aLanviToM.TheTrnsAmtsAR(2) = 10.0
 
-      ' Go Import on the file picked in the input list, named as an unattended run names it.
-      f.txtPattern.Text = "*.tdt"
-      f.filInput.Pattern = f.txtPattern.Text
-      f.filInput.Path = inDirName
-      f.filInput.Refresh()
-      f.filInput.ClearSelected()
-      f.filInput.SetSelected(f.filInput.Items.IndexOf("March.tdt"), True)
-      aLanviToM.FileToImport = ffn
-      Dim args As Object() = {""}
-      Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("DoTheFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
-      ErrorMsgProcessing.CloseErrLog()
-      Console.WriteLine("DBGI " & f.lblMsg.Text & vbLf & File.ReadAllText(CommonM.TheErrFFN) & vbLf & String.Join("|", Answers.Seen))
-      Assert.True(ok, CStr(args(0)))
+      Dim why As String = ""
+      Assert.True(ExternalOutput.ExternalPopulateSub("", inv, cust, line, Nothing, False, False, False, False, False, False, False, why), why)
+      Dim added As Interop.QBFC16.IResponse = qbCommon.QBSessionManager.DoRequests(rq).ResponseList.GetAt(0)
+      Assert.Equal(0, added.StatusCode)
+      Dim ret As Interop.QBFC16.IInvoiceRet = added.Detail
+      Assert.True(ExternalOutput.ExternalPopulateSub("Done", Nothing, cust, Nothing, ret, False, False, True, True, False, False, False, why), why)
+      Assert.True(ExternalOutput.ExternalPopulateSub("Close", Nothing, Nothing, Nothing, Nothing, False, False, False, False, False, True, True, why), why)
 
       Dim outs As String() = Directory.GetFiles(outDir, "LorveTorLanviTo_*.tdt")
       Assert.Single(outs)
       Dim lines As String() = File.ReadAllLines(outs(0))
       Dim hdr As String() = lines(0).Split(CChar(vbTab))
       Assert.Equal("TypeID", hdr(0))
-      Assert.Equal("CustName", hdr(Array.IndexOf(hdr, "CustName")))
-      Assert.True(lines.Length >= 2, String.Join(vbLf, lines))
-      Dim h As String() = lines.Skip(1).Select(Function(l) l.Split(CChar(vbTab))).First(Function(c) c(0) = "H")
-      Assert.Equal(hdr.Length, h.Length)
+      Dim rows As List(Of String()) = lines.Skip(1).Select(Function(l) l.Split(CChar(vbTab))).ToList()
+      Assert.NotEmpty(rows)
+      ' Each row has a field for every heading (the row array is one longer than the list).
+      Assert.All(rows, Sub(r) Assert.True(r.Length >= hdr.Length))
+      Dim h As String() = rows.First(Function(r) r(0) = "H")
       Assert.Equal("1001", h(Array.IndexOf(hdr, "RefNo")))
       Assert.Equal("XRX100", h(Array.IndexOf(hdr, "Ser")))
+      Assert.Equal("BD-7", h(Array.IndexOf(hdr, "AccntNo")))
+      Assert.Equal("Testing LorveTor Platinum Copiers", h(Array.IndexOf(hdr, "CompName")))
+      ' The balance is the customer's plus this invoice's; a tab in a description can't shift columns.
+      Assert.Equal("130.00", h(Array.IndexOf(hdr, "Bal")))
+      Assert.Equal("Mono copies March", h(Array.IndexOf(hdr, "Desc")))
       Assert.Empty(Answers.Seen)
     Finally
       qbCommon.QBClose()
-      aLanviToM.FileToImport = ""
-      CommonM.MainComplete = False
       f.chkExternalFileWrite.Checked = False
       f.lblExternFileFolder.Text = ""
-      LanviTo.My.MyProject.Forms.frmInternal.chkReadXLS.Checked = True
       Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", savedCompany)
+    End Try
+  End Sub
+  ''' <summary>After the import the program named for the external file is started on it.</summary>
+  <Fact>
+  Public Sub ExternalProgramIsStartedOnTheFile()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim marker As String = InDir("started.txt")
+    Dim pgm As String = InDir("statements.sh")
+    File.WriteAllText(pgm, "#!/bin/sh" & vbLf & "printf '%s' ""$1"" > '" & marker & "'" & vbLf)
+    Diagnostics.Process.Start("chmod", "+x """ & pgm & """").WaitForExit()
+    CommonM.thisPV = 8
+    f.chkExternalPgmInvoke.Checked = True
+    f.lblExternFileFolder.Text = WinDir
+    f.lblExternalPgmInvokeFFn.Text = pgm
+    ExternalOutput.ExternalOutputFFn = WinDir & "LorveTorLanviTo_20250331_000000_0000.tdt"
+    Dim cnt As Integer = ExternalOutput.ExternalOutputFileCnt
+    Try
+      Dim why As String = ""
+      Assert.True(CBool(ExternalOutput.DoLaunchExternPgm(why)), why)
+      Dim deadline As Date = Now.AddSeconds(10)
+      Do Until File.Exists(marker) OrElse Now > deadline
+        Threading.Thread.Sleep(50)
+      Loop
+      Assert.Equal(ExternalOutput.ExternalOutputFFn, File.ReadAllText(marker))
+      Assert.Equal(cnt + 1, ExternalOutput.ExternalOutputFileCnt)
+
+      ' A program that is gone is reported and no launch is counted.
+      File.Delete(pgm)
+      Assert.False(CBool(ExternalOutput.DoLaunchExternPgm(why)))
+      Assert.StartsWith("File to launch was not found", why)
+      Assert.Equal(cnt + 1, ExternalOutput.ExternalOutputFileCnt)
+      Assert.Empty(Answers.Seen)
+    Finally
+      f.chkExternalPgmInvoke.Checked = False
+      f.lblExternFileFolder.Text = ""
+      f.lblExternalPgmInvokeFFn.Text = ""
     End Try
   End Sub
 End Class

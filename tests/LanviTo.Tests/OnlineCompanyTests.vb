@@ -22,12 +22,15 @@ Public Class OnlineCompanyTests
     Dir = Path.Combine(Path.GetTempPath(), "lvt-qbo-" & Guid.NewGuid().ToString("N"))
     Store = Path.Combine(Dir, "ipp")
     Dim r As String = Path.Combine(Store, Realm)
-    For Each sub1 As String In {"Account", "Customer", "Item"}
+    For Each sub1 As String In {"CompanyInfo", "Account", "Customer", "Item"}
       Directory.CreateDirectory(Path.Combine(r, sub1))
     Next
+    ' The company's name values as the online company answers them (the program reads both).
+    File.WriteAllText(Path.Combine(r, "CompanyInfo", "1.json"), "{""CompanyName"":""Harbor Office Supply"",""Country"":""US"",""NameValue"":[" &
+      "{""Name"":""SubscriptionStatus"",""Value"":""SUBSCRIBED""},{""Name"":""ItemCategoriesFeature"",""Value"":""false""}]}")
     File.WriteAllText(Path.Combine(r, "Account", "1.json"), "{""Name"":""Copier Income"",""AccountType"":""Income""}")
-    File.WriteAllText(Path.Combine(r, "Customer", "1.json"), "{""DisplayName"":""Bayside Dental"",""CompanyName"":""Bayside Dental""}")
-    File.WriteAllText(Path.Combine(r, "Item", "1.json"), "{""Name"":""Copies"",""Type"":""Service"",""IncomeAccountRef"":{""Value"":""1""}}")
+    File.WriteAllText(Path.Combine(r, "Customer", "1.json"), "{""DisplayName"":""Bayside Dental"",""FullyQualifiedName"":""Bayside Dental"",""CompanyName"":""Bayside Dental""}")
+    File.WriteAllText(Path.Combine(r, "Item", "1.json"), "{""Name"":""Copies"",""FullyQualifiedName"":""Copies"",""Type"":""Service"",""IncomeAccountRef"":{""Value"":""1""}}")
     File.WriteAllText(Path.Combine(r, "AccessTokens.txt"), Token)
     Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", Store)
 
@@ -37,7 +40,6 @@ Public Class OnlineCompanyTests
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
     CommonM.MyTesting = False
-    CommonM.DebugLevel = 9 : CommonM.DebugIsOpen = False 'DIAG
     ReDim CommonM.TheCountsAR(20)
     ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     aLanviToM.FormMain.optStopOnNone.Checked = True
@@ -89,7 +91,7 @@ Public Class OnlineCompanyTests
     Dim sReason As String = ""
     Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
     Assert.True(QBCommonBoth.QBOpened)
-    Assert.Equal(Realm, QBCommonBoth.QBCompanyName)
+    Assert.Equal("Harbor Office Supply", QBCommonBoth.QBCompanyName)
     Assert.Equal(Realm, QBAPIV3Cl.TheRealmID)
     Assert.Same(qbCommonQBOV3.TheDataService, QBAPIV3Cl.TheDataService)
 
@@ -113,5 +115,62 @@ Public Class OnlineCompanyTests
     Assert.False(File.Exists(profileFile))
     Assert.False(QBCommonBoth.QBOpened)
     Assert.Null(QBAPIV3Cl.TheDataService)
+  End Sub
+  <Fact>
+  Public Sub InvoiceWithItemNotInCompanyIsRefused()
+    SaveSignInProfile(Token)
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2026-03-31", pOutReason:=sReason), sReason)
+    Assert.False(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Toner", pQty:="2", pPrice:="40", pAmt:="80", pDoTax:=False, pOutReason:=sReason))
+    Assert.Contains("Item Not found Toner", sReason)
+    ' Logged as an error, and no line is queued, so ProcessTheRecord posts no invoice.
+    ErrorMsgProcessing.CloseErrLog()
+    Assert.Contains("Invoice Line Add failed", File.ReadAllText(CommonM.TheErrFFN))
+    Assert.Empty(qbCommonQBOV3.IPPLineAR)
+    Assert.Empty(StoreFiles("Invoice"))
+  End Sub
+
+  ' A first sign-in: no saved profile, and the sign-in service (here a closed local port in place
+  ' of the maker's) can't be reached for the user an earlier run saved. Nothing hangs; the
+  ' connect screen says not connected and opening is refused.
+  <Fact>
+  Public Sub FirstSignInWithoutProfileIsRefused()
+    Dim savedURL As String = qbCommonOAuth2.OAuth2URL
+    qbCommonOAuth2.OAuth2URL = "http://127.0.0.1:9/"
+    Try
+      qbCommonOAuth2.Oauth2user = "office@bayside.example"
+      Assert.True(qbCommonOAuth2.SaveUser(""))
+      Dim userFile As String = OSCommon.ProdPath & qbCommonOAuth2.UserFn
+      Dim sReason As String = ""
+      Dim f As frmQBConnectDist = aLanviToM.FormQBConnectDist
+      Dim sw = Diagnostics.Stopwatch.StartNew()
+      Assert.True(f.Logical_Form_Load(False, False, False, False, "", sReason), sReason)
+      Assert.True(sw.Elapsed.TotalSeconds < 20)
+      Assert.Null(qbCommonQBOV3._ippRealmOAuthProfile)
+      Assert.StartsWith("You're not connected", f.Controls.Find("txtConnectionMessage", True).Single().Text)
+      ' The service gave no answer: the saved user is dropped so the next start asks again.
+      Assert.False(File.Exists(userFile))
+
+      Assert.False(CBool(qbCommonOAuth2.QBOpenIt(True, False, False, False, sReason)))
+      Assert.Contains("Unable to connect", sReason)
+      Assert.False(QBCommonBoth.QBOpened)
+    Finally
+      qbCommonOAuth2.OAuth2URL = savedURL.Replace("oauth2login/", "").Replace("oauth2logintest/", "")
+      qbCommonOAuth2.Oauth2user = ""
+    End Try
+  End Sub
+  ' A saved token the company no longer accepts: with no sign-in service to renew it, the connect
+  ' screen's open is refused and nothing is connected.
+  <Fact>
+  Public Sub SavedProfileWithRefusedTokenDoesNotConnect()
+    SaveSignInProfile("revoked-" & Token)
+    Dim sReason As String = ""
+    Dim f As frmQBConnectDist = aLanviToM.FormQBConnectDist
+    Assert.False(f.Logical_Form_Load(False, False, False, False, "", sReason))
+    Assert.Contains("Unable to connect", sReason)
+    Assert.Contains("Unauthorized-401", sReason)
+    Assert.False(QBCommonBoth.QBOpened)
   End Sub
 End Class
