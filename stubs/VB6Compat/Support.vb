@@ -78,7 +78,15 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
     Public Sub ShowForm(ByVal Form As Form, Optional ByVal Modal As Integer = FormShowConstants.Modeless, Optional ByVal OwnerForm As Form = Nothing)
       If Modal = FormShowConstants.Modal Then
+        ' Under Mono a dialog ended by Hide leaves the other forms disabled: enable them again.
+        Dim enabledForms As New List(Of Form)
+        For Each f As Form In Application.OpenForms
+          If f IsNot Form AndAlso f.Enabled Then enabledForms.Add(f)
+        Next
         Form.ShowDialog(OwnerForm)
+        For Each f As Form In enabledForms
+          f.Enabled = True
+        Next
       ElseIf OwnerForm Is Nothing Then
         Form.Show()
       Else
