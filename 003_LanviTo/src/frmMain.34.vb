@@ -166,6 +166,8 @@ L1:
             ' case, both count as no change.
             If s = "" OrElse UCase(lblExternFileFolder.Text) = UCase(s) Then
                 lblMsg.Text = "No Change"
+            Else
+                lblExternFileFolder.Text = SlashAdd(s)
             End If
         End With
     End Function

@@ -81,8 +81,8 @@ Partial Public Class frmMain
 
         ' A tab matches when its lower-cased caption starts with "tab ", "internal" or "tabpage",
         ' or contains "not used". Strings.Left returns a shorter string for short captions, so it
-        ' does not throw.
-        For Each TabPage In SSTab1.TabPages
+        ' does not throw. The pages are walked from a copy, so a removal does not skip the next page.
+        For Each TabPage In New ArrayList(SSTab1.TabPages)
             S = TabPage.Text.ToLower
             If S.StartsWith("tab ") Or Strings.Left(S, 8) = "internal" Or S.StartsWith("tabpage") _
 				Or S.Contains("not used") Then

@@ -59,6 +59,8 @@ Public Class ExcelInputTests
     ReDim CommonM.pvTrialMaxAR(3)
     CommonM.pvTrialMaxAR(0) = 20
     CommonM.pvTrialMaxAR(1) = 40
+    ' The default field mapping frmMain's load sets up.
+    Assert.True(CommonHeadingsM.MappingHouseKeeper("", False, "", True, ""))
     f.txtRowStart.Text = "1"
     f.optDBNone.Checked = True
     f.cboSort.Items.Clear()

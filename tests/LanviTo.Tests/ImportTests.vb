@@ -39,6 +39,7 @@ Public Class ImportTests
     CommonM.TheErrFn = ""
     CommonM.MyTesting = False
     CommonM.MyCommand = ""
+    If Environment.GetEnvironmentVariable("IMPDBG") <> "" Then CommonM.DebugLevel = 99 : CommonM.NoDebugging = False
     aLanviToM.HouseKeeper()
     ExcelStuffM.ExcelHouseKeeper()
     CommonHeadingsM.MappingHouseKeeper()
@@ -55,6 +56,7 @@ Public Class ImportTests
     aLanviToM.lblMsgCurr = f.lblMsg
     f.optStopOnNone.Checked = True
     aLanviToM.FormInternal.chkReadXLS.Checked = False ' text files read as text, not through Excel
+    f.optPriceMarkup.Checked = True ' no customer database: the file's prices, no markup
     ' The licence step as the load runs it: host opened, then the company name checked.
     CommonM.pvTrial = True
     CommonM.thisPV = -339
@@ -133,6 +135,13 @@ Public Class ImportTests
     Return ok
   End Function
 
+  ''' <summary>The run's error log, for the failure messages.</summary>
+  Private Function ErrLog() As String
+    ErrorMsgProcessing.CloseErrLog()
+    If Environment.GetEnvironmentVariable("IMPDBG") <> "" Then For Each x As String In Directory.GetFiles(Dir, "Debug*.Log") : File.Copy(x, "/tmp/impdebug.log", True) : Next
+    Return String.Join(vbLf, Directory.GetFiles(Dir, "Err*.Log").Select(Function(x) File.ReadAllText(x)))
+  End Function
+
   Private Function StoreRecords(ByVal pName As String) As List(Of XElement)
     Return XDocument.Load(CompanyFile).Root.Elements(pName).ToList()
   End Function
@@ -142,9 +151,9 @@ Public Class ImportTests
     Dim ffn As String = WriteMeterFile("March.tdt",
       Device("1001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 1000, "0.01", "60.00"))
     Dim why As String = ""
-    Assert.True(Import(ffn, why), why)
+    Assert.True(Import(ffn, why), why & ErrLog())
     Dim invs As List(Of XElement) = StoreRecords("InvoiceRet")
-    Assert.Single(invs)
+    Assert.True(invs.Count = 1, aLanviToM.FormMain.lblMsg.Text & vbLf & ErrLog())
     Assert.Equal("Bayside Dental", invs(0).Element("CustomerRef").Element("FullName").Value)
   End Sub
 End Class

@@ -208,7 +208,9 @@ Public Class JobsTests
       f.txtPattern.Text = "*.tdt"
       f.chkExternalFileWrite.Checked = True
       f.dtpTrnsDate.Value = New Date(2025, 3, 31)
-      CommonM.SaveSettings(Nothing, False, "")
+      ' The Save Settings button.
+      GetType(frmMain).GetMethod("cmdSaveSettings_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdSaveSettings, EventArgs.Empty})
+      Assert.Equal("Settings Saved", f.lblMsg.Text)
       Dim lines As String() = File.ReadAllLines(InDir("LanviTo.ini"))
       Assert.Contains("[frmMain]", lines)
       Assert.Contains("txtPattern=*.tdt", lines)
@@ -359,6 +361,23 @@ Public Class JobsTests
       Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", savedCompany)
     End Try
   End Sub
+  ''' <summary>A click on the output folder opens the folder picker, which starts at the data folder;
+  ''' the folder it is closed on becomes the output folder.</summary>
+  <Fact>
+  Public Sub OutputFolderPickerSetsTheFolder()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.lblExternFileFolder.Text = ""
+    CommonM.MainComplete = True
+    Try
+      GetType(frmMain).GetMethod("lblExternFileFolder_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.lblExternFileFolder, EventArgs.Empty})
+      Assert.Single(Answers.Seen)
+      Assert.Equal(OSCommon.DataPath, f.lblExternFileFolder.Text)
+    Finally
+      CommonM.MainComplete = False
+      f.lblExternFileFolder.Text = ""
+    End Try
+  End Sub
+
   ''' <summary>After the import the program named for the external file is started on it.</summary>
   <Fact>
   Public Sub ExternalProgramIsStartedOnTheFile()
@@ -393,6 +412,22 @@ Public Class JobsTests
       f.chkExternalPgmInvoke.Checked = False
       f.lblExternFileFolder.Text = ""
       f.lblExternalPgmInvokeFFn.Text = ""
+    End Try
+  End Sub
+
+  ' ---- J16 ----
+  <Fact>
+  Public Sub ClearTabsRemovesEverySpareTab()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim pages As TabPage() = f.SSTab1.TabPages.Cast(Of TabPage).ToArray()
+    Try
+      GetType(frmMain).GetMethod("cmdClearTabs_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdClearTabs, EventArgs.Empty})
+      Dim left As String() = f.SSTab1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.ToLower).ToArray()
+      Assert.Contains("general", left)
+      Assert.DoesNotContain(left, Function(t) t.StartsWith("tab ") OrElse t.StartsWith("tabpage") OrElse t.StartsWith("internal") OrElse t.Contains("not used"))
+    Finally
+      f.SSTab1.TabPages.Clear()
+      f.SSTab1.TabPages.AddRange(pages)
     End Try
   End Sub
 End Class

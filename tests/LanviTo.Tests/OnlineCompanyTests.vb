@@ -17,6 +17,8 @@ Public Class OnlineCompanyTests
   Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
   Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
   Private ReadOnly SavedStore As String = Environment.GetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER")
+  ' The online open counts the company's custom fields; a desktop start (one edition a run) expects its own count.
+  Private ReadOnly SavedCustFldCnt As Short = QBCommonBoth.cf4Cndx
 
   Public Sub New()
     Dir = Path.Combine(Path.GetTempPath(), "lvt-qbo-" & Guid.NewGuid().ToString("N"))
@@ -57,6 +59,7 @@ Public Class OnlineCompanyTests
     qbCommonQBOV3._ippRealmOAuthProfile = Nothing
     qbCommonQBOV3.OAuthProfileFFn = ""
     QBCommonBoth.DoingQBOE = False
+    QBCommonBoth.cf4Cndx = SavedCustFldCnt
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
     OSCommon.ProdPath = SavedProdPath
@@ -95,7 +98,10 @@ Public Class OnlineCompanyTests
     Assert.Equal(Realm, QBAPIV3Cl.TheRealmID)
     Assert.Same(qbCommonQBOV3.TheDataService, QBAPIV3Cl.TheDataService)
 
-    ' As ProcessTheRecord does: header, lines, then the post.
+    ' Pass 1 looks the customer up, then ProcessTheRecord builds the header and lines and posts.
+    Dim found As Object = Nothing
+    Assert.True(qbCommon.CustomerQuerySub(found, "Bayside Dental", pOutReason:=sReason), sReason)
+    Assert.Equal("1", CStr(found.Id))
     Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2026-03-31", "March meter read", pOutReason:=sReason), sReason)
     Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pAmt:="18", pDesc:="B/W copies", pDoTax:=False, pOutReason:=sReason), sReason)
     Dim txnId As String = "", retObj As Object = Nothing
@@ -116,6 +122,7 @@ Public Class OnlineCompanyTests
     Assert.False(QBCommonBoth.QBOpened)
     Assert.Null(QBAPIV3Cl.TheDataService)
   End Sub
+
   <Fact>
   Public Sub InvoiceWithItemNotInCompanyIsRefused()
     SaveSignInProfile(Token)
@@ -161,6 +168,7 @@ Public Class OnlineCompanyTests
       qbCommonOAuth2.Oauth2user = ""
     End Try
   End Sub
+
   ' A saved token the company no longer accepts: with no sign-in service to renew it, the connect
   ' screen's open is refused and nothing is connected.
   <Fact>
