@@ -176,7 +176,8 @@ Namespace Intuit.Ipp.Core
         Dim ci As New Intuit.Ipp.Data.CompanyInfo With {
           .CompanyName = mContext.RealmId, .LegalName = mContext.RealmId, .Country = "US",
           .CompanyAddr = New Intuit.Ipp.Data.PhysicalAddress With {.Country = "US"},
-          .NameValue = {New Intuit.Ipp.Data.NameValue With {.Name = "SubscriptionStatus", .Value = "SUBSCRIBED"}}}
+          .NameValue = {New Intuit.Ipp.Data.NameValue With {.Name = "SubscriptionStatus", .Value = "SUBSCRIBED"},
+                        New Intuit.Ipp.Data.NameValue With {.Name = "ItemCategoriesFeature", .Value = "false"}}}
         Insert("CompanyInfo", ToJObject(ci))
       End If
       If ReadAll("Preferences").Count = 0 Then
