@@ -29,6 +29,8 @@ Public Class ImportTests
       "<CompanyRet><CompanyName>LorveTor Company Test</CompanyName></CompanyRet>" &
       "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
       "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
+      "<ItemServiceRet><Name>Lease</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
+      "<ItemServiceRet><Name>Mono Copies</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
       "</QBCompany>")
     Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", CompanyFile)
     Dim sep As String = Path.DirectorySeparatorChar
@@ -65,6 +67,10 @@ Public Class ImportTests
     ' Then the company's lists, as the load reads them.
     aLanviToM.FormSplash = f
     Assert.True(f.QBInit())
+    ' The items picked on the form: the base charge and the mono usage.
+    f.optItemsAreSpecified.Checked = True
+    f.cboItemBase.Text = "Lease"
+    f.cboItemUsageMono.Text = "Mono Copies"
     CommonM.MainComplete = True
   End Sub
 
