@@ -99,6 +99,10 @@ Namespace Interop.QBFC16
           If r.Element("Sublevel") Is Nothing AndAlso r.Element("FullName") IsNot Nothing Then
             SetEl(r, "Sublevel", r.Element("FullName").Value.Split(":"c).Length - 1)
           End If
+          If (ent = "Customer" OrElse ent = "Vendor") AndAlso r.Element("Balance") Is Nothing Then
+            SetEl(r, "Balance", 0.0)
+            SetEl(r, "TotalBalance", 0.0)
+          End If
         End If
       Next
     End Sub
@@ -427,6 +431,8 @@ Namespace Interop.QBFC16
         total += amt
       Next
       If pRec.Element("TxnDate") Is Nothing Then SetEl(pRec, "TxnDate", Today)
+      ' Without terms the invoice (or bill) falls due on its own date.
+      If (pEnt = "Invoice" OrElse pEnt = "Bill") AndAlso pRec.Element("DueDate") Is Nothing Then pRec.Add(New XElement(pRec.Element("TxnDate")) With {.Name = "DueDate"})
       Select Case pEnt
         Case "Invoice", "SalesReceipt", "SalesOrder", "Estimate", "CreditMemo"
           SetEl(pRec, "Subtotal", total)
