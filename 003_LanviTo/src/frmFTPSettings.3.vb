@@ -42,7 +42,7 @@ Partial Public Class frmFTPSettings
 
 
             'Final selection with in the directory is for the most recent file after a date
-            If cboFTPSelectRule.Text <> vbNullString Then
+            If Trim(cboFTPSelectRule.Text) <> vbNullString Then
                 fdt = dtpFTPLastFile.Value
 
                 If optFTPSourceSelectionFromNameIsDate.Checked = True Then   'the date that the file names are to agree with
@@ -106,6 +106,7 @@ Partial Public Class frmFTPSettings
             Dim dlFTPClient As New CyleTra.FTPClient(Trim(txtFTPURL.Text),
                                                               Trim(txtFTPUser.Text),
                                                               DecodePSWD(Trim(txtFTPPw.Text)), True)
+            FTPClient = dlFTPClient
             If dlFTPClient.DownloadFiles(fnRast, Nothing, OSCommon.DataPath,
                                          chkFTPOverwrite.Checked, Nothing, pOutReason) Then
                 lblMsg.Text = "FTP Downloading completed file count=" & Microsoft.VisualBasic.Strings.Format(lstFTPFileIn.Items.Count, "#,###,##0")
@@ -128,11 +129,9 @@ Partial Public Class frmFTPSettings
                         ofil = "_" & GetDateTimeString(Nothing, Nothing, "", Nothing)
                         If rfil <> vbNullString Then
                             If optFTPDispDeleteFile.Checked Then
-                                ' Delete and rename use the form-level FTPClient field, not
-                                ' dlFTPClient, so that field must already be assigned. The local
-                                ' of the same name in DoCmdGetFilesInFolderList does not set it. A
-                                ' failed delete or rename neither stops the loop nor changes the
-                                ' return value.
+                                ' Delete and rename use the form-level FTPClient field, set to
+                                ' dlFTPClient above. A failed delete or rename neither stops the
+                                ' loop nor changes the return value.
                                 If Not FTPClient.FtpDelete(rfil, Nothing) Then filCnt = filCnt
                             Else
                                 If optFTPDispRenameFileDone.Checked Then
@@ -584,6 +583,8 @@ Err_cmd:
         Dim ftpPattern As String = txtFTPSourceSelectionExtension.Text
         ' The date is passed as the picker's display text, not as a Date value.
         Dim ModifiedafterDate As String = dtpFTPSourceSelectionFromDateLast.Text
+        ' The picker's Text stays empty until the form has been shown; its value as it shows it then.
+        If ModifiedafterDate = vbNullString Then ModifiedafterDate = dtpFTPSourceSelectionFromDateLast.Value.ToString(dtpFTPSourceSelectionFromDateLast.CustomFormat)
         If pDate <> vbNullString Then ModifiedafterDate = pDate
 
         On Error GoTo Err_cmd

@@ -408,11 +408,13 @@ ErrPaneHandler:
                 Else
 
                     With frmFTPSettings
-                        ' Both FTP buttons stay disabled unless URL, user and password are all
-                        ' filled in.
+                        ' Both FTP buttons stay hidden and disabled unless URL, user and password
+                        ' are all filled in.
                         If .txtFTPURL.Text <> "" And .txtFTPUser.Text <> "" And .txtFTPPw.Text <> "" Then
                             cmdFTPDownloadAndImport.Enabled = True
                             cmdFTPDownloadOnly.Enabled = True
+                            cmdFTPDownloadAndImport.Visible = True
+                            cmdFTPDownloadOnly.Visible = True
                         End If
                     End With
                 End If
