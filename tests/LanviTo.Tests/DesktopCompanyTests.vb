@@ -4,6 +4,7 @@ Imports LanviTo
 ' The desktop company (J4 connect, J1 invoice post, J6 back-out) through qbCommon, as the program
 ' drives it, against a company store file seeded with one customer, one service item and an
 ' income account.
+<Collection("ProgramState")>
 Public Class DesktopCompanyTests
   Implements IClassFixture(Of DesktopCompanyTests.WorkFolder), IDisposable
 

@@ -4,6 +4,7 @@ Imports LanviTo
 ' J4 with several online-edition companies: the connection tickets kept per company under
 ' HKCU\Software\Intuit\QBOEQBXMLRP\<app> are listed (QBOECommon.GetQBConnTktFromRegistry), and
 ' picking a company makes its ticket and installation id the active ones (SwapQBOERegistryEntries).
+<Collection("ProgramState")>
 Public Class QBOEMultiCompanyTests
   Implements IDisposable
 

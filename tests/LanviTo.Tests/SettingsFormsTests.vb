@@ -1,6 +1,7 @@
 Imports LanviTo
 
 ' Base settings (Edit > Base Settings) saved to the ini and read back the way the program does.
+<Collection("ProgramState")>
 Public Class SettingsFormsTests
 
   Private Shared Sub NewFormsList()

@@ -3,6 +3,7 @@ Imports LanviTo
 
 ' Jobs that run through the VB6 file list box (frmMain.filFind) and the Scripting runtime's
 ' FileSystemObject/TextStream (CommonM.SysFileObj).
+<Collection("ProgramState")>
 Public Class VB6ScriptingTests
   Implements IDisposable
 
