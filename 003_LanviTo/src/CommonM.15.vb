@@ -17,8 +17,8 @@ Partial Module CommonM
     Public AddedDebugFldsCnt As Integer
     ''' <summary>Debug level of the path and environment lines (EnvironWrites), the default level.</summary>
     Public DebugPathOnlyBit As Short = 5
-    ''' <summary>Extra checks while building purchase lines (qbCommon.30); off.</summary>
-    Public DOX As Boolean = False
+    ''' <summary>Item purchase lines (qbCommon.30) carry their quantity, as the online lines do.</summary>
+    Public DOX As Boolean = True
 
     ''' <summary>Levels handed to fnDebug (pLevel) and DoErrorsNoReturn (pTermOn).</summary>
     Public Enum LogLevels

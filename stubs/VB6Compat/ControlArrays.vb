@@ -15,10 +15,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
     Public Event Click As EventHandler
 
-    Public Sub New()
-      MyBase.New()
-    End Sub
-
     Public Sub New(ByVal Container As IContainer)
       MyBase.New()
       If Container IsNot Nothing Then Container.Add(Me)
@@ -103,9 +99,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class ButtonArray
     Inherits BaseControlArray(Of Button)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -113,9 +106,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class CheckBoxArray
     Inherits BaseControlArray(Of CheckBox)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -123,9 +113,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class CheckedListBoxArray
     Inherits BaseControlArray(Of CheckedListBox)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -133,9 +120,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class ComboBoxArray
     Inherits BaseControlArray(Of ComboBox)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -143,9 +127,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class GroupBoxArray
     Inherits BaseControlArray(Of GroupBox)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -153,9 +134,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class LabelArray
     Inherits BaseControlArray(Of Label)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -163,9 +141,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class RadioButtonArray
     Inherits BaseControlArray(Of RadioButton)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub
@@ -173,9 +148,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
 
   Public Class TextBoxArray
     Inherits BaseControlArray(Of TextBox)
-    Public Sub New()
-      MyBase.New()
-    End Sub
     Public Sub New(ByVal Container As IContainer)
       MyBase.New(Container)
     End Sub

@@ -2,10 +2,12 @@ Imports System.Reflection
 Imports System.Xml.Linq
 Imports LanviTo
 
-' J1 (a tab-delimited meter file imported into invoices in the desktop company) and J6 (backing
-' out what was just imported), driven through frmMain's own routines against a company store
-' file. The company's name is one of the program's test companies, so the licence step gives its
-' level the way the program does; "Stop on: None" keeps the run from asking anything.
+' J1 (a tab-delimited meter file imported into invoices, and a vendor bill, in the desktop company)
+' and J6 (backing out what was just imported), driven through frmMain's own routines against a
+' company store file, after the program's Main on a start.sh-like folder layout. The company's
+' name is one of the program's test companies, so the licence step gives its level (Gold) the way
+' the program does; "Stop on: None" keeps the import from asking anything. Back-out's own
+' confirmation has no automatic answer: PromptAnswerer (StartupTests.vb) answers it.
 <Collection("ProgramState")>
 Public Class ImportTests
   Implements IDisposable
@@ -13,16 +15,24 @@ Public Class ImportTests
   Private ReadOnly Dir As String
   Private ReadOnly InDir As String
   Private ReadOnly CompanyFile As String
+  Private ReadOnly SavedEnv As New Dictionary(Of String, String)
   Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
   Private ReadOnly SavedCTLPath As String = OSCommon.CTLPath
   Private ReadOnly SavedDataPath As String = OSCommon.DataPath
-  Private ReadOnly SavedCompanyFile As String = Environment.GetEnvironmentVariable("QBFC16_COMPANY_FILE")
+  Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
+  Private ReadOnly SavedMsgLabel As System.Windows.Forms.Label = aLanviToM.lblMsgCurr
+  Private ReadOnly SavedDebugLevel As Short = CommonM.DebugLevel
 
   Public Sub New()
     Dir = Path.Combine(Path.GetTempPath(), "lvt-import-" & Guid.NewGuid().ToString("N"))
     InDir = Directory.CreateDirectory(Path.Combine(Dir, "in")).FullName
-    Directory.CreateDirectory(Path.Combine(Dir, "CTL"))
-    Directory.CreateDirectory(Path.Combine(Dir, "Data"))
+    Dim inst As String = Path.Combine(Dir, "Program Files", "LorveTor", "LanviTo")
+    For Each d As String In {inst, Path.Combine(Dir, "ProgramData", "Documents"), Path.Combine(Dir, "Users", "Public", "Documents"),
+                             Path.Combine(Dir, "Users", "user", "AppData", "Roaming"), Path.Combine(Dir, "Users", "user", "AppData", "Local"),
+                             Path.Combine(Dir, "Program Files", "Common Files"), Path.Combine(Dir, "Windows")}
+      Directory.CreateDirectory(d)
+    Next
+    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.Config"), Path.Combine(inst, "App.Config"))
     CompanyFile = Path.Combine(Dir, "LorveTor Company Test.qbw")
     File.WriteAllText(CompanyFile,
       "<QBCompany>" &
@@ -31,37 +41,52 @@ Public Class ImportTests
       "<CustomerRet><Name>Bayside Dental</Name><BillAddress><Addr1>4 Pier Rd</Addr1></BillAddress></CustomerRet>" &
       "<ItemServiceRet><Name>Lease</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
       "<ItemServiceRet><Name>Mono Copies</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
+      "<AccountRet><Name>Accounts Payable</Name><AccountType>atAccountsPayable</AccountType></AccountRet>" &
+      "<VendorRet><Name>Copier Supply Co</Name></VendorRet>" &
       "</QBCompany>")
-    Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", CompanyFile)
-    Dim sep As String = Path.DirectorySeparatorChar
-    OSCommon.ProdPath = Dir & sep
-    OSCommon.CTLPath = Path.Combine(Dir, "CTL") & sep
-    OSCommon.DataPath = Path.Combine(Dir, "Data") & sep
+    ' The folders as start.sh lays them out; the open company is the store file above.
+    SetEnv("ALLUSERSPROFILE", Path.Combine(Dir, "ProgramData"))
+    SetEnv("ProgramData", Path.Combine(Dir, "ProgramData"))
+    SetEnv("Public", Path.Combine(Dir, "Users", "Public"))
+    SetEnv("USERPROFILE", Path.Combine(Dir, "Users", "user"))
+    SetEnv("APPDATA", Path.Combine(Dir, "Users", "user", "AppData", "Roaming"))
+    SetEnv("LOCALAPPDATA", Path.Combine(Dir, "Users", "user", "AppData", "Local"))
+    SetEnv("ProgramFiles", Path.Combine(Dir, "Program Files"))
+    SetEnv("CommonProgramFiles", Path.Combine(Dir, "Program Files", "Common Files"))
+    SetEnv("windir", Path.Combine(Dir, "Windows"))
+    SetEnv("WinDir", Path.Combine(Dir, "Windows"))
+    SetEnv("SystemDrive", Dir)
+    SetEnv("HomeDrive", Dir)
+    SetEnv("HomePath", "/Users/user")
+    SetEnv("OS", "Windows_NT")
+    SetEnv("QBFC16_COMPANY_FILE", CompanyFile)
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
+    CommonM.DebugIsOpen = False
+    CommonM.NoDebugging = False
     CommonM.MyTesting = False
-    CommonM.MyCommand = ""
-    If Environment.GetEnvironmentVariable("IMPDBG") <> "" Then CommonM.DebugLevel = 99 : CommonM.NoDebugging = False
-    aLanviToM.HouseKeeper()
-    ExcelStuffM.ExcelHouseKeeper()
-    CommonHeadingsM.MappingHouseKeeper()
-    ReDim CommonM.TheCountsAR(20)
-    ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
+    CommonM.MainComplete = False
     QBCommonBoth.DoingQBOE = False
     QBCommonBoth.QBOpened = False
-    qbCommon.QBCountry = "US"
+    ' As frmMain's Load starts the program: Main (folders, housekeeping), then the form's own lists.
+    aLanviToM.Main()
+    CommonM.MyCommand = "" ' the test runner's arguments are no command line of the program
     Dim f As frmMain = aLanviToM.FormMain
-    ' The form's own set-up from its Load: control lists and the status label.
     CallForm("DesignerExtension")
     f.cboTerms = New List(Of System.Windows.Forms.ComboBox) From {f._cboTerms_0, f._cboTerms_1}
+    ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
     CallForm("LoadControlsIntoListOf")
     aLanviToM.lblMsgCurr = f.lblMsg
+    ExcelStuffM.ExcelHouseKeeper()
+    CommonHeadingsM.MappingHouseKeeper()
+    ' The settings of this run (as the INI would hold them): "Stop on: None" so nothing is asked.
     f.optStopOnNone.Checked = True
     aLanviToM.FormInternal.chkReadXLS.Checked = False ' text files read as text, not through Excel
+    f.optFileTypeColorQube.Checked = False ' the layout is found from the file
+    f.optFileTypeNotColorQube.Checked = False
     f.optPriceMarkup.Checked = True ' no customer database: the file's prices, no markup
     ' The licence step as the load runs it: host opened, then the company name checked.
-    CommonM.pvTrial = True
-    CommonM.thisPV = -339
+    qbCommon.QBCountry = "US"
     Assert.True(f.SetUpAndDOAntiPiracy())
     Assert.Equal(7, CInt(CommonM.thisPV))
     ' Then the company's lists, as the load reads them.
@@ -71,24 +96,43 @@ Public Class ImportTests
     f.optItemsAreSpecified.Checked = True
     f.cboItemBase.Text = "Lease"
     f.cboItemUsageMono.Text = "Mono Copies"
+    f.optDateTransUsePeriodEnd.Checked = True ' dated at the end of the meter period
     CommonM.MainComplete = True
+    ' Nothing imported yet in this run (back-out's lists are kept for the whole run).
+    aLanviToM.TxnDoneNdx = 0
+    aLanviToM.TxnIDDoneAR = Nothing
   End Sub
 
   Private Shared Function CallForm(ByVal pName As String, ByVal ParamArray pArgs As Object()) As Object
     Return GetType(frmMain).GetMethod(pName, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain, pArgs)
   End Function
 
+  Private Sub SetEnv(ByVal pName As String, ByVal pValue As String)
+    SavedEnv(pName) = Environment.GetEnvironmentVariable(pName)
+    Environment.SetEnvironmentVariable(pName, pValue)
+  End Sub
+
   Public Sub Dispose() Implements IDisposable.Dispose
     qbCommon.QBClose()
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
+    CommonM.DebugIsOpen = False
     aLanviToM.FileToImport = ""
     CommonM.MainComplete = False
+    For Each kv As KeyValuePair(Of String, String) In SavedEnv
+      Environment.SetEnvironmentVariable(kv.Key, kv.Value)
+    Next
     OSCommon.ProdPath = SavedProdPath
     OSCommon.CTLPath = SavedCTLPath
     OSCommon.DataPath = SavedDataPath
-    Environment.SetEnvironmentVariable("QBFC16_COMPANY_FILE", SavedCompanyFile)
-    Directory.Delete(Dir, True)
+    OSCommon.LorveTorProdExePath = SavedExePath
+    aLanviToM.lblMsgCurr = SavedMsgLabel
+    CommonM.DebugLevel = SavedDebugLevel ' Main turns the debug log on; its folder goes below
+    CommonM.DebugLogFN = "" : CommonM.DebugLogFFN = ""
+    Try
+      Directory.Delete(Dir, True)
+    Catch
+    End Try
   End Sub
 
   ''' <summary>A meter file in the layout the program reads by default: a title line, then the
@@ -125,15 +169,21 @@ Public Class ImportTests
     Return r
   End Function
 
-  ''' <summary>As Go does for the file picked in the input list; the file is named, as an
-  ''' unattended run names it, so no confirmation is asked.</summary>
-  Private Function Import(ByVal pFFn As String, Optional ByRef pOutReason As String = "") As Boolean
+  ''' <summary>The file picked in the input list.</summary>
+  Private Sub SelectInput(ByVal pFFn As String)
     Dim f As frmMain = aLanviToM.FormMain
     f.filInput.Pattern = "*.*"
     f.filInput.Path = InDir
     f.filInput.Refresh()
     f.filInput.ClearSelected()
     f.filInput.SetSelected(f.filInput.Items.IndexOf(Path.GetFileName(pFFn)), True)
+  End Sub
+
+  ''' <summary>As Go does for the file picked in the input list; the file is named, as an
+  ''' unattended run names it, so no confirmation is asked.</summary>
+  Private Function Import(ByVal pFFn As String, Optional ByRef pOutReason As String = "") As Boolean
+    Dim f As frmMain = aLanviToM.FormMain
+    SelectInput(pFFn)
     aLanviToM.FileToImport = pFFn
     Dim args As Object() = {""}
     Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("DoTheFile", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
@@ -144,8 +194,7 @@ Public Class ImportTests
   ''' <summary>The run's error log, for the failure messages.</summary>
   Private Function ErrLog() As String
     ErrorMsgProcessing.CloseErrLog()
-    If Environment.GetEnvironmentVariable("IMPDBG") <> "" Then For Each x As String In Directory.GetFiles(Dir, "Debug*.Log") : File.Copy(x, "/tmp/impdebug.log", True) : Next
-    Return String.Join(vbLf, Directory.GetFiles(Dir, "Err*.Log").Select(Function(x) File.ReadAllText(x)))
+    Return String.Join(vbLf, Directory.GetFiles(OSCommon.ProdPath.Replace("\"c, "/"c), "Err*.Log").Select(Function(x) File.ReadAllText(x)))
   End Function
 
   Private Function StoreRecords(ByVal pName As String) As List(Of XElement)
@@ -155,11 +204,88 @@ Public Class ImportTests
   <Fact>
   Public Sub MeterFileBecomesInvoices()
     Dim ffn As String = WriteMeterFile("March.tdt",
-      Device("1001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 1000, "0.01", "60.00"))
+      Device("1001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
     Dim why As String = ""
     Assert.True(Import(ffn, why), why & ErrLog())
     Dim invs As List(Of XElement) = StoreRecords("InvoiceRet")
     Assert.True(invs.Count = 1, aLanviToM.FormMain.lblMsg.Text & vbLf & ErrLog())
     Assert.Equal("Bayside Dental", invs(0).Element("CustomerRef").Element("FullName").Value)
+    Dim lines As List(Of XElement) = invs(0).Descendants("InvoiceLineRet").ToList()
+    Assert.Equal(2, lines.Count)
+    Assert.Equal("Lease", lines(0).Element("ItemRef").Element("FullName").Value)
+    Assert.Equal(50D, CDec(lines(0).Element("Amount").Value))
+    Assert.Equal("Mono Copies", lines(1).Element("ItemRef").Element("FullName").Value)
+    Assert.Equal(2000D, CDec(lines(1).Element("Quantity").Value))
+    Assert.True(CDec(lines(1).Element("Amount").Value) = 20D, lines(1).ToString())
+    Assert.Equal(70D, CDec(invs(0).Element("Subtotal").Value))
+    ' Dated the day after the period ends (MakeTransDate), and kept for back-out.
+    Assert.Equal("04/01/2025", invs(0).Element("TxnDate").Value)
+    Assert.Equal(1, aLanviToM.TxnDoneNdx)
+    Assert.Equal(invs(0).Element("TxnID").Value, aLanviToM.TxnIDDoneAR(0))
+  End Sub
+
+  <Fact>
+  Public Sub BackOutRemovesTheInvoicesJustImported()
+    Dim ffn As String = WriteMeterFile("April.tdt",
+      Device("2001", "Bayside Dental", "XRX100", "50.00", 3000, 3500, 0, "0.01", "55.00"),
+      Device("2002", "Bayside Dental", "XRX200", "40.00", 100, 300, 0, "0.01", "42.00"))
+    Dim why As String = ""
+    Assert.True(Import(ffn, why), why & ErrLog())
+    Assert.NotEmpty(StoreRecords("InvoiceRet"))
+    ' Back-out asks to confirm (a plain box, no automatic answer): answered Yes (all).
+    Using answers As New PromptAnswerer(Function(t) "Yes")
+      Assert.True(aLanviToM.FormMain.DoBackOut(why), why & ErrLog())
+    End Using
+    Assert.Empty(StoreRecords("InvoiceRet"))
+    Assert.Equal(0, aLanviToM.TxnDoneNdx)
+  End Sub
+
+  <Fact>
+  Public Sub TabFileHeadingCountsItsColumnsForTheLayout()
+    ' A single-colour file (41 columns) under the ColorQube threshold of 50 must be read with the
+    ' single-colour layout: the heading line is split on tabs to count its columns.
+    Dim heads As String = "Invoice Number,Customer,Make,Model,Serial Number,Contract ID,Contract Type,Month,Year,Invoice Period Begin,Invoice Period End,Base -Svc,Base- Sppl,Entitlement Charge,Other-Charge-Description,Other-Charge-Amount," &
+      "Mono-Beg,Mono-End,Mono-Adj,Mono-Usage,Mono-Include,Mono-Overage,Color-Beg,Color-End,Color-Adj,Color-Usage,Color-Include,Color-Overage,Mono-CPC,Color-CPC,Mono-Total,Color-Total,Device Total," &
+      "Address,Second Address,Third Address,City,State/Province,Zip/Postal,Code,Country"
+    Dim ffn As String = Path.Combine(InDir, "Mono.tdt")
+    File.WriteAllLines(ffn, {"Monthly meter billing", heads.Replace(","c, vbTab)})
+    SelectInput(ffn)
+    Dim f As frmMain = aLanviToM.FormMain
+    f.txtNonColorQubeCol.Text = "50"
+    f.txtRowStart.Text = "2"
+    CommonM.FExt = "tdt"
+    Dim args As Object() = {ffn, CShort(0), ""}
+    Try
+      Assert.True(CBool(CallForm("DoTheFileOpen", args)), CStr(args(2)) & ErrLog())
+      Assert.True(f.optFileTypeNotColorQube.Checked)
+      Assert.Equal(33, CommonHeadingsM.pgmFDeviceTotal)
+    Finally
+      aLanviToM.InputTextStream.Close()
+      aLanviToM.InputTextStream = Nothing
+      f.txtNonColorQubeCol.Text = ""
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub VendorBillCarriesTheUsageQuantities()
+    ' Silver and up: the same rows also make one bill for the vendor, each usage line at cost.
+    Dim f As frmMain = aLanviToM.FormMain
+    f.OptBill.Checked = True
+    f.cboVendors.Text = "Copier Supply Co"
+    f.cboAccntPayables.Text = "Accounts Payable"
+    Try
+      Dim ffn As String = WriteMeterFile("May.tdt",
+        Device("3001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim bill As XElement = Assert.Single(StoreRecords("BillRet"))
+      Assert.Equal("Copier Supply Co", bill.Element("VendorRef").Element("FullName").Value)
+      Dim mono As XElement = bill.Descendants("ItemLineRet").Single(Function(x) x.Element("ItemRef").Element("FullName").Value = "Mono Copies")
+      Assert.Equal(2000D, CDec(mono.Element("Quantity").Value))
+      Assert.Equal(20D, CDec(mono.Element("Amount").Value))
+      Assert.Equal(70D, CDec(bill.Element("AmountDue").Value))
+    Finally
+      f.optPurchaseNeither.Checked = True
+    End Try
   End Sub
 End Class
