@@ -624,6 +624,7 @@ Partial Public Class frmMain
                 ' again only for edition 5 and up. Below edition 5 it is ignored.
                 nIP = InStr(MyCommand, "/")
                 If nIP = 0 And (FileToImport <> "" Or UCase(VB.Left(MyCommand, Len("Import="))) = UCase("Import=")) Then
+                    If FileToImport <> "" Then SelectFileToImport()
                     If DoTheFile(pOutReason) = False Then
                         i = i
                     End If
@@ -634,6 +635,7 @@ Partial Public Class frmMain
                 ElseIf thisPV >= 5 Then
                     If DoCommandArgs(True) = True Then
                         If FileToImport <> "" Then
+                            SelectFileToImport()
                             If DoTheFile(pOutReason) = False Then
                                 i = i
                             End If

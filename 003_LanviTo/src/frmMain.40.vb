@@ -124,4 +124,14 @@ ERH:
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Sub
 #End Region
+    ''' <summary>
+    ''' The import reads the files selected in the input list, so the command line's file is
+    ''' selected there: the list shows the file's folder and the file is selected.
+    ''' </summary>
+    Private Sub SelectFileToImport()
+        Dim n As Integer = Math.Max(InStrRev(FileToImport, "\"), InStrRev(FileToImport, "/"))
+        If n > 0 Then filInput.Path = Strings.Left(FileToImport, n)
+        n = filInput.Items.IndexOf(Mid(FileToImport, n + 1))
+        If n >= 0 Then filInput.SetSelected(n, True)
+    End Sub
 End Class
