@@ -16,10 +16,6 @@ Imports System.Web
 Imports System.Web.HttpUtility
 Partial Public Class QBAPIV3Cl
 
-    ''' <summary>
-    ''' Evaluates to 31. The custom field arrays use CustFldsMax - 1 = 30 as their upper bound,
-    ''' which gives 31 slots (0..30) per customer.
-    ''' </summary>
 
 
 

@@ -7,10 +7,6 @@ Partial Public Class QBCommonCL
     Public CostStr As String
     Public CostDbl As Double
 
-    ''' <summary>
-    ''' Written in hex, this is a negative Integer; SalesTaxCodeQuerySub compares it with Err.Number
-    ''' and leaves without a prompt or a reason when they match.
-    ''' </summary>
 
     '---------------------------------------------------------------------------------------
     ' Procedure : ItemNonInventoryModSub

@@ -14,9 +14,6 @@ Partial Public Class QBCommonCL
 
     Public Const Payment As String = "PAYMENT"
 
-    ''' <summary>
-    ''' This hex literal becomes a negative Int32, which lets it compare directly with Err.Number.
-    ''' </summary>
 
     Public CreditMemoRetList As List(Of Intuit.Ipp.Data.CreditMemo)
 

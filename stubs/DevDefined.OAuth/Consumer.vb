@@ -14,15 +14,9 @@ Namespace DevDefined.OAuth.Consumer
   Public Class OAuthSession
     Public Property ConsumerContext As OAuthConsumerContext
     Public Property AccessToken As TokenBase
-    Public Property RequestTokenUri As Uri
-    Public Property UserAuthorizeUri As Uri
-    Public Property AccessTokenUri As Uri
 
     Public Sub New(consumerContext As OAuthConsumerContext, requestTokenUrl As String, userAuthorizeUrl As String, accessTokenUrl As String)
       Me.ConsumerContext = consumerContext
-      RequestTokenUri = New Uri(requestTokenUrl)
-      UserAuthorizeUri = New Uri(userAuthorizeUrl)
-      AccessTokenUri = New Uri(accessTokenUrl)
     End Sub
 
     Public Function Request() As IConsumerRequest

@@ -8,7 +8,6 @@ Namespace Intuit.Ipp.Core
   ' The realm, the access token and the settings every service call goes with.
   Public Class ServiceContext
     Public Property RealmId As String
-    Public Property ServiceType As IntuitServicesType
     Public Property RequestValidator As Intuit.Ipp.Security.OAuth2RequestValidator
     Public Property IppConfiguration As New Intuit.Ipp.Core.Configuration.IppConfiguration
     ' Query parameters sent with each request, e.g. "allowduplicatedocnum".
@@ -16,7 +15,6 @@ Namespace Intuit.Ipp.Core
 
     Public Sub New(realmId As String, serviceType As IntuitServicesType, requestValidator As Intuit.Ipp.Security.OAuth2RequestValidator)
       Me.RealmId = realmId
-      Me.ServiceType = serviceType
       Me.RequestValidator = requestValidator
     End Sub
   End Class

@@ -32,7 +32,6 @@ Namespace Intuit.Ipp.Data
 
   Public Class CompanyAccountingPrefs
     Public Property UseAccountNumbers As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property UseAccountNumbersSpecified As Boolean
     Public Property ClassTrackingPerTxn As Boolean
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property ClassTrackingPerTxnSpecified As Boolean
     Public Property ClassTrackingPerTxnLine As Boolean
@@ -42,40 +41,29 @@ Namespace Intuit.Ipp.Data
     Public Property BookCloseDate As Date
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property BookCloseDateSpecified As Boolean
     Public Property AutoJournalEntryNumber As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AutoJournalEntryNumberSpecified As Boolean
   End Class
 
   Public Class SalesFormsPrefs
     Public Property CustomField As CustomFieldDefinition()
     Public Property AllowDeposit As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AllowDepositSpecified As Boolean
     Public Property AllowDiscount As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AllowDiscountSpecified As Boolean
     Public Property AllowEstimates As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AllowEstimatesSpecified As Boolean
     Public Property AllowServiceDate As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AllowServiceDateSpecified As Boolean
     Public Property AllowShipping As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AllowShippingSpecified As Boolean
     Public Property AutoApplyCredit As Boolean
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AutoApplyCreditSpecified As Boolean
     Public Property AutoApplyPayments As Boolean
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AutoApplyPaymentsSpecified As Boolean
     Public Property CustomTxnNumbers As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property CustomTxnNumbersSpecified As Boolean
     Public Property DefaultItem As ReferenceType
   End Class
 
   Public Class VendorAndPurchasesPrefs
     Public Property TrackingByCustomer As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property TrackingByCustomerSpecified As Boolean
     Public Property EnableBills As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property EnableBillsSpecified As Boolean
     Public Property POCustomField As CustomFieldDefinition()
     Public Property UsingInventory As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property UsingInventorySpecified As Boolean
     Public Property UsingMultiLocationInventory As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property UsingMultiLocationInventorySpecified As Boolean
     Public Property AutomaticBillPayment As Boolean
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AutomaticBillPaymentSpecified As Boolean
   End Class
@@ -84,16 +72,13 @@ Namespace Intuit.Ipp.Data
     Public Property UsingSalesTax As Boolean
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property UsingSalesTaxSpecified As Boolean
     Public Property PaySalesTax As PaySalesTaxEnum
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property PaySalesTaxSpecified As Boolean
     Public Property PartnerTaxEnabled As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property PartnerTaxEnabledSpecified As Boolean
     Public Property NonTaxableSalesTaxCodeRef As ReferenceType
     Public Property TaxableSalesTaxCodeRef As ReferenceType
   End Class
 
   Public Class CurrencyPrefs
     Public Property MultiCurrencyEnabled As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property MultiCurrencyEnabledSpecified As Boolean
     Public Property HomeCurrency As ReferenceType
   End Class
 

@@ -69,7 +69,6 @@ Namespace Intuit.Ipp.Data
   Public Class DiscountLineDetail
     Public Property DiscountRef As ReferenceType
     Public Property PercentBased As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property PercentBasedSpecified As Boolean
     Public Property DiscountPercent As Decimal
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property DiscountPercentSpecified As Boolean
     Public Property DiscountAccountRef As ReferenceType
@@ -118,7 +117,6 @@ Namespace Intuit.Ipp.Data
   Public Class TaxLineDetail
     Public Property TaxRateRef As ReferenceType
     Public Property PercentBased As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property PercentBasedSpecified As Boolean
     Public Property TaxPercent As Decimal
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property TaxPercentSpecified As Boolean
   End Class

@@ -38,7 +38,6 @@ Namespace Intuit.Ipp.Data
     Public Property PreferredDeliveryMethod As String
     Public Property CurrencyRef As ReferenceType
     Public Property IsProject As Boolean
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property IsProjectSpecified As Boolean
   End Class
 
   Public Class Vendor
@@ -99,9 +98,7 @@ Namespace Intuit.Ipp.Data
     Public Property QtyOnHand As Decimal
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property QtyOnHandSpecified As Boolean
     Public Property QtyOnPurchaseOrder As Decimal
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property QtyOnPurchaseOrderSpecified As Boolean
     Public Property QtyOnSalesOrder As Decimal
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property QtyOnSalesOrderSpecified As Boolean
     Public Property ReorderPoint As Decimal
     <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property ReorderPointSpecified As Boolean
     Public Property InvStartDate As Date
@@ -200,9 +197,7 @@ Namespace Intuit.Ipp.Data
     Inherits IntuitEntity
     Public Property SourceCurrencyCode As String
     Public Property Rate As Decimal
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property RateSpecified As Boolean
     Public Property AsOfDate As Date
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property AsOfDateSpecified As Boolean
   End Class
 
   Public Class TaxCode

@@ -115,7 +115,6 @@ Namespace Intuit.Ipp.Data
     Public Property ShipAddr As PhysicalAddress
     Public Property ShipMethodRef As ReferenceType
     Public Property POStatus As PurchaseOrderStatusEnum
-    <Newtonsoft.Json.JsonIgnore, System.Xml.Serialization.XmlIgnore> Public Property POStatusSpecified As Boolean
   End Class
 
   Public Class Purchase

@@ -188,30 +188,30 @@ Namespace Intuit.Ipp.Core
             .Name = prefix & "." & kind & "CustomName" & i, .Type = Intuit.Ipp.Data.CustomFieldTypeEnum.StringType, .AnyIntuitObject = CStr(i)}).ToArray()}}
         Dim p As New Intuit.Ipp.Data.Preferences With {
           .AccountingInfoPrefs = New Intuit.Ipp.Data.CompanyAccountingPrefs With {
-            .UseAccountNumbers = False, .UseAccountNumbersSpecified = True,
+            .UseAccountNumbers = False,
             .ClassTrackingPerTxn = False, .ClassTrackingPerTxnSpecified = True,
             .ClassTrackingPerTxnLine = False, .ClassTrackingPerTxnLineSpecified = True,
             .TrackDepartments = False, .TrackDepartmentsSpecified = True,
-            .AutoJournalEntryNumber = True, .AutoJournalEntryNumberSpecified = True},
+            .AutoJournalEntryNumber = True},
           .SalesFormsPrefs = New Intuit.Ipp.Data.SalesFormsPrefs With {
             .CustomField = customDefs("SalesFormsPrefs", "Sales"),
-            .AllowDeposit = False, .AllowDepositSpecified = True,
-            .AllowDiscount = False, .AllowDiscountSpecified = True,
-            .AllowEstimates = True, .AllowEstimatesSpecified = True,
-            .AllowServiceDate = False, .AllowServiceDateSpecified = True,
-            .AllowShipping = False, .AllowShippingSpecified = True,
+            .AllowDeposit = False,
+            .AllowDiscount = False,
+            .AllowEstimates = True,
+            .AllowServiceDate = False,
+            .AllowShipping = False,
             .AutoApplyCredit = True, .AutoApplyCreditSpecified = True,
             .AutoApplyPayments = True, .AutoApplyPaymentsSpecified = True,
-            .CustomTxnNumbers = False, .CustomTxnNumbersSpecified = True},
+            .CustomTxnNumbers = False},
           .VendorAndPurchasesPrefs = New Intuit.Ipp.Data.VendorAndPurchasesPrefs With {
             .POCustomField = customDefs("VendorAndPurchasesPrefs", "Purchase"),
-            .TrackingByCustomer = False, .TrackingByCustomerSpecified = True,
-            .EnableBills = True, .EnableBillsSpecified = True,
-            .UsingInventory = False, .UsingInventorySpecified = True,
-            .UsingMultiLocationInventory = False, .UsingMultiLocationInventorySpecified = True},
+            .TrackingByCustomer = False,
+            .EnableBills = True,
+            .UsingInventory = False,
+            .UsingMultiLocationInventory = False},
           .TaxPrefs = New Intuit.Ipp.Data.TaxPrefs With {.UsingSalesTax = False, .UsingSalesTaxSpecified = True},
           .CurrencyPrefs = New Intuit.Ipp.Data.CurrencyPrefs With {
-            .MultiCurrencyEnabled = False, .MultiCurrencyEnabledSpecified = True,
+            .MultiCurrencyEnabled = False,
             .HomeCurrency = New Intuit.Ipp.Data.ReferenceType With {.Value = "USD"}},
           .OtherPrefs = {}}
         Insert("Preferences", ToJObject(p))
@@ -249,13 +249,7 @@ Namespace Intuit.Ipp.Core
       Dim type = CObj(entity).GetType()
       Dim jo = ToJObject(entity)
       SyncLock Gate
-        Dim id = CStr(Prop(jo, "Id"))
-        Dim stored = FindById(type.Name, id)
-        If stored Is Nothing Then Throw Fault("610", "Object Not Found", "Something you're trying to use has been made inactive or deleted. : " & type.Name & " Id=" & id)
-        Dim token = CStr(Prop(jo, "SyncToken"))
-        If Not String.Equals(token, CStr(Prop(stored, "SyncToken"))) Then
-          Throw Fault("5010", "Stale Object Error", "You and someone else were working on this at the same time. " & type.Name & " Id=" & id & " SyncToken=" & token & " current SyncToken=" & CStr(Prop(stored, "SyncToken")))
-        End If
+        Dim stored = StoredFor(type.Name, jo, True)
         Dim result As JObject
         Dim sparse = Prop(jo, "sparse")
         If sparse IsNot Nothing AndAlso sparse.Type = JTokenType.Boolean AndAlso CBool(sparse) Then
@@ -281,18 +275,25 @@ Namespace Intuit.Ipp.Core
       End SyncLock
     End Function
 
+    ' The stored record of the entity's Id (610 when there is none); a SyncToken sent, or required,
+    ' must be the stored one (5010).
+    Private Function StoredFor(entityName As String, jo As JObject, tokenRequired As Boolean) As JObject
+      Dim id = CStr(Prop(jo, "Id"))
+      Dim stored = FindById(entityName, id)
+      If stored Is Nothing Then Throw Fault("610", "Object Not Found", "Something you're trying to use has been made inactive or deleted. : " & entityName & " Id=" & id)
+      Dim token = CStr(Prop(jo, "SyncToken"))
+      If (tokenRequired OrElse token IsNot Nothing) AndAlso Not String.Equals(token, CStr(Prop(stored, "SyncToken"))) Then
+        Throw Fault("5010", "Stale Object Error", "You and someone else were working on this at the same time. " & entityName & " Id=" & id & " SyncToken=" & token & " current SyncToken=" & CStr(Prop(stored, "SyncToken")))
+      End If
+      Return stored
+    End Function
+
     Friend Function Delete(Of T)(entity As T) As T
       If entity Is Nothing Then Throw Fault("2020", "Required param missing", "entity")
       Dim type = CObj(entity).GetType()
       Dim jo = ToJObject(entity)
       SyncLock Gate
-        Dim id = CStr(Prop(jo, "Id"))
-        Dim stored = FindById(type.Name, id)
-        If stored Is Nothing Then Throw Fault("610", "Object Not Found", "Something you're trying to use has been made inactive or deleted. : " & type.Name & " Id=" & id)
-        Dim token = CStr(Prop(jo, "SyncToken"))
-        If token IsNot Nothing AndAlso Not String.Equals(token, CStr(Prop(stored, "SyncToken"))) Then
-          Throw Fault("5010", "Stale Object Error", "You and someone else were working on this at the same time. " & type.Name & " Id=" & id)
-        End If
+        Dim stored = StoredFor(type.Name, jo, False)
         File.Delete(stored.Annotation(Of FileInfo)().FullName)
         Dim gone = New JObject From {{"Id", CStr(Prop(stored, "Id"))}, {"status", "Deleted"}}
         Return CType(FromJObject(gone, type), T)

@@ -12,6 +12,14 @@ Public Class ListTests
     Assert.True(aQBCom IsNot Nothing, sReason)
   End Sub
 
+  ' A new income account for the items a test adds.
+  Private Function AddIncomeAccount() As String
+    Dim sReason As String = ""
+    Dim sAccnt = "Meter Income " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Return sAccnt
+  End Function
+
   <Fact>
   Public Sub GetCustomerNdx_QueriesACustomerNotInTheCache()
     Dim sReason As String = ""
@@ -39,8 +47,7 @@ Public Class ListTests
   <Fact>
   Public Sub ItemServiceAdd_ThenGetThisItemNdx_FindsItsPrice()
     Dim sReason As String = ""
-    Dim sAccnt = "Meter Income " & Guid.NewGuid().ToString("N").Substring(0, 6)
-    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sAccnt = AddIncomeAccount()
     Dim sItem = "Water " & Guid.NewGuid().ToString("N").Substring(0, 6)
     Dim itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub(sItem, "Water use", "2.50", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
@@ -62,8 +69,7 @@ Public Class ListTests
   <Fact>
   Public Sub ItemServiceMod_WithStaleSyncToken_Fails()
     Dim sReason As String = ""
-    Dim sAccnt = "Meter Income " & Guid.NewGuid().ToString("N").Substring(0, 6)
-    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sAccnt = AddIncomeAccount()
     Dim sItem = "Sewer " & Guid.NewGuid().ToString("N").Substring(0, 6)
     Dim itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub(sItem, "Sewer use", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
@@ -81,8 +87,7 @@ Public Class ListTests
   Public Sub ItemServiceAdd_SubItem_AddsItsParentFirst()
     Dim sReason As String = ""
     Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
-    Dim sAccnt = "Meter Income " & sTag
-    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sAccnt = AddIncomeAccount()
     Dim itm As Item = Nothing, sId As String = "", sST As String = ""
 
     Assert.True(aQBCom.ItemServiceAddSub("Meters " & sTag & ":Water " & sTag, "Water use", "2.50", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pUseNewSubItems:=True, pOutReason:=sReason), sReason)
@@ -97,8 +102,7 @@ Public Class ListTests
   Public Sub ItemQuerySub_AsLanviToCallsIt_ReturnsTheItem()
     Dim sReason As String = ""
     Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
-    Dim sAccnt = "Meter Income " & sTag
-    Assert.True(QBAPIV3Cl.QBAPIAccountAddSub(sAccnt, AccountTypeEnum.Income, pOutReason:=sReason), sReason)
+    Dim sAccnt = AddIncomeAccount()
     Dim itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub("Trash " & sTag, "Trash pickup", "9.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
 
