@@ -85,6 +85,8 @@ Public Class ImportTests
     f.optFileTypeColorQube.Checked = False ' the layout is found from the file
     f.optFileTypeNotColorQube.Checked = False
     f.optPriceMarkup.Checked = True ' no customer database: the file's prices, no markup
+    f.txtRowStart.Text = "2" ' the meter file's heading line is its second line
+    ExcelStuffM.WS = Nothing ' no worksheet left open: the layout is read from the text file
     ' The licence step as the load runs it: host opened, then the company name checked.
     qbCommon.QBCountry = "US"
     Assert.True(f.SetUpAndDOAntiPiracy())

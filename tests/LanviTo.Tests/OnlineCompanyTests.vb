@@ -16,6 +16,7 @@ Public Class OnlineCompanyTests
   Private ReadOnly Token As String = "tok-" & Guid.NewGuid().ToString("N")
   Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
   Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
+  Private ReadOnly SavedMainComplete As Boolean = CommonM.MainComplete ' a completed load makes option changes ask
   Private ReadOnly SavedStore As String = Environment.GetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER")
   ' The online open counts the company's custom fields; a desktop start (one edition a run) expects its own count.
   Private ReadOnly SavedCustFldCnt As Short = QBCommonBoth.cf4Cndx
@@ -64,6 +65,7 @@ Public Class OnlineCompanyTests
     CommonM.TheErrFn = ""
     OSCommon.ProdPath = SavedProdPath
     OSCommon.LorveTorProdExePath = SavedExePath
+    CommonM.MainComplete = SavedMainComplete
     Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", SavedStore)
     Try
       Directory.Delete(Dir, True)

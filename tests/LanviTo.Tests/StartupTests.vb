@@ -17,6 +17,7 @@ Public Class StartupTests
   Private ReadOnly SavedCTLPath As String = OSCommon.CTLPath
   Private ReadOnly SavedDataPath As String = OSCommon.DataPath
   Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
+  Private ReadOnly SavedMainComplete As Boolean = CommonM.MainComplete ' a completed load makes option changes ask
 
   Public Sub New()
     Home = Path.Combine(Path.GetTempPath(), "lvt-start-" & Guid.NewGuid().ToString("N"))
@@ -73,6 +74,7 @@ Public Class StartupTests
     OSCommon.CTLPath = SavedCTLPath
     OSCommon.DataPath = SavedDataPath
     OSCommon.LorveTorProdExePath = SavedExePath
+    CommonM.MainComplete = SavedMainComplete
     Try
       Directory.Delete(Home, True)
     Catch
