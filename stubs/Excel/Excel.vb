@@ -135,8 +135,8 @@ Namespace Microsoft.Office.Interop.Excel
     End Property
 
     ''' <summary>
-    ''' With SaveChanges True the workbook is written to Filename, or to the file it came from,
-    ''' in the format its extension names.
+    ''' With SaveChanges True the workbook is written to Filename, or to the file it came from
+    ''' (.xls or .xlsx only).
     ''' </summary>
     Public Sub Close(Optional SaveChanges As Object = Nothing, Optional Filename As Object = Nothing)
       If SaveChanges IsNot Nothing AndAlso CBool(SaveChanges) Then

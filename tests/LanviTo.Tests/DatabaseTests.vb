@@ -10,6 +10,9 @@ Public Class DatabaseTests
 
   Private ReadOnly Dir As String
   Private ReadOnly DbFile As String
+  Private ReadOnly SavedBaseURL As String = aLanviToM.FormMain.txtBaseURL.Text
+  Private ReadOnly SavedOpts As System.Windows.Forms.RadioButton() = {aLanviToM.FormMain.optDBAccess, aLanviToM.FormMain.optDBExcel, aLanviToM.FormMain.optDBGeneric,
+    aLanviToM.FormMain.optDBSQLServer, aLanviToM.FormMain.optDBNone, aLanviToM.FormMain.optPriceDB, aLanviToM.FormMain.optPriceMarkup}.Where(Function(o) o.Checked).ToArray()
 
   Public Sub New()
     Dir = Path.Combine(Path.GetTempPath(), "lvt-db-" & Guid.NewGuid().ToString("N"))
@@ -40,6 +43,14 @@ Public Class DatabaseTests
 
   Public Sub Dispose() Implements IDisposable.Dispose
     ODBCm.ODBCDBClose("")
+    Dim f As frmMain = aLanviToM.FormMain
+    f.txtBaseURL.Text = SavedBaseURL
+    For Each o As System.Windows.Forms.RadioButton In SavedOpts
+      o.Checked = True
+    Next
+    ODBCm.ODBCConnString = ""
+    aLanviToM.CustomerItemsFieldNmsAR = Nothing
+    aLanviToM.CustomerItemsFieldsNdx = 0
     Directory.Delete(Dir, True)
   End Sub
 
@@ -100,8 +111,8 @@ Public Class DatabaseTests
     Assert.Contains("Customers=1 Pools=1", f.lblMsg.Text)
   End Sub
 
-  <Fact>
-  Public Sub DevicePricesComeFromItsCustomerItemsRow()
+  ''' <summary>GetPrices for device XRX100 on an invoice ending pInvoiceEnd; args(3) holds the prices, args(12) the reason.</summary>
+  Private Function PriceDevice(ByVal pInvoiceEnd As String, ByRef pArgs As Object()) As Boolean
     Dim f As frmMain = aLanviToM.FormMain
     ' The column list GetPrices checks optional columns against; nothing in 003 fills it yet for
     ' CustomerItems, so it is loaded here the way Pooling.vb loads the Pools list.
@@ -112,14 +123,26 @@ Public Class DatabaseTests
     ' period cells are empty, so the database row supplies everything.
     Assert.True(CommonHeadingsM.MappingHouseKeeper())
     CommonM.Flds = New String(UBound(CommonHeadingsM.TheNdxAR)) {}
-    Dim args As Object() = {"Bayside Dental", "XRX100", New Double(5) {}, Nothing, "XRX100", "12/1/2025", "12/31/2025", CShort(0), CShort(-4), "", "", Nothing, ""}
-    Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("GetPrices", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, args))
-    Assert.True(ok, CStr(args(12)))
+    pArgs = New Object() {"Bayside Dental", "XRX100", New Double(5) {}, Nothing, "XRX100", "", pInvoiceEnd, CShort(0), CShort(-4), "", "", Nothing, ""}
+    Return CBool(GetType(frmMain).GetMethod("GetPrices", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pArgs))
+  End Function
+
+  <Fact>
+  Public Sub DevicePricesComeFromItsCustomerItemsRow()
+    Dim args As Object() = Nothing
+    Assert.True(PriceDevice("12/31/2025", args), CStr(args(12)))
     Dim prices As Double() = DirectCast(args(3), Double())
     Assert.Equal(0.0125, prices(0))
     Assert.Equal(0.085, prices(1))
     Assert.Equal(45.0, prices(5))
     Assert.Equal("1000", aLanviToM.InclQtyStrAR(0))
+  End Sub
+
+  <Fact>
+  Public Sub InvoiceAfterTheContractEndFindsNoPrice()
+    Dim args As Object() = Nothing
+    Assert.False(PriceDevice("1/31/2026", args))
+    Assert.Contains("No Price Records found in CustomerItems table (it may be the contract dates", CStr(args(12)))
   End Sub
 
   <Fact>

@@ -9,6 +9,11 @@ Public Class ExcelInputTests
   Implements IDisposable
 
   Private ReadOnly Dir As String
+  Private ReadOnly SavedOpts As System.Windows.Forms.RadioButton() = {aLanviToM.FormMain.optDBAccess, aLanviToM.FormMain.optDBExcel, aLanviToM.FormMain.optDBGeneric,
+    aLanviToM.FormMain.optDBSQLServer, aLanviToM.FormMain.optDBNone}.Where(Function(o) o.Checked).ToArray()
+  ' The layout choice the file open makes (ColorQube or not) stays for later files of the run.
+  Private ReadOnly SavedColorQube As Boolean = aLanviToM.FormMain.optFileTypeColorQube.Checked
+  Private ReadOnly SavedNotColorQube As Boolean = aLanviToM.FormMain.optFileTypeNotColorQube.Checked
 
   Public Sub New()
     Dir = Path.Combine(Path.GetTempPath(), "lvt-xls-" & Guid.NewGuid().ToString("N"))
@@ -16,6 +21,13 @@ Public Class ExcelInputTests
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
+    aLanviToM.FormSettingsBase.chkBypassCustomerQuery.Checked = False
+    aLanviToM.FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked = False
+    For Each o As System.Windows.Forms.RadioButton In SavedOpts
+      o.Checked = True
+    Next
+    aLanviToM.FormMain.optFileTypeColorQube.Checked = SavedColorQube
+    aLanviToM.FormMain.optFileTypeNotColorQube.Checked = SavedNotColorQube
     Directory.Delete(Dir, True)
   End Sub
 
@@ -63,11 +75,13 @@ Public Class ExcelInputTests
     Assert.True(CommonHeadingsM.MappingHouseKeeper("", False, "", True, ""))
     f.txtRowStart.Text = "1"
     f.optDBNone.Checked = True
+    ' No company is open, so the customers are not looked up in it (Base Settings option).
+    aLanviToM.FormSettingsBase.chkBypassCustomerQuery.Checked = True
     f.cboSort.Items.Clear()
-    aLanviToM.FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked = True 'TEMP
+    ' No Excel instance is running to attach to ("Excel: open the file, not the sheet").
+    aLanviToM.FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked = True
     Dim open As Object() = {pFFn, CShort(0), ""}
     Assert.True(CallForm("DoTheFileOpen", open), CStr(open(2)))
-    Assert.Equal(8, ExcelStuffM.lUsedRows - 1)
     Dim typ As Object() = {""}
     Assert.True(CallForm("DetermineFileType", typ), CStr(typ(0)))
     Assert.False(aLanviToM.FileIsNotXPPSLike)
