@@ -224,9 +224,15 @@ ErrorHandler:
                 If Not FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked Then
 
                     fnDebug("Open SS Get Object ", 5, False, True, True, False)
-                    If ExcelAppObj Is Nothing Then ExcelAppObj = GetObject(, "Excel.Application")
-                    Ern = Err.Number
-                    Erd = Err.Description
+                    ' With no Excel running GetObject raises: Ern then says so and a new Excel is made below.
+                    Try
+                        If ExcelAppObj Is Nothing Then ExcelAppObj = GetObject(, "Excel.Application")
+                        Ern = Err.Number
+                        Erd = Err.Description
+                    Catch exGet As Exception
+                        Ern = Err.Number
+                        Erd = exGet.Message
+                    End Try
                     If Ern = 0 Then
                         ' A running Excel with no workbooks is reused as it is, and the file is
                         ' opened in it.

@@ -208,7 +208,8 @@ Partial Public Class frmMain
             End If
 
             ' The optional columns are tested against this list, so without it the lookup cannot
-            ' go on.
+            ' go on. It is loaded from the first price lookup's columns, as the pools load theirs.
+            If CustomerItemsFieldsNdx <= 0 Then DBLoadNamesIntoArray(ODBCRSCustomerItems, CustomerItemsFieldNmsAR, dtCustomerItems, CustomerItemsFieldsNdx, "")
             If CustomerItemsFieldNmsAR Is Nothing Then
                 pOutReason = "CustomerItemsFieldNmsAR is nothing "
                 Exit Try

@@ -114,11 +114,9 @@ Public Class DatabaseTests
   ''' <summary>GetPrices for device XRX100 on an invoice ending pInvoiceEnd; args(3) holds the prices, args(12) the reason.</summary>
   Private Function PriceDevice(ByVal pInvoiceEnd As String, ByRef pArgs As Object()) As Boolean
     Dim f As frmMain = aLanviToM.FormMain
-    ' The column list GetPrices checks optional columns against; nothing in 003 fills it yet for
-    ' CustomerItems, so it is loaded here the way Pooling.vb loads the Pools list.
-    Dim rs As ADODB.Recordset = Nothing, reason As String = ""
-    Assert.True(ODBCm.ODBCSQLExec(ODBCm.ODBCCon, "SELECT * FROM CustomerItems", -1, rs, 2, -1, True, reason), reason)
-    Assert.True(DataBaseM.DBLoadNamesIntoArray(rs, aLanviToM.CustomerItemsFieldNmsAR, Nothing, aLanviToM.CustomerItemsFieldsNdx, reason), reason)
+    ' GetPrices loads its own column list from the first lookup.
+    aLanviToM.CustomerItemsFieldNmsAR = Nothing
+    aLanviToM.CustomerItemsFieldsNdx = 0
     ' The current billing row, laid out by the program's default mapping; its own LocID and
     ' period cells are empty, so the database row supplies everything.
     Assert.True(CommonHeadingsM.MappingHouseKeeper())

@@ -78,8 +78,6 @@ Public Class ExcelInputTests
     ' No company is open, so the customers are not looked up in it (Base Settings option).
     aLanviToM.FormSettingsBase.chkBypassCustomerQuery.Checked = True
     f.cboSort.Items.Clear()
-    ' No Excel instance is running to attach to ("Excel: open the file, not the sheet").
-    aLanviToM.FormSettingsBase.chkExcelOpenFileNotOpenSheet.Checked = True
     Dim open As Object() = {pFFn, CShort(0), ""}
     Assert.True(CallForm("DoTheFileOpen", open), CStr(open(2)))
     Dim typ As Object() = {""}
