@@ -295,6 +295,9 @@ ErrPaneHandler:
     ''' of the run. It then puts back the user's own choice.
     ''' </summary>
     Private Function DoFolderMonitor() As Boolean
+        ' A monitoring run imports as Go does, so Go's checks apply: a disabled (unlicensed or
+        ' expired) program imports nothing and the monitoring stops.
+        If DisableCtls OrElse Not CheckRequirements() Then Return False
         DoFolderMonitor = True
         SetCtls(False)
         filInput.Refresh()

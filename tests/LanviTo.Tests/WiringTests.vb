@@ -93,4 +93,21 @@ Public Class WiringTests
     CommonM.SetCtls(True)
     Assert.True(f.cmdGo.Enabled)
   End Sub
+
+  <Fact>
+  Public Sub FolderMonitoringImportsNothingWhileLicenceChecksDisabledTheControls()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim monitor As Reflection.MethodInfo = GetType(frmMain).GetMethod("DoFolderMonitor", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Dim savedComplete As Boolean = CommonM.MainComplete
+    aLanviToM.DisableCtls = True
+    CommonM.MainComplete = True
+    Try
+      ' False ends the monitoring tick loop before any file is selected for import.
+      Assert.False(CBool(monitor.Invoke(f, Nothing)))
+      Assert.Equal(0, f.filInput.SelectedItems.Count)
+    Finally
+      aLanviToM.DisableCtls = False
+      CommonM.MainComplete = savedComplete
+    End Try
+  End Sub
 End Class
