@@ -10,7 +10,7 @@ Partial Module qbCommon
     ''' </summary>
     Public Function SalesTaxCodeQuerySub(Optional ByRef pName As Object = "",
                                          Optional ByRef pListID As Object = "",
-                                         Optional ByRef pAR As Object = Nothing,
+                                         Optional ByRef pAR() As String = Nothing,
                                          Optional ByRef pCol As Object = Nothing,
                                          Optional ByRef pTaxableAR As Object = Nothing,
                                          Optional ByRef pActiveAR As Object = Nothing,

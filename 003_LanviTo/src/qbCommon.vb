@@ -597,7 +597,7 @@ Partial Module qbCommon
     Public CustomerQuery As Interop.QBFC16.ICustomerQuery
     Public CustomerRet As Interop.QBFC16.ICustomerRet
     Public CustomerRetList As Interop.QBFC16.ICustomerRetList
-    Public CustomerRet2 As Interop.QBFC16.ICustomerRet
+    Public CustomerRet2 As Object
     Public CustomerMsgRet As Interop.QBFC16.ICustomerMsgRet
 
     Public CustomerMsgCollection As Collection

@@ -110,6 +110,17 @@ Namespace Intuit.Ipp.Core
       If Prop(jo, "Id") Is Nothing Then jo("Id") = Path.GetFileNameWithoutExtension(fn)
       If Prop(jo, "SyncToken") Is Nothing Then jo("SyncToken") = "0"
       If Prop(jo, "Active") Is Nothing AndAlso HasProperty(DataType(FolderName(entityName)), "Active") Then jo("Active") = True
+      ' What the service fills in on every record it keeps: MetaData (here the file's time) and a
+      ' named entry's full name (its parent's full name first).
+      Dim stamp = New DateTimeOffset(File.GetLastWriteTime(fn)).ToString("yyyy-MM-ddTHH:mm:sszzz")
+      If Prop(jo, "MetaData") Is Nothing Then jo("MetaData") = New JObject From {{"CreateTime", stamp}, {"LastUpdatedTime", stamp}}
+      Dim type = DataType(FolderName(entityName))
+      Dim nameKey = If(HasProperty(type, "DisplayName"), "DisplayName", "Name")
+      If Prop(jo, "FullyQualifiedName") Is Nothing AndAlso HasProperty(type, "FullyQualifiedName") AndAlso Prop(jo, nameKey) IsNot Nothing Then
+        Dim parentRef = TryCast(Prop(jo, "ParentRef"), JObject)
+        Dim parentFn = If(parentRef Is Nothing, "", Path.Combine(Path.GetDirectoryName(fn), CStr(Prop(parentRef, "Value")) & ".json"))
+        jo("FullyQualifiedName") = If(File.Exists(parentFn), CStr(Prop(ReadOne(parentFn, entityName), "FullyQualifiedName")) & ":", "") & CStr(Prop(jo, nameKey))
+      End If
       jo.AddAnnotation(New FileInfo(fn))
       Return jo
     End Function
