@@ -6,7 +6,8 @@
 # The build output is laid out as an install in "$LANVITO_HOME/Program Files/LorveTor/LanviTo/"
 # (App.Config beside the program) and run from there. Without a DISPLAY it runs under Xvfb.
 # The desktop company the program opens is the QBFC16 stand-in's store file, QBFC16_COMPANY_FILE
-# (default: an empty company made on first use under the user's AppData\Local\QBFC16).
+# (default: an empty company made on first use under the user's AppData\Local\QBFC16); the online
+# companies are realm folders under IPP_LOCAL_COMPANY_FOLDER (default: LocalCompany beside the program).
 # Arguments are passed to the program.
 set -u
 cd "$(dirname "$0")"
@@ -27,6 +28,11 @@ export CommonProgramFiles="$home/Program Files/Common Files" windir="$home/Windo
 export SystemDrive="$home" HomeDrive="$home" HomePath="/Users/user" OS="Windows_NT"
 export COMPUTERNAME="$(hostname)" UserName="${USER:-user}"
 export QBFC16_COMPANY_FILE="${QBFC16_COMPANY_FILE:-$home/Users/user/AppData/Local/QBFC16/Company.xml}"
+# The online company folder (the online SDK stand-in's default) and the sign-in broker stand-in serving it:
+# stubs/SignIn/broker.py on 127.0.0.1:2180, left running as the test servers are; OAuth2URL names both.
+export IPP_LOCAL_COMPANY_FOLDER="${IPP_LOCAL_COMPANY_FOLDER:-$inst/LocalCompany}"
+(exec 3<>/dev/tcp/127.0.0.1/2180) 2>/dev/null || setsid python3 stubs/SignIn/broker.py 2180 </dev/null >"$home/broker.log" 2>&1 &
+sed -i "s|key=\"OAuth2URL\" value=\"[^\"]*\"|key=\"OAuth2URL\" value=\"http://127.0.0.1:2180$IPP_LOCAL_COMPANY_FOLDER/\"|" "$inst/LanviTo.exe.config"
 cd "$inst"
 if [ -n "${DISPLAY:-}" ]; then
   exec mono "$inst/LanviTo.exe" "$@"

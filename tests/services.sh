@@ -4,6 +4,8 @@
 #   MariaDB (002 MiscSupport.Tests): own data folder, 127.0.0.1:33306, database/user lanvito_test.
 #   FTP (001 CyleTra.Tests, pyftpdlib): 127.0.0.1:2121 Unix-style LIST, 127.0.0.1:2122 DOS-style LIST,
 #     user lanvito / lanvito-ftp, home $SVC/ftp.
+#   Sign-in broker stand-in (LanviTo.Tests, stubs/SignIn/broker.py): 127.0.0.1:2180; the path of the
+#     address names the local online company folder it answers for.
 # Each start is skipped when its port already answers, so running this again does no harm.
 set -u
 cd "$(dirname "$0")"
@@ -12,6 +14,7 @@ DB_PORT=33306
 DB_SOCK=$SVC/mariadb/mysqld.sock
 FTP_PORT=2121
 FTP_DOS_PORT=2122
+BROKER_PORT=2180
 
 port_open() {
   (exec 3<>"/dev/tcp/127.0.0.1/$1") 2>/dev/null
@@ -90,10 +93,22 @@ EOF
   echo "services: ftp server did not start (see $SVC/ftp.log)"; return 1
 }
 
+start_broker() {
+  port_open $BROKER_PORT && return 0
+  setsid /usr/bin/python3 ../stubs/SignIn/broker.py $BROKER_PORT </dev/null >"$SVC/broker.log" 2>&1 &
+  local i
+  for i in $(seq 1 40); do
+    port_open $BROKER_PORT && return 0
+    sleep 0.25
+  done
+  echo "services: sign-in broker did not start (see $SVC/broker.log)"; return 1
+}
+
 case "${1:-start}" in
   start)
     start_mariadb
     start_ftp
+    start_broker
     ;;
 esac
 exit 0

@@ -237,6 +237,8 @@ Partial Module aLanviToM
                     TheConsumerSecret = "YOUR_TEST_CONSUMER_SECRET"
                 End If
             End If
+            ' The sign-in broker's address comes from the .config's OAuth2URL when it is set.
+            If ConfigurationSettings.AppSettings("OAuth2URL") <> "" Then OAuth2URL = ConfigurationSettings.AppSettings("OAuth2URL")
 
             fnDebug("Main - Showing", 5, False, True, True, False)
         Catch ex As Exception

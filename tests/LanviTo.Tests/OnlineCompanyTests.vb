@@ -171,6 +171,45 @@ Public Class OnlineCompanyTests
     End Try
   End Sub
 
+  ' A new user's first connect: Connect on the connect screen signs in (the sign-in stand-in), the
+  ' program fetches the company's token from the sign-in broker (the stand-in tests/services.sh
+  ' starts; the address names the company folder) and opens the company. File > Disconnect drops
+  ' the sign-in, and the broker takes the token back.
+  <Fact>
+  Public Sub FirstConnectSignsInThroughTheBrokerThenDisconnects()
+    Dim savedURL As String = qbCommonOAuth2.OAuth2URL
+    Dim savedMsgLabel As System.Windows.Forms.Label = aLanviToM.lblMsgCurr
+    qbCommonOAuth2.OAuth2URL = "http://127.0.0.1:2180" & Store & "/"
+    aLanviToM.lblMsgCurr = aLanviToM.FormMain.lblMsg ' the load's message label, which the sign-in clears
+    Try
+      Dim sReason As String = ""
+      Dim f As frmQBConnectDist = aLanviToM.FormQBConnectDist
+      Assert.True(f.Logical_Form_Load(False, False, False, False, "", sReason), sReason)
+      Assert.False(QBCommonBoth.QBOpened)
+      Dim connect = GetType(frmQBConnectDist).GetMethod("DoConnDisconn", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      Dim args As Object() = {"", False, False, "", ""}
+      Assert.True(CBool(connect.Invoke(f, args)), CStr(args(4)))
+      Assert.True(QBCommonBoth.QBOpened)
+      Assert.Equal("Harbor Office Supply", QBCommonBoth.QBCompanyName)
+      Assert.Equal(Realm, QBAPIV3Cl.TheRealmID)
+      Assert.Equal(Token, qbCommonQBOV3._ippRealmOAuthProfile.accessToken)
+      Dim userFile As String = OSCommon.ProdPath & qbCommonOAuth2.UserFn
+      Assert.True(File.Exists(userFile))
+
+      Dim closeQB = GetType(frmMain).GetMethod("doCloseQB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      closeQB.Invoke(aLanviToM.FormMain, New Object() {True, "", ""})
+      Assert.False(QBCommonBoth.QBOpened)
+      Assert.False(File.Exists(userFile))
+      Assert.Equal("", File.ReadAllText(Path.Combine(Store, Realm, "AccessTokens.txt")))
+    Finally
+      qbCommonOAuth2.OAuth2URL = savedURL.Replace("oauth2login/", "").Replace("oauth2logintest/", "")
+      qbCommonOAuth2.Oauth2user = ""
+      qbCommonOAuth2.Oauth2Profiles = Nothing
+      qbCommon.QBCompanySelectedFromForm = ""
+      aLanviToM.lblMsgCurr = savedMsgLabel
+    End Try
+  End Sub
+
   ' A saved token the company no longer accepts: with no sign-in service to renew it, the connect
   ' screen's open is refused and nothing is connected.
   <Fact>
