@@ -306,6 +306,7 @@ Module OSCommon
                 i = i
             End If
             AaaTeXEXEPath = VB6CommonM.SlashAdd(My.Application.Info.DirectoryPath)
+            AppPath = AaaTeXEXEPath ' the program's own folder (the restart starts the program from it)
             ' In testing, the exe folder is forced to the installed Program Files location instead
             ' of the folder the program runs from.
             If MyTesting OrElse MyComputer Then

@@ -142,6 +142,7 @@ Partial Public Class frmMain
         If MyTesting Then
         End If
         DoingQBOE = chkOnlineEdition.Checked
+        OriginalchkOnlineEdition = DoingQBOE ' the edition this run started in
         ' The prefix test is case-insensitive and looks at the first six characters only.
         If UCase(VB.Left(ProductTitle, 6)) <> "LORVETOR" Then
             cAppName = "LorveTor's " & ProductTitle

@@ -127,6 +127,79 @@ Public Class StartupTests
       f.Hide()
     End Try
   End Sub
+
+  ' Switching editions (the General tab's online box): ticking it and answering Yes twice saves the
+  ' online edition and starts the program again ("LanviTo.exe restarting"); the next start runs
+  ' online (connected with a sign-in saved earlier), and unticking there restarts it in the
+  ' desktop edition. CloseEnd's own re-entry guard keeps this test's process alive (its End would
+  ' end it); the started programs are ended here.
+  <Fact>
+  Public Sub SwitchingEditionsRestartsTheProgram()
+    Dim answers As New PromptAnswerer(Function(pText) If(pText.StartsWith("Confirm changing") OrElse pText.StartsWith("Program must be restarted"), "Yes",
+                                                         If(pText.Contains("run as a different edition"), "No", "")))
+    Dim f As frmMain = LanviTo.My.MyProject.Forms.frmMain
+    Dim closing = GetType(CommonM).GetField("$STATIC$CloseEnd$001$Entered", BindingFlags.NonPublic Or BindingFlags.Static)
+    Try
+      closing.SetValue(Nothing, True)
+      Start(f)
+      Assert.False(QBCommonBoth.DoingQBOE)
+      SwitchAndRestart(f, True, answers)
+
+      SetEnv("IPP_LOCAL_COMPANY_FOLDER", Path.Combine(Home, "online"))
+      File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIRORO.dll"), Path.Combine(Home, "Program Files", "LorveTor", "LanviTo", "BRIRORO.dll"))
+      qbCommonQBOV3._ippRealmOAuthProfile = New BRIRORO.IppRealmOAuthProfile With {.accessToken = "t", .realmId = "9130021", .expirationDateTime = Now.AddHours(1)}
+      Assert.True(qbCommonQBOV3.saveProfileToDisk())
+      qbCommonQBOV3._ippRealmOAuthProfile = Nothing
+      qbCommonQBOV3.OAuthProfileFFn = ""
+      Start(f)
+      Assert.True(QBCommonBoth.DoingQBOE)
+      Assert.True(QBCommonBoth.QBOpened)
+      SwitchAndRestart(f, False, answers)
+    Finally
+      answers.Dispose()
+      closing.SetValue(Nothing, False)
+      qbCommonQBOV3.QBClose()
+      qbCommonQBOV3._ippRealmOAuthProfile = Nothing
+      qbCommonQBOV3.OAuthProfileFFn = ""
+      QBCommonBoth.DoingQBOE = False
+      f.Hide()
+    End Try
+  End Sub
+
+  ' The box set as a click sets it: the program is started again with "restarting" (ended here).
+  Private Shared Sub SwitchAndRestart(ByVal f As frmMain, ByVal pOnline As Boolean, ByVal answers As PromptAnswerer)
+    f.chkOnlineEdition.CheckState = If(pOnline, CheckState.Checked, CheckState.Unchecked)
+    Dim me1 As Integer = Process.GetCurrentProcess().Id
+    For Each d As String In Directory.GetDirectories("/proc")
+      Try
+        If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains("LanviTo.exe restarting") AndAlso
+           File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
+          Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
+          p.Kill()
+          p.WaitForExit(5000)
+          Return
+        End If
+      Catch ex As IOException
+      End Try
+    Next
+    Assert.Fail("not restarted after switching to online=" & pOnline & ": " & String.Join(" | ", answers.Seen))
+  End Sub
+
+  ' The start as the form's Load and Timer1 run it (whether or not an earlier test showed the form).
+  Private Sub Start(ByVal f As frmMain)
+    CommonM.MainComplete = False
+    GetType(frmMain).GetMethod("frmMain_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    CommonM.MyCommand = ""
+    CommonM.ArgAR = Split("", "/")
+    CommonM.ArgCnt = 0
+    Dim deadline As Date = Now.AddSeconds(90)
+    Do Until CommonM.MainComplete OrElse Now > deadline
+      Application.DoEvents()
+      Threading.Thread.Sleep(20)
+    Loop
+    Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
+  End Sub
+
 End Class
 
 ''' <summary>
