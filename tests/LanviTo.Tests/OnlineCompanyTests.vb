@@ -141,6 +141,36 @@ Public Class OnlineCompanyTests
     Assert.Empty(StoreFiles("Invoice"))
   End Sub
 
+  ' The connected program's lists as the load reads them (QBInit) from the company as seeded (an
+  ' item file without FullyQualifiedName or MetaData, as the README seeds them): customers, items
+  ' and tax codes load and nothing is logged as an error.
+  <Fact>
+  Public Sub ConnectedProgramLoadsTheOnlineLists()
+    File.WriteAllText(Path.Combine(Store, Realm, "Item", "2.json"), "{""Name"":""Toner"",""Type"":""Service"",""IncomeAccountRef"":{""Value"":""1""}}")
+    SaveSignInProfile(Token)
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim savedMsgLabel As System.Windows.Forms.Label = aLanviToM.lblMsgCurr
+    ' The form's control lists as its Load makes them.
+    GetType(frmMain).GetMethod("DesignerExtension", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+    f.cboTerms = New List(Of System.Windows.Forms.ComboBox) From {f._cboTerms_0, f._cboTerms_1}
+    GetType(frmMain).GetMethod("LoadControlsIntoListOf", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+    aLanviToM.lblMsgCurr = f.lblMsg
+    aLanviToM.FormSplash = f
+    Try
+      Assert.True(f.QBInit())
+    Finally
+      aLanviToM.lblMsgCurr = savedMsgLabel
+    End Try
+    ErrorMsgProcessing.CloseErrLog()
+    Dim errLog As String = File.ReadAllText(CommonM.TheErrFFN)
+    Assert.DoesNotContain("ERROR", errLog)
+    Assert.DoesNotContain("err=", errLog, StringComparison.OrdinalIgnoreCase)
+    Assert.Contains("Bayside Dental", QBCommonBoth.CustomerCollection.Cast(Of Object)().Select(Function(c) CStr(c.DisplayName)))
+    Assert.Contains("Toner", QBCommonBoth.ItemXFNAR)
+  End Sub
+
   ' A first sign-in: no saved profile, and the sign-in service (here a closed local port in place
   ' of the maker's) can't be reached for the user an earlier run saved. Nothing hangs; the
   ' connect screen says not connected and opening is refused.
