@@ -60,6 +60,7 @@ Partial Module CommonM
         Pth = ProdPath
         MapPath = ProdPath
         CTLPath = ProdPath & "CTL\"
+        If Not My.Computer.FileSystem.DirectoryExists(CTLPath) Then My.Computer.FileSystem.CreateDirectory(CTLPath) ' a per-user (server) ProdPath is new here
         SamplePath = ProdPath ' Extend the use of SamplePath - make it the same as everything else because of the CTL folder.
         If Not My.Computer.FileSystem.DirectoryExists(DataPath) Then
             MkDir(DataPath)

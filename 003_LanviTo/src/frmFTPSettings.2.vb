@@ -184,6 +184,7 @@ L0:
             Next
             ' Set visible options for programmer, testing and internal only use
             CommonM.SetPVEnables(Me, ToolTip1, "for testing", True, False, False, "internal use")
+            Me.Enabled = True ' the form's own "(For Testing Only)" mark (Tag, tool tip) must not lock the whole form opened from Edit > FTP Settings
 
             ' Outside testing, tabs are removed when their lowercased header starts with "tab ",
             ' "internal" or "tabpage", or contains "not used". For example, "Internal Setup" is

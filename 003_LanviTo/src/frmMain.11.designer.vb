@@ -604,7 +604,7 @@ Partial Class frmMain
         Me.DatabaseMaintenanceToolStripMenuItem.Size = New System.Drawing.Size(321, 22)
         Me.DatabaseMaintenanceToolStripMenuItem.Text = "Database Maintenance"
         Me.DatabaseMaintenanceToolStripMenuItem.Visible = False
-        Me.mnuEdit.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BackOutToolStripMenuItem, Me.mnuCustomFields, Me.mnuEditInternal, Me.mnuSettingsBase, Me.mnuXtraSettings})
+        Me.mnuEdit.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.BackOutToolStripMenuItem, Me.mnuCustomFields, Me.mnuEditInternal, Me.mnuSettingsBase, Me.mnuXtraSettings, Me.mnuFTPSettings})
         Me.mnuEdit.Name = "mnuEdit"
         Me.mnuEdit.Size = New System.Drawing.Size(39, 20)
         Me.mnuEdit.Text = "Edit"
@@ -629,6 +629,10 @@ Partial Class frmMain
         Me.mnuXtraSettings.Name = "mnuXtraSettings"
         Me.mnuXtraSettings.Size = New System.Drawing.Size(284, 22)
         Me.mnuXtraSettings.Text = "Xtra Settings (Taxes, Items, Control, etc)"
+        Me.mnuFTPSettings.Name = "mnuFTPSettings"
+        Me.mnuFTPSettings.Size = New System.Drawing.Size(284, 22)
+        Me.mnuFTPSettings.Text = "FTP Settings (Download from an FTP server)"
+        Me.mnuFTPSettings.ToolTipText = "FTP address, user, password and selection rule (Silver Edition or Better)"
         Me.ViewToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NvigationToolStripMenuItem, Me.IncreaseFontToolStripMenuItem, Me.DecreaseFontToolStripMenuItem})
         Me.ViewToolStripMenuItem.Name = "ViewToolStripMenuItem"
         Me.ViewToolStripMenuItem.Size = New System.Drawing.Size(44, 20)

@@ -7,6 +7,7 @@ Partial Class frmMain
     Public WithEvents mnuEditInternal As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuSettingsBase As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuXtraSettings As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuFTPSettings As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuTools As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuToolsOptions As System.Windows.Forms.ToolStripMenuItem
     Public WithEvents mnuView As System.Windows.Forms.ToolStripMenuItem

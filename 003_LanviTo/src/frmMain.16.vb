@@ -100,6 +100,7 @@ Partial Public Class frmMain
 
             InputFN = filInput.Items(idx)
             InputFFn = SlashAdd(filInput.Path) & filInput.Items(idx)
+            GetPathData(InputFFn, "", "", FExt, "") : FExt = LCase(FExt) ' each file's own type (folder monitoring comes without DoTheFile)
             CommonM.Fn = InputFN
             lblMsg.Text = "Doing file " & InputFFn
             lblMsg.Refresh()

@@ -467,9 +467,13 @@ ErrPaneHandler:
 
         lngHoldLeft = FormSettingsBase.Left
         FormSettingsBase.Visible = False
+        ' The command line's QBFFN= (DoCommandArgs, run before this) stands over the ini's values.
+        Dim bUnattended As Boolean = FormSettingsBase.chkUnattendedModeEnable.Checked
+        sMsg = FormSettingsBase.txtQBFFn.Text
         If FormSettingsBase.Logical_Form_Load() Then
             lngHoldLeft = lngHoldLeft
         End If
+        If InStr(UCase(MyCommand), "QBFFN=") > 0 Then FormSettingsBase.txtQBFFn.Text = sMsg : FormSettingsBase.chkUnattendedModeEnable.Checked = bUnattended
         FormSettingsBase.Visible = False
 
         FormSettingsBase.Left = lngHoldLeft

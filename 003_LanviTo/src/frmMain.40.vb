@@ -16,6 +16,11 @@ Partial Public Class frmMain
         If (FormSettings.Logical_Form_Load) Then FormSettings.ShowDialog()
     End Sub
 
+    Private Sub mnuFTPSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFTPSettings.Click
+        If FormFTPSettings.Visible Then FormFTPSettings.Hide()
+        If (FormFTPSettings.Logical_Form_Load) Then FormFTPSettings.ShowDialog()
+    End Sub
+
     Private Sub mnuEditInternal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditInternal.Click
         If FormInternal.Visible Then FormInternal.Hide()
         If (FormInternal.Logical_Form_Load) Then FormInternal.ShowDialog()
@@ -50,11 +55,11 @@ Partial Public Class frmMain
 #End Region
 
 #Region "FTP"
-    Private Sub cmdFTPDownloadOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadOnly.Click
+    Friend Sub cmdFTPDownloadOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadOnly.Click
         DoFTPDownload(False)
     End Sub
 
-    Private Sub cmdFTPDownloadAndImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadAndImport.Click
+    Friend Sub cmdFTPDownloadAndImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadAndImport.Click
         ' The import is the Go button's, with its checks, on the files just downloaded.
         If DoFTPDownload(True) Then cmdGo.PerformClick()
     End Sub

@@ -799,6 +799,7 @@ Partial Class frmMain
         Me.mnuEditInternal = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuSettingsBase = New System.Windows.Forms.ToolStripMenuItem()
         Me.mnuXtraSettings = New System.Windows.Forms.ToolStripMenuItem()
+        Me.mnuFTPSettings = New System.Windows.Forms.ToolStripMenuItem()
         Me.ViewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.NvigationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.IncreaseFontToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()

@@ -139,6 +139,79 @@ Public Class FtpDownloadTests
     Assert.Equal({"notes.txt", "r1.csv"}, Remote())
   End Sub
 
+  ''' <summary>J3: /DOWNLOAD_ALL runs the main window's "FTP download only" once the load has
+  ''' finished (the argument pass after MainComplete), not during the load's first pass.</summary>
+  <Fact>
+  Public Sub DownloadAllOnTheCommandLineDownloadsOnceLoaded()
+    Dim f As frmFTPSettings = LoadForm("lanvito-ftp", "optFTPSourceSelectionFromNeither=False", "optFTPSourceSelectionFromDateLast=True",
+                                       "optFTPDispDeleteFile=True")
+    f.cboFTPSelectRule.SelectedIndex = 0
+    Dim main As frmMain = aLanviToM.FormMain
+    Dim savedForm As frmFTPSettings = aLanviToM.FormFTPSettings
+    Dim savedComplete As Boolean = CommonM.MainComplete
+    aLanviToM.FormFTPSettings = f
+    main.cmdFTPDownloadOnly.Enabled = True ' as the load leaves it with an FTP address, user and password
+    If Not main.IsHandleCreated Then main.Handle.ToString() ' the shown window's
+    CommonM.MyCommand = "/DOWNLOAD_ALL"
+    CommonM.ArgAR = Split(CommonM.MyCommand, "/")
+    CommonM.ArgCnt = UBound(CommonM.ArgAR)
+    Try
+      CommonM.MainComplete = False
+      Assert.True(aLanviToM.DoCommandArgs())
+      System.Windows.Forms.Application.DoEvents()
+      Assert.Empty(Local())
+      CommonM.MainComplete = True
+      Assert.True(aLanviToM.DoCommandArgs(True))
+      Dim deadline As Date = Now.AddSeconds(20)
+      Do Until Local().Length = 4 OrElse Now > deadline
+        System.Windows.Forms.Application.DoEvents()
+        Threading.Thread.Sleep(20)
+      Loop
+      Assert.Equal({"r1.csv", "r2.csv", "r3.csv", "r4.csv"}, Local())
+      Assert.Equal({"notes.txt"}, Remote())
+      Assert.Empty(Answers.Seen)
+    Finally
+      CommonM.MyCommand = ""
+      CommonM.ArgAR = Split("", "/")
+      CommonM.ArgCnt = 0
+      CommonM.MainComplete = savedComplete
+      main.cmdFTPDownloadOnly.Enabled = False
+      aLanviToM.FormFTPSettings = savedForm
+    End Try
+  End Sub
+
+  ''' <summary>Edit > FTP Settings opens the program's own form, usable (its own testing mark leaves
+  ''' only its testing controls off); its Close saves it with the program's settings.</summary>
+  <Fact>
+  Public Sub EditMenuOpensTheSettingsUsableAndCloseSavesThem()
+    LoadForm("lanvito-ftp").Dispose()
+    ' The form lists as the start-up gathers them; the FTP form joins when the menu loads it.
+    ReDim CommonM.CtlCollectionAR(2), CommonM.FormsAR(2), CommonM.FormsNdxAR(2)
+    For Each frm As System.Windows.Forms.Form In New System.Windows.Forms.Form() {aLanviToM.FormMain, LanviTo.My.MyProject.Forms.frmInternal, aLanviToM.FormSettingsBase, aLanviToM.FormSettings}
+      CommonM.CreateCtlCollection(frm, -3)
+    Next
+    CommonM.iniNdx = 0
+    CommonM.thisPV = 7
+    ' The program's form as a start leaves it: loaded by the menu, not yet shown.
+    LanviTo.My.MyProject.Forms.frmFTPSettings = Nothing
+    Dim f As frmFTPSettings = LanviTo.My.MyProject.Forms.frmFTPSettings
+    aLanviToM.FormFTPSettings = f
+    Dim usable As Boolean
+    AddHandler f.Shown, Sub()
+                          usable = f.Enabled AndAlso f.cmdDownloadAll.Enabled
+                          f.txtFTPUser.Text = "billing"
+                          f.cmdClose.PerformClick()
+                        End Sub
+    Try
+      aLanviToM.FormMain.mnuFTPSettings.PerformClick()
+      Assert.True(usable)
+      Assert.Contains("txtFTPUser=billing", File.ReadAllLines(CommonM.iniFFn))
+    Finally
+      LanviTo.My.MyProject.Forms.frmFTPSettings = Nothing
+      aLanviToM.FormFTPSettings = LanviTo.My.MyProject.Forms.frmFTPSettings
+    End Try
+  End Sub
+
   <Fact>
   Public Sub WrongPasswordDownloadsNothingAndSaysWhy()
     Dim f As frmFTPSettings = LoadForm("not-the-password", "optFTPDispRenameFileDone=True")

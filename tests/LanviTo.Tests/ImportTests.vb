@@ -290,4 +290,70 @@ Public Class ImportTests
       f.optPurchaseNeither.Checked = True
     End Try
   End Sub
+
+  ''' <summary>J2: a monitoring run as Timer1's tick starts it (DoFolderMonitor calls PreDoIt, not
+  ''' DoTheFile) imports every file of the folder once, then moves it to the move-to folder.</summary>
+  <Fact>
+  Public Sub FolderMonitoringImportsEachFileOnceAndMovesIt()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim moved As String = Directory.CreateDirectory(Path.Combine(Dir, "done")).FullName
+    WriteMeterFile("June.tdt", Device("4001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    WriteMeterFile("July.tdt", Device("4002", "Bayside Dental", "XRX100", "50.00", 3000, 4000, 0, "0.01", "60.00"))
+    CommonM.FExt = Nothing ' as a start leaves it: no import run yet
+    f.filInput.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended ' as the load sets it for Gold
+    f.filInput.Pattern = "*.tdt"
+    f.filInput.Path = InDir
+    With aLanviToM.FormSettings
+      .optDispMoveFile.Checked = True
+      .txtDispMoveToFolder.Text = moved
+    End With
+    Dim monitor As Func(Of Boolean) = Function() CBool(CallForm("DoFolderMonitor"))
+    Try
+      Assert.True(monitor(), f.lblMsg.Text & vbLf & ErrLog())
+      ' One run over both files: the customer's devices of both on one invoice.
+      Assert.Equal(130D, CDec(Assert.Single(StoreRecords("InvoiceRet")).Element("Subtotal").Value))
+      Assert.Empty(Directory.GetFiles(InDir))
+      Assert.Equal({"July.tdt", "June.tdt"}, Directory.GetFiles(moved).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+      ' The next cycle finds nothing to import.
+      Assert.True(monitor())
+      Assert.Single(StoreRecords("InvoiceRet"))
+    Finally
+      aLanviToM.FormSettings.optDispRenameFileDont.Checked = True
+      aLanviToM.FormSettings.txtDispMoveToFolder.Text = ""
+    End Try
+  End Sub
+
+  ''' <summary>J3: QBFFN= on the command line names the company the invoices go to, over the
+  ''' unattended settings a saved ini holds (read as the load reads frmSettingsBase).</summary>
+  <Fact>
+  Public Sub QBFFNOnTheCommandLinePutsTheInvoicesInTheNamedCompany()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim named As String = Path.Combine(Dir, "named.qbw")
+    File.Copy(CompanyFile, named)
+    File.WriteAllLines(CommonM.iniFFn, {"[frmSettingsBase]", "chkUnattendedModeEnable=False", "txtQBFFn=", "[]"})
+    CommonM.iniNdx = 0
+    ' A fresh start: the base settings not yet read, no company open.
+    LanviTo.My.MyProject.Forms.frmSettingsBase = Nothing
+    aLanviToM.FormSettingsBase = LanviTo.My.MyProject.Forms.frmSettingsBase
+    qbCommon.QBClose()
+    CommonM.MyCommand = "/QBFFN=" & named.Replace("/"c, "\"c)
+    CommonM.ArgAR = Split(CommonM.MyCommand, "/")
+    CommonM.ArgCnt = UBound(CommonM.ArgAR)
+    Try
+      ' As Logical_Form_Load: the arguments, the settings forms, then the licence step opens the company.
+      Assert.True(aLanviToM.DoCommandArgs())
+      CallForm("LoadOtherFormsB4QB")
+      Assert.True(f.SetUpAndDOAntiPiracy())
+      Assert.True(f.QBInit())
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      Assert.Single(XDocument.Load(named).Root.Elements("InvoiceRet"))
+      Assert.Empty(StoreRecords("InvoiceRet"))
+    Finally
+      CommonM.MyCommand = ""
+      CommonM.ArgAR = Split("", "/")
+      CommonM.ArgCnt = 0
+      aLanviToM.FormSettingsBase.chkUnattendedModeEnable.Checked = False
+    End Try
+  End Sub
 End Class

@@ -127,6 +127,23 @@ Public Class StartupTests
       f.Hide()
     End Try
   End Sub
+
+  ''' <summary>/SERVER (Main sets SystemIsServerBol from it) moves the working folder under the
+  ''' user's My Documents; the load then writes its CTL marker there.</summary>
+  <Fact>
+  Public Sub ServerSwitchGetsItsOwnCtlFolder()
+    OSCommon.SystemIsServerBol = True
+    Try
+      CommonM.CommonHousekeeper("")
+      Assert.StartsWith(Path.Combine(Home, "Users", "user", "My Documents"), OSCommon.CTLPath.Replace("\"c, "/"c))
+      ' As Logical_Form_Load writes it.
+      If CommonM.SysFileObj Is Nothing Then CommonM.SysFileObj = CreateObject("Scripting.FileSystemObject")
+      CommonM.SysFileObj.CreateTextFile(OSCommon.CTLPath & "LanviToLastStarted.ctl", True, False).Close()
+      Assert.True(File.Exists(Path.Combine(Home, "Users", "user", "My Documents", "LorveTor", "LanviTo", "CTL", "LanviToLastStarted.ctl")))
+    Finally
+      OSCommon.SystemIsServerBol = False
+    End Try
+  End Sub
 End Class
 
 ''' <summary>
