@@ -128,8 +128,8 @@ Partial Public Class frmMain
                         End If
                     End If
                 End If
-                Ndx += 1
             Next
+            Ndx += 1
         Next
         Ndx = 0
         For Each vAcct In QBCommonBoth.AccountCollection

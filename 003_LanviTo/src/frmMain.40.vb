@@ -13,12 +13,12 @@ Partial Public Class frmMain
     Private Sub mnuXtraSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuXtraSettings.Click, mnuToolsOptions.Click
         ' As mnuSettingsBase: ShowDialog throws on a form that is already visible.
         If FormSettings.Visible Then FormSettings.Hide()
-        If (FormSettings.Logical_Form_Load) Then FormSettings.ShowDialog()
+        If (FormSettings.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormSettings, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
     End Sub
 
     Private Sub mnuEditInternal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditInternal.Click
         If FormInternal.Visible Then FormInternal.Hide()
-        If (FormInternal.Logical_Form_Load) Then FormInternal.ShowDialog()
+        If (FormInternal.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormInternal, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
     End Sub
 
     Private Sub mnuFolderMonitorStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFolderMonitorStart.Click

@@ -122,7 +122,7 @@ Partial Public Class frmMain
         ' ShowDialog throws on a form that is already visible, so the form is hidden first.
         If FormSettingsBase.Visible Then FormSettingsBase.Hide()
         ' The dialog opens only when Logical_Form_Load returns True.
-        If (FormSettingsBase.Logical_Form_Load) Then FormSettingsBase.ShowDialog()
+        If (FormSettingsBase.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormSettingsBase, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
 
     End Sub
 	Private Sub cmdStop_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdStop.Click
@@ -148,7 +148,7 @@ Partial Public Class frmMain
 	End Sub
 
     Private Sub mnuRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegister.Click
-        frmRegister.ShowDialog()
+        Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmRegister, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
 	End Sub
 
 #Region "Help"
@@ -327,7 +327,7 @@ derr:
         If thisPV < 7 Then
             MsgBox("Sorry, Custom fields are only supported in our Gold Edition or Higher ")
         Else
-            frmCustomFlds.ShowDialog()
+            Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCustomFlds, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
         End If
     End Sub
 

@@ -32,7 +32,7 @@ Partial Friend Class frmSettings
         ' True.
         Me.Hide()
         If frmCustomFlds.Logical_Form_Load() Then
-            frmCustomFlds.ShowDialog()
+            Microsoft.VisualBasic.Compatibility.VB6.ShowForm(frmCustomFlds, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
         End If
     End Sub
 

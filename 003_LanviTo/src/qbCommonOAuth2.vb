@@ -119,7 +119,7 @@ Module qbCommonOAuth2
                         If frmQBCompanyWhich.Visible Then
                             frmQBCompanyWhich.BringToFront()
                         Else
-                            FormQBCompanyWhich.ShowDialog()
+                            Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormQBCompanyWhich, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
                         End If
                         ' "---NONE---" is the chooser's cancel value; it is passed back through
                         ' pOutReason.

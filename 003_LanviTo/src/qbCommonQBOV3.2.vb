@@ -1596,7 +1596,7 @@ L0:
                             ' ShowDialog is called.
                             If pQBCompanySelectedFromForm = "" Then
                                 Sleep(2000)
-                                FormQBCompanyWhich.ShowDialog()
+                                Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormQBCompanyWhich, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
                             Else
                                 QBCompanySelectedFromForm = pQBCompanySelectedFromForm
                             End If

@@ -43,8 +43,13 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
       End Set
     End Property
 
+    ' Like the VB6 control, a refresh keeps the selection of the names still listed.
     Public Overrides Sub Refresh()
+      Dim kept As List(Of String) = SelectedItems.Cast(Of String)().ToList()
       ReadFiles()
+      For Each n As String In kept
+        If Items.Contains(n) Then SetSelected(Items.IndexOf(n), True)
+      Next
       MyBase.Refresh()
     End Sub
 
@@ -63,6 +68,7 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Next
       End If
       names.Sort(StringComparer.OrdinalIgnoreCase)
+      If Items.Cast(Of String)().SequenceEqual(names) Then Exit Sub ' the same files: the list is left as it is
       BeginUpdate()
       Items.Clear()
       For Each n As String In names

@@ -1,17 +1,122 @@
 Imports System.Reflection
 Imports System.Windows.Forms
+Imports System.Xml.Linq
 Imports LanviTo
 
 ' The start (issue 14): frmMain shown the way the application framework shows its main form, on a
 ' fresh machine laid out as start.sh lays it out (Windows folder variables pointing into a temp
 ' folder, the program and its App.Config in Program Files\LorveTor\LanviTo). Its Load runs
 ' aLanviToM.Main, Timer1 then runs Logical_Form_Load: the trial is created, the desktop company
-' opens, the lists load and the title shows the trial.
+' opens, the lists load and the title shows the trial. The program is started once for the class
+' (StartedProgram); each test then uses the main window as a user would.
 <Collection("ProgramState")>
 Public Class StartupTests
+  Implements IClassFixture(Of StartedProgram)
+
+  Private ReadOnly Started As StartedProgram
+
+  Public Sub New(ByVal pStarted As StartedProgram)
+    Started = pStarted
+  End Sub
+
+  <Fact>
+  Public Sub FirstStartOpensTheMainWindowAsATrial()
+    Dim f As frmMain = Started.Main
+    Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
+    Assert.Same(f, aLanviToM.FormMain)
+    ' The only box of a new user's first start: the offer to try another edition (no account-list
+    ' error with four accounts in the company).
+    Assert.Equal(1, Started.Seen.Count)
+    Assert.Contains("Days left in trial=10", Started.Seen(0))
+    Assert.True(CommonM.pvTrial)
+    Assert.Equal(7, CInt(CommonM.thisPV))
+    Assert.Contains("Gold Trial for", f.Text)
+    ' The program's folders landed under the fresh home, with its logs and CTL files.
+    Dim prod As String = Path.Combine(Started.Home, "ProgramData", "Documents", "LorveTor", "LanviTo")
+    Assert.Equal(prod & "/", OSCommon.ProdPath.Replace("\"c, "/"c))
+    Assert.NotEmpty(Directory.GetFiles(prod, "Debug_*.Log"))
+    Assert.NotEmpty(Directory.GetFiles(prod, "Err_*.Log"))
+    Assert.True(File.Exists(Path.Combine(prod, "CTL", "LanviToLastStarted.ctl")))
+    Assert.True(File.Exists(Path.Combine(Started.Home, "Users", "Public", "MSqbSystek1mbmp01.sys")))
+    ' The main window: its tabs usable, the input file list on the working folder, Go Import on.
+    Assert.True(f.Visible)
+    Assert.True(f.SSTab1.Enabled)
+    Assert.Equal("General", f.SSTab1.TabPages(0).Text)
+    Assert.Equal(OSCommon.ProdPath, VB6CommonM.SlashAdd(f.filInput.Path))
+    Assert.True(f.cmdGo.Enabled)
+    ' The account lists: the bank list for checks holds the company's bank account.
+    Assert.Contains("Checking", f.cboAccntBank.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+  End Sub
+
+  <Fact>
+  Public Sub GoImportsTheSelectedFileAfterTheConfirmation()
+    Dim f As frmMain = Started.Main
+    ' The meter file in the input folder, picked in the list after Refresh; the import settings as
+    ' a user sets them on the form (items named, heading on line 2, text files read as text).
+    File.WriteAllLines(Path.Combine(OSCommon.ProdPath.Replace("\"c, "/"c), "March.tdt"), {"Monthly meter billing",
+      String.Join(vbTab, {"Invoice Number", "Customer", "Serial Number", "Invoice Period Begin", "Invoice Period End", "Base -Svc",
+                          "Mono-Beg", "Mono-End", "Mono-Usage", "Mono-CPC", "Mono-Total", "Device Total"}),
+      String.Join(vbTab, {"1001", "Bayside Dental", "XRX100", "03/01/2025", "03/31/2025", "50.00", "1000", "3000", "2000", "0.01", "20.00", "70.00"})})
+    Dim savedPattern As String = f.txtPattern.Text
+    f.txtPattern.Text = "*.tdt"
+    f.cmdRefresh.PerformClick()
+    f.filInput.SetSelected(f.filInput.Items.IndexOf("March.tdt"), True)
+    f.txtRowStart.Text = "2"
+    f.optItemsAreSpecified.Checked = True
+    f.cboItemBase.Text = "Lease"
+    f.cboItemUsageMono.Text = "Mono Copies"
+    aLanviToM.FormInternal.chkReadXLS.Checked = False
+    Dim seen As String
+    Using answers As New PromptAnswerer(Function(t) "Yes")
+      f.optDBNone.Checked = True ' no customer database: the file's prices
+      f.optPriceMarkup.Checked = True
+      f.cmdGo.PerformClick()
+      seen = String.Join(" | ", answers.Seen) & " | " & f.lblMsg.Text
+      Assert.Contains(answers.Seen, Function(t) t.Contains("Do Billing import"))
+    End Using
+    f.filInput.ClearSelected()
+    f.txtPattern.Text = savedPattern
+    Dim invs As List(Of XElement) = XDocument.Load(Started.CompanyFile).Root.Elements("InvoiceRet").ToList()
+    Assert.True(invs.Count = 1, seen)
+    Dim inv As XElement = invs(0)
+    Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
+    Assert.Equal(70D, CDec(inv.Element("Subtotal").Value))
+  End Sub
+
+  <Fact>
+  Public Sub SettingsDialogsClosedWithTheirOwnButtonGiveTheWindowBack()
+    Dim f As frmMain = Started.Main
+    Dim dialogs As New Dictionary(Of ToolStripMenuItem, Form) From {
+      {f.mnuSettingsBase, aLanviToM.FormSettingsBase}, {f.mnuXtraSettings, aLanviToM.FormSettings},
+      {f.mnuEditInternal, aLanviToM.FormInternal}, {f.mnuCustomFields, LanviTo.My.MyProject.Forms.frmCustomFlds}}
+    For Each kv As KeyValuePair(Of ToolStripMenuItem, Form) In dialogs
+      ' The dialog's own Return button, pressed once the dialog is up.
+      Dim dlg As Form = kv.Value
+      Dim clicked As Boolean = False
+      Dim t As New Timer With {.Interval = 200}
+      AddHandler t.Tick, Sub()
+                           If Not dlg.Visible Then Exit Sub
+                           t.Stop() : clicked = True
+                           DirectCast(dlg.Controls.Find("cmdReturn", True)(0), Button).PerformClick() ' hides the dialog
+                         End Sub
+      t.Start()
+      kv.Key.PerformClick()
+      t.Dispose()
+      Assert.True(clicked, kv.Key.Name & " showed no dialog")
+      Assert.True(f.Enabled, kv.Key.Name & " left the main window disabled")
+    Next
+  End Sub
+End Class
+
+''' <summary>The program started once, on a fresh home whose desktop company holds four accounts,
+''' a customer and two items; the boxes of the start are answered (No to another edition).</summary>
+Public Class StartedProgram
   Implements IDisposable
 
-  Private ReadOnly Home As String
+  Public ReadOnly Home As String
+  Public ReadOnly CompanyFile As String
+  Public ReadOnly Main As frmMain = LanviTo.My.MyProject.Forms.frmMain
+  Public ReadOnly Seen As List(Of String)
   Private ReadOnly SavedEnv As New Dictionary(Of String, String)
   Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
   Private ReadOnly SavedCTLPath As String = OSCommon.CTLPath
@@ -23,11 +128,22 @@ Public Class StartupTests
     Home = Path.Combine(Path.GetTempPath(), "lvt-start-" & Guid.NewGuid().ToString("N"))
     Dim inst As String = Path.Combine(Home, "Program Files", "LorveTor", "LanviTo")
     For Each d As String In {inst, Path.Combine(Home, "ProgramData", "Documents"), Path.Combine(Home, "Users", "Public", "Documents"),
-                             Path.Combine(Home, "Users", "user", "AppData", "Roaming"), Path.Combine(Home, "Users", "user", "AppData", "Local"),
+                             Path.Combine(Home, "Users", "user", "AppData", "Roaming"), Path.Combine(Home, "Users", "user", "AppData", "Local", "QBFC16"),
                              Path.Combine(Home, "Program Files", "Common Files"), Path.Combine(Home, "Windows")}
       Directory.CreateDirectory(d)
     Next
     File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "App.Config"), Path.Combine(inst, "App.Config"))
+    CompanyFile = Path.Combine(Home, "Users", "user", "AppData", "Local", "QBFC16", "Company.xml")
+    Dim income As String = "<ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase>"
+    File.WriteAllText(CompanyFile,
+      "<QBCompany><CompanyRet><CompanyName>Bayside Copier Service</CompanyName></CompanyRet>" &
+      "<AccountRet><Name>Copier Income</Name><AccountType>atIncome</AccountType></AccountRet>" &
+      "<AccountRet><Name>Accounts Receivable</Name><AccountType>atAccountsReceivable</AccountType></AccountRet>" &
+      "<AccountRet><Name>Accounts Payable</Name><AccountType>atAccountsPayable</AccountType></AccountRet>" &
+      "<AccountRet><Name>Checking</Name><AccountType>atBank</AccountType></AccountRet>" &
+      "<CustomerRet><Name>Bayside Dental</Name></CustomerRet>" &
+      "<ItemServiceRet><Name>Lease</Name>" & income & "</ItemServiceRet>" &
+      "<ItemServiceRet><Name>Mono Copies</Name>" & income & "</ItemServiceRet></QBCompany>")
     ' The variables as start.sh exports them (Linux names are case-sensitive: spelt as the program reads them).
     SetEnv("ALLUSERSPROFILE", Path.Combine(Home, "ProgramData"))
     SetEnv("ProgramData", Path.Combine(Home, "ProgramData"))
@@ -45,8 +161,10 @@ Public Class StartupTests
     SetEnv("OS", "Windows_NT")
     SetEnv("COMPUTERNAME", "lvt-test")
     SetEnv("UserName", "user")
-    SetEnv("QBFC16_COMPANY_FILE", Path.Combine(Home, "Users", "user", "AppData", "Local", "QBFC16", "Company.xml"))
-    ' A fresh process: no load done yet, no logs open.
+    SetEnv("QBFC16_COMPANY_FILE", CompanyFile)
+    ' A fresh process: no load done yet, no logs open, no ini lines read.
+    ReDim CommonM.IniAR(500)
+    CommonM.iniNdx = 0
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
     CommonM.DebugIsOpen = False
@@ -55,6 +173,27 @@ Public Class StartupTests
     CommonM.MainComplete = False
     QBCommonBoth.QBOpened = False
     QBCommonBoth.DoingQBOE = False
+    aLanviToM.FileToImport = ""
+    Dim answers As New PromptAnswerer(Function(pText) If(pText.Contains("run as a different edition"), "No", ""))
+    Seen = answers.Seen
+    ' Command() is the test runner's command line here; the start command passes no arguments, so
+    ' they are cleared once Main has read them (before Timer1 runs Logical_Form_Load).
+    AddHandler Main.Load, Sub()
+                            CommonM.MyCommand = ""
+                            CommonM.ArgAR = Split("", "/")
+                            CommonM.ArgCnt = 0
+                          End Sub
+    Dim deadline As Date = Now.AddSeconds(90)
+    Try
+      Main.Show()
+      Do Until CommonM.MainComplete OrElse Now > deadline
+        Application.DoEvents()
+        Threading.Thread.Sleep(20)
+      Loop
+      Application.DoEvents()
+    Finally
+      answers.Dispose()
+    End Try
   End Sub
 
   Private Sub SetEnv(ByVal pName As String, ByVal pValue As String)
@@ -63,6 +202,7 @@ Public Class StartupTests
   End Sub
 
   Public Sub Dispose() Implements IDisposable.Dispose
+    Main.Hide()
     qbCommon.QBClose()
     ErrorMsgProcessing.CloseErrLog()
     CommonM.TheErrFn = ""
@@ -78,53 +218,6 @@ Public Class StartupTests
     Try
       Directory.Delete(Home, True)
     Catch
-    End Try
-  End Sub
-
-  <Fact>
-  Public Sub FirstStartOpensTheMainWindowAsATrial()
-    Dim answers As New PromptAnswerer(Function(pText) If(pText.Contains("run as a different edition"), "No", ""))
-    Dim f As frmMain = LanviTo.My.MyProject.Forms.frmMain
-    ' Command() is the test runner's command line here; the start command passes no arguments, so
-    ' they are cleared once Main has read them (before Timer1 runs Logical_Form_Load).
-    AddHandler f.Load, Sub()
-                         CommonM.MyCommand = ""
-                         CommonM.ArgAR = Split("", "/")
-                         CommonM.ArgCnt = 0
-                       End Sub
-    Dim deadline As Date = Now.AddSeconds(90)
-    Try
-      f.Show()
-      Do Until CommonM.MainComplete OrElse Now > deadline
-        Application.DoEvents()
-        Threading.Thread.Sleep(20)
-      Loop
-      Application.DoEvents()
-
-      Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
-      Assert.Same(f, aLanviToM.FormMain)
-      ' The only box of a new user's first start: the offer to try another edition.
-      Assert.Equal(1, answers.Seen.Count)
-      Assert.Contains("Days left in trial=10", answers.Seen(0))
-      Assert.True(CommonM.pvTrial)
-      Assert.Equal(7, CInt(CommonM.thisPV))
-      Assert.Contains("Gold Trial for", f.Text)
-      ' The program's folders landed under the fresh home, with its logs and CTL files.
-      Dim prod As String = Path.Combine(Home, "ProgramData", "Documents", "LorveTor", "LanviTo")
-      Assert.Equal(prod & "/", OSCommon.ProdPath.Replace("\"c, "/"c))
-      Assert.NotEmpty(Directory.GetFiles(prod, "Debug_*.Log"))
-      Assert.NotEmpty(Directory.GetFiles(prod, "Err_*.Log"))
-      Assert.True(File.Exists(Path.Combine(prod, "CTL", "LanviToLastStarted.ctl")))
-      Assert.True(File.Exists(Path.Combine(Home, "Users", "Public", "MSqbSystek1mbmp01.sys")))
-      ' The main window: its tabs usable, the input file list on the working folder, Go Import on.
-      Assert.True(f.Visible)
-      Assert.True(f.SSTab1.Enabled)
-      Assert.Equal("General", f.SSTab1.TabPages(0).Text)
-      Assert.Equal(OSCommon.ProdPath, VB6CommonM.SlashAdd(f.filInput.Path))
-      Assert.True(f.cmdGo.Enabled)
-    Finally
-      answers.Dispose()
-      f.Hide()
     End Try
   End Sub
 End Class

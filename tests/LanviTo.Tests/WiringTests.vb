@@ -101,6 +101,7 @@ Public Class WiringTests
     Dim savedComplete As Boolean = CommonM.MainComplete
     aLanviToM.DisableCtls = True
     CommonM.MainComplete = True
+    f.filInput.ClearSelected()
     Try
       ' False ends the monitoring tick loop before any file is selected for import.
       Assert.False(CBool(monitor.Invoke(f, Nothing)))
