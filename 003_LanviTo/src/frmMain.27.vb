@@ -131,6 +131,12 @@ Partial Public Class frmMain
             Next
             Ndx += 1
         Next
+        ' The first combo's pass above also added the receivable, payable and bank accounts: those
+        ' lists start again here, so that the loop below lists each account once.
+        For Each CBO In New ComboBox() {cboAccntARPayments, cboAccntReceivables, cboAccntPayables, cboAccntBank}
+            CBO.Items.Clear()
+            CBO.Items.Add("")
+        Next
         Ndx = 0
         For Each vAcct In QBCommonBoth.AccountCollection
             qbCommon.AccountRet = vAcct

@@ -44,8 +44,9 @@ Public Class StartupTests
     Assert.Equal("General", f.SSTab1.TabPages(0).Text)
     Assert.Equal(OSCommon.ProdPath, VB6CommonM.SlashAdd(f.filInput.Path))
     Assert.True(f.cmdGo.Enabled)
-    ' The account lists: the bank list for checks holds the company's bank account.
-    Assert.Contains("Checking", f.cboAccntBank.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+    ' The account lists: the bank list for checks holds the company's one bank account, chosen.
+    Assert.Equal({"", "Checking"}, f.cboAccntBank.Items.Cast(Of Object).Select(Function(x) CStr(x)).ToArray())
+    Assert.Equal("Checking", f.cboAccntBank.Text)
   End Sub
 
   <Fact>
