@@ -27,6 +27,8 @@ export CommonProgramFiles="$home/Program Files/Common Files" windir="$home/Windo
 export SystemDrive="$home" HomeDrive="$home" HomePath="/Users/user" OS="Windows_NT"
 export COMPUTERNAME="$(hostname)" UserName="${USER:-user}"
 export QBFC16_COMPANY_FILE="${QBFC16_COMPANY_FILE:-$home/Users/user/AppData/Local/QBFC16/Company.xml}"
+# Help > See Log starts "Notepad" (case-sensitive here): the stand-in in stubs/Notepad.
+export PATH="$PWD/stubs/Notepad:$PATH"
 cd "$inst"
 if [ -n "${DISPLAY:-}" ]; then
   exec mono "$inst/LanviTo.exe" "$@"

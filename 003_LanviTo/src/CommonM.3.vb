@@ -77,6 +77,7 @@ L0:
             SaveSettingsDoIt(pForm:=My.Forms.frmFTPSettings, pOpen:=False, pClose:=False, pJustDump:=pJustDump, pFFN:=pFFn)
         End If
         SaveSettingsDoIt(pForm:=My.Forms.frmSettingsBase, pOpen:=False, pClose:=False, pJustDump:=pJustDump, pFFN:=pFFn)
+        SaveSettingsDoIt(pForm:=My.Forms.frmCustomFlds, pOpen:=False, pClose:=False, pJustDump:=pJustDump, pFFN:=pFFn)
         SaveSettingsDoIt(pForm:=My.Forms.frmSettings, pOpen:=False, pClose:=True, pJustDump:=pJustDump, pFFN:=pFFn)
         FileClose(9)
         If Not pJustDump Then

@@ -193,7 +193,7 @@ Partial Public Class frmMain
                     If thisPV < 5 Then
                     End If
                 End If
-                For Each TabPage In SSTab1.TabPages
+                For Each TabPage In New ArrayList(SSTab1.TabPages)
                     ACCDir = TabPage.Text.ToLower
                     TabPage.AutoScroll = True
                     If Not (ACCDir.StartsWith("tab ") = False AndAlso VB.Left(ACCDir, 8) <> "internal" AndAlso ACCDir.StartsWith("tabpage") = False) OrElse ACCDir.Contains("not used") = True Then

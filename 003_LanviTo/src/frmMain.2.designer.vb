@@ -640,7 +640,7 @@ Partial Class frmMain
         Me.chkExternalSelectTurnOffEmailPrint.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.chkExternalSelectTurnOffEmailPrint.Size = New System.Drawing.Size(196, 32)
         Me.chkExternalSelectTurnOffEmailPrint.TabIndex = 97
-        Me.chkExternalSelectTurnOffEmailPrint.Tag = "chkCFCustomerExternalSelectExclude"
+        Me.chkExternalSelectTurnOffEmailPrint.Tag = "chkExternalSelectTurnOffEmailPrint"
         Me.chkExternalSelectTurnOffEmailPrint.Text = "Turn off Email/Print flags if selected" & Global.Microsoft.VisualBasic.ChrW(13) & Global.Microsoft.VisualBasic.ChrW(10) & "for Extern pr" &
     "ocessing (invoicing)"
         Me.ToolTip1.SetToolTip(Me.chkExternalSelectTurnOffEmailPrint, "If selected do not set the Set to Print/Email Later flags for the invoice")

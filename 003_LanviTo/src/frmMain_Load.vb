@@ -147,6 +147,11 @@ Partial Public Class frmMain
 
 	End Sub
 
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
+        ' The name, version and copyright as the main window shows them.
+        MsgBox(Me.Text & vbCrLf & lblCopyRight.Text, MsgBoxStyle.OkOnly, "About")
+    End Sub
+
     Private Sub mnuRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegister.Click
         frmRegister.ShowDialog()
 	End Sub

@@ -163,14 +163,38 @@ Public Class JobsTests
   End Sub
 
   <Fact>
-  Public Sub SeeLogInNotepadWithoutNotepadTellsTheError()
-    LanviTo.My.MyProject.Forms.frmSettings.optViewLogNotePad.Checked = True
-    aLanviToM.FormMain.mnuHelpSeeLog_Click(Nothing, EventArgs.Empty)
-    Assert.True(File.Exists(InDir("~" & CommonM.TheErrFn)))
-    ' No Notepad here: the program's own error message, shown as the log is reopened for it.
-    Assert.Contains("mnu Help See Log Err=", aLanviToM.FormMain.lblMsg.Text)
-    Assert.Single(Answers.Seen)
-    Assert.Contains("mnu Help See Log Err=", Answers.Seen(0))
+  Public Sub SeeLogInNotepadShowsTheCopyAndReopensTheLog()
+    ' Notepad as start.sh puts it on the PATH: the stand-in in stubs/Notepad, found upwards.
+    Dim d As DirectoryInfo = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
+    Do Until Directory.Exists(Path.Combine(d.FullName, "stubs", "Notepad"))
+      d = d.Parent
+    Loop
+    Dim savedPath As String = Environment.GetEnvironmentVariable("PATH")
+    Environment.SetEnvironmentVariable("PATH", Path.Combine(d.FullName, "stubs", "Notepad") & ":" & savedPath)
+    Dim viewer As Diagnostics.Process = Nothing
+    Try
+      ErrorMsgProcessing.WriteErr("INFO" & vbTab & "jobs see log", False)
+      LanviTo.My.MyProject.Forms.frmSettings.optViewLogNotePad.Checked = True
+      aLanviToM.FormMain.mnuHelpSeeLog_Click(Nothing, EventArgs.Empty)
+      Dim copy As String = InDir("~" & CommonM.TheErrFn)
+      Dim deadline As Date = Now.AddSeconds(10)
+      Do While viewer Is Nothing AndAlso Now < deadline
+        viewer = Diagnostics.Process.GetProcesses().FirstOrDefault(Function(p)
+                                                                     Try
+                                                                       Return File.ReadAllText("/proc/" & p.Id & "/cmdline").EndsWith(Join({"-file", copy, ""}, vbNullChar))
+                                                                     Catch
+                                                                       Return False ' ended meanwhile
+                                                                     End Try
+                                                                   End Function)
+        Threading.Thread.Sleep(100)
+      Loop
+      Assert.NotNull(viewer)
+      Assert.True(CommonM.ErrLogOpened)
+      Assert.Empty(Answers.Seen)
+    Finally
+      If viewer IsNot Nothing Then viewer.Kill()
+      Environment.SetEnvironmentVariable("PATH", savedPath)
+    End Try
   End Sub
 
   ' ---- J14 ----
@@ -180,6 +204,14 @@ Public Class JobsTests
     Assert.Equal({"Operations.pdf not available. Try downloading from our web site?"}, Answers.Seen.ToArray())
   End Sub
 
+  <Fact>
+  Public Sub AboutShowsNameVersionAndCopyright()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.mnuAbout.PerformClick()
+    Assert.Equal({f.Text & vbCrLf & f.lblCopyRight.Text}, Answers.Seen.ToArray())
+    Assert.Contains("Copyright", Answers.Seen(0))
+  End Sub
+
   ' ---- J5 ----
   ''' <summary>As the start-up gathers them: each settings form's controls in the form list.</summary>
   Private Shared Sub GatherSettingsForms()
@@ -187,7 +219,7 @@ Public Class JobsTests
     ReDim CommonM.IniAR(500)
     CommonM.iniNdx = 0
     With LanviTo.My.MyProject.Forms
-      For Each frm As Form In New Form() {aLanviToM.FormMain, .frmInternal, .frmFTPSettings, .frmSettingsBase, .frmSettings}
+      For Each frm As Form In New Form() {aLanviToM.FormMain, .frmInternal, .frmFTPSettings, .frmSettingsBase, .frmCustomFlds, .frmSettings}
         CommonM.CreateCtlCollection(frm, -3)
       Next
     End With
@@ -208,6 +240,8 @@ Public Class JobsTests
       f.txtPattern.Text = "*.tdt"
       f.chkExternalFileWrite.Checked = True
       f.dtpTrnsDate.Value = New Date(2025, 3, 31)
+      f.chkExternalSelectTurnOffEmailPrint.Checked = False
+      f.chkCFCustomerExternalSelectExclude.Checked = True
       ' The Save Settings button.
       GetType(frmMain).GetMethod("cmdSaveSettings_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdSaveSettings, EventArgs.Empty})
       Assert.Equal("Settings Saved", f.lblMsg.Text)
@@ -219,7 +253,12 @@ Public Class JobsTests
       f.chkExternalFileWrite.Checked = False
       f.dtpTrnsDate.Value = New Date(2011, 1, 1)
       f.optStopOnNone.Checked = False
+      f.chkExternalSelectTurnOffEmailPrint.Checked = True
+      f.chkCFCustomerExternalSelectExclude.Checked = False
       Assert.True(CommonM.ReadIni(f, False, False, Nothing, True))
+      ' Each Output-tab box keeps its own value.
+      Assert.False(f.chkExternalSelectTurnOffEmailPrint.Checked)
+      Assert.True(f.chkCFCustomerExternalSelectExclude.Checked)
       Assert.Equal("*.tdt", f.txtPattern.Text)
       Assert.True(f.chkExternalFileWrite.Checked)
       Assert.Equal(New Date(2025, 3, 31), f.dtpTrnsDate.Value.Date)
@@ -229,6 +268,39 @@ Public Class JobsTests
       f.txtPattern.Text = savedPattern
       f.dtpTrnsDate.Value = savedDate
       f.chkExternalFileWrite.Checked = False
+      f.chkExternalSelectTurnOffEmailPrint.Checked = True
+      f.chkCFCustomerExternalSelectExclude.Checked = False
+      CommonM.FormsAR = savedForms
+      CommonM.CtlCollectionAR = savedCtls
+    End Try
+  End Sub
+
+  ''' <summary>The custom-field mapping, closed with Close, is read back by the next start's load.</summary>
+  <Fact>
+  Public Sub CustomFieldsCloseSavesTheMappingForTheNextStart()
+    Dim savedForms As Form() = CommonM.FormsAR, savedCtls As Object() = CommonM.CtlCollectionAR
+    Dim cf As frmCustomFlds = LanviTo.My.MyProject.Forms.frmCustomFlds
+    Try
+      CommonM.thisPV = 7
+      CommonM.iniFn = "LanviTo.ini"
+      CommonM.iniFFn = OSCommon.ProdPath & CommonM.iniFn
+      GatherSettingsForms()
+      Assert.True(cf.Logical_Form_Load())
+      cf.cboCFCust(0).SelectedIndex = 1
+      GetType(frmCustomFlds).GetMethod("cmdClose_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(cf, {cf.cmdClose, EventArgs.Empty})
+      Assert.Contains("[frmCustomFlds]", File.ReadAllLines(InDir("LanviTo.ini")))
+
+      ' The next start: new form lists, the form loaded afresh.
+      ReDim CommonM.CtlCollectionAR(2), CommonM.FormsAR(2), CommonM.FormsNdxAR(2)
+      CommonM.iniNdx = 0
+      Using again As New frmCustomFlds()
+        Assert.True(again.Logical_Form_Load())
+        Assert.NotEqual("", again.cboCFCust(0).Text)
+        Assert.Equal(cf.cboCFCust(0).Text, again.cboCFCust(0).Text)
+      End Using
+      Assert.Empty(Answers.Seen)
+    Finally
+      cf.cboCFCust(0).SelectedIndex = 0
       CommonM.FormsAR = savedForms
       CommonM.CtlCollectionAR = savedCtls
     End Try

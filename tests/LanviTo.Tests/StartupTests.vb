@@ -120,6 +120,9 @@ Public Class StartupTests
       Assert.True(f.Visible)
       Assert.True(f.SSTab1.Enabled)
       Assert.Equal("General", f.SSTab1.TabPages(0).Text)
+      ' The spare tabs ("Tab ", "TabPage", "Internal", "not used") are all removed at load; the others stay.
+      Assert.Equal({"General", "Customer Invoicing", "Invoice Settings (More)", "Output", "Custom Fields", "Pay Vendor (Xerox)", "Database"},
+                   f.SSTab1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text).ToArray())
       Assert.Equal(OSCommon.ProdPath, VB6CommonM.SlashAdd(f.filInput.Path))
       Assert.True(f.cmdGo.Enabled)
     Finally
