@@ -323,6 +323,21 @@ Public Class ImportTests
     End Try
   End Sub
 
+  ''' <summary>/SERVER (Main sets SystemIsServerBol from it) moves the working folder under the
+  ''' user's My Documents; the load then writes its CTL marker there.</summary>
+  <Fact>
+  Public Sub ServerSwitchGetsItsOwnCtlFolder()
+    OSCommon.SystemIsServerBol = True
+    Try
+      CommonM.CommonHousekeeper("")
+      ' As Logical_Form_Load writes it.
+      CommonM.SysFileObj.CreateTextFile(OSCommon.CTLPath & "LanviToLastStarted.ctl", True, False).Close()
+      Assert.True(File.Exists(Path.Combine(Dir, "Users", "user", "My Documents", "LorveTor", "LanviTo", "CTL", "LanviToLastStarted.ctl")))
+    Finally
+      OSCommon.SystemIsServerBol = False
+    End Try
+  End Sub
+
   ''' <summary>J3: QBFFN= on the command line names the company the invoices go to, over the
   ''' unattended settings a saved ini holds (read as the load reads frmSettingsBase).</summary>
   <Fact>
