@@ -81,11 +81,12 @@ Partial Module aLanviToM
                         ProfileName = KeyVal
 
                     ElseIf UCase(ArgAR(j)) = "DOWNLOAD" Then
-                        ' What the main window's FTP buttons run (this one: download and import), once the
-                        ' load has finished: on the pass after MainComplete, posted to follow the rest of the load.
-                        If MainComplete And frmMain.cmdFTPDownloadAndImport.Enabled Then frmMain.BeginInvoke(New EventHandler(AddressOf frmMain.cmdFTPDownloadAndImport_Click), frmMain.cmdFTPDownloadAndImport, EventArgs.Empty)
+                        ' Once the load has finished (the pass after MainComplete), what the main window's FTP
+                        ' buttons run: here download and import, into a multi-file list from Gold up as Import= has it.
+                        If MainComplete And thisPV >= 7 Then frmMain.filInput.SelectionMode = SelectionMode.MultiExtended
+                        If MainComplete And frmMain.cmdFTPDownloadAndImport.Enabled Then frmMain.cmdFTPDownloadAndImport_Click(frmMain.cmdFTPDownloadAndImport, EventArgs.Empty)
                     ElseIf UCase(ArgAR(j)) = "DOWNLOAD_ALL" Then
-                        If MainComplete And frmMain.cmdFTPDownloadOnly.Enabled Then frmMain.BeginInvoke(New EventHandler(AddressOf frmMain.cmdFTPDownloadOnly_Click), frmMain.cmdFTPDownloadOnly, EventArgs.Empty)
+                        If MainComplete And frmMain.cmdFTPDownloadOnly.Enabled Then frmMain.cmdFTPDownloadOnly_Click(frmMain.cmdFTPDownloadOnly, EventArgs.Empty)
                     ElseIf UCase(ArgAR(j)) = "SERVER" Then ' taken in Main (SystemIsServerBol)
 
                     ElseIf (UCase(ArgAR(j)) = "TIMER" Or UCase(ArgAR(j)) = "MONITOR") And pDoActionNow Then

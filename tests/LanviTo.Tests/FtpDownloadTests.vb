@@ -151,22 +151,15 @@ Public Class FtpDownloadTests
     Dim savedComplete As Boolean = CommonM.MainComplete
     aLanviToM.FormFTPSettings = f
     main.cmdFTPDownloadOnly.Enabled = True ' as the load leaves it with an FTP address, user and password
-    If Not main.IsHandleCreated Then main.Handle.ToString() ' the shown window's
     CommonM.MyCommand = "/DOWNLOAD_ALL"
     CommonM.ArgAR = Split(CommonM.MyCommand, "/")
     CommonM.ArgCnt = UBound(CommonM.ArgAR)
     Try
       CommonM.MainComplete = False
       Assert.True(aLanviToM.DoCommandArgs())
-      System.Windows.Forms.Application.DoEvents()
       Assert.Empty(Local())
       CommonM.MainComplete = True
       Assert.True(aLanviToM.DoCommandArgs(True))
-      Dim deadline As Date = Now.AddSeconds(20)
-      Do Until Local().Length = 4 OrElse Now > deadline
-        System.Windows.Forms.Application.DoEvents()
-        Threading.Thread.Sleep(20)
-      Loop
       Assert.Equal({"r1.csv", "r2.csv", "r3.csv", "r4.csv"}, Local())
       Assert.Equal({"notes.txt"}, Remote())
       Assert.Empty(Answers.Seen)
