@@ -703,12 +703,13 @@ NormalExit:
             GoTo NormalExit
         End If
 
-        ' DatabaseSQLExec turns the WHERE text into a DataTable.Select filter, and a match sets
-        ' drCustomersCurrent to the first row.
+        ' ODBCSQLExec runs it on the chosen database; through the Excel interface DatabaseSQLExec
+        ' turns the WHERE text into a DataTable.Select filter, and a match sets drCustomersCurrent
+        ' to the first row.
         SQLString = ("SELECT * from " & DBTabNameCustomers & " WHERE CustomerName = '" & DBCleanFld2DB(pName) & "' ")
         rs = Nothing
-        ' The result is that of DatabaseSQLExec, which is False when no customer matches.
-        GetCustomerByName = DatabaseSQLExec(SQLString, j, rs, , ndx, False, pOutReason)
+        ' False when no customer matches.
+        GetCustomerByName = ODBCSQLExec(ODBCCon, SQLString, j, ODBCRSCustomer, , ndx, False, pOutReason) AndAlso ndx > 0
         B = True
         If B Then GoTo NormalExit
 
@@ -755,7 +756,7 @@ NormalExit:
         ' A serial match sets drCustomerItemsCurrent to the first matching items row.
         SQLString = ("SELECT * from " & DBTabNameCustomerItems & " WHERE SerialNo = '" & DBCleanFld2DB(pSerial) & "' ")
         rs = Nothing
-        GetCustomerBySerial = DatabaseSQLExec(SQLString, j, rs, , ndx, False, pOutReason)
+        GetCustomerBySerial = ODBCSQLExec(ODBCCon, SQLString, j, ODBCRSCustomerItems, , ndx, False, pOutReason) AndAlso ndx > 0
 NormalExit:
     End Function
     '===================================================================================================

@@ -168,6 +168,7 @@ Partial Module aLanviToM
     Public FilePricesDblAR() As Double                           'keep track of number of prices by device
     Public CustPricesDblAR() As Double                           'prices for everything in the Cust Rec
     Public FileFrequencyReadingsAR() As String
+    Public FileFrequencyReadingsBySerial As New Dictionary(Of String, String()) ' the readings of each device on the invoice being built
     '
     Public PollingIsOn As Boolean
     Public PollingNowCycleBol As Boolean

@@ -78,6 +78,7 @@ Partial Public Class frmMain
         If Not DoingQBOE Then
             RequestMsgSet.ClearRequests()
         End If
+        FileFrequencyReadingsBySerial.Clear()
         HaveSomeLinesBol = False
         CustomerNamesExcludedAR = Split(txtCustomerExpenseNames.Text, ";")
         CustomerNamesExcludedUCAR = Split(UCase(txtCustomerExpenseNames.Text), ";")

@@ -365,6 +365,7 @@ Partial Public Class frmMain
             ' ** must do it again here because of the mirroring and or shadowing field updates on the 2nd Cust Tabs
             fnDebug("Form Main - Logical Load 222 ")
             ReadIni(Me, True, True)
+            B = chkDBUseExcelInterface.Checked : DoSetDBNames() : chkDBUseExcelInterface.Checked = B ' the table names of the saved database choice
             fnDebug("Form Main - Logical Load 222 BBB ")
             ' A blank link field defaults to "Serial No.".
             If cboCustomerLinkBy.Text = "" Then

@@ -371,13 +371,15 @@ nextTX:
 
             DoBackOut = True
             ' The tracking arrays and object list are reset only after the database restore
-            ' succeeds. After a failure they stay, so back out can be run again and the "---"
-            ' entries are skipped.
+            ' succeeds and only when nothing was filtered. After a failure or a back out of some
+            ' types they stay, so back out can be run again and the "---" entries are skipped.
+            If FilterTxnIDaType Is Nothing Then
             TxnDoneNdx = 0
             ReDim TxnIDDoneAR(TxnDoneNdx + 200)
             ReDim TxnIDDoneAR(TxnDoneNdx + 200)
             ReDim TxnTypeDoneAR(TxnDoneNdx + 200)
             TxnDoneObjectListOf = New List(Of Object)
+            End If
 
         End If
 nextLine:

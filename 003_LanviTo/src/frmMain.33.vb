@@ -194,7 +194,7 @@ ErrorHandler:
         ' On the Excel interface path the counts come from the DataTables already loaded, and no
         ' query is run.
         If optDBExcel.Checked AndAlso (chkDBUseExcelInterface.Checked OrElse (ExcelAppObj IsNot Nothing AndAlso ExcelAppObj.OperatingSystem.Contains("(64-bit)"))) Then
-            lNoCustomerItems = dtCustomers.Rows.Count
+            lNoCustomerItems = dtCustomerItems.Rows.Count
         Else
             ODBCRS = ODBCCon.Execute(SQLString, lNoRecs)
             lNoCustomerItems = ODBCRS.RecordCount
@@ -212,7 +212,7 @@ ErrorHandler:
         SQLString = "SELECT * FROM " & DBTabNameCustomers
         lNoPools = 0
         If optDBExcel.Checked AndAlso (chkDBUseExcelInterface.Checked OrElse (ExcelAppObj IsNot Nothing AndAlso ExcelAppObj.OperatingSystem.Contains("(64-bit)"))) Then
-            lNoCustomerItems = dtCustomerItems.Rows.Count
+            lNoCustomerItems = dtCustomers.Rows.Count
             If dtPools Is Nothing = False Then
                 lNoPools = dtPools.Rows.Count
             End If
@@ -221,7 +221,7 @@ ErrorHandler:
             lNoCustomerItems = ODBCRS.RecordCount
             If MyTesting = False Then
                 ' The POOLS count is skipped while testing.
-                ODBCRS = ODBCCon.Execute("SELECT * FROM POOLS", lNoRecs)
+                ODBCRS = ODBCCon.Execute("SELECT * FROM " & DBTabNamePools, lNoRecs)
                 lNoPools = ODBCRS.RecordCount
             End If
         End If

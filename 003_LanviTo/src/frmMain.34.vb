@@ -104,12 +104,13 @@ Partial Class frmMain
             If sFPath = "" Then
                 lblMsg.Text = "No change "
             Else
-                ' lblPath gets the folder with a trailing backslash, and sExt gets the file name.
+                ' lblExternalPgmInvokeFFn gets the program picked: its folder, with a trailing
+                ' backslash, then sExt, the file name.
                 sAR = Split(sFPath, "\")
                 If sAR.Length > 0 Then
                     sExt = sAR(sAR.Length - 1)
                     sAR(sAR.Length - 1) = ""
-                    lblPath.Text = Join(sAR, "\")
+                    lblExternalPgmInvokeFFn.Text = Join(sAR, "\") & sExt
                 End If
             End If
             ' retBool is True only when DoBrowse returned True. It is logged on exit.

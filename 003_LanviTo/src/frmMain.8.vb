@@ -445,6 +445,7 @@ Partial Public Class frmMain
                     GoTo lMethodEnd
                 End If
             Next i
+            FileFrequencyReadingsBySerial(TheSerialNo) = FileFrequencyReadingsAR
 
 NextRecord:
             ' Break the invoice when the name in the file or in QB changes
@@ -594,6 +595,8 @@ NextRecord:
                         ' Runs only after a successful post, so last-billed readings advance only
                         ' for invoiced serials. Short-circuiting means UpdateLastServices is
                         ' called only on version 7 and up with options 19 and 20 both checked.
+                        For Each TheSerialNo In FileFrequencyReadingsBySerial.Keys
+                        FileFrequencyReadingsAR = FileFrequencyReadingsBySerial(TheSerialNo)
                         If thisPV >= 7 AndAlso lstOptSettingsInvoice.GetItemChecked(19) AndAlso lstOptSettingsInvoice.GetItemChecked(20) AndAlso
                         Not (UpdateLastServices(FileFrequencyReadingsAR, TheSerialNo, "LastBilledReading", pOutReason)) Then
                             pOutReason = "Failed to update Frequency Billing usages for serial no=" & TheSerialNo & " Name=" & CustomerNm & vbCrLf & pOutReason & vbCrLf & vbCrLf & "Readings will be incorrect for next cycle"
@@ -602,10 +605,12 @@ NextRecord:
                         Else
                             p = p
                         End If
+                        Next
                     End If
 
                     ' Resets invoice totals and empties the pending request so the next customer's
                     ' invoice starts with no lines.
+                    FileFrequencyReadingsBySerial.Clear()
                     ReDim TheTrnsAmtsAR(5)
                     ReDim TheTrnsQtyAR(3)
                     ReDim TheTrnsServAmtAR(5, 5)

@@ -314,6 +314,7 @@ derr:
                 lblMsg.Text = "You are requested NOT to use the Excel interface for Excel. Please confirm"
                 retB = MsgBox(lblMsg.Text, vbYesNo)
                 If retB = vbYes Then
+                    MainComplete = True
                     Return
                 Else
                     chkDBUseExcelInterface.Checked = False

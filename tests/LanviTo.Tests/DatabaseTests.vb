@@ -88,7 +88,7 @@ Public Class DatabaseTests
     End Using
   End Sub
 
-  Private Function ReadOne(ByVal pSql As String, ByVal ParamArray pValues() As Object) As Object
+  Friend Function ReadOne(ByVal pSql As String, ByVal ParamArray pValues() As Object) As Object
     Using cn = OpenDb()
       Using cmd = cn.CreateCommand()
         cmd.CommandText = pSql
@@ -150,5 +150,73 @@ Public Class DatabaseTests
     Assert.Equal(15230L, ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
     Assert.Equal(842L, ReadOne("SELECT Color1LastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
     Assert.IsType(Of DBNull)(ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX200"))
+  End Sub
+
+  <Fact>
+  Public Sub CustomerLookupsReadTheChosenDatabase()
+    ' As pass 1 and 2 look a device and a customer up, on the database through ADODB.
+    Dim reason As String = ""
+    Assert.True(DataBaseM.GetCustomerBySerial("XRX200", reason), reason)
+    Assert.Equal("Bayside Dental", CStr(ODBCm.ODBCRSCustomerItems.Fields("CustomerName").Value))
+    Assert.True(DataBaseM.GetCustomerByName("Bayside Dental", reason), reason)
+    Assert.Equal("Y", CStr(ODBCm.ODBCRSCustomer.Fields("Active").Value))
+    Assert.False(DataBaseM.GetCustomerBySerial("XRX999", reason))
+  End Sub
+
+  <Fact>
+  Public Sub UntickingTheExcelInterfaceLetsTheProgramGoOn()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim saved As Boolean = CommonM.MainComplete
+    CommonM.MainComplete = False ' an Excel database with the interface, as a load sets it
+    f.optDBExcel.Checked = True
+    f.chkDBUseExcelInterface.Checked = True
+    CommonM.MainComplete = True
+    Try
+      Using answers As New PromptAnswerer(Function(t) "Yes")
+        f.chkDBUseExcelInterface.Checked = False
+        Assert.Single(answers.Seen)
+      End Using
+      Assert.True(CommonM.MainComplete)
+      Assert.False(f.chkDBUseExcelInterface.Checked)
+    Finally
+      CommonM.MainComplete = False
+      f.chkDBUseExcelInterface.Checked = True
+      CommonM.MainComplete = saved
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub TestConnectionCountsEachWorkbookSheetUnderItsName()
+    ' A workbook database: two customers, three devices, one pool; read through ADODB, then
+    ' through the Excel interface.
+    Dim wb As New NPOI.HSSF.UserModel.HSSFWorkbook()
+    For Each sheet As String() In {New String() {"Customers", "CustomerName", "Bayside Dental", "Harbor Clinic"},
+                                   New String() {"CustomerItems", "SerialNo", "XRX100", "XRX200", "XRX300"},
+                                   New String() {"Pools", "PoolName", "Dental pool"}}
+      Dim ws = wb.CreateSheet(sheet(0))
+      For r As Integer = 1 To sheet.Length - 1
+        ws.CreateRow(r - 1).CreateCell(0).SetCellValue(sheet(r))
+      Next
+    Next
+    Dim xls As String = Path.Combine(Dir, "LanviTo.xls")
+    Using fs As New FileStream(xls, FileMode.Create)
+      wb.Write(fs)
+    End Using
+    Dim f As frmMain = aLanviToM.FormMain
+    f.optDBExcel.Checked = True
+    f.DoSetDBNames()
+    f.txtBaseURL.Text = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source='" & xls & "'; Extended Properties=""Excel 12.0 Xml;HDR=YES"" "
+    Try
+      For Each useInterface As Boolean In {False, True}
+        f.chkDBUseExcelInterface.Checked = useInterface
+        ODBCm.ODBCConnString = ""
+        GetType(frmMain).GetMethod("cmdTestDBConn_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdTestDBConn, EventArgs.Empty})
+        Assert.Contains("Records [CustomerItems$]=3  [Customers$]=2 Pools=1", f.lblMsg.Text)
+      Next
+    Finally
+      f.chkDBUseExcelInterface.Checked = True
+      ODBCm.dtCustomers = Nothing : ODBCm.dtCustomerItems = Nothing : ODBCm.dtPools = Nothing
+      ODBCm.DBTabNameCustomers = "Customers" : ODBCm.DBTabNameCustomerItems = "CustomerItems" : ODBCm.DBTabNamePools = "Pools"
+    End Try
   End Sub
 End Class

@@ -243,6 +243,103 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub BackOutOfInvoicesLeavesTheBillForTheNextBackOut()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.OptBill.Checked = True
+    f.cboVendors.Text = "Copier Supply Co"
+    f.cboAccntPayables.Text = "Accounts Payable"
+    Try
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("June.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' No (more options), then Yes: invoices only.
+      Using answers As New PromptAnswerer(Function(t) If(t.StartsWith("Backout only invoices"), "Yes", "No"))
+        Assert.True(f.DoBackOut(why), why & ErrLog())
+      End Using
+      Assert.Empty(StoreRecords("InvoiceRet"))
+      Assert.Single(StoreRecords("BillRet"))
+      ' No, then No: bills and checks.
+      Using answers As New PromptAnswerer(Function(t) "No")
+        Assert.True(f.DoBackOut(why), why & String.Join(vbLf, answers.Seen))
+      End Using
+      Assert.Empty(StoreRecords("BillRet"))
+    Finally
+      f.optPurchaseNeither.Checked = True
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub EachDeviceOfAnInvoiceAdvancesItsLastBilledReading()
+    Dim f As frmMain = aLanviToM.FormMain
+    ' Priced from the database tests' price database, Frequency Billing By Usage on (options 19
+    ' and 20); contract dates not checked (option 17: XRX200's row has none).
+    Using db As New DatabaseTests()
+      For Each o As Integer In {17, 19, 20}
+        f.lstOptSettingsInvoice.SetItemChecked(o, True)
+      Next
+      Try
+        Dim why As String = ""
+        Using answers As New PromptAnswerer(Function(t) "No")
+          Assert.True(Import(WriteMeterFile("July.tdt",
+            Device("6001", "Bayside Dental", "XRX100", "45.00", 1000, 3000, 1000, "0.0125", "57.50"),
+            Device("6001", "Bayside Dental", "XRX200", "20.00", 100, 300, 0, "0.011", "22.20")), why), why & ErrLog())
+        End Using
+        Assert.Single(StoreRecords("InvoiceRet"))
+        Assert.Equal(CObj(3000L), db.ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
+        Assert.Equal(CObj(300L), db.ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX200"))
+      Finally
+        For Each o As Integer In {17, 19, 20}
+          f.lstOptSettingsInvoice.SetItemChecked(o, False)
+        Next
+      End Try
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub LoadNamesTheSheetsOfTheSavedWorkbookDatabase()
+    Dim f As frmMain = aLanviToM.FormMain
+    ' As saved: a workbook database read through ADODB (the Excel interface unticked).
+    CommonM.MainComplete = False
+    f.optDBExcel.Checked = True
+    f.chkDBUseExcelInterface.Checked = False
+    Try
+      Using answers As New PromptAnswerer(Function(t) "No")
+        CallForm("Logical_Form_Load", "")
+      End Using
+      Assert.Equal("[CustomerItems$]", ODBCm.DBTabNameCustomerItems)
+      Assert.Equal("[Customers$]", ODBCm.DBTabNameCustomers)
+      Assert.False(f.chkDBUseExcelInterface.Checked)
+    Finally
+      CommonM.MainComplete = False
+      f.chkDBUseExcelInterface.Checked = True
+      f.optDBNone.Checked = True
+      f.DoSetDBNames()
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub PickedExternalProgramIsTheOneToLaunch()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim pgm As String = WriteMeterFile("Statements.exe")
+    Dim saved As String = f.lblExternalPgmInvokeFFn.Text
+    ' The file dialog is answered with the program picked.
+    Dim pick As New System.Windows.Forms.Timer With {.Interval = 100}
+    AddHandler pick.Tick, Sub()
+                            For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(x) x.Modal).ToList()
+                              f.CDOpen.FileName = pgm
+                              frm.DialogResult = System.Windows.Forms.DialogResult.OK
+                            Next
+                          End Sub
+    pick.Start()
+    Try
+      CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
+      Assert.Equal(pgm, f.lblExternalPgmInvokeFFn.Text)
+    Finally
+      pick.Dispose()
+      f.lblExternalPgmInvokeFFn.Text = saved
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub TabFileHeadingCountsItsColumnsForTheLayout()
     ' A single-colour file (41 columns) under the ColorQube threshold of 50 must be read with the
     ' single-colour layout: the heading line is split on tabs to count its columns.
