@@ -246,7 +246,7 @@ ERH:
             sAR = Split(pS, ".")
             sarCnt = UBound(sAR)
             If sarCnt > 0 Then
-                Dim Scv As String = Format(pS, "0.00000")
+                Dim Scv As String = Format(CDbl(pS), "0.00000")
                 Dim sI As Integer = Len(Scv)
                 For sI = sI To 1 Step -1
                     If Mid(Scv, sI, 1) <> "0" Then Exit For

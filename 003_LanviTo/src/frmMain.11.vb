@@ -252,8 +252,9 @@ L2:
         ' Reset per run so skip state from a previous file does not carry into this one.
         SkipThisRecord = False : SkipNextRecord = False
         If (thisPV >= 7 AndAlso (Not MyTesting)) AndAlso MyCommand = "" Then
-            If FileNameIsItDone(Pth & Fn, pdDateProcess, pdStatus, pdMsg, pdCompany, -3, "") Then
-                ' This appends to whatever CommonM.Msg already holds.
+            If FileNameIsItDone(InputFFn, pdDateProcess, pdStatus, pdMsg, pdCompany, -3, "") Then
+                ' The warning follows a line naming the file, as the confirmation in DoTheFile does.
+                CommonM.Msg = "Do Billing import for file" & vbCrLf & InputFFn & "?"
                 CommonM.Msg &= vbCrLf & vbCrLf & "File name was previously imported on " & pdDateProcess.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & pdStatus _
                     & pdMsg & vbCrLf & "Company=" & pdCompany
                 retB = MsgBox(CommonM.Msg, CType(MsgBoxStyle.YesNo, MsgBoxStyle))

@@ -134,10 +134,12 @@ Partial Public Class frmMain
             SetForAccessment()
         ElseIf ThisInFileType = InFileType.Axess OrElse optFileTypeAxess.Checked Then
             SetForAxess()
+            optFileTypeAxess.Checked = True
         ElseIf ThisInFileType = InFileType.SuppliesNetwork OrElse optFileTypeSuppliesNetwork.Checked Then
             SetForSuppliesNetwork()
         ElseIf ThisInFileType = InFileType.PrintAudit OrElse optFileTypePrintAudit.Checked Then
             SetForPrintAudit()
+            optFileTypePrintAudit.Checked = True
         ElseIf ThisInFileType = InFileType.DistributionManagement OrElse optFileTypeDistributionManagement.Checked Then
             SetForDistributionManagement()
         Else

@@ -546,8 +546,8 @@ NoDBrec:
 
                                 If s <> "" Then
 
-                                    ' A name already known, either exactly in CustomerFNAR or
-                                    ' upper-cased among the employee names, jumps past the
+                                    ' A name already known, exactly or upper-cased in
+                                    ' CustomerFNAR, jumps past the
                                     ' QuickBooks and e-mail checks. The row still gets a sort
                                     ' key.
                                     i = Array.IndexOf(CustomerFNAR, CustomerNm)
@@ -557,7 +557,7 @@ NoDBrec:
 
                                     End If
                                     For i = 0 To UBound(CustomerFNAR) - 1
-                                        If s = qbCommon.EmployeeLastFirstAR(i).ToUpper Then
+                                        If s = UCase(CustomerFNAR(i)) Then
                                             ' We ALREADY HAVE THIS NAME
                                             GoTo NxtRow1
 

@@ -117,7 +117,7 @@ Partial Public Class frmMain
                     Doi = ""
                     bVis = ""
                     problem = ""
-                    If DoneControl.FileNameIsItDone((Pth & Fn), TransDateFirst, Doi, bVis, problem, -3, "") Then
+                    If DoneControl.FileNameIsItDone(InputFFn, TransDateFirst, Doi, bVis, problem, -3, "") Then
                         lblMsg.Text &= vbCrLf & vbCrLf & "File name was previously imported on " & TransDateFirst.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & Doi & bVis & vbCrLf & "Company=" & problem
                     End If
                 End If

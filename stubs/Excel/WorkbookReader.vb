@@ -1,4 +1,4 @@
-' Stands in for Excel's file opening and saving (Microsoft.Office.Interop.Excel): NPOI reads .xls/.xlsx; .csv and XML Spreadsheet 2003 are parsed here into an NPOI workbook.
+' Stands in for Excel's file opening and saving (Microsoft.Office.Interop.Excel): NPOI reads .xls/.xlsx; .csv, tab-delimited .txt and XML Spreadsheet 2003 are parsed here into an NPOI workbook.
 Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.CompilerServices
@@ -26,6 +26,8 @@ Namespace Microsoft.Office.Interop.Excel
       Select Case ext
         Case ".csv"
           Return FromRows(sheetName, ParseCsv(Text.Encoding.UTF8.GetString(bytes)))
+        Case ".txt"
+          Return FromRows(sheetName, ParseCsv(Text.Encoding.UTF8.GetString(bytes), ControlChars.Tab))
         Case ".xml"
           Return FromSpreadsheetML(bytes)
         Case Else
@@ -68,8 +70,8 @@ Namespace Microsoft.Office.Interop.Excel
       Return s
     End Function
 
-    ''' <summary>Comma-separated text: quoted fields may hold commas, doubled quotes and line breaks.</summary>
-    Friend Function ParseCsv(pText As String) As List(Of List(Of String))
+    ''' <summary>Comma-separated (or pDlm-separated) text: quoted fields may hold the delimiter, doubled quotes and line breaks.</summary>
+    Friend Function ParseCsv(pText As String, Optional pDlm As Char = ","c) As List(Of List(Of String))
       Dim rows As New List(Of List(Of String))
       Dim row As New List(Of String)
       Dim fld As New Text.StringBuilder
@@ -90,7 +92,7 @@ Namespace Microsoft.Office.Interop.Excel
           End If
         ElseIf ch = """"c Then
           inQ = True
-        ElseIf ch = ","c Then
+        ElseIf ch = pDlm Then
           row.Add(fld.ToString) : fld.Clear()
         ElseIf ch = ControlChars.Cr OrElse ch = ControlChars.Lf Then
           If ch = ControlChars.Cr AndAlso i + 1 < pText.Length AndAlso pText(i + 1) = ControlChars.Lf Then i += 1

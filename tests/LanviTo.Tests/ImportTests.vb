@@ -290,4 +290,115 @@ Public Class ImportTests
       f.optPurchaseNeither.Checked = True
     End Try
   End Sub
+
+  <Fact>
+  Public Sub RatesKeepTheirDecimals()
+    ' Rates of three decimals bill at that rate (2500 at 0.012 = 30.00, 200 at 0.015 = 3.00), and
+    ' "%extprice%" in the description of an other charge (the row after its device, another
+    ' period) gives its amount.
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim saved As String() = {f.txtItemDescOther.Text, f.cboItemOther.Text}
+    f.txtItemDescOther.Text = "Toner %extprice%"
+    f.cboItemOther.Text = "Lease"
+    Try
+      Dim other As String() = Device("4001", "Bayside Dental", "XRX100", "", 0, 0, 0, "", "12.50")
+      other(10) = "04/30/2025" : other(14) = "Toner" : other(15) = "12.50"
+      Dim ffn As String = WriteMeterFile("June.tdt",
+        Device("4001", "Bayside Dental", "XRX100", "50.00", 1000, 3500, 0, "0.012", "80.00"), other,
+        Device("4001", "Bayside Dental", "XRX200", "40.00", 100, 300, 0, "0.015", "43.00"))
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Dim usage As List(Of XElement) = inv.Descendants("InvoiceLineRet").Where(Function(x) x.Element("ItemRef").Element("FullName").Value = "Mono Copies").ToList()
+      Assert.Equal({0.012D, 0.015D}, usage.Select(Function(x) CDec(x.Descendants("Rate").Single().Value)))
+      Assert.Equal({30D, 3D}, usage.Select(Function(x) CDec(x.Element("Amount").Value)))
+      Assert.Equal(135.5D, CDec(inv.Element("Subtotal").Value))
+      Assert.Contains(inv.Descendants("Desc"), Function(x) x.Value = "Toner 12.50")
+    Finally
+      f.txtItemDescOther.Text = saved(0)
+      f.cboItemOther.Text = saved(1)
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub CustomerNotInTheCompanyIsReportedAndTheRowsAfterItAreRead()
+    Dim ffn As String = WriteMeterFile("July.tdt",
+      Device("5001", "Harbor Clinic", "XRX300", "40.00", 0, 100, 0, "0.01", "41.00"),
+      Device("5002", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    Dim why As String = ""
+    Assert.True(Import(ffn, why), why & ErrLog())
+    Dim log As String = ErrLog()
+    Assert.True(log.Contains("Name (Harbor Clinic) is not in QB customer names"), log)
+    Assert.Contains(StoreRecords("InvoiceRet"), Function(x) x.Element("CustomerRef").Element("FullName").Value = "Bayside Dental")
+  End Sub
+
+  <Fact>
+  Public Sub PrintAuditWorkbookIsFoundAndImported()
+    ' A PrintAudit export: "Customer" heads column A, then model, serial and the mono meter. The
+    ' type is looked for when the input list holds more than one file.
+    Dim wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
+    Dim sh As NPOI.SS.UserModel.ISheet = wb.CreateSheet("Audit")
+    Dim rows As Object()() = {New Object() {"Customer", "Model", "Serial", "Mono Beg", "Mono End", "Mono Usage"},
+                              New Object() {"Bayside Dental", "WC7855", "XRX100", 1000, 3000, 2000}}
+    For r As Integer = 0 To rows.Length - 1
+      Dim rw As NPOI.SS.UserModel.IRow = sh.CreateRow(r)
+      For c As Integer = 0 To rows(r).Length - 1
+        If TypeOf rows(r)(c) Is String Then rw.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else rw.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
+      Next
+    Next
+    Dim ffn As String = Path.Combine(InDir, "Audit.xlsx")
+    Using fs As New FileStream(ffn, FileMode.Create)
+      wb.Write(fs)
+    End Using
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    Dim f As frmMain = aLanviToM.FormMain
+    Try
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
+      Assert.Contains(inv.Descendants("InvoiceLineRet"), Function(x) x.Element("Quantity") IsNot Nothing AndAlso CDec(x.Element("Quantity").Value) = 2000D)
+    Finally
+      f.optFileTypePrintAudit.Checked = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub TextFileReadThroughExcelIsTabDelimited()
+    aLanviToM.FormInternal.chkReadXLS.Checked = True ' the installed default: text files through Excel
+    Try
+      Dim ffn As String = WriteMeterFile("August.txt",
+        Device("6001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Assert.Equal(70D, CDec(inv.Element("Subtotal").Value))
+    Finally
+      aLanviToM.FormInternal.chkReadXLS.Checked = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub ImportedBeforeWarningIsForTheFileBeingImported()
+    Dim ffn As String = WriteMeterFile("September.tdt",
+      Device("7001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    Dim why As String = ""
+    Assert.True(Import(ffn, why), why & ErrLog())
+    ' Go on the same file again, picked in the list: its confirmation (answered Yes) and then the
+    ' import's own warning (answered No) tell it was imported before.
+    Dim n As Integer = 0
+    Using answers As New PromptAnswerer(Function(t)
+                                          n += 1
+                                          Return If(n = 1, "Yes", "No")
+                                        End Function)
+      SelectInput(ffn)
+      aLanviToM.FileToImport = ""
+      CallForm("DoTheFile", "")
+      Assert.Equal(2, answers.Seen.Count)
+      Assert.Contains("previously imported", answers.Seen(0))
+      Assert.StartsWith("Do Billing import for file" & vbCrLf & VB6CommonM.SlashAdd(InDir) & "September.tdt?", answers.Seen(1))
+      Assert.Contains("previously imported", answers.Seen(1))
+    End Using
+    Assert.Single(StoreRecords("InvoiceRet"))
+  End Sub
 End Class
