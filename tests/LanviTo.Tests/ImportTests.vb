@@ -301,6 +301,7 @@ Public Class ImportTests
     CommonM.MainComplete = False
     f.optDBExcel.Checked = True
     f.chkDBUseExcelInterface.Checked = False
+    Dim savedDisable As Boolean = aLanviToM.DisableCtls ' the load disables the controls of a run without a trial
     Try
       Using answers As New PromptAnswerer(Function(t) "No")
         CallForm("Logical_Form_Load", "")
@@ -310,6 +311,7 @@ Public Class ImportTests
       Assert.False(f.chkDBUseExcelInterface.Checked)
     Finally
       CommonM.MainComplete = False
+      aLanviToM.DisableCtls = savedDisable
       f.chkDBUseExcelInterface.Checked = True
       f.optDBNone.Checked = True
       f.DoSetDBNames()
