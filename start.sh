@@ -33,6 +33,8 @@ export QBFC16_COMPANY_FILE="${QBFC16_COMPANY_FILE:-$home/Users/user/AppData/Loca
 export IPP_LOCAL_COMPANY_FOLDER="${IPP_LOCAL_COMPANY_FOLDER:-$inst/LocalCompany}"
 (exec 3<>/dev/tcp/127.0.0.1/2180) 2>/dev/null || setsid python3 stubs/SignIn/broker.py 2180 </dev/null >"$home/broker.log" 2>&1 &
 sed -i "s|key=\"OAuth2URL\" value=\"[^\"]*\"|key=\"OAuth2URL\" value=\"http://127.0.0.1:2180$IPP_LOCAL_COMPANY_FOLDER/\"|" "$inst/LanviTo.exe.config"
+# Help > See Log starts "Notepad" (case-sensitive here): the stand-in in stubs/Notepad.
+export PATH="$PWD/stubs/Notepad:$PATH"
 cd "$inst"
 if [ -n "${DISPLAY:-}" ]; then
   exec mono "$inst/LanviTo.exe" "$@"

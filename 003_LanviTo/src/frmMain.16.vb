@@ -78,6 +78,7 @@ Partial Public Class frmMain
         If Not DoingQBOE Then
             RequestMsgSet.ClearRequests()
         End If
+        FileFrequencyReadingsBySerial.Clear()
         HaveSomeLinesBol = False
         CustomerNamesExcludedAR = Split(txtCustomerExpenseNames.Text, ";")
         CustomerNamesExcludedUCAR = Split(UCase(txtCustomerExpenseNames.Text), ";")
@@ -100,6 +101,7 @@ Partial Public Class frmMain
 
             InputFN = filInput.Items(idx)
             InputFFn = SlashAdd(filInput.Path) & filInput.Items(idx)
+            GetPathData(InputFFn, "", "", FExt, "") : FExt = LCase(FExt) ' each file's own type (folder monitoring comes without DoTheFile)
             CommonM.Fn = InputFN
             lblMsg.Text = "Doing file " & InputFFn
             lblMsg.Refresh()

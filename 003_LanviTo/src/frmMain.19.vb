@@ -194,7 +194,7 @@ Partial Public Class frmMain
                     If thisPV < 5 Then
                     End If
                 End If
-                For Each TabPage In SSTab1.TabPages
+                For Each TabPage In New ArrayList(SSTab1.TabPages)
                     ACCDir = TabPage.Text.ToLower
                     TabPage.AutoScroll = True
                     If Not (ACCDir.StartsWith("tab ") = False AndAlso VB.Left(ACCDir, 8) <> "internal" AndAlso ACCDir.StartsWith("tabpage") = False) OrElse ACCDir.Contains("not used") = True Then
@@ -366,6 +366,7 @@ Partial Public Class frmMain
             ' ** must do it again here because of the mirroring and or shadowing field updates on the 2nd Cust Tabs
             fnDebug("Form Main - Logical Load 222 ")
             ReadIni(Me, True, True)
+            B = chkDBUseExcelInterface.Checked : DoSetDBNames() : chkDBUseExcelInterface.Checked = B ' the table names of the saved database choice
             fnDebug("Form Main - Logical Load 222 BBB ")
             ' A blank link field defaults to "Serial No.".
             If cboCustomerLinkBy.Text = "" Then

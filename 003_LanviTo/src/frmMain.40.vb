@@ -13,12 +13,17 @@ Partial Public Class frmMain
     Private Sub mnuXtraSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuXtraSettings.Click, mnuToolsOptions.Click
         ' As mnuSettingsBase: ShowDialog throws on a form that is already visible.
         If FormSettings.Visible Then FormSettings.Hide()
-        If (FormSettings.Logical_Form_Load) Then FormSettings.ShowDialog()
+        If (FormSettings.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormSettings, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
+    End Sub
+
+    Private Sub mnuFTPSettings_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFTPSettings.Click
+        If FormFTPSettings.Visible Then FormFTPSettings.Hide()
+        If (FormFTPSettings.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormFTPSettings, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
     End Sub
 
     Private Sub mnuEditInternal_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuEditInternal.Click
         If FormInternal.Visible Then FormInternal.Hide()
-        If (FormInternal.Logical_Form_Load) Then FormInternal.ShowDialog()
+        If (FormInternal.Logical_Form_Load) Then Microsoft.VisualBasic.Compatibility.VB6.ShowForm(FormInternal, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
     End Sub
 
     Private Sub mnuFolderMonitorStart_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuFolderMonitorStart.Click
@@ -50,11 +55,11 @@ Partial Public Class frmMain
 #End Region
 
 #Region "FTP"
-    Private Sub cmdFTPDownloadOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadOnly.Click
+    Friend Sub cmdFTPDownloadOnly_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadOnly.Click
         DoFTPDownload(False)
     End Sub
 
-    Private Sub cmdFTPDownloadAndImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadAndImport.Click
+    Friend Sub cmdFTPDownloadAndImport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdFTPDownloadAndImport.Click
         ' The import is the Go button's, with its checks, on the files just downloaded.
         If DoFTPDownload(True) Then cmdGo.PerformClick()
     End Sub

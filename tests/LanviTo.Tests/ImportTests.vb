@@ -243,6 +243,105 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub BackOutOfInvoicesLeavesTheBillForTheNextBackOut()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.OptBill.Checked = True
+    f.cboVendors.Text = "Copier Supply Co"
+    f.cboAccntPayables.Text = "Accounts Payable"
+    Try
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("June.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' No (more options), then Yes: invoices only.
+      Using answers As New PromptAnswerer(Function(t) If(t.StartsWith("Backout only invoices"), "Yes", "No"))
+        Assert.True(f.DoBackOut(why), why & ErrLog())
+      End Using
+      Assert.Empty(StoreRecords("InvoiceRet"))
+      Assert.Single(StoreRecords("BillRet"))
+      ' No, then No: bills and checks.
+      Using answers As New PromptAnswerer(Function(t) "No")
+        Assert.True(f.DoBackOut(why), why & String.Join(vbLf, answers.Seen))
+      End Using
+      Assert.Empty(StoreRecords("BillRet"))
+    Finally
+      f.optPurchaseNeither.Checked = True
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub EachDeviceOfAnInvoiceAdvancesItsLastBilledReading()
+    Dim f As frmMain = aLanviToM.FormMain
+    ' Priced from the database tests' price database, Frequency Billing By Usage on (options 19
+    ' and 20); contract dates not checked (option 17: XRX200's row has none).
+    Using db As New DatabaseTests()
+      For Each o As Integer In {17, 19, 20}
+        f.lstOptSettingsInvoice.SetItemChecked(o, True)
+      Next
+      Try
+        Dim why As String = ""
+        Using answers As New PromptAnswerer(Function(t) "No")
+          Assert.True(Import(WriteMeterFile("July.tdt",
+            Device("6001", "Bayside Dental", "XRX100", "45.00", 1000, 3000, 1000, "0.0125", "57.50"),
+            Device("6001", "Bayside Dental", "XRX200", "20.00", 100, 300, 0, "0.011", "22.20")), why), why & ErrLog())
+        End Using
+        Assert.Single(StoreRecords("InvoiceRet"))
+        Assert.Equal(CObj(3000L), db.ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX100"))
+        Assert.Equal(CObj(300L), db.ReadOne("SELECT MonoLastBilledReading FROM CustomerItems WHERE SerialNo = @p0", "XRX200"))
+      Finally
+        For Each o As Integer In {17, 19, 20}
+          f.lstOptSettingsInvoice.SetItemChecked(o, False)
+        Next
+      End Try
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub LoadNamesTheSheetsOfTheSavedWorkbookDatabase()
+    Dim f As frmMain = aLanviToM.FormMain
+    ' As saved: a workbook database read through ADODB (the Excel interface unticked).
+    CommonM.MainComplete = False
+    f.optDBExcel.Checked = True
+    f.chkDBUseExcelInterface.Checked = False
+    Dim savedDisable As Boolean = aLanviToM.DisableCtls ' the load disables the controls of a run without a trial
+    Try
+      Using answers As New PromptAnswerer(Function(t) "No")
+        CallForm("Logical_Form_Load", "")
+      End Using
+      Assert.Equal("[CustomerItems$]", ODBCm.DBTabNameCustomerItems)
+      Assert.Equal("[Customers$]", ODBCm.DBTabNameCustomers)
+      Assert.False(f.chkDBUseExcelInterface.Checked)
+    Finally
+      CommonM.MainComplete = False
+      aLanviToM.DisableCtls = savedDisable
+      f.chkDBUseExcelInterface.Checked = True
+      f.optDBNone.Checked = True
+      f.DoSetDBNames()
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub PickedExternalProgramIsTheOneToLaunch()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim pgm As String = WriteMeterFile("Statements.exe")
+    Dim saved As String = f.lblExternalPgmInvokeFFn.Text
+    ' The file dialog is answered with the program picked.
+    Dim pick As New System.Windows.Forms.Timer With {.Interval = 100}
+    AddHandler pick.Tick, Sub()
+                            For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(x) x.Modal).ToList()
+                              f.CDOpen.FileName = pgm
+                              frm.DialogResult = System.Windows.Forms.DialogResult.OK
+                            Next
+                          End Sub
+    pick.Start()
+    Try
+      CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
+      Assert.Equal(pgm, f.lblExternalPgmInvokeFFn.Text)
+    Finally
+      pick.Dispose()
+      f.lblExternalPgmInvokeFFn.Text = saved
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub TabFileHeadingCountsItsColumnsForTheLayout()
     ' A single-colour file (41 columns) under the ColorQube threshold of 50 must be read with the
     ' single-colour layout: the heading line is split on tabs to count its columns.
@@ -289,5 +388,197 @@ Public Class ImportTests
     Finally
       f.optPurchaseNeither.Checked = True
     End Try
+  End Sub
+
+  ''' <summary>J2: a monitoring run as Timer1's tick starts it (DoFolderMonitor calls PreDoIt, not
+  ''' DoTheFile) imports every file of the folder once, then moves it to the move-to folder.</summary>
+  <Fact>
+  Public Sub FolderMonitoringImportsEachFileOnceAndMovesIt()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim moved As String = Directory.CreateDirectory(Path.Combine(Dir, "done")).FullName
+    WriteMeterFile("June.tdt", Device("4001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    WriteMeterFile("July.tdt", Device("4002", "Bayside Dental", "XRX100", "50.00", 3000, 4000, 0, "0.01", "60.00"))
+    CommonM.FExt = Nothing ' as a start leaves it: no import run yet
+    f.filInput.SelectionMode = System.Windows.Forms.SelectionMode.MultiExtended ' as the load sets it for Gold
+    f.filInput.Pattern = "*.tdt"
+    f.filInput.Path = InDir
+    With aLanviToM.FormSettings
+      .optDispMoveFile.Checked = True
+      .txtDispMoveToFolder.Text = moved
+    End With
+    Dim monitor As Func(Of Boolean) = Function() CBool(CallForm("DoFolderMonitor"))
+    Try
+      Assert.True(monitor(), f.lblMsg.Text & vbLf & ErrLog())
+      ' One run over both files: the customer's devices of both on one invoice.
+      Assert.Equal(130D, CDec(Assert.Single(StoreRecords("InvoiceRet")).Element("Subtotal").Value))
+      Assert.Empty(Directory.GetFiles(InDir))
+      Assert.Equal({"July.tdt", "June.tdt"}, Directory.GetFiles(moved).Select(Function(x) Path.GetFileName(x)).OrderBy(Function(x) x).ToArray())
+      ' The next cycle finds nothing to import.
+      Assert.True(monitor())
+      Assert.Single(StoreRecords("InvoiceRet"))
+    Finally
+      aLanviToM.FormSettings.optDispRenameFileDont.Checked = True
+      aLanviToM.FormSettings.txtDispMoveToFolder.Text = ""
+    End Try
+  End Sub
+
+  ''' <summary>/SERVER (Main sets SystemIsServerBol from it) moves the working folder under the
+  ''' user's My Documents; the load then writes its CTL marker there.</summary>
+  <Fact>
+  Public Sub ServerSwitchGetsItsOwnCtlFolder()
+    OSCommon.SystemIsServerBol = True
+    Try
+      CommonM.CommonHousekeeper("")
+      ' As Logical_Form_Load writes it.
+      CommonM.SysFileObj.CreateTextFile(OSCommon.CTLPath & "LanviToLastStarted.ctl", True, False).Close()
+      Assert.True(File.Exists(Path.Combine(Dir, "Users", "user", "My Documents", "LorveTor", "LanviTo", "CTL", "LanviToLastStarted.ctl")))
+    Finally
+      OSCommon.SystemIsServerBol = False
+    End Try
+  End Sub
+
+  ''' <summary>J3: QBFFN= on the command line names the company the invoices go to, over the
+  ''' unattended settings a saved ini holds (read as the load reads frmSettingsBase).</summary>
+  <Fact>
+  Public Sub QBFFNOnTheCommandLinePutsTheInvoicesInTheNamedCompany()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim named As String = Path.Combine(Dir, "named.qbw")
+    File.Copy(CompanyFile, named)
+    File.WriteAllLines(CommonM.iniFFn, {"[frmSettingsBase]", "chkUnattendedModeEnable=False", "txtQBFFn=", "[]"})
+    CommonM.iniNdx = 0
+    ' A fresh start: the base settings not yet read, no company open.
+    LanviTo.My.MyProject.Forms.frmSettingsBase = Nothing
+    aLanviToM.FormSettingsBase = LanviTo.My.MyProject.Forms.frmSettingsBase
+    qbCommon.QBClose()
+    CommonM.MyCommand = "/QBFFN=" & named.Replace("/"c, "\"c)
+    CommonM.ArgAR = Split(CommonM.MyCommand, "/")
+    CommonM.ArgCnt = UBound(CommonM.ArgAR)
+    Try
+      ' As Logical_Form_Load: the arguments, the settings forms, then the licence step opens the company.
+      Assert.True(aLanviToM.DoCommandArgs())
+      CallForm("LoadOtherFormsB4QB")
+      Assert.True(f.SetUpAndDOAntiPiracy())
+      Assert.True(f.QBInit())
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      Assert.Single(XDocument.Load(named).Root.Elements("InvoiceRet"))
+      Assert.Empty(StoreRecords("InvoiceRet"))
+    Finally
+      CommonM.MyCommand = ""
+      CommonM.ArgAR = Split("", "/")
+      CommonM.ArgCnt = 0
+      aLanviToM.FormSettingsBase.chkUnattendedModeEnable.Checked = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub RatesKeepTheirDecimals()
+    ' Rates of three decimals bill at that rate (2500 at 0.012 = 30.00, 200 at 0.015 = 3.00), and
+    ' "%extprice%" in the description of an other charge (the row after its device, another
+    ' period) gives its amount.
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim saved As String() = {f.txtItemDescOther.Text, f.cboItemOther.Text}
+    f.txtItemDescOther.Text = "Toner %extprice%"
+    f.cboItemOther.Text = "Lease"
+    Try
+      Dim other As String() = Device("4001", "Bayside Dental", "XRX100", "", 0, 0, 0, "", "12.50")
+      other(10) = "04/30/2025" : other(14) = "Toner" : other(15) = "12.50"
+      Dim ffn As String = WriteMeterFile("June.tdt",
+        Device("4001", "Bayside Dental", "XRX100", "50.00", 1000, 3500, 0, "0.012", "80.00"), other,
+        Device("4001", "Bayside Dental", "XRX200", "40.00", 100, 300, 0, "0.015", "43.00"))
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Dim usage As List(Of XElement) = inv.Descendants("InvoiceLineRet").Where(Function(x) x.Element("ItemRef").Element("FullName").Value = "Mono Copies").ToList()
+      Assert.Equal({0.012D, 0.015D}, usage.Select(Function(x) CDec(x.Descendants("Rate").Single().Value)))
+      Assert.Equal({30D, 3D}, usage.Select(Function(x) CDec(x.Element("Amount").Value)))
+      Assert.Equal(135.5D, CDec(inv.Element("Subtotal").Value))
+      Assert.Contains(inv.Descendants("Desc"), Function(x) x.Value = "Toner 12.50")
+    Finally
+      f.txtItemDescOther.Text = saved(0)
+      f.cboItemOther.Text = saved(1)
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub CustomerNotInTheCompanyIsReportedAndTheRowsAfterItAreRead()
+    Dim ffn As String = WriteMeterFile("July.tdt",
+      Device("5001", "Harbor Clinic", "XRX300", "40.00", 0, 100, 0, "0.01", "41.00"),
+      Device("5002", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    Dim why As String = ""
+    Assert.True(Import(ffn, why), why & ErrLog())
+    Dim log As String = ErrLog()
+    Assert.True(log.Contains("Name (Harbor Clinic) is not in QB customer names"), log)
+    Assert.Contains(StoreRecords("InvoiceRet"), Function(x) x.Element("CustomerRef").Element("FullName").Value = "Bayside Dental")
+  End Sub
+
+  <Fact>
+  Public Sub PrintAuditWorkbookIsFoundAndImported()
+    ' A PrintAudit export: "Customer" heads column A, then model, serial and the mono meter. The
+    ' type is looked for when the input list holds more than one file.
+    Dim wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
+    Dim sh As NPOI.SS.UserModel.ISheet = wb.CreateSheet("Audit")
+    Dim rows As Object()() = {New Object() {"Customer", "Model", "Serial", "Mono Beg", "Mono End", "Mono Usage"},
+                              New Object() {"Bayside Dental", "WC7855", "XRX100", 1000, 3000, 2000}}
+    For r As Integer = 0 To rows.Length - 1
+      Dim rw As NPOI.SS.UserModel.IRow = sh.CreateRow(r)
+      For c As Integer = 0 To rows(r).Length - 1
+        If TypeOf rows(r)(c) Is String Then rw.CreateCell(c).SetCellValue(CStr(rows(r)(c))) Else rw.CreateCell(c).SetCellValue(CDbl(rows(r)(c)))
+      Next
+    Next
+    Dim ffn As String = Path.Combine(InDir, "Audit.xlsx")
+    Using fs As New FileStream(ffn, FileMode.Create)
+      wb.Write(fs)
+    End Using
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    Dim f As frmMain = aLanviToM.FormMain
+    Try
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
+      Assert.Contains(inv.Descendants("InvoiceLineRet"), Function(x) x.Element("Quantity") IsNot Nothing AndAlso CDec(x.Element("Quantity").Value) = 2000D)
+    Finally
+      f.optFileTypePrintAudit.Checked = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub TextFileReadThroughExcelIsTabDelimited()
+    aLanviToM.FormInternal.chkReadXLS.Checked = True ' the installed default: text files through Excel
+    Try
+      Dim ffn As String = WriteMeterFile("August.txt",
+        Device("6001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+      Dim why As String = ""
+      Assert.True(Import(ffn, why), why & ErrLog())
+      Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
+      Assert.Equal(70D, CDec(inv.Element("Subtotal").Value))
+    Finally
+      aLanviToM.FormInternal.chkReadXLS.Checked = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub ImportedBeforeWarningIsForTheFileBeingImported()
+    Dim ffn As String = WriteMeterFile("September.tdt",
+      Device("7001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
+    Dim why As String = ""
+    Assert.True(Import(ffn, why), why & ErrLog())
+    ' Go on the same file again, picked in the list: its confirmation (answered Yes) and then the
+    ' import's own warning (answered No) tell it was imported before.
+    Dim n As Integer = 0
+    Using answers As New PromptAnswerer(Function(t)
+                                          n += 1
+                                          Return If(n = 1, "Yes", "No")
+                                        End Function)
+      SelectInput(ffn)
+      aLanviToM.FileToImport = ""
+      CallForm("DoTheFile", "")
+      Assert.Equal(2, answers.Seen.Count)
+      Assert.Contains("previously imported", answers.Seen(0))
+      Assert.StartsWith("Do Billing import for file" & vbCrLf & VB6CommonM.SlashAdd(InDir) & "September.tdt?", answers.Seen(1))
+      Assert.Contains("previously imported", answers.Seen(1))
+    End Using
+    Assert.Single(StoreRecords("InvoiceRet"))
   End Sub
 End Class
