@@ -535,7 +535,7 @@ derr:
 		' This ensures exactly one separator between the folder and the assembly name.
 		If Strings.Right(s, 1) <> "\" Then s &= "\"
 		s &= My.Application.Info.AssemblyName
-		s &= ".exe" ' Mono runs the file by its whole name (Windows adds .exe itself)
+		s = s.Replace("\", IO.Path.DirectorySeparatorChar) & ".exe" ' Mono needs the whole name and this system's separator (to find the libraries beside it)
 
 		' Cancel leaves the box in its new state without restarting.
 		If retB = vbCancel Then

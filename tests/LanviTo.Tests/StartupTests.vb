@@ -155,13 +155,13 @@ Public Class StartupTests
     Assert.False(QBCommonBoth.DoingQBOE)
   End Sub
 
-  ' The box set as a click sets it: the program is started again with "restarting" (ended here).
+  ' The box set as a click sets it: the program's own file is started again with "restarting" (ended here).
   Private Shared Sub SwitchAndRestart(ByVal f As frmMain, ByVal pOnline As Boolean, ByVal answers As PromptAnswerer)
     f.chkOnlineEdition.CheckState = If(pOnline, CheckState.Checked, CheckState.Unchecked)
     Dim me1 As Integer = Process.GetCurrentProcess().Id
     For Each d As String In Directory.GetDirectories("/proc")
       Try
-        If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains("LanviTo.exe restarting") AndAlso
+        If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains(GetType(frmMain).Assembly.Location & " restarting") AndAlso
            File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
           Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
           p.Kill()
