@@ -141,6 +141,36 @@ Public Class OnlineCompanyTests
     Assert.Empty(StoreFiles("Invoice"))
   End Sub
 
+  ' The connected program's lists as the load reads them (QBInit) from the company as seeded (an
+  ' item file without FullyQualifiedName or MetaData, as the README seeds them): customers, items
+  ' and tax codes load and nothing is logged as an error.
+  <Fact>
+  Public Sub ConnectedProgramLoadsTheOnlineLists()
+    File.WriteAllText(Path.Combine(Store, Realm, "Item", "2.json"), "{""Name"":""Toner"",""Type"":""Service"",""IncomeAccountRef"":{""Value"":""1""}}")
+    SaveSignInProfile(Token)
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim savedMsgLabel As System.Windows.Forms.Label = aLanviToM.lblMsgCurr
+    ' The form's control lists as its Load makes them.
+    GetType(frmMain).GetMethod("DesignerExtension", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+    f.cboTerms = New List(Of System.Windows.Forms.ComboBox) From {f._cboTerms_0, f._cboTerms_1}
+    GetType(frmMain).GetMethod("LoadControlsIntoListOf", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).Invoke(f, Nothing)
+    aLanviToM.lblMsgCurr = f.lblMsg
+    aLanviToM.FormSplash = f
+    Try
+      Assert.True(f.QBInit())
+    Finally
+      aLanviToM.lblMsgCurr = savedMsgLabel
+    End Try
+    ErrorMsgProcessing.CloseErrLog()
+    Dim errLog As String = File.ReadAllText(CommonM.TheErrFFN)
+    Assert.DoesNotContain("ERROR", errLog)
+    Assert.DoesNotContain("err=", errLog, StringComparison.OrdinalIgnoreCase)
+    Assert.Contains("Bayside Dental", QBCommonBoth.CustomerCollection.Cast(Of Object)().Select(Function(c) CStr(c.DisplayName)))
+    Assert.Contains("Toner", QBCommonBoth.ItemXFNAR)
+  End Sub
+
   ' A first sign-in: no saved profile, and the sign-in service (here a closed local port in place
   ' of the maker's) can't be reached for the user an earlier run saved. Nothing hangs; the
   ' connect screen says not connected and opening is refused.
@@ -168,6 +198,45 @@ Public Class OnlineCompanyTests
     Finally
       qbCommonOAuth2.OAuth2URL = savedURL.Replace("oauth2login/", "").Replace("oauth2logintest/", "")
       qbCommonOAuth2.Oauth2user = ""
+    End Try
+  End Sub
+
+  ' A new user's first connect: Connect on the connect screen signs in (the sign-in stand-in), the
+  ' program fetches the company's token from the sign-in broker (the stand-in tests/services.sh
+  ' starts; the address names the company folder) and opens the company. File > Disconnect drops
+  ' the sign-in, and the broker takes the token back.
+  <Fact>
+  Public Sub FirstConnectSignsInThroughTheBrokerThenDisconnects()
+    Dim savedURL As String = qbCommonOAuth2.OAuth2URL
+    Dim savedMsgLabel As System.Windows.Forms.Label = aLanviToM.lblMsgCurr
+    qbCommonOAuth2.OAuth2URL = "http://127.0.0.1:2180" & Store & "/"
+    aLanviToM.lblMsgCurr = aLanviToM.FormMain.lblMsg ' the load's message label, which the sign-in clears
+    Try
+      Dim sReason As String = ""
+      Dim f As frmQBConnectDist = aLanviToM.FormQBConnectDist
+      Assert.True(f.Logical_Form_Load(False, False, False, False, "", sReason), sReason)
+      Assert.False(QBCommonBoth.QBOpened)
+      Dim connect = GetType(frmQBConnectDist).GetMethod("DoConnDisconn", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      Dim args As Object() = {"", False, False, "", ""}
+      Assert.True(CBool(connect.Invoke(f, args)), CStr(args(4)))
+      Assert.True(QBCommonBoth.QBOpened)
+      Assert.Equal("Harbor Office Supply", QBCommonBoth.QBCompanyName)
+      Assert.Equal(Realm, QBAPIV3Cl.TheRealmID)
+      Assert.Equal(Token, qbCommonQBOV3._ippRealmOAuthProfile.accessToken)
+      Dim userFile As String = OSCommon.ProdPath & qbCommonOAuth2.UserFn
+      Assert.True(File.Exists(userFile))
+
+      Dim closeQB = GetType(frmMain).GetMethod("doCloseQB", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+      closeQB.Invoke(aLanviToM.FormMain, New Object() {True, "", ""})
+      Assert.False(QBCommonBoth.QBOpened)
+      Assert.False(File.Exists(userFile))
+      Assert.Equal("", File.ReadAllText(Path.Combine(Store, Realm, "AccessTokens.txt")))
+    Finally
+      qbCommonOAuth2.OAuth2URL = savedURL.Replace("oauth2login/", "").Replace("oauth2logintest/", "")
+      qbCommonOAuth2.Oauth2user = ""
+      qbCommonOAuth2.Oauth2Profiles = Nothing
+      qbCommon.QBCompanySelectedFromForm = ""
+      aLanviToM.lblMsgCurr = savedMsgLabel
     End Try
   End Sub
 

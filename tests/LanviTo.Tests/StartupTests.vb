@@ -110,6 +110,90 @@ Public Class StartupTests
       Assert.True(f.Enabled, kv.Key.Name & " left the main window disabled")
     Next
   End Sub
+
+  ' Switching editions (the General tab's online box): ticking it and answering Yes twice saves the
+  ' online edition and starts the program again ("LanviTo.exe restarting"); the next start runs
+  ' online (connected with a sign-in saved earlier), and unticking there restarts it in the
+  ' desktop edition. CloseEnd's own re-entry guard keeps this test's process alive (its End would
+  ' end it); the started programs are ended here, and the window is left started in desktop again.
+  <Fact>
+  Public Sub SwitchingEditionsRestartsTheProgram()
+    Dim f As frmMain = Started.Main
+    Dim answers As New PromptAnswerer(Function(pText) If(pText.StartsWith("Confirm changing") OrElse pText.StartsWith("Program must be restarted"), "Yes",
+                                                         If(pText.Contains("run as a different edition"), "No", "")))
+    Dim closing As FieldInfo = GetType(CommonM).GetField("$STATIC$CloseEnd$001$Entered", BindingFlags.NonPublic Or BindingFlags.Static)
+    Dim savedStore As String = Environment.GetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER")
+    Dim savedCustFldCnt As Short = QBCommonBoth.cf4Cndx ' the online open counts its own custom fields
+    Dim backToDesktop As Boolean = False
+    Try
+      closing.SetValue(Nothing, True)
+      Assert.False(QBCommonBoth.DoingQBOE)
+      SwitchAndRestart(f, True, answers)
+
+      Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", Path.Combine(Started.Home, "online"))
+      File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIRORO.dll"), Path.Combine(Started.Home, "Program Files", "LorveTor", "LanviTo", "BRIRORO.dll"), True)
+      qbCommonQBOV3._ippRealmOAuthProfile = New BRIRORO.IppRealmOAuthProfile With {.accessToken = "t", .realmId = "9130021", .expirationDateTime = Now.AddHours(1)}
+      Assert.True(qbCommonQBOV3.saveProfileToDisk())
+      qbCommonQBOV3._ippRealmOAuthProfile = Nothing
+      qbCommonQBOV3.OAuthProfileFFn = ""
+      Start(f)
+      Assert.True(QBCommonBoth.DoingQBOE)
+      Assert.True(QBCommonBoth.QBOpened)
+      SwitchAndRestart(f, False, answers)
+      backToDesktop = True
+    Finally
+      closing.SetValue(Nothing, False)
+      qbCommonQBOV3.QBClose()
+      qbCommonQBOV3._ippRealmOAuthProfile = Nothing
+      qbCommonQBOV3.OAuthProfileFFn = ""
+      File.Delete(OSCommon.ProdPath & qbCommonQBOV3.OAuthProfileFn)
+      Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", savedStore)
+      QBCommonBoth.cf4Cndx = savedCustFldCnt
+      If backToDesktop Then Start(f) ' the saved settings now say desktop
+      answers.Dispose()
+    End Try
+    Assert.False(QBCommonBoth.DoingQBOE)
+  End Sub
+
+  ' The box set as a click sets it: the program's own file is started again with "restarting" (ended here).
+  Private Shared Sub SwitchAndRestart(ByVal f As frmMain, ByVal pOnline As Boolean, ByVal answers As PromptAnswerer)
+    f.chkOnlineEdition.CheckState = If(pOnline, CheckState.Checked, CheckState.Unchecked)
+    Dim me1 As Integer = Process.GetCurrentProcess().Id
+    For Each d As String In Directory.GetDirectories("/proc")
+      Try
+        If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains(GetType(frmMain).Assembly.Location & " restarting") AndAlso
+           File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
+          Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
+          p.Kill()
+          p.WaitForExit(5000)
+          Return
+        End If
+      Catch ex As IOException
+      End Try
+    Next
+    Assert.Fail("not restarted after switching to online=" & pOnline & ": " & String.Join(" | ", answers.Seen))
+  End Sub
+
+  ' The start again as the form's Load and Timer1 run it.
+  Private Shared Sub Start(ByVal f As frmMain)
+    CommonM.MainComplete = False
+    ReDim CommonM.IniAR(500) ' a new process has read no ini lines
+    CommonM.iniNdx = 0
+    Dim others As Form() = CommonM.FormsAR.Where(Function(x) x IsNot Nothing AndAlso x IsNot f).ToArray()
+    GetType(frmMain).GetMethod("frmMain_Load", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f, New Object() {f, EventArgs.Empty})
+    For Each other As Form In others
+      CommonM.CreateCtlCollection(other) ' as each form's first Load registers its controls (Main has just cleared them)
+    Next
+    CommonM.MyCommand = ""
+    CommonM.ArgAR = Split("", "/")
+    CommonM.ArgCnt = 0
+    Dim deadline As Date = Now.AddSeconds(90)
+    Do Until CommonM.MainComplete OrElse Now > deadline
+      Application.DoEvents()
+      Threading.Thread.Sleep(20)
+    Loop
+    Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
+  End Sub
 End Class
 
 ''' <summary>The program started once, on a fresh home whose desktop company holds four accounts,
