@@ -169,7 +169,7 @@ Partial Public Class frmMain
                             CheckRet = tRet
                             QBGetVal(CheckRet.Amount, ThisAmt, False, False, False)
                             QBGetValFN(CheckRet.PayeeEntityRef, ThisName, False, False) 'NAME (PayeeEntityRef)
-                            QBGetValFN(CheckRet.AccountRef, ThisName, False, False) 'ACCT
+                            QBGetValFN(CheckRet.AccountRef, b2, False, False) 'ACCT
 
                         Case UCase("JournalEntry"), UCase("(JournalEntry)")
                             JournalEntryRet = tRet

@@ -50,7 +50,8 @@ Partial Public Class frmMain
                 ' After Exit For, i still indexes the matching profile, so this relies on
                 ' cboProfiles entry i+1 lining up with filProfiles entry i. Entry 0 of cboProfiles
                 ' has no matching file.
-                thisFN = thisPath & filProfiles.Items(i) 'GLOBALPrf
+                ' With no match, i is past the list: only the folder is named, so the check below asks.
+                thisFN = thisPath & If(i < filProfiles.Items.Count, filProfiles.Items(i), "") 'GLOBALPrf
                 If Not My.Computer.FileSystem.FileExists(thisFN) Then 'GLOBALG
                     CommonM.Msg = "Profile file " & thisFN & " Not found. Continue?" 'GLOBALG
                     ErrorMsgProcessing.DoErrorsNoReturn(CommonM.Msg, "CRITICAL" & vbTab & CommonM.Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, True, False, True, False)
@@ -450,7 +451,7 @@ ERH:
             lblMsg.Text = ""
             ' The last path part is the file name. Blanking it and rejoining gives the folder with
             ' a trailing "\": "C:\Data\Jan.xlsx" gives Fn "Jan.xlsx" and path "C:\Data\".
-            CommonM.sAR = Split(ThisPath, "\")
+            CommonM.sAR = Split(Replace(ThisPath, "/", "\"), "\")
             If CommonM.sAR.Length > 0 Then 'GLOBALG
                 CommonM.Fn = CommonM.sAR(CommonM.sAR.Length - 1) 'GLOBALG
                 CommonM.sAR(CommonM.sAR.Length - 1) = "" 'GLOBALG

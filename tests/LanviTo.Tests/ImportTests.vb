@@ -43,6 +43,7 @@ Public Class ImportTests
       "<ItemServiceRet><Name>Mono Copies</Name><ORSalesPurchase><SalesOrPurchase><AccountRef><FullName>Copier Income</FullName></AccountRef></SalesOrPurchase></ORSalesPurchase></ItemServiceRet>" &
       "<AccountRet><Name>Accounts Payable</Name><AccountType>atAccountsPayable</AccountType></AccountRet>" &
       "<VendorRet><Name>Copier Supply Co</Name></VendorRet>" &
+      "<AccountRet><Name>Checking</Name><AccountType>atBank</AccountType></AccountRet>" &
       "</QBCompany>")
     ' The folders as start.sh lays them out; the open company is the store file above.
     SetEnv("ALLUSERSPROFILE", Path.Combine(Dir, "ProgramData"))
@@ -323,23 +324,41 @@ Public Class ImportTests
     Dim f As frmMain = aLanviToM.FormMain
     Dim pgm As String = WriteMeterFile("Statements.exe")
     Dim saved As String = f.lblExternalPgmInvokeFFn.Text
-    ' The file dialog is answered with the program picked.
+    Try
+      Using PickInOpenDialog(pgm)
+        CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
+      End Using
+      Assert.Equal(pgm, f.lblExternalPgmInvokeFFn.Text)
+    Finally
+      f.lblExternalPgmInvokeFFn.Text = saved
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub BrowsedFileOfAnotherFolderIsListedAndPicked()
+    Dim f As frmMain = aLanviToM.FormMain
+    SelectInput(WriteMeterFile("Dec.tdt"))
+    Dim other As String = Directory.CreateDirectory(Path.Combine(Dir, "other")).FullName
+    File.WriteAllText(Path.Combine(other, "Nov.tdt"), "")
+    ' The dialog gives the file as this system names it ("/" between the folders).
+    Using PickInOpenDialog(Path.Combine(other, "Nov.tdt"))
+      CallForm("cmdBrowse_Click", f.cmdBrowse, EventArgs.Empty)
+    End Using
+    Assert.Equal({"Nov.tdt"}, f.filInput.SelectedItems.Cast(Of String).ToArray())
+  End Sub
+
+  ''' <summary>The program's open-file dialog (CDOpen) answered with the file picked, until disposed.</summary>
+  Private Shared Function PickInOpenDialog(ByVal pFFn As String) As System.Windows.Forms.Timer
     Dim pick As New System.Windows.Forms.Timer With {.Interval = 100}
     AddHandler pick.Tick, Sub()
                             For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(x) x.Modal).ToList()
-                              f.CDOpen.FileName = pgm
+                              aLanviToM.FormMain.CDOpen.FileName = pFFn
                               frm.DialogResult = System.Windows.Forms.DialogResult.OK
                             Next
                           End Sub
     pick.Start()
-    Try
-      CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
-      Assert.Equal(pgm, f.lblExternalPgmInvokeFFn.Text)
-    Finally
-      pick.Dispose()
-      f.lblExternalPgmInvokeFFn.Text = saved
-    End Try
-  End Sub
+    Return pick
+  End Function
 
   <Fact>
   Public Sub TabFileHeadingCountsItsColumnsForTheLayout()
@@ -385,6 +404,25 @@ Public Class ImportTests
       Assert.Equal(2000D, CDec(mono.Element("Quantity").Value))
       Assert.Equal(20D, CDec(mono.Element("Amount").Value))
       Assert.Equal(70D, CDec(bill.Element("AmountDue").Value))
+    Finally
+      f.optPurchaseNeither.Checked = True
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub CheckIsLoggedUnderItsPayee()
+    ' The check paid to the vendor from the bank account: its results row and log line name the payee.
+    Dim f As frmMain = aLanviToM.FormMain
+    f.optCheck.Checked = True
+    f.cboVendors.Text = "Copier Supply Co"
+    f.cboAccntBank.Text = "Checking"
+    Try
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("Oct.tdt", Device("3101", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      Assert.Single(StoreRecords("CheckRet"))
+      Dim row As System.Windows.Forms.ListViewItem = LanviTo.My.MyProject.Forms.frmImportResults.lvwTrans.Items.Cast(Of System.Windows.Forms.ListViewItem).Last(Function(x) x.SubItems(6).Text.Contains("(Check)"))
+      Assert.Equal("Copier Supply Co", row.SubItems(1).Text)
+      Assert.Contains("Name=Copier Supply Co ", row.SubItems(6).Text) ' the log line
     Finally
       f.optPurchaseNeither.Checked = True
     End Try

@@ -344,6 +344,22 @@ Public Class JobsTests
     End Try
   End Sub
 
+  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program asks whether to go on.</summary>
+  <Fact>
+  Public Sub ProfileWithNoFileAsksWhetherToContinue()
+    Dim savedProfile As String = CommonM.ProfileName
+    Dim f As frmMain = aLanviToM.FormMain
+    File.WriteAllLines(InDir("Water.Apf"), {"INI=Water"})
+    CommonM.ProfileName = "NoSuch"
+    f.filProfiles.Path = OSCommon.ProdPath
+    Try
+      Assert.True(CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {New String() {""}})))
+      Assert.Contains(" Not found. Continue?", Assert.Single(Answers.Seen))
+    Finally
+      CommonM.ProfileName = savedProfile
+    End Try
+  End Sub
+
   ' ---- J9 ----
   ''' <summary>The external output file as an import writes it: one invoice line held while the invoice
   ''' is built (the detail call of the line add), the invoice written once it is posted ("Done"), the
