@@ -344,18 +344,22 @@ Public Class JobsTests
     End Try
   End Sub
 
-  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program asks whether to go on.</summary>
+  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program's not-found question (logged,
+  ''' not shown, as every question of a run with a command line) and the load goes on.</summary>
   <Fact>
   Public Sub ProfileWithNoFileAsksWhetherToContinue()
     Dim savedProfile As String = CommonM.ProfileName
     Dim f As frmMain = aLanviToM.FormMain
     File.WriteAllLines(InDir("Water.Apf"), {"INI=Water"})
+    CommonM.MyCommand = "/PROFILE=NoSuch"
     CommonM.ProfileName = "NoSuch"
     f.filProfiles.Path = OSCommon.ProdPath
     Try
       Assert.True(CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {New String() {""}})))
-      Assert.Contains(" Not found. Continue?", Assert.Single(Answers.Seen))
+      ErrorMsgProcessing.CloseErrLog()
+      Assert.Matches("CRITICAL\tProfile file [^\t]* Not found\. Continue\?", File.ReadAllText(InDir(CommonM.TheErrFn)))
     Finally
+      CommonM.MyCommand = ""
       CommonM.ProfileName = savedProfile
     End Try
   End Sub
