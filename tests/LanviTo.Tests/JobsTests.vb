@@ -344,6 +344,26 @@ Public Class JobsTests
     End Try
   End Sub
 
+  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program's not-found question (logged,
+  ''' not shown, as every question of a run with a command line) and the load goes on.</summary>
+  <Fact>
+  Public Sub ProfileWithNoFileAsksWhetherToContinue()
+    Dim savedProfile As String = CommonM.ProfileName
+    Dim f As frmMain = aLanviToM.FormMain
+    File.WriteAllLines(InDir("Water.Apf"), {"INI=Water"})
+    CommonM.MyCommand = "/PROFILE=NoSuch"
+    CommonM.ProfileName = "NoSuch"
+    f.filProfiles.Path = OSCommon.ProdPath
+    Try
+      Assert.True(CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {New String() {""}})))
+      ErrorMsgProcessing.CloseErrLog()
+      Assert.Matches("CRITICAL\tProfile file [^\t]* Not found\. Continue\?", File.ReadAllText(InDir(CommonM.TheErrFn)))
+    Finally
+      CommonM.MyCommand = ""
+      CommonM.ProfileName = savedProfile
+    End Try
+  End Sub
+
   ' ---- J9 ----
   ''' <summary>The external output file as an import writes it: one invoice line held while the invoice
   ''' is built (the detail call of the line add), the invoice written once it is posted ("Done"), the
