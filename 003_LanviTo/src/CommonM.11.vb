@@ -613,7 +613,6 @@ doKW:
                                             ' CDate parses using the current culture, so a value
                                             ' saved under another culture may fail to parse and
                                             ' end up in ReadErr.
-                                            DTP.Text = CDate(KeyVal)
                                             DTP.Value = CDate(KeyVal)
                                         End If
                                         GoTo nxtLn

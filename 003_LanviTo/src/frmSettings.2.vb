@@ -321,32 +321,6 @@ Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs 
                 Do
                     AccountQuerySub("", "", "FullName,Name,Desc,AccountType,IsActive,ParentRef", Not (IncludeRetElNOTSupported), Nothing, Nothing, "")
                 Loop Until True = True
-                If DoingQBOE = False Then
-                    ' ReDim(i) gives indexes 0 to i, one more than the account count. With 12
-                    ' accounts, entries 0 to 11 are filled, slot 12 stays empty and AccountNdx
-                    ' ends at 12.
-                    i = AccountCollection.Count
-
-                    ReDim AccountNameAR(i)
-                    ReDim AccountFNAR(i)
-                    ReDim AccountNoAR(i)
-                    ReDim AccountTypeAR(i)
-                    ReDim AccountTypeStrAR(i)
-                    ReDim AccountListIDAR(i)
-                    ReDim AccountDescAR(i)
-
-                    AccountNdx = 0
-
-                    For Each AccountRet In AccountCollection
-                        QBGetVal(AccountRet.Name, AccountNameAR(AccountNdx), False, False, False)
-                        AccountFNAR(AccountNdx) = AccountRet.FullName.GetValue()
-                        QBGetVal(AccountRet.AccountNumber, AccountNoAR(AccountNdx), False, False, False)
-                        QBGetVal(AccountRet.Desc, AccountDescAR(AccountNdx), False, False, False)
-                        AccountTypeStrAR(AccountNdx) = AccountRet.AccountType.GetAsString()
-                        AccountTypeAR(AccountNdx) = AccountRet.AccountType.GetValue()
-                        AccountNdx = AccountNdx + 1
-                    Next
-                End If
 
                 cboAccntAsset.Items.Clear()
                 cboAccntAsset.Items.Add("")
@@ -360,6 +334,33 @@ Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs 
                 lblMsg.Text = ""
             Else
                 lblMsg.Text = "QB Not Opened "
+            End If
+
+            If DoingQBOE = False Then
+                ' ReDim(i) gives indexes 0 to i, one more than the account count. With 12
+                ' accounts, entries 0 to 11 are filled, slot 12 stays empty and AccountNdx
+                ' ends at 12.
+                i = AccountCollection.Count
+
+                ReDim AccountNameAR(i)
+                ReDim AccountFNAR(i)
+                ReDim AccountNoAR(i)
+                ReDim AccountTypeAR(i)
+                ReDim AccountTypeStrAR(i)
+                ReDim AccountListIDAR(i)
+                ReDim AccountDescAR(i)
+
+                AccountNdx = 0
+
+                For Each AccountRet In AccountCollection
+                    QBGetVal(AccountRet.Name, AccountNameAR(AccountNdx), False, False, False)
+                    AccountFNAR(AccountNdx) = AccountRet.FullName.GetValue()
+                    QBGetVal(AccountRet.AccountNumber, AccountNoAR(AccountNdx), False, False, False)
+                    QBGetVal(AccountRet.Desc, AccountDescAR(AccountNdx), False, False, False)
+                    AccountTypeStrAR(AccountNdx) = AccountRet.AccountType.GetAsString()
+                    AccountTypeAR(AccountNdx) = AccountRet.AccountType.GetValue()
+                    AccountNdx = AccountNdx + 1
+                Next
             End If
 
             ' In online mode the account arrays and AccountNdx always come from QBAPIV3Cl, even
@@ -389,6 +390,7 @@ Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs 
                 Dim NotProc As Boolean = True
                 MacTyp = AccountTypeAR(crtint)
                 Mactypstr = AccountTypeStrAR(crtint)
+                AcctTypListStr = AccountTypeStrAR(crtint)
                 str1 = AccountFNAR(crtint)
                 ' Each entry is the full name padded with spaces to 25 characters, then seven
                 ' spaces, a "~" and the type text. For example, "Sales" (5 characters) gets 20
@@ -402,7 +404,7 @@ Private Sub cmdReturn_Click(ByVal eventSender As System.Object, ByVal eventArgs 
                 Mactypstr = L2 + Mactypstr
 
                 If AcctTypListStr <> "Bank" Then
-                    If AcctTypListStr = "income" Then
+                    If AcctTypListStr = "Income" Then
                         cboAccntIncome.Items.Add(AcctFN & Mactypstr)
                         ' The first account added becomes the default only while nothing is
                         ' selected.
