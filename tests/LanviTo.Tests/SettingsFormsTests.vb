@@ -49,6 +49,42 @@ Public Class SettingsFormsTests
   End Sub
 
   <Fact>
+  Public Sub BaseSettingsShownAndLeftWithReturnReadBackWithoutABox()
+    ' Once the dialog has been up, the date pickers are saved by Value (a date with a time); the
+    ' next read must take them and keep the settings that follow them.
+    Dim dir As String = Path.Combine(Path.GetTempPath(), "lvt-settings-" & Guid.NewGuid().ToString("N"))
+    Directory.CreateDirectory(dir)
+    Try
+      CommonM.iniFn = "LanviTo.ini"
+      CommonM.iniFFn = Path.Combine(dir, CommonM.iniFn)
+      NewFormsList()
+      Dim f As New frmSettingsBase()
+      Assert.True(f.Logical_Form_Load())
+      f.txtDeleteDaysDebugErr.Text = "9"
+      Dim t As New System.Windows.Forms.Timer With {.Interval = 200}
+      AddHandler t.Tick, Sub()
+                           If Not f.Visible Then Exit Sub
+                           t.Stop() : f.cmdReturn.PerformClick()
+                         End Sub
+      t.Start()
+      f.ShowDialog()
+      t.Dispose()
+      CommonM.SaveSettingsDoIt(f, True, True, False, "")
+
+      NewFormsList()
+      Dim g As New frmSettingsBase()
+      Using answers As New PromptAnswerer()
+        Assert.True(g.Logical_Form_Load())
+        Assert.Empty(answers.Seen)
+      End Using
+      Assert.Equal("9", g.txtDeleteDaysDebugErr.Text)
+      f.Dispose() : g.Dispose()
+    Finally
+      Directory.Delete(dir, True)
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub LoggedAddsShowInTheirImportResultsTab()
     ' WriteLog routes each INFO "... Added" line to the See Import Results tab of its kind.
     Dim results As frmImportResults = LanviTo.My.MyProject.Forms.frmImportResults

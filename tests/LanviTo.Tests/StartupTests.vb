@@ -25,7 +25,7 @@ Public Class StartupTests
     Assert.True(CommonM.MainComplete, "Logical_Form_Load did not run through: " & f.lblMsg.Text)
     Assert.Same(f, aLanviToM.FormMain)
     ' The only box of a new user's first start: the offer to try another edition (no account-list
-    ' error with four accounts in the company).
+    ' error with six accounts in the company).
     Assert.Equal(1, Started.Seen.Count)
     Assert.Contains("Days left in trial=10", Started.Seen(0))
     Assert.True(CommonM.pvTrial)
@@ -109,6 +109,17 @@ Public Class StartupTests
       Assert.True(clicked, kv.Key.Name & " showed no dialog")
       Assert.True(f.Enabled, kv.Key.Name & " left the main window disabled")
     Next
+  End Sub
+
+  <Fact>
+  Public Sub XtraSettingsListTheCompanyAccountsByType()
+    ' Each entry is the account's name, padding, "~" and its type; the blank entry left aside.
+    Dim names As Func(Of ComboBox, String()) = Function(c) c.Items.Cast(Of Object).Select(Function(x) Trim(Split(CStr(x), "~")(0))).Where(Function(x) x <> "").ToArray()
+    Dim s As frmSettings = aLanviToM.FormSettings
+    Assert.Equal({"Copier Income"}, names(s.cboAccntIncome))
+    Assert.Equal({"Service Calls", "Toner and Parts"}, names(s.cboAccntCOGS))
+    ' Every account but the bank's.
+    Assert.Equal({"Accounts Payable", "Accounts Receivable", "Copier Income", "Service Calls", "Toner and Parts"}, names(s.cboAccntAsset))
   End Sub
 
   ' Switching editions (the General tab's online box): ticking it and answering Yes twice saves the
@@ -196,7 +207,7 @@ Public Class StartupTests
   End Sub
 End Class
 
-''' <summary>The program started once, on a fresh home whose desktop company holds four accounts,
+''' <summary>The program started once, on a fresh home whose desktop company holds six accounts,
 ''' a customer and two items; the boxes of the start are answered (No to another edition).</summary>
 Public Class StartedProgram
   Implements IDisposable
@@ -229,6 +240,8 @@ Public Class StartedProgram
       "<AccountRet><Name>Accounts Receivable</Name><AccountType>atAccountsReceivable</AccountType></AccountRet>" &
       "<AccountRet><Name>Accounts Payable</Name><AccountType>atAccountsPayable</AccountType></AccountRet>" &
       "<AccountRet><Name>Checking</Name><AccountType>atBank</AccountType></AccountRet>" &
+      "<AccountRet><Name>Toner and Parts</Name><AccountType>atCostOfGoodsSold</AccountType></AccountRet>" &
+      "<AccountRet><Name>Service Calls</Name><AccountType>atExpense</AccountType></AccountRet>" &
       "<CustomerRet><Name>Bayside Dental</Name></CustomerRet>" &
       "<ItemServiceRet><Name>Lease</Name>" & income & "</ItemServiceRet>" &
       "<ItemServiceRet><Name>Mono Copies</Name>" & income & "</ItemServiceRet></QBCompany>")
