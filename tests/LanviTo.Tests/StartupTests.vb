@@ -263,7 +263,7 @@ Public Class StartedProgram
     SetEnv("COMPUTERNAME", "lvt-test")
     SetEnv("UserName", "user")
     SetEnv("QBFC16_COMPANY_FILE", CompanyFile)
-    ' A fresh process: no load done yet, no logs open, no ini lines read.
+    ' A fresh process: no load done yet, no logs open, no ini lines read, Xtra Settings not loaded.
     ReDim CommonM.IniAR(500)
     CommonM.iniNdx = 0
     ErrorMsgProcessing.CloseErrLog()
@@ -275,6 +275,8 @@ Public Class StartedProgram
     QBCommonBoth.QBOpened = False
     QBCommonBoth.DoingQBOE = False
     aLanviToM.FileToImport = ""
+    LanviTo.My.MyProject.Forms.frmSettings = Nothing
+    aLanviToM.FormSettings = LanviTo.My.MyProject.Forms.frmSettings
     Dim answers As New PromptAnswerer(Function(pText) If(pText.Contains("run as a different edition"), "No", ""))
     Seen = answers.Seen
     ' Command() is the test runner's command line here; the start command passes no arguments, so
