@@ -76,8 +76,8 @@ Namespace Microsoft.Office.Interop.Excel
     End Property
 
     ''' <summary>
-    ''' Reads .xls and .xlsx (and .xlsm), .csv, tab-delimited .txt and XML Spreadsheet 2003 files. A
-    ''' file already open in this application is returned as it is, as Excel does.
+    ''' Reads .xls and .xlsx (and .xlsm), .csv and XML Spreadsheet 2003 files, and any other file as
+    ''' tab-delimited text. A file already open in this application is returned as it is, as Excel does.
     ''' </summary>
     Public Function Open(Filename As String, Optional UpdateLinks As Object = Nothing) As Workbook
       Dim full = System.IO.Path.GetFullPath(Filename)

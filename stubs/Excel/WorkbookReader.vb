@@ -1,4 +1,4 @@
-' Stands in for Excel's file opening and saving (Microsoft.Office.Interop.Excel): NPOI reads .xls/.xlsx; .csv, tab-delimited .txt and XML Spreadsheet 2003 are parsed here into an NPOI workbook.
+' Stands in for Excel's file opening and saving (Microsoft.Office.Interop.Excel): NPOI reads .xls/.xlsx; .csv, XML Spreadsheet 2003 and any other file that is not a workbook (as tab-delimited text) are parsed here into an NPOI workbook.
 Imports System.Globalization
 Imports System.IO
 Imports System.Runtime.CompilerServices
@@ -26,11 +26,12 @@ Namespace Microsoft.Office.Interop.Excel
       Select Case ext
         Case ".csv"
           Return FromRows(sheetName, ParseCsv(Text.Encoding.UTF8.GetString(bytes)))
-        Case ".txt"
-          Return FromRows(sheetName, ParseCsv(Text.Encoding.UTF8.GetString(bytes), ControlChars.Tab))
         Case ".xml"
           Return FromSpreadsheetML(bytes)
         Case Else
+          ' As Excel does, a file that is not an .xls (OLE2) or .xlsx (zip) workbook opens as tab-delimited text, whatever its extension.
+          Dim magic = BitConverter.ToString(bytes, 0, Math.Min(4, bytes.Length))
+          If magic <> "D0-CF-11-E0" AndAlso magic <> "50-4B-03-04" Then Return FromRows(sheetName, ParseCsv(Text.Encoding.UTF8.GetString(bytes), ControlChars.Tab))
           Using ms As New MemoryStream(bytes)
             Return WorkbookFactory.Create(ms)
           End Using

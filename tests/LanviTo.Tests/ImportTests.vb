@@ -547,7 +547,8 @@ Public Class ImportTests
   Public Sub TextFileReadThroughExcelIsTabDelimited()
     aLanviToM.FormInternal.chkReadXLS.Checked = True ' the installed default: text files through Excel
     Try
-      Dim ffn As String = WriteMeterFile("August.txt",
+      ' The program's own input name, .tdt: Excel opens any text file it is given.
+      Dim ffn As String = WriteMeterFile("August.tdt",
         Device("6001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
       Dim why As String = ""
       Assert.True(Import(ffn, why), why & ErrLog())
