@@ -702,6 +702,7 @@ NormalExit:
             pOutReason = "Name is blank"
             GoTo NormalExit
         End If
+        If FormMain.optDBNone.Checked Then GoTo NormalExit ' Database None: there is no database to look the customer up in
 
         ' ODBCSQLExec runs it on the chosen database; through the Excel interface DatabaseSQLExec
         ' turns the WHERE text into a DataTable.Select filter, and a match sets drCustomersCurrent

@@ -227,6 +227,15 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub DatabaseNoneLooksNoCustomerUpInADatabase()
+    Assert.True(aLanviToM.FormMain.optDBNone.Checked) ' as installed; the connection string names an Access file on C:
+    Dim why As String = ""
+    Assert.True(Import(WriteMeterFile("October.tdt", Device("8001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+    Dim log As String = ErrLog()
+    Assert.False(log.Contains("Connection/SQL Problem"), log)
+  End Sub
+
+  <Fact>
   Public Sub BackOutRemovesTheInvoicesJustImported()
     Dim ffn As String = WriteMeterFile("April.tdt",
       Device("2001", "Bayside Dental", "XRX100", "50.00", 3000, 3500, 0, "0.01", "55.00"),
