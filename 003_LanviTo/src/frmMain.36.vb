@@ -52,14 +52,15 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' The customer the database holds for a device: the CustomerName of the CustomerItems row of
-    ''' serial pSerial (from pFlds when pSerial is empty); "" when there is none, the reason going to
-    ''' the debug log. The callers' variables in the last places are left as they are.
+    ''' the serial in pFlds when a record is given, else of pSerial, else of the current row's serial;
+    ''' "" when there is none, the reason going to the debug log. The callers' variables in the last
+    ''' places are left as they are.
     ''' </summary>
     Private Function GetCustomer(ByVal pName As String, ByVal pSerial As String, ByRef pFlds() As String, ByVal pPoolName As String, ByVal pShipTo As String,
                                  ByVal pPtr As Integer, ByVal pClass As String, ByVal pInfo As String, ByVal pReportErrs As Boolean, Optional ByVal pInfo2 As String = "") As String
         Dim Nm As String = ""
         Dim Reason As String = ""
-        If pSerial = "" AndAlso pFlds IsNot Nothing Then GetFldIfThere(pSerial, pgmFSerialNo, False, 0, pFlds)
+        If pSerial = "" OrElse pFlds IsNot Nothing Then GetFldIfThere(pSerial, pgmFSerialNo, False, 0, pFlds)
         If pSerial = "" Then
             Reason = "Serial is blank"
         ElseIf GetCustomerBySerial(pSerial, Reason) Then
@@ -72,13 +73,15 @@ Partial Public Class frmMain
     End Function
 
     ''' <summary>
-    ''' Reads the database record of serial pSerNo for pass 1: pQBName and pPPName get its customer
-    ''' and pool names when it has them. Without a record pOutWhere is "NODBREC" and it returns False.
+    ''' Reads the database record of serial pSerNo (the current row's serial when empty, set into
+    ''' pSerNo) for pass 1: pQBName and pPPName get its customer and pool names when it has them.
+    ''' Without a record pOutWhere is "NODBREC" and it returns False.
     ''' </summary>
-    Private Function ProcessTheFileRowsPass1GetDBRecs(ByRef pQBName As String, ByRef pOutRecsReturned As Integer, ByVal pSerNo As String, ByRef pPPName As String,
+    Private Function ProcessTheFileRowsPass1GetDBRecs(ByRef pQBName As String, ByRef pOutRecsReturned As Integer, ByRef pSerNo As String, ByRef pPPName As String,
                                                       ByRef pOutWhere As String, Optional ByRef pOutReason As String = "") As Boolean
         Dim s As String
         pOutWhere = "" : pOutRecsReturned = 0
+        If pSerNo = "" Then GetFldIfThere(pSerNo, pgmFSerialNo, False, 0, Nothing)
         If Not GetCustomerBySerial(pSerNo, pOutReason) Then
             pOutWhere = "NODBREC"
             pOutReason = "No database record for serial " & pSerNo & " " & pOutReason

@@ -24,8 +24,8 @@ Public Class DatabaseTests
         cmd.ExecuteNonQuery()
       End Using
       Insert(cn, "INSERT INTO Customers (CustomerName, Active) VALUES (@p0, @p1)", "Bayside Dental", "Y")
-      Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, MonoOverPrice, ColorOverPrice, MonoInclQty, DateEffective, DateEnd) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7)",
-             "XRX100", "Bayside Dental", 45.0, 0.0125, 0.085, 1000, "2025-01-01", "2025-12-31")
+      Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, MonoOverPrice, ColorOverPrice, MonoInclQty, DateEffective, DateEnd, PONum) VALUES (@p0, @p1, @p2, @p3, @p4, @p5, @p6, @p7, @p8)",
+             "XRX100", "Bayside Dental", 45.0, 0.0125, 0.085, 1000, "2025-01-01", "2025-12-31", "PO-4410")
       Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3)",
              "XRX200", "Bayside Dental", 20.0, 0.011)
       Insert(cn, "INSERT INTO Pools (PoolName, CustomerName, Active, MonoInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3, @p4)",

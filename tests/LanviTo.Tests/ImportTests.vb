@@ -304,6 +304,17 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub DevicePONumberFromThePriceDatabaseIsOnTheInvoice()
+    Using db As New DatabaseTests()
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("November.tdt", Device("9001", "Bayside Dental", "XRX100", "45.00", 1000, 3000, 1000, "0.0125", "57.50")), why), why & ErrLog())
+      Dim log As String = ErrLog()
+      Assert.DoesNotContain("No database record for serial", log) ' pass 1 looks the row's serial up
+      Assert.True(Assert.Single(StoreRecords("InvoiceRet")).Element("PONumber")?.Value = "PO-4410", log) ' and so does pass 2
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub LoadNamesTheSheetsOfTheSavedWorkbookDatabase()
     Dim f As frmMain = aLanviToM.FormMain
     ' As saved: a workbook database read through ADODB (the Excel interface unticked).
