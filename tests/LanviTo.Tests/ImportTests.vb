@@ -228,6 +228,15 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub DatabaseNoneLooksNoCustomerUpInADatabase()
+    Assert.True(aLanviToM.FormMain.optDBNone.Checked) ' as installed; the connection string names an Access file on C:
+    Dim why As String = ""
+    Assert.True(Import(WriteMeterFile("October.tdt", Device("8001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+    Dim log As String = ErrLog()
+    Assert.False(log.Contains("Connection/SQL Problem"), log)
+  End Sub
+
+  <Fact>
   Public Sub BackOutRemovesTheInvoicesJustImported()
     Dim ffn As String = WriteMeterFile("April.tdt",
       Device("2001", "Bayside Dental", "XRX100", "50.00", 3000, 3500, 0, "0.01", "55.00"),
@@ -292,6 +301,17 @@ Public Class ImportTests
           f.lstOptSettingsInvoice.SetItemChecked(o, False)
         Next
       End Try
+    End Using
+  End Sub
+
+  <Fact>
+  Public Sub DevicePONumberFromThePriceDatabaseIsOnTheInvoice()
+    Using db As New DatabaseTests()
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("November.tdt", Device("9001", "Bayside Dental", "XRX100", "45.00", 1000, 3000, 1000, "0.0125", "57.50")), why), why & ErrLog())
+      Dim log As String = ErrLog()
+      Assert.DoesNotContain("No database record for serial", log) ' pass 1 looks the row's serial up
+      Assert.True(Assert.Single(StoreRecords("InvoiceRet")).Element("PONumber")?.Value = "PO-4410", log) ' and so does pass 2
     End Using
   End Sub
 
@@ -585,7 +605,8 @@ Public Class ImportTests
   Public Sub TextFileReadThroughExcelIsTabDelimited()
     aLanviToM.FormInternal.chkReadXLS.Checked = True ' the installed default: text files through Excel
     Try
-      Dim ffn As String = WriteMeterFile("August.txt",
+      ' The program's own input name, .tdt: Excel opens any text file it is given.
+      Dim ffn As String = WriteMeterFile("August.tdt",
         Device("6001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00"))
       Dim why As String = ""
       Assert.True(Import(ffn, why), why & ErrLog())
