@@ -63,6 +63,7 @@ Public Class ExcelInputTests
   Private Sub ReadThroughPass1(ByVal pFn As String)
     Dim f As frmMain = aLanviToM.FormMain
     ' As ProcessTheFile names it: the file chosen in the input list, in its folder.
+    f.filInput.Pattern = "*.*" ' an earlier test's Browse may have left another pattern
     f.filInput.Path = Dir
     f.filInput.SelectedIndex = 0
     Dim pFFn As String = VB6CommonM.SlashAdd(f.filInput.Path) & f.filInput.Items(0)
