@@ -255,7 +255,7 @@ label:
         If DoingQBOE Then
 
             Dim pDeletedAR() As Boolean = Nothing
-            If Not (qbCommonQBOV3.aQB.QBAPIDeleteFromTxnSub(TxnDoneObjectListOf, , , pDeletedAR, pCntDone, pErrCnt, , pOutReason)) Then
+            If Not (qbCommonQBOV3.aQB.QBAPIDeleteFromTxnSub(TxnDoneObjectListOf, , , pDeletedAR, pCntDone, pErrCnt, FilterTxnIDaType, pOutReason)) Then
                 If retB = MsgBoxResult.Cancel Then
                     GoTo nextLine
                 End If

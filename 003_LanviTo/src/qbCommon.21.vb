@@ -54,8 +54,10 @@ Partial Module qbCommon
         ' JustReturn, so pCustNdx is written back.
         If DoingQBOE Then
             CustomerQuerySub = qbCommonQBOV3.aQBCom.CustomerQuerySub(pName, "", pListID, "", "", "", "", "", True, 500, _
-                pCol, False, "", False, pOutListIDar(0), "", pOutRet, False, "", "", False, "", _
+                pCol, False, "", False, pOutListIDar(0), "", pOutRet, False, "", "", True, "", _
                 Date.MinValue, Date.MinValue, "", False, pOutReason)
+            ' As CopyQBOArrays does for the items: the back end's customer lists are the shared ones.
+            If CustomerQuerySub Then CustomerFNAR = Compatibility.VB6.CopyArray(BRIRORO.QBAPIV3Cl.CustomerFNAR) : CustomerNameAR = Compatibility.VB6.CopyArray(BRIRORO.QBAPIV3Cl.CustomerNameAR)
             GoTo FunctionBypass
         End If
         '=================

@@ -192,8 +192,6 @@ ehE:
 		Dim DidIt As Boolean
 
 		pOutReason = ""
-		pOutDelCnt = 0
-		pOutNotDelCnt = 0
 		X = 0
 
 		Try
@@ -209,12 +207,9 @@ ehE:
 				IdStr = itm.id
 				SyncToken = itm.synctoken
 
-				' Items whose type is not in pDoTypesAR are skipped, but they are still added to
-				' pOutDelCnt.
+				' Items whose type is not in pDoTypesAR are skipped.
 				If pDoTypesAR IsNot Nothing AndAlso pDoTypesAR.Length > 0 Then
-					X = Array.IndexOf(pDoTypesAR, TypStr)
-					If X < 0 Then
-						pOutDelCnt += 1
+					If Array.IndexOf(pDoTypesAR, TypStr) < 0 Then
 						GoTo ExitNextLine
 					End If
 
@@ -330,7 +325,7 @@ ExitNextLine:
 
 		Return RetB
 	End Function
-	Public Function QBAPIDeleteFromTxnSub(ByVal pList As List(Of Object), Optional ByVal pFormat As String = "", Optional ByVal pStopOnFirstErr As Boolean = False, Optional ByRef pResultAR() As Boolean = Nothing, Optional ByRef pOutDelCnt As Integer = -0, Optional ByRef pOutNotDelCnt As Integer = -0, Optional ByVal pDoTypesAR() As TxnTypeEnum = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+	Public Function QBAPIDeleteFromTxnSub(ByVal pList As List(Of Object), Optional ByVal pFormat As String = "", Optional ByVal pStopOnFirstErr As Boolean = False, Optional ByRef pResultAR() As Boolean = Nothing, Optional ByRef pOutDelCnt As Integer = -0, Optional ByRef pOutNotDelCnt As Integer = -0, Optional ByVal pDoTypesAR() As Object = Nothing, Optional ByRef pOutReason As String = "") As Boolean
 		Dim RetB As Boolean
 		Dim X As Integer
 		Dim TypStr As String = ""
@@ -353,11 +348,9 @@ ExitNextLine:
 			X = 0
 			For Each obitm As Object In pList
 				If pDoTypesAR IsNot Nothing AndAlso pDoTypesAR.Length > 0 Then
-					' The item's type is read late-bound and matched against the TxnTypeEnum
-					' filter.
-					X = Array.IndexOf(pDoTypesAR, obitm.type)
-					If X < 0 Then
-						pOutDelCnt += 1
+					' The item's type (its class; an online check is a Purchase) is matched
+					' against the TxnTypeEnum filter.
+					If Array.IndexOf(pDoTypesAR, [Enum].Parse(GetType(TxnTypeEnum), If(TypeOf obitm Is Purchase, "Check", TypeName(obitm)))) < 0 Then
 						X += 1
 						Continue For
 					End If

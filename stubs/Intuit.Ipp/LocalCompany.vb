@@ -391,6 +391,8 @@ Namespace Intuit.Ipp.Core
         If taxDetail IsNot Nothing AndAlso Prop(taxDetail, "TotalTax") IsNot Nothing Then total += CDec(Prop(taxDetail, "TotalTax"))
         If Prop(jo, "TotalAmt") Is Nothing AndAlso Not GetType(Intuit.Ipp.Data.JournalEntry).IsAssignableFrom(type) Then jo("TotalAmt") = total
       End If
+      ' Sales transactions always carry their tax detail, TotalTax 0 when nothing is taxed.
+      If GetType(Intuit.Ipp.Data.SalesTransaction).IsAssignableFrom(type) AndAlso TryCast(Prop(jo, "TxnTaxDetail"), JObject) Is Nothing Then jo(PropName(jo, "TxnTaxDetail")) = New JObject From {{"TotalTax", 0}}
       ' What is still owed on a new invoice, bill or credit is its total.
       If isNew AndAlso {"Invoice", "CreditMemo", "Bill", "VendorCredit"}.Contains(type.Name) AndAlso Prop(jo, "TotalAmt") IsNot Nothing Then jo("Balance") = Prop(jo, "TotalAmt")
     End Sub
