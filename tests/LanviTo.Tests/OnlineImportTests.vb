@@ -1,24 +1,22 @@
 Imports System.Windows.Forms
 Imports LanviTo
 
-' Imports in the online edition (issue 26): the started program (StartedProgram, its window shown)
+' Imports in the online edition (issue 26), on StartupTests' started program (its window shown):
 ' connected to a local online company as a sign-in leaves it (the saved token profile, then the
 ' open and the lists as the load reads them, QBInit), then a meter file picked and imported with Go.
-' The company holds two customers, the two items, a vendor and its payables account.
-<Collection("ProgramState")>
-Public Class OnlineImportTests
-  Implements IClassFixture(Of StartedProgram), IDisposable
+' The company holds two customers, the two items, a vendor and its payables account. Each test
+' opens the desktop company again at its end.
+Partial Public Class StartupTests
 
-  Private ReadOnly f As frmMain
-  Private ReadOnly Store As String
-  Private ReadOnly Realm As String = CStr(9140000 + New Random().Next(99999))
-  Private ReadOnly SavedStore As String = Environment.GetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER")
-  Private ReadOnly SavedCustFldCnt As Short = QBCommonBoth.cf4Cndx
-  Private ReadOnly SavedExePath As String = OSCommon.LorveTorProdExePath
+  Private Store As String
+  Private Realm As String
+  Private SavedStore As String
+  Private SavedCustFldCnt As Short
+  Private SavedPattern As String
 
-  Public Sub New(ByVal pStarted As StartedProgram)
-    f = pStarted.Main
-    Store = Path.Combine(pStarted.Home, "online")
+  Private Sub GoOnline()
+    Realm = CStr(9140000 + New Random().Next(99999))
+    Store = Path.Combine(Started.Home, "online")
     Dim seed As New Dictionary(Of String, String) From {
       {"CompanyInfo/1", "{""CompanyName"":""Bayside Copier Service"",""Country"":""US"",""NameValue"":[{""Name"":""SubscriptionStatus"",""Value"":""SUBSCRIBED""},{""Name"":""ItemCategoriesFeature"",""Value"":""false""}]}"},
       {"Account/1", "{""Name"":""Copier Income"",""AccountType"":""Income""}"},
@@ -33,8 +31,11 @@ Public Class OnlineImportTests
       Directory.CreateDirectory(Path.GetDirectoryName(fn))
       File.WriteAllText(fn, kv.Value)
     Next
+    SavedStore = Environment.GetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER")
+    SavedCustFldCnt = QBCommonBoth.cf4Cndx ' the online open counts its own custom fields
+    SavedPattern = Started.Main.txtPattern.Text
     Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", Store)
-    OSCommon.LorveTorProdExePath = AppDomain.CurrentDomain.BaseDirectory.TrimEnd(Path.DirectorySeparatorChar) & Path.DirectorySeparatorChar
+    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "BRIRORO.dll"), Path.Combine(Started.Home, "Program Files", "LorveTor", "LanviTo", "BRIRORO.dll"), True)
     qbCommon.QBClose()
     QBCommonBoth.DoingQBOE = True
     QBCommonBoth.QBOpened = False
@@ -44,23 +45,29 @@ Public Class OnlineImportTests
     qbCommonQBOV3.OAuthProfileFFn = ""
     Dim sReason As String = ""
     Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
-    Assert.True(f.QBInit(), f.lblMsg.Text)
+    Assert.True(Started.Main.QBInit(), Started.Main.lblMsg.Text)
     aLanviToM.TxnDoneNdx = 0
     aLanviToM.TxnIDDoneAR = Nothing
   End Sub
 
-  Public Sub Dispose() Implements IDisposable.Dispose
+  Private Sub BackToDesktop()
     qbCommonQBOV3.QBClose()
     File.Delete(OSCommon.ProdPath & qbCommonQBOV3.OAuthProfileFn)
     QBCommonBoth.DoingQBOE = False
     QBCommonBoth.cf4Cndx = SavedCustFldCnt
-    OSCommon.LorveTorProdExePath = SavedExePath
     Environment.SetEnvironmentVariable("IPP_LOCAL_COMPANY_FOLDER", SavedStore)
-    f.optPurchaseNeither.Checked = True
+    Started.Main.optPurchaseNeither.Checked = True
+    Started.Main.filInput.ClearSelected()
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+    Assert.True(Started.Main.QBInit(), Started.Main.lblMsg.Text)
+    CommonM.SetCtls(True) ' as the load does once its lists are read
+    Started.Main.txtPattern.Text = SavedPattern
   End Sub
 
   ' The file in the input folder, picked and imported with Go (its confirmation answered Yes).
   Private Function Import(ByVal pName As String, ByVal ParamArray pCustomers As String()) As String
+    Dim f As frmMain = Started.Main
     Dim lines As New List(Of String) From {"Monthly meter billing", String.Join(vbTab, {"Invoice Number", "Customer", "Serial Number",
       "Invoice Period Begin", "Invoice Period End", "Base -Svc", "Mono-Beg", "Mono-End", "Mono-Usage", "Mono-CPC", "Mono-Total", "Device Total"})}
     For i As Integer = 0 To pCustomers.Length - 1
@@ -91,38 +98,54 @@ Public Class OnlineImportTests
 
   <Fact>
   Public Sub OnlyTheCustomerNotInTheOnlineCompanyIsReported()
-    Assert.Contains("Pier Clinic", f.cboCustomer(0).Items.Cast(Of Object).Select(Function(x) CStr(x)))
-    Dim seen As String = Import("Online1.tdt", "Bayside Dental", "Pier Clinic", "Harbor Clinic")
-    ErrorMsgProcessing.CloseErrLog()
-    Dim log As String = File.ReadAllText(CommonM.TheErrFFN)
-    Assert.True(log.Contains("Name (Harbor Clinic) is not in QB customer names"), seen & vbLf & log)
-    Assert.DoesNotContain("Name (Pier Clinic) is not", log)
-    Assert.DoesNotContain("Name (Bayside Dental) is not", log)
+    GoOnline()
+    Try
+      Assert.Contains("Pier Clinic", Started.Main.cboCustomer(0).Items.Cast(Of Object).Select(Function(x) CStr(x)))
+      Dim seen As String = Import("Online1.tdt", "Bayside Dental", "Pier Clinic", "Harbor Clinic")
+      ErrorMsgProcessing.CloseErrLog()
+      Dim log As String = File.ReadAllText(CommonM.TheErrFFN)
+      Assert.True(log.Contains("Name (Harbor Clinic) is not in QB customer names"), seen & vbLf & log)
+      Assert.DoesNotContain("Name (Pier Clinic) is not", log)
+      Assert.DoesNotContain("Name (Bayside Dental) is not", log)
+    Finally
+      BackToDesktop()
+    End Try
   End Sub
 
   <Fact>
   Public Sub BackOutOfInvoicesOnlyLeavesTheBillAndCountsTheInvoices()
-    f.OptBill.Checked = True
-    f.cboVendors.Text = "Copier Supply Co"
-    f.cboAccntPayables.Text = "Accounts Payable"
-    Dim seen As String = Import("Online2.tdt", "Bayside Dental", "Pier Clinic")
-    Assert.True(StoreFiles("Invoice").Length = 2 AndAlso StoreFiles("Bill").Length = 1, seen)
-    Dim why As String = ""
-    ' No (more options), then Yes: invoices only.
-    Using answers As New PromptAnswerer(Function(t) If(t.StartsWith("Backout only invoices"), "Yes", "No"))
-      Assert.True(f.DoBackOut(why), why)
-    End Using
-    Assert.Empty(StoreFiles("Invoice"))
-    Assert.Single(StoreFiles("Bill"))
-    Assert.Contains("Failed=0  Succeeded=2", f.lblMsg.Text)
+    Dim f As frmMain = Started.Main
+    GoOnline()
+    Try
+      f.OptBill.Checked = True
+      f.cboVendors.Text = "Copier Supply Co"
+      f.cboAccntPayables.Text = "Accounts Payable"
+      Dim seen As String = Import("Online2.tdt", "Bayside Dental", "Pier Clinic")
+      Assert.True(StoreFiles("Invoice").Length = 2 AndAlso StoreFiles("Bill").Length = 1, seen)
+      Dim why As String = ""
+      ' No (more options), then Yes: invoices only.
+      Using answers As New PromptAnswerer(Function(t) If(t.StartsWith("Backout only invoices"), "Yes", "No"))
+        Assert.True(f.DoBackOut(why), why)
+      End Using
+      Assert.Empty(StoreFiles("Invoice"))
+      Assert.Single(StoreFiles("Bill"))
+      Assert.Contains("Failed=0  Succeeded=2", f.lblMsg.Text)
+    Finally
+      BackToDesktop()
+    End Try
   End Sub
 
   <Fact>
   Public Sub ImportResultsListEveryInvoiceWithItsAmount()
     Dim results As ListView = LanviTo.My.MyProject.Forms.frmImportResults.lvwTrans
     Dim before As Integer = results.Items.Count
-    Dim seen As String = Import("Online3.tdt", "Bayside Dental", "Pier Clinic")
-    Dim rows = results.Items.Cast(Of ListViewItem).Skip(before).Select(Function(x) x.SubItems(1).Text & "=" & x.SubItems(3).Text).ToArray()
-    Assert.True(rows.Contains("Bayside Dental=70.00") AndAlso rows.Contains("Pier Clinic=71.00"), seen & vbLf & String.Join(vbLf, rows))
+    GoOnline()
+    Try
+      Dim seen As String = Import("Online3.tdt", "Bayside Dental", "Pier Clinic")
+      Dim rows = results.Items.Cast(Of ListViewItem).Skip(before).Select(Function(x) x.SubItems(1).Text & "=" & x.SubItems(3).Text).ToArray()
+      Assert.True(rows.Contains("Bayside Dental=70.00") AndAlso rows.Contains("Pier Clinic=71.00"), seen & vbLf & String.Join(vbLf, rows))
+    Finally
+      BackToDesktop()
+    End Try
   End Sub
 End Class
