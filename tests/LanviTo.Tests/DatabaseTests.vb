@@ -121,6 +121,7 @@ Public Class DatabaseTests
     ' period cells are empty, so the database row supplies everything.
     Assert.True(CommonHeadingsM.MappingHouseKeeper())
     CommonM.Flds = New String(UBound(CommonHeadingsM.TheNdxAR)) {}
+    aLanviToM.ThePeriodBeginSavedStr = "" : aLanviToM.ThePeriodEndSavedStr = "" ' as each import run starts (no earlier file's period)
     pArgs = New Object() {"Bayside Dental", "XRX100", New Double(5) {}, Nothing, "XRX100", "", pInvoiceEnd, CShort(0), CShort(-4), "", "", Nothing, ""}
     Return CBool(GetType(frmMain).GetMethod("GetPrices", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pArgs))
   End Function

@@ -67,7 +67,8 @@ Public Class SettingsFormsTests
                            t.Stop() : f.cmdReturn.PerformClick()
                          End Sub
       t.Start()
-      f.ShowDialog()
+      ' As Edit > Base Settings shows it (frmMain_Load.vb, mnuSettingsBase).
+      Microsoft.VisualBasic.Compatibility.VB6.ShowForm(f, Microsoft.VisualBasic.Compatibility.VB6.FormShowConstants.Modal)
       t.Dispose()
       CommonM.SaveSettingsDoIt(f, True, True, False, "")
 
