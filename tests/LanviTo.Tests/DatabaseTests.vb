@@ -121,7 +121,9 @@ Public Class DatabaseTests
     ' period cells are empty, so the database row supplies everything.
     Assert.True(CommonHeadingsM.MappingHouseKeeper())
     CommonM.Flds = New String(UBound(CommonHeadingsM.TheNdxAR)) {}
-    aLanviToM.ThePeriodBeginSavedStr = "" : aLanviToM.ThePeriodEndSavedStr = "" ' as each import run starts (no earlier file's period)
+    ' The file's period as pass 1 keeps it from the first row: the month ending on the invoice's end.
+    aLanviToM.ThePeriodBeginSavedStr = Format(DateSerial(Year(CDate(pInvoiceEnd)), Month(CDate(pInvoiceEnd)), 1), "MM/dd/yyyy")
+    aLanviToM.ThePeriodEndSavedStr = pInvoiceEnd
     pArgs = New Object() {"Bayside Dental", "XRX100", New Double(5) {}, Nothing, "XRX100", "", pInvoiceEnd, CShort(0), CShort(-4), "", "", Nothing, ""}
     Return CBool(GetType(frmMain).GetMethod("GetPrices", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, pArgs))
   End Function
