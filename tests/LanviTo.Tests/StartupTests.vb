@@ -170,17 +170,21 @@ Public Class StartupTests
   Private Shared Sub SwitchAndRestart(ByVal f As frmMain, ByVal pOnline As Boolean, ByVal answers As PromptAnswerer)
     f.chkOnlineEdition.CheckState = If(pOnline, CheckState.Checked, CheckState.Unchecked)
     Dim me1 As Integer = Process.GetCurrentProcess().Id
-    For Each d As String In Directory.GetDirectories("/proc")
-      Try
-        If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains(GetType(frmMain).Assembly.Location & " restarting") AndAlso
-           File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
-          Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
-          p.Kill()
-          p.WaitForExit(5000)
-          Return
-        End If
-      Catch ex As IOException
-      End Try
+    ' Looked for again for a while: until the started process has loaded its program, its command line is still this one's.
+    For tries As Integer = 1 To 50
+      For Each d As String In Directory.GetDirectories("/proc")
+        Try
+          If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains(GetType(frmMain).Assembly.Location & " restarting") AndAlso
+             File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
+            Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
+            p.Kill()
+            p.WaitForExit(5000)
+            Return
+          End If
+        Catch ex As IOException
+        End Try
+      Next
+      Threading.Thread.Sleep(100)
     Next
     Assert.Fail("not restarted after switching to online=" & pOnline & ": " & String.Join(" | ", answers.Seen))
   End Sub
