@@ -368,7 +368,7 @@ ErrHand:
         If Not MyTesting Then
             ' Uses the module-level TabPage as the loop variable; pages whose caption starts with
             ' "Tab ", "Internal" or "TabPage" are dropped, but only outside testing.
-            For Each TabPage In pTabControl.TabPages
+            For Each TabPage In New ArrayList(pTabControl.TabPages)
 
                 If TabPage.Text.StartsWith("Tab ") OrElse TabPage.Text.StartsWith("Internal") OrElse TabPage.Text.StartsWith("TabPage") Then
                     pTabControl.TabPages.Remove(TabPage)

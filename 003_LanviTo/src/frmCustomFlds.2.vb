@@ -69,7 +69,7 @@ Partial Friend Class frmCustomFlds
             If Not iniRead Then 'do once
                 CreateCtlCollection(Me, -3)
                 If Not MyTesting Then
-                    For Each CommonM.TabPage In SSTab1.TabPages
+                    For Each CommonM.TabPage In New ArrayList(SSTab1.TabPages)
                         If CommonM.TabPage.Text.StartsWith("Tab ") Or CommonM.TabPage.Text.StartsWith("Internal") Then SSTab1.TabPages.Remove(CommonM.TabPage)
                     Next
                 End If

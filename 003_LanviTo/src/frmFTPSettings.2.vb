@@ -190,7 +190,7 @@ L0:
             ' "internal" or "tabpage", or contains "not used". For example, "Internal Setup" is
             ' hidden.
             If Not MyTesting Then
-                For Each CommonM.TabPage In Me.SSTab1.TabPages
+                For Each CommonM.TabPage In New ArrayList(Me.SSTab1.TabPages)
                     HdrText = CommonM.TabPage.Text.ToLower
                     If HdrText.StartsWith("tab ") Or
                             Strings.Left(HdrText, 8) = "internal" Or

@@ -60,6 +60,7 @@ Partial Friend Class frmSettings
         txtFolderMonitoringSecs.Text = Trim(txtFolderMonitoringSecs.Text)
         If MainComplete = False Then Exit Sub
         If CheckNumerics(txtFolderMonitoringSecs.Text, 10, 86400, False, False, True, -5, False, s) = False Then
+            eventArgs.Cancel = True
             MsgBox("Invalid - must be numeric between " & 10 & " " & 86400 & " " & s, MsgBoxStyle.OkOnly)
         End If
     End Sub

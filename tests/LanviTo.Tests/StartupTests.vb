@@ -112,6 +112,49 @@ Public Class StartupTests
   End Sub
 
   <Fact>
+  Public Sub FTPSettingsAndCustomFieldsShowNoSpareTab()
+    ' Each dialog's load removes every spare page ("Tab ", "Internal", "TabPage"), also one that
+    ' follows another.
+    Dim f As frmMain = Started.Main
+    Dim dialogs As New Dictionary(Of ToolStripMenuItem, Form) From {
+      {f.mnuFTPSettings, aLanviToM.FormFTPSettings}, {f.mnuCustomFields, LanviTo.My.MyProject.Forms.frmCustomFlds}}
+    Dim pages As New List(Of String)
+    For Each kv As KeyValuePair(Of ToolStripMenuItem, Form) In dialogs
+      Dim dlg As Form = kv.Value
+      Dim t As New Timer With {.Interval = 200}
+      AddHandler t.Tick, Sub()
+                           If Not dlg.Visible Then Exit Sub
+                           t.Stop()
+                           pages.AddRange(DirectCast(dlg.Controls.Find("SSTab1", True)(0), TabControl).TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
+                           DirectCast(dlg.Controls.Find("cmdReturn", True)(0), Button).PerformClick()
+                         End Sub
+      t.Start()
+      kv.Key.PerformClick()
+      t.Dispose()
+    Next
+    Assert.Equal({"General", "Settings", "Custom Fields Mapping"}, pages.ToArray())
+  End Sub
+
+  <Fact>
+  Public Sub XtraSettingsRefusesMonitoringSecondsThatAreNotANumber()
+    ' As the program's other checked boxes do, a bad value keeps the focus in its box: Active (and
+    ' its Start Now) cannot be reached with it.
+    Dim s As frmSettings = aLanviToM.FormSettings
+    Assert.True(s.Logical_Form_Load())
+    s.Show()
+    s.SSTab1.SelectedTab = s._SSTab1_TabPage6 ' Control
+    Using answers As New PromptAnswerer()
+      s.txtFolderMonitoringSecs.Focus()
+      s.txtFolderMonitoringSecs.Text = "abc"
+      s.chkFolderMonitoringActive.Focus()
+      Assert.Same(s.txtFolderMonitoringSecs, s.ActiveControl)
+      Assert.Equal({"Invalid - must be numeric between 10 86400 Not numeric"}, answers.Seen.ToArray())
+      s.txtFolderMonitoringSecs.Text = "600"
+      s.cmdReturn.PerformClick()
+    End Using
+  End Sub
+
+  <Fact>
   Public Sub XtraSettingsListTheCompanyAccountsByType()
     ' Each entry is the account's name, padding, "~" and its type; the blank entry left aside.
     Dim names As Func(Of ComboBox, String()) = Function(c) c.Items.Cast(Of Object).Select(Function(x) Trim(Split(CStr(x), "~")(0))).Where(Function(x) x <> "").ToArray()
