@@ -50,8 +50,8 @@ Partial Public Class frmMain
                 ' After Exit For, i still indexes the matching profile, so this relies on
                 ' cboProfiles entry i+1 lining up with filProfiles entry i. Entry 0 of cboProfiles
                 ' has no matching file.
-                ' With no match, i is past the list: only the folder is named, so the check below asks.
-                thisFN = thisPath & If(i < filProfiles.Items.Count, filProfiles.Items(i), "") 'GLOBALPrf
+                ' With no match, i is past the list: the profile's own .Apf is named, so the check below asks.
+                thisFN = thisPath & If(i < filProfiles.Items.Count, filProfiles.Items(i), CommonM.ProfileName & ".Apf") 'GLOBALPrf
                 If Not My.Computer.FileSystem.FileExists(thisFN) Then 'GLOBALG
                     CommonM.Msg = "Profile file " & thisFN & " Not found. Continue?" 'GLOBALG
                     ErrorMsgProcessing.DoErrorsNoReturn(CommonM.Msg, "CRITICAL" & vbTab & CommonM.Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, True, False, True, False)

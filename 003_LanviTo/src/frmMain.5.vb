@@ -59,10 +59,9 @@ Partial Public Class frmMain
                     Exit Try
                 End If
             End If
-            ' This only ever sets the flag to True; when none of these types is chosen it keeps
-            ' its prior value.
-            If optFileTypePrintAudit.Checked Or optFileTypeAccessment.Checked Or optFileTypeSuppliesNetwork.Checked _
-                Or optFileTypeAxess.Checked Or optFileTypeDistributionManagement.Checked Then FileIsNotXPPSLike = True
+            ' The flag follows the chosen type, so an earlier file's type does not carry into this one.
+            FileIsNotXPPSLike = optFileTypePrintAudit.Checked Or optFileTypeAccessment.Checked Or optFileTypeSuppliesNetwork.Checked _
+                Or optFileTypeAxess.Checked Or optFileTypeDistributionManagement.Checked
             ExternalOutputFileCnt = 0
             B = False
             fCnt = filInput.SelectedIndices.Count
@@ -247,9 +246,13 @@ Partial Public Class frmMain
             retB = 2
             lblMsg.Text = "User Stopped"
         Else
-
+            ' A type found in the file checks its option for this import, as the passes read it;
+            ' the option chosen before is given back after it, so the next file is read as its own.
+            Dim ChosenType As RadioButton = grpFileType.Controls.OfType(Of RadioButton).FirstOrDefault(Function(x) x.Checked)
             PreDoIt = DoIt(pOutReason)
-
+            For Each TypeOpt As RadioButton In grpFileType.Controls.OfType(Of RadioButton)
+                TypeOpt.Checked = TypeOpt Is ChosenType
+            Next
         End If
 
     End Function

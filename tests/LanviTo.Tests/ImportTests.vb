@@ -571,7 +571,7 @@ Public Class ImportTests
   End Sub
 
   <Fact>
-  Public Sub PrintAuditWorkbookIsFoundAndImported()
+  Public Sub PrintAuditWorkbookIsImportedAndTheNextFileReadAsItsOwnType()
     ' A PrintAudit export: "Customer" heads column A, then model, serial and the mono meter. The
     ' type is looked for when the input list holds more than one file.
     Dim wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
@@ -596,8 +596,15 @@ Public Class ImportTests
       Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
       Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
       Assert.Contains(inv.Descendants("InvoiceLineRet"), Function(x) x.Element("Quantity") IsNot Nothing AndAlso CDec(x.Element("Quantity").Value) = 2000D)
+      ' The next file of the run, read through Excel, is found a ColorQube file by its headings
+      ' (its column count is under the threshold), not taken for the PrintAudit file before it.
+      aLanviToM.FormInternal.chkReadXLS.Checked = True
+      f.txtNonColorQubeCol.Text = "100"
+      Assert.True(Import(WriteMeterFile("Color.tdt", Device("1101", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      Assert.Equal(70D, CDec(StoreRecords("InvoiceRet").Last().Element("Subtotal").Value))
     Finally
-      f.optFileTypePrintAudit.Checked = False
+      aLanviToM.FormInternal.chkReadXLS.Checked = False
+      f.txtNonColorQubeCol.Text = ""
     End Try
   End Sub
 

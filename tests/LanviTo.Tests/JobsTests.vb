@@ -344,7 +344,7 @@ Public Class JobsTests
     End Try
   End Sub
 
-  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program's not-found question (logged,
+  ''' <summary>/PROFILE= naming a profile that has no .Apf: the program's not-found question naming it (logged,
   ''' not shown, as every question of a run with a command line) and the load goes on.</summary>
   <Fact>
   Public Sub ProfileWithNoFileAsksWhetherToContinue()
@@ -357,7 +357,7 @@ Public Class JobsTests
     Try
       Assert.True(CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {New String() {""}})))
       ErrorMsgProcessing.CloseErrLog()
-      Assert.Matches("CRITICAL\tProfile file [^\t]* Not found\. Continue\?", File.ReadAllText(InDir(CommonM.TheErrFn)))
+      Assert.Matches("CRITICAL\tProfile file [^\t]*NoSuch\.Apf Not found\. Continue\?", File.ReadAllText(InDir(CommonM.TheErrFn)))
     Finally
       CommonM.MyCommand = ""
       CommonM.ProfileName = savedProfile
