@@ -22,6 +22,7 @@ Partial Public Class frmMain
         bEOF = False                               'so have not gotten to end of file
         bDoHdr = True
         DoingXLS = False
+        nxtFlds = Nothing ' a workbook's type is read from its sheet, not from the last file's row
         bSkipLine = False
         bSkipOrder = False
         bHdrDoneButNeedsCust = False

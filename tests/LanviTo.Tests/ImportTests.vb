@@ -577,7 +577,8 @@ Public Class ImportTests
     Dim wb As New NPOI.XSSF.UserModel.XSSFWorkbook()
     Dim sh As NPOI.SS.UserModel.ISheet = wb.CreateSheet("Audit")
     Dim rows As Object()() = {New Object() {"Customer", "Model", "Serial", "Mono Beg", "Mono End", "Mono Usage"},
-                              New Object() {"Bayside Dental", "WC7855", "XRX100", 1000, 3000, 2000}}
+                              New Object() {"Bayside Dental", "WC7855", "XRX100", 1000, 3000, 2000},
+                              New Object() {"Bayside Dental", "B8045", "XRX200", 100, 300, 200}}
     For r As Integer = 0 To rows.Length - 1
       Dim rw As NPOI.SS.UserModel.IRow = sh.CreateRow(r)
       For c As Integer = 0 To rows(r).Length - 1
@@ -592,17 +593,24 @@ Public Class ImportTests
     Dim f As frmMain = aLanviToM.FormMain
     Try
       Dim why As String = ""
+      ' An import stopped partway (its devices looked up in a price database there is none of)
+      ' leaves a row of its file behind: the next file is still found a PrintAudit file by its sheet.
+      File.Copy(ffn, Path.Combine(InDir, "Stopped.xlsx"))
+      f.optPriceDB.Checked = True
+      Assert.False(Import(Path.Combine(InDir, "Stopped.xlsx"), why))
+      f.optPriceMarkup.Checked = True
       Assert.True(Import(ffn, why), why & ErrLog())
       Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
       Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
       Assert.Contains(inv.Descendants("InvoiceLineRet"), Function(x) x.Element("Quantity") IsNot Nothing AndAlso CDec(x.Element("Quantity").Value) = 2000D)
-      ' The next file of the run, read through Excel, is found a ColorQube file by its headings
-      ' (its column count is under the threshold), not taken for the PrintAudit file before it.
+      ' The file after it, read through Excel, is found a ColorQube file by its headings (its
+      ' column count is under the threshold), not taken for the PrintAudit file before it.
       aLanviToM.FormInternal.chkReadXLS.Checked = True
       f.txtNonColorQubeCol.Text = "100"
       Assert.True(Import(WriteMeterFile("Color.tdt", Device("1101", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
       Assert.Equal(70D, CDec(StoreRecords("InvoiceRet").Last().Element("Subtotal").Value))
     Finally
+      f.optPriceMarkup.Checked = True
       aLanviToM.FormInternal.chkReadXLS.Checked = False
       f.txtNonColorQubeCol.Text = ""
     End Try
