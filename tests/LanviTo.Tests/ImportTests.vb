@@ -593,12 +593,14 @@ Public Class ImportTests
     Dim f As frmMain = aLanviToM.FormMain
     Try
       Dim why As String = ""
-      ' An import stopped partway (its devices looked up in a price database there is none of)
-      ' leaves a row of its file behind: the next file is still found a PrintAudit file by its sheet.
-      File.Copy(ffn, Path.Combine(InDir, "Stopped.xlsx"))
-      f.optPriceDB.Checked = True
-      Assert.False(Import(Path.Combine(InDir, "Stopped.xlsx"), why))
-      f.optPriceMarkup.Checked = True
+      ' An import cancelled partway (at its first device's question) leaves a row of its file
+      ' behind: the next file is still found a PrintAudit file by its own sheet.
+      File.Copy(ffn, Path.Combine(InDir, "Cancelled.xlsx"))
+      f.optStopOnAll.Checked = True
+      Using answers As New PromptAnswerer(Function(t) If(t.StartsWith("There Is no price"), "Cancel", "Yes"))
+        Assert.False(Import(Path.Combine(InDir, "Cancelled.xlsx"), why), String.Join(vbLf, answers.Seen))
+      End Using
+      f.optStopOnNone.Checked = True
       Assert.True(Import(ffn, why), why & ErrLog())
       Dim inv As XElement = Assert.Single(StoreRecords("InvoiceRet"))
       Assert.Equal("Bayside Dental", inv.Element("CustomerRef").Element("FullName").Value)
@@ -610,7 +612,7 @@ Public Class ImportTests
       Assert.True(Import(WriteMeterFile("Color.tdt", Device("1101", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
       Assert.Equal(70D, CDec(StoreRecords("InvoiceRet").Last().Element("Subtotal").Value))
     Finally
-      f.optPriceMarkup.Checked = True
+      f.optStopOnNone.Checked = True
       aLanviToM.FormInternal.chkReadXLS.Checked = False
       f.txtNonColorQubeCol.Text = ""
     End Try
