@@ -106,9 +106,9 @@ Partial Module CommonM
                                 Amt = Format(D, "0.00")
 
                             Case UCase("Bill"), UCase("(Bill)")
-                                qbCommon.BillRet = o
+                                qbCommonQBOV3.BillRetV3 = o
                                 ' Bills log their Balance, not their TotalAmt.
-                                qbCommonQBOV3.aQBCom.QBGetVal(qbCommon.BillRet.Balance, Amt, False, False, False)
+                                qbCommonQBOV3.aQBCom.QBGetVal(qbCommonQBOV3.BillRetV3.Balance, Amt, False, False, False)
                             Case UCase("Check"), UCase("(Check)")
                                 qbCommon.CheckRet = o
                                 qbCommonQBOV3.aQBCom.QBGetVal(qbCommon.CheckRet.TotalAmt, Amt, False, False, False)

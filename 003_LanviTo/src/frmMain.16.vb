@@ -333,7 +333,7 @@ GotCust:
                         lblMsg.Refresh()
                     Else
                         CommonM.TheCountsAR(4) += 1
-                        DoWriteLog("", "", "", "", "TRNS", "", Nothing,
+                        DoWriteLog(If(DoingQBOE, VendorName, ""), "", "", "", "TRNS", "", LTxnObject,
                                    "Added")
                         ' Grows all three arrays together so one index keeps the ID, reference
                         ' number and type of the same transaction.

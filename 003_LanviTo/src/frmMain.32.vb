@@ -255,7 +255,9 @@ label:
         If DoingQBOE Then
 
             Dim pDeletedAR() As Boolean = Nothing
-            If Not (qbCommonQBOV3.aQB.QBAPIDeleteFromTxnSub(TxnDoneObjectListOf, , , pDeletedAR, pCntDone, pErrCnt, FilterTxnIDaType, pOutReason)) Then
+            ' Only the entries not marked "---" by an earlier back out are sent; pLeftNdx holds their indexes.
+            Dim pLeftNdx As List(Of Integer) = Enumerable.Range(0, TxnDoneObjectListOf.Count).Where(Function(i) VB.Left(TxnIDDoneAR(i), 3) <> "---").ToList()
+            If Not (qbCommonQBOV3.aQB.QBAPIDeleteFromTxnSub(pLeftNdx.ConvertAll(Function(i) TxnDoneObjectListOf(i)), , , pDeletedAR, pCntDone, pErrCnt, FilterTxnIDaType, pOutReason)) Then
                 If retB = MsgBoxResult.Cancel Then
                     GoTo nextLine
                 End If
@@ -263,9 +265,9 @@ label:
                 ndx = 0
                 For Each B In pDeletedAR
                     If B Then
-                        ' pDeletedAR lines up by index with TxnIDDoneAR. A "---" prefix marks an
+                        ' pDeletedAR lines up by index with pLeftNdx. A "---" prefix marks an
                         ' entry as deleted so that later passes and reruns skip it.
-                        TxnIDDoneAR(ndx) = "---" & TxnIDDoneAR(ndx)
+                        TxnIDDoneAR(pLeftNdx(ndx)) = "---" & TxnIDDoneAR(pLeftNdx(ndx))
                     End If
                     ndx = ndx + 1
                 Next

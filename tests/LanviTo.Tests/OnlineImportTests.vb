@@ -20,7 +20,8 @@ Partial Public Class StartupTests
     Dim seed As New Dictionary(Of String, String) From {
       {"CompanyInfo/1", "{""CompanyName"":""Bayside Copier Service"",""Country"":""US"",""NameValue"":[{""Name"":""SubscriptionStatus"",""Value"":""SUBSCRIBED""},{""Name"":""ItemCategoriesFeature"",""Value"":""false""}]}"},
       {"Account/1", "{""Name"":""Copier Income"",""AccountType"":""Income""}"},
-      {"Account/2", "{""Name"":""Accounts Payable"",""AccountType"":""Accounts Payable""}"},
+      {"Account/2", "{""Name"":""Accounts Payable"",""AccountType"":""AccountsPayable""}"},
+      {"Account/3", "{""Name"":""Checking"",""AccountType"":""Bank""}"},
       {"Customer/1", "{""DisplayName"":""Bayside Dental""}"},
       {"Customer/2", "{""DisplayName"":""Pier Clinic""}"},
       {"Item/1", "{""Name"":""Lease"",""Type"":""Service"",""IncomeAccountRef"":{""Value"":""1""}}"},
@@ -112,6 +113,7 @@ Partial Public Class StartupTests
     End Try
   End Sub
 
+  ' A back out of all that follows deletes and counts only what is left (issue 31).
   <Fact>
   Public Sub BackOutOfInvoicesOnlyLeavesTheBillAndCountsTheInvoices()
     Dim f As frmMain = Started.Main
@@ -130,6 +132,11 @@ Partial Public Class StartupTests
       Assert.Empty(StoreFiles("Invoice"))
       Assert.Single(StoreFiles("Bill"))
       Assert.Contains("Failed=0  Succeeded=2", f.lblMsg.Text)
+      Using answers As New PromptAnswerer(Function(t) "Yes")
+        Assert.True(f.DoBackOut(why), why)
+      End Using
+      Assert.Empty(StoreFiles("Bill"))
+      Assert.Contains("Failed=0  Succeeded=1", f.lblMsg.Text)
     Finally
       BackToDesktop()
     End Try
@@ -144,6 +151,17 @@ Partial Public Class StartupTests
       Dim seen As String = Import("Online3.tdt", "Bayside Dental", "Pier Clinic")
       Dim rows = results.Items.Cast(Of ListViewItem).Skip(before).Select(Function(x) x.SubItems(1).Text & "=" & x.SubItems(3).Text).ToArray()
       Assert.True(rows.Contains("Bayside Dental=70.00") AndAlso rows.Contains("Pier Clinic=71.00"), seen & vbLf & String.Join(vbLf, rows))
+      ' The bill's and the check's rows carry the vendor, the amount and the TxnID (issue 31).
+      Started.Main.cboVendors.Text = "Copier Supply Co"
+      Started.Main.OptBill.Checked = True
+      Started.Main.cboAccntPayables.Text = "Accounts Payable"
+      seen = Import("Online4.tdt", "Pier Clinic")
+      Started.Main.optCheck.Checked = True
+      Started.Main.cboAccntBank.Text = "Checking"
+      seen &= Import("Online5.tdt", "Bayside Dental", "Pier Clinic")
+      rows = results.Items.Cast(Of ListViewItem).Skip(before).Select(Function(x) x.SubItems(1).Text & "=" & x.SubItems(3).Text & " " & x.SubItems(6).Text.Split(vbTab).Last).ToArray()
+      Assert.True(rows.Contains("Copier Supply Co=70.00 " & Path.GetFileNameWithoutExtension(StoreFiles("Bill").Single())) AndAlso
+                  rows.Contains("Copier Supply Co=141.00 " & Path.GetFileNameWithoutExtension(StoreFiles("Purchase").Single())), seen & vbLf & String.Join(vbLf, rows))
     Finally
       BackToDesktop()
     End Try
