@@ -59,9 +59,11 @@ Partial Public Class frmMain
                     Exit Try
                 End If
             End If
-            ' The flag follows the chosen type, so an earlier file's type does not carry into this one.
-            FileIsNotXPPSLike = optFileTypePrintAudit.Checked Or optFileTypeAccessment.Checked Or optFileTypeSuppliesNetwork.Checked _
-                Or optFileTypeAxess.Checked Or optFileTypeDistributionManagement.Checked
+            ' The flag follows the chosen type: cleared first, so an earlier file's type does not carry
+            ' into this one.
+            FileIsNotXPPSLike = False
+            If optFileTypePrintAudit.Checked Or optFileTypeAccessment.Checked Or optFileTypeSuppliesNetwork.Checked _
+                Or optFileTypeAxess.Checked Or optFileTypeDistributionManagement.Checked Then FileIsNotXPPSLike = True
             ExternalOutputFileCnt = 0
             B = False
             fCnt = filInput.SelectedIndices.Count
@@ -246,10 +248,12 @@ Partial Public Class frmMain
             retB = 2
             lblMsg.Text = "User Stopped"
         Else
+
             ' A type found in the file checks its option for this import, as the passes read it;
             ' the option chosen before is given back after it, so the next file is read as its own.
             Dim ChosenType As RadioButton = grpFileType.Controls.OfType(Of RadioButton).FirstOrDefault(Function(x) x.Checked)
             PreDoIt = DoIt(pOutReason)
+
             For Each TypeOpt As RadioButton In grpFileType.Controls.OfType(Of RadioButton)
                 TypeOpt.Checked = TypeOpt Is ChosenType
             Next
