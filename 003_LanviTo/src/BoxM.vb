@@ -109,7 +109,7 @@ Module BoxM
             L_Top = VB6.PixelsToTwipsY(.Top)
             L_Left = VB6.PixelsToTwipsX(.Left)
 
-            SetWindowPos(.Handle.ToInt32, conHwndTopmost, VB6.PixelsToTwipsY(.Top), VB6.PixelsToTwipsX(.Left), 0, 0, conSwpNoMove And conSwpNoSize)
+            SetWindowPos(.Handle.ToInt32, conHwndTopmost, VB6.PixelsToTwipsY(.Top), VB6.PixelsToTwipsX(.Left), 0, 0, conSwpNoMove Or conSwpNoSize)
 
             .Height = VB6.TwipsToPixelsY(L_height)
             .Width = VB6.TwipsToPixelsX(L_Width)
@@ -134,7 +134,7 @@ Module BoxM
             L_Top = VB6.PixelsToTwipsY(.Top)
             L_Left = VB6.PixelsToTwipsX(.Left)
 
-            SetWindowPos(.Handle.ToInt32, conHwndNoTopmost, VB6.PixelsToTwipsY(.Top), VB6.PixelsToTwipsX(.Left), 0, 0, conSwpNoMove And conSwpNoSize)
+            SetWindowPos(.Handle.ToInt32, conHwndNoTopmost, VB6.PixelsToTwipsY(.Top), VB6.PixelsToTwipsX(.Left), 0, 0, conSwpNoMove Or conSwpNoSize)
 
             .Height = VB6.TwipsToPixelsY(L_height)
             .Width = VB6.TwipsToPixelsX(L_Width)
