@@ -285,7 +285,8 @@ L0:
                     Else
                         i = i + 1
                     End If
-
+                Else
+                    Exit Do
                 End If
             End If
         Loop '11/04/15
@@ -375,6 +376,7 @@ L0:
         ' These two pairs are appended after the checks, so they are never flagged. For example, a
         ' loaded UBound of 199 grows to 203, with the new pairs at 200-201 and 202-203.
         n = UBound(ReplaceCharsAR)
+        If n = 0 Then n = -1
         ReDim Preserve ReplaceCharsAR(n + 4)
         ReplaceCharsAR(n + 1) = l
         ReplaceCharsAR(n + 2) = """"
@@ -392,6 +394,7 @@ L0:
             Resume
         End If
 
+        If oFT IsNot Nothing Then oFT.Close() : oFT = Nothing
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Return LoadReplaceCharsDat
 
@@ -434,6 +437,7 @@ L0:
             Resume
         End If
 
+        If oFT IsNot Nothing Then oFT.Close() : oFT = Nothing
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Return LoadPgmReplaceChars
     End Function
@@ -476,6 +480,7 @@ L0:
             Resume
         End If
 
+        If oFT IsNot Nothing Then oFT.Close() : oFT = Nothing
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Return LoadHtmlReplaceChars
     End Function
@@ -483,7 +488,7 @@ L0:
     ''' pCon is the comma list used when pFFn does not exist. Its escapes are converted the same way
     ''' as file text.
     ''' </summary>
-    Public Function LoadGenReplaceChars(pCon As String, pAR As String(), pFFn As String) As Boolean
+    Public Function LoadGenReplaceChars(pCon As String, ByRef pAR As String(), pFFn As String) As Boolean
         Dim x As Int32 = 0, n As Int32 = 0
         Dim l As String = ""
         Dim w As String = ""
@@ -520,6 +525,7 @@ L0:
             Resume
         End If
 
+        If oFT IsNot Nothing Then oFT.Close() : oFT = Nothing
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Return LoadGenReplaceChars
     End Function
