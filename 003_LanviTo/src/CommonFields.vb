@@ -210,7 +210,7 @@ Module CommonFields
    Public Const KWPrice As String = "%price%"
    Public Const KWCost As String = "%cost%"
    Public Const KWTax1Code As String = "%tax1code%"
-   Public Const KWTax1PC As String = "%tax1pc"
+   Public Const KWTax1PC As String = "%tax1pc%"
    Public Const KWTax2Code As String = "%tax2code%"
    Public Const KWTax2PC As String = "%tax2pc%"
    Public Const KWDiscPC As String = "%discpc%"
@@ -378,7 +378,7 @@ Module CommonFields
                "%memo%," &
                "%trnsnotes%," &
                "%tax1code%," &
-               "%tax1pc," &
+               "%tax1pc%," &
                "%tax2code%," &
                "%tax2pc%," &
                "%amt%," &
