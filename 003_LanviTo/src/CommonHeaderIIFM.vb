@@ -751,8 +751,8 @@ L0:
                 Next i
                 If i > UBound(HdrNamesAR) Then
                     ReDim Preserve HdrsAR(i + 10)
+                    ReDim Preserve HdrNamesAR(i + 10)
                 End If
-                ReDim Preserve HdrNamesAR(i + 10)
                 HdrNamesAR(i) = t
                 HdrNdx = i + 1
 
