@@ -806,6 +806,7 @@ GetOthMapNmErr:
         Dim i As Integer
         Dim TheName As String
         Dim Fnd As String
+        Fnd = pNm
         If Not pMatchCase Then
             Fnd = UCase(pNm)
         End If
@@ -953,10 +954,10 @@ GetPgmNdxFromNmErr:
                                     pNamesAR(k) = j
 
 
-                                    If UCase(pFlds(j)) = UCase(sMapOrderNoName) And Len(sMapOrderNoName) > 0 And iMapOrderNoNameCol > -1 Then
+                                    If UCase(pFlds(j)) = UCase(sMapOrderNoName) And Len(sMapOrderNoName) > 0 And iMapOrderNoNameCol < 0 Then
                                         iMapOrderNoNameCol = j
                                     End If
-                                    If UCase(pFlds(j)) = UCase(sMapORderDateName) And Len(sMapORderDateName) > 0 And iMapOrderDateNameCol > -1 Then
+                                    If UCase(pFlds(j)) = UCase(sMapORderDateName) And Len(sMapORderDateName) > 0 And iMapOrderDateNameCol < 0 Then
                                         iMapOrderDateNameCol = j
                                     End If
 
@@ -1111,7 +1112,7 @@ GetMapNameErr:
         ' Array assignment shares one array, so a change made through OthNamesAR also changes
         ' PgmNamesAR.
         OthNamesAR = PgmNamesAR
-        ReDim TheNdxAR(UBound(PgmNamesAR))
+        ReDim TheNdxAR(UBound(PgmNamesAR) + 1)
         ' Entry 0 is negative, so GetIfThere returns False for program index 0.
         TheNdxAR(0) = -333
 
@@ -1131,7 +1132,7 @@ GetMapNameErr:
         Dim iActualEle As Integer
         Dim TheKeyWordRightOfEqual As String
         ' From index 1 up, program index n reads record element n.
-        For i = 1 To UBound(PgmNamesAR)
+        For i = 1 To UBound(TheNdxAR)
             TheNdxAR(i) = i
         Next i
 
@@ -1632,6 +1633,7 @@ PutIfThereErr:
 
                     For i = 0 To UBound(tFlds)
                         tOpts = ""
+                        Fnd = ""
                         If i <= UBound(tTrimmed) Then
                             Fnd = tTrimmed(i)
                         End If
@@ -1776,8 +1778,10 @@ GetKWFromErr:
                             ErrorMsgProcessing.DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & vbTab & vbTab & pOutReason, "Change to not ColorQube?", MsgBoxStyle.YesNo, 7, False, False, True, False)
                             If retB = vbYes Then
                                 FormMain.optFileTypeColorQube.Checked = True
-                                Is3TierFile = False
+                                Is3TierFile = True
+                                GoTo Rtn
                             Else
+                                WSContainsFld = True
                                 GoTo Rtn
                             End If
                         End If
