@@ -139,7 +139,7 @@ Optional ByRef pOffSet As Short = 0, Optional ByRef pBlankIfNotThere As Boolean 
         End If
         F = G(0)
         Cnt = Val(G(1))
-        If Cnt > E Then Exit Function       'normal response
+        If Cnt > UBound(Split(pS, F)) + 1 Then Exit Function       'normal response
         Cnt -= 1 'zero indexing 
         G1 = G(2) & "," & G(3)
         Dim TheParseOnePiece As String
@@ -214,7 +214,7 @@ MyError:
             Return vbNullString
         End If
         SearchFor = Mid(pOpt, Len(ParseWdCon) + 1)
-        If Left(SearchFor, 1) <> "(" And
+        If Left(SearchFor, 1) <> "(" Or
         Right(SearchFor, 1) <> ")" Then
             Call fnDebug("Parse Wd error - missing parens " & pOpt, 5, False, True, True, False)
             Return ""
@@ -275,7 +275,7 @@ MyError:
                     End If
 
                     If ZTrim Then
-                        If TheRest(3) <> vbNullString Then
+                        If UBound(TheRest) >= 3 AndAlso TheRest(3) <> vbNullString Then
                             If UBound(TheRest) >= 4 Then
                                 r &= TheRest(3) & Replace(TheRest(4), "~", " ") & R1Rtn
                             Else
@@ -334,8 +334,7 @@ Optional ByRef pLen As Short = -4,
 Optional ByRef pJustRight As Boolean = False
 ) As String
         'always explains why it returns vbNullString
-        pOutReason = "Parse Simple error - missing parens " & pOpt
-        Call fnDebug(pOutReason, 5, False, True, True, False)
+        pOutReason = ""
 
         On Error GoTo MyError
         Dim e As Short
@@ -368,7 +367,7 @@ Optional ByRef pJustRight As Boolean = False
             Exit Function
         End If
         zSaveUC = Mid(pOpt, Len(ParseSimpleCon) + 1)
-        If Left(zSaveUC, 1) <> "(" And Right(zSaveUC, 1) <> ")" Then
+        If Left(zSaveUC, 1) <> "(" Or Right(zSaveUC, 1) <> ")" Then
             pOutReason = "Parse Simple error - missing parens " & pOpt
             Call fnDebug(pOutReason, 5, False, True, True, False)
             Exit Function
