@@ -233,6 +233,7 @@ resume1:
                             If Not retB = 6 Then
                                 CloseEnd()
                             End If
+                            GoTo nxtLn
                         End If
                         ' KeyVal is trimmed. bvalue1 keeps the value's trailing spaces, and text
                         ' boxes and editable combos get that form.
@@ -389,7 +390,7 @@ doKW:
                                         If KeyVal = "" Or Val(KeyVal) > 1 Then
                                             ReadNoCnt = ReadNoCnt + 1
                                             If ReadNoCnt < 20 Then
-                                                NoCrielist = NoCrielist & KeyVal & ", [" & FN & "] #" & outRec & " " & Mid(CBO.Text, 4) & InLine & NL
+                                                NoCrielist = NoCrielist & KeyVal & ", [" & FN & "] #" & outRec & " " & Mid(CHK.Text, 4) & InLine & NL
                                             End If
                                             GoTo nxtLn
                                         End If
@@ -478,8 +479,9 @@ doKW:
                                                 ' A DropDownList combo cannot show a value outside
                                                 ' its items, so a missing value is only listed.
                                                 If CBO.DropDownStyle = ComboBoxStyle.Simple OrElse CBO.DropDownStyle = ComboBoxStyle.DropDown Then
-                                                    CBO.Items.Add(KeyVal)
+                                                    If CBO.DropDownStyle = ComboBoxStyle.DropDown Then CBO.Items.Add(bvalue1) Else CBO.Items.Add(KeyVal)
                                                     CBO.SelectedIndex = CBO.Items.Count - 1
+                                                    GoTo nxtLn
                                                 Else
                                                     ReadNoCnt = ReadNoCnt + 1
                                                     If ReadNoCnt < 20 Then
@@ -487,8 +489,8 @@ doKW:
                                                     End If
                                                 End If
                                             End If
-                                            ' Reached for every editable combo and for any combo
-                                            ' left with fewer than two items. The saved value is
+                                            ' Reached for a cached item combo and for a list-only
+                                            ' combo left with fewer than two items. The saved value is
                                             ' appended and selected: the untrimmed text for
                                             ' DropDown, the trimmed one otherwise.
                                             If CBO.Items.Count < 2 OrElse CBO.DropDownStyle = ComboBoxStyle.DropDown Then
@@ -603,8 +605,8 @@ doKW:
                                             ' For a time picker, a value with "/" but no ":" is
                                             ' skipped.
                                             If i > 0 And n > 0 Then
-                                                i = InStr(KeyVal, " ")
-                                                KeyVal = Trim(Left(KeyVal, i - 1))
+                                                ' A value with both date and time is kept whole,
+                                                ' so the picker gets its time.
                                             ElseIf i > 0 And n = 0 Then
                                                 GoTo nxtLn
                                             End If
