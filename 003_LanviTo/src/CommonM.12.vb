@@ -384,6 +384,7 @@ ErrorHandler:
         Msg = "Do Save Settings Err=" & Ern & " " & Erd & " form=" & FormName
         If MyTesting = True Then Stop : Resume
         Call fnDebug(Msg, 5, False, True, True, False)
+        Call SetCtls(True)
 
         Resume GetOut
 
