@@ -424,8 +424,10 @@ ErrorHandler:
                     myStartCut = InStr(rsp, pS, pDQ) + 1
                     myEndDLMOutside = pDQ
                     i = myStartCut
+                    myS = pDQ
+                Else
+                    i += 1
                 End If
-                myS = pDQ
             End If
             rsp = InStr(i, pS, pEndTagDLM)
             ' Testing if this fixes a problem with "<" in a tagvalue you are searching for. Like a lineitemref with a quote.
