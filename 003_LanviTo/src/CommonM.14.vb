@@ -157,7 +157,7 @@ ErrHand:
 
         preRound = CDec(x * pwr) + c5
         ' CInt throws OverflowException when the shifted value is outside the Integer range.
-        ri = CInt(Int(preRound))
+        ri = CInt(Fix(preRound))
         rs = CDec(ri / pwr)
         rnd = CInt(Int(rs))
         withoutCurreny = Convert.ToDouble(rs)
@@ -237,7 +237,7 @@ ErrHand:
         While i <> 0
             i = InStr(i, x, y)
             If i > 0 Then
-                If pWhere <> "" Then pWhere = pWhere & i & ","
+                pWhere = pWhere & i & ","
                 cnt += 1
                 i += 1
             End If
@@ -352,7 +352,8 @@ ErrHand:
         If MyTesting Then
             If Ern = -2147023672 Then
                 myStreamWriter = SysFileObj.CreateTextFile(tFn, True, False)  '' IOException 	FileBUsyAlready	The process cannot access the file 'Z:\temp\XMLDebug.xml' because it is being used by another process.
-                Resume Next
+                myStreamWriter.Close()
+                Resume Exit_Renamed
             End If
             Stop : Resume
         Else
