@@ -446,6 +446,7 @@ xReOpen:
 ReDo:
         On Error Resume Next
         FileClose(111)
+        DebugIsOpen = False
         'there might be multiple messages stored.  The debug log is too important to leave a gap
         ' in the log.  I will store the messages and print them when I reopen the log.
         If AddedDebugFlds Is Nothing Then
