@@ -26,9 +26,9 @@ Partial Module CommonM
         n = InStr(pS, DLM)
         If n > 0 Then
             ReturnS = Trim(Left(pS, n - 1))
-            ' Mid starts one character after the start of the delimiter, so with a multi-character
-            ' delimiter its trailing characters stay in pOutPrice.
-            pOutPrice = Trim(Mid(pS, n + 1)) 'everything after the delimiter
+            ' Mid starts just past the whole delimiter, so none of its characters stay in
+            ' pOutPrice.
+            pOutPrice = Trim(Mid(pS, n + Len(DLM))) 'everything after the delimiter
             nx = InStr(n + 1, pS, " ")
             If nx > 0 Then
                 nxx = nx
@@ -137,7 +137,8 @@ L0:
             Exit Sub
         End If
         iniChanged = False
-' A retry after error 70 resumes here, so the backup and open steps run again.
+' A retry after error 70 in the call that opens the file resumes here, so the backup and open
+' steps run again.
 L0:     'open
         If pOpen Then
             fnDebug("Save Settings Entered " & pffForm.Name, 5, False, True, True, False)
@@ -210,7 +211,7 @@ L0:     'open
             pctXName = -3 : pctXName = GetCTLIndex(ctl)
             Ern = Err.Number : Erd = Err.Description
             On Error GoTo L8
-            If Not pJustDump Then
+            If Len(sTg) > 0 Then
                 ' Controls with an empty Tag are never written.
                 If Len(sTg) > 0 Then
                     sv0 = UCase(sTg)
@@ -301,7 +302,7 @@ L0:     'open
                         Next
                         Continue For 'look for item w multicols
                     ElseIf TypeOf ctl Is ListBox Then
-                        LST = ctl : s0 = LST.Name
+                        LST = ctl : s0 = sTg & "=" & LST.Text
                         If TypeOf ctl Is CheckedListBox Then ii = ii
                         ' Per-item selection is written only for MultiExtended list boxes.
                         If LST.SelectionMode = SelectionMode.MultiExtended Then
@@ -345,12 +346,14 @@ L6:
 L8:     Ern = Err.Number : Erd = Err.Description
         Msg = "Save settings do it err=" & Ern & " " & Erd
         ' Error 70 (permission denied) usually means another process holds the file. Yes retries
-        ' from the open step, No ends the program.
+        ' from the open step when this call opens the file, otherwise the failed statement. No
+        ' ends the program.
         If Ern = 70 Then
             Msg = TheFFN & " is held by another process, retry?"
             retB = MyMsgBox(Msg, MsgBoxStyle.YesNo, "LanviTo", Nothing, Nothing)
             If retB = vbNo Then CloseEnd()
-            Resume L0
+            If pOpen Then Resume L0
+            Resume
         End If
         If MyTesting Then Stop : Resume
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "ERROR" & t & t & t & t & Msg, MsgYesNo, MsgBoxStyle.YesNo, 7, False, False, True, False)
