@@ -124,16 +124,19 @@ fin:
                             fnDebug(sE, 5, False, True, True, False)
                             i = InStr(N, sC, pDLM)
                             If i > 0 Then
-                                i = i - 2
+                                i = i - 1
                                 If i > 0 Then
                                     If Mid(sC, i, 2) = """" & pDLM Then
+                                        ' The quote before the delimiter ends the field, so the
+                                        ' text from the inner quote up to it joins the field.
+                                        pFlds(iOut - 1) = pFlds(iOut - 1) & Mid(sC, N, i - N)
                                         bPen = False
-                                        N = N + 1
+                                        N = i + 1
                                     Else ' resume to the 1 we questioned before was reall end of a field
                                         ' The quote is treated as plain text instead. Parsing
                                         ' restarts at the opening quote as an unquoted field, and
                                         ' the field just stored is overwritten.
-                                        iOut = iOut - 1 : N = lPen : lNewPos = InStr(i + 2, sC, pDLM) : bPen = False : GoTo NewCode
+                                        iOut = iOut - 1 : N = lPen : lNewPos = InStr(i + 1, sC, pDLM) : bPen = False : GoTo NewCode
                                     End If
                                 End If
                             Else
@@ -176,6 +179,10 @@ NewCode:
             ' N now points at the delimiter, and Next moves past it.
             N = lNewPos
         Next N
+        If Not bPen And Len(sC) > 0 And Right(sC, Len(pDLM)) = pDLM Then
+            If pOkToRedim And iOut > UBound(pFlds) Then ReDim Preserve pFlds(iOut + 10)
+            pFlds(iOut) = "" : iOut = iOut + 1
+        End If
         iFlds = iOut : pOutIFlds = iOut
         ParseCSV = True
 finExit:
@@ -218,6 +225,7 @@ fin:
 
     Public Function SetFileAttr(ByRef pFn, ByRef pAttr) As Boolean
         retB = SetFileAttributes(pFn, pAttr)
+        SetFileAttr = retB
     End Function
 
     ''' <summary>
