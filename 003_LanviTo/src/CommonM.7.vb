@@ -231,7 +231,11 @@ ERH:
         If pDecimalOk = True Then
             lpS = Val(pS)
         Else
-            ' Assigning to Integer rounds half to even, so 2.5 checks as 2 and 3.5 as 4. A value
+            If Val(pS) <> Int(Val(pS)) Then
+                pOutReason = "Decimals not allowed"
+                Exit Function
+            End If
+            ' A value with a fraction is rejected above. A value
             ' beyond the Integer range raises an error and goes to ERH.
             Dim ltS As Integer = Val(pS)
             lpS = ltS
