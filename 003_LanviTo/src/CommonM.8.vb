@@ -78,8 +78,11 @@ Partial Module CommonM
 
             WhereAT = "DOF, FilFind " & Path & " " & Fn
             If pUnhide Then
-                cQ = SlashAdd(Path) & Fn
-                SetAttr(cQ, vbNormal)
+                cQ = Dir(SlashAdd(Path) & Fn, vbHidden)
+                Do While cQ <> ""
+                    SetAttr(SlashAdd(Path) & cQ, vbNormal)
+                    cQ = Dir()
+                Loop
             End If
             FormMain.filFind.Path = Path
             FormMain.filFind.Pattern = Fn
@@ -90,8 +93,13 @@ Partial Module CommonM
                 cQ = FormMain.filFind.Items(Index)
                 Dim finfo As Scripting.File = SysFileObj.GetFile(Path & cQ)
                 Dim CreateDate As String
-                CreateDate = finfo.DateLastModified
-                ' Age is whole days from midnight today back to the last-modified time, rounded to
+                If pUseCreateDate Then
+                    CreateDate = finfo.DateCreated
+                Else
+                    CreateDate = finfo.DateLastModified
+                End If
+                ' Age is whole days from midnight today back to the last-modified (or, with
+                ' pUseCreateDate, creation) time, rounded to
                 ' an Integer. With pDays 7, a file modified 8 days ago at 06:00 gives 7.75, rounds
                 ' to 8 and is deleted; at 18:00 it gives 7.25, rounds to 7 and is kept.
                 fAge = Today.ToOADate - CDate(CreateDate).ToOADate
@@ -271,7 +279,11 @@ Public Function CollectionReplace(ByRef pCol As Collection, ByRef pIndex As Obje
         L = pIndex
     End If
     ' The item is added without a key, so a key the replaced item had no longer finds it.
-    pCol.Add(pObj, , L)
+    If pIndex = LastNo Then
+        pCol.Add(pObj)
+    Else
+        pCol.Add(pObj, , L)
+    End If
 
     CollectionReplace = True
     Exit Function
@@ -327,9 +339,9 @@ Public Function AddCustomerToARFromRet(ByRef pRet As Interop.QBFC16.ICustomerRet
         Dim j As Short
         For j = 0 To pRet.DataExtRetList.Count() - 1
             qbCommon.DataExtRet = pRet.DataExtRetList.GetAt(j)
-            ' Custom fields use column CustNdx, with one row per data extension in list order.
-            CustomerCustomFldNamesAR(j, CustNdx) = qbCommon.DataExtRet.DataExtName.GetValue()
-            CustomerCustomFldValuesAR(j, CustNdx) = qbCommon.DataExtRet.DataExtValue.GetValue()
+            ' Custom fields use column PxNdx, with one row per data extension in list order.
+            CustomerCustomFldNamesAR(j, PxNdx) = qbCommon.DataExtRet.DataExtName.GetValue()
+            CustomerCustomFldValuesAR(j, PxNdx) = qbCommon.DataExtRet.DataExtValue.GetValue()
         Next j
     End If
 
