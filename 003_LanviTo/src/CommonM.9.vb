@@ -100,7 +100,7 @@ Partial Module CommonM
                     If s = "" Or My.Computer.FileSystem.DirectoryExists(s) = False Then
                         s = SlashAdd(LorveTorProgramFiles & "LanviTo")
                     End If
-                    FromPath = s & "*.*"
+                    FromPath = s
                     Call fnDebug("VistaMsg: copying source no " & FromPath, 5, False, True, True, False)
                 End If
 
@@ -309,9 +309,9 @@ L0:
         Ern = Err.Number
         Erd = Err.Description
         Msg = "Get Base Container Err=" & Ern & " " & Erd
-        ' 438 is the late-binding "property not supported" error; it means no container chain, not
-        ' a failure to report.
-        If Ern = 438 Then
+        ' 438 is the late-binding "property not supported" error and 91 means Container is Nothing;
+        ' both mean no container chain, not a failure to report.
+        If Ern = 438 Or Ern = 91 Then
             GetBaseContainer = Nothing
         Else
             If MyTesting Then Stop : Resume
@@ -435,6 +435,7 @@ L0:
                 'first char 'key' points to type and probably indicates whether an array or not
                 'it will be followed by a sub array or "s" or "it" encoding key value
                 ' assume 0 based array
+                If al >= UBound(pOutSimpleAR) Then ReDim Preserve pOutSimpleAR(al + 20)
                 key = Mid(sPS, k, 1)
                 Select Case key
                     Case "a"        '====== key is array
@@ -485,8 +486,8 @@ L0:
 
                     Case "s"
                         ' For s:5:"hello"; k moves from "s" to the length digits; the value then
-                        ' runs from after the next ":" up to the next ";", and the surrounding
-                        ' quotes are removed.
+                        ' runs from after the next ":" for the declared length plus its quotes,
+                        ' and the surrounding quotes are removed.
                         k = k + 2 ' set k pointer to begin the length of the element value 
                         i = InStr(k, sPS, ":")
                         If i = 0 Then
@@ -498,7 +499,7 @@ L0:
                         iLen = Val(sNum)
 
                         k = i + 1 'set pointer at the first char of the key value
-                        i = InStr(k, sPS, ";")
+                        i = k + iLen + 2
                         sVal = Mid(sPS, k, i - k)
                         If Right(sVal, 1) = """" And Left(sVal, 1) = """" Then
                             sVal = Mid(sVal, 2, Len(sVal) - 2)
@@ -530,7 +531,9 @@ L0:
                         slot = 1
 
                     Case Else
-                        i = i
+                        i = InStr(k, sPS, ";")
+                        If i = 0 Then Exit While
+                        k = i + 1
                         If MyTesting Then GoTo L8
                 End Select
             End While
