@@ -73,7 +73,12 @@ Partial Module CommonM
                 Next
                 If MoS > -1 Then
                     Month4 = Format(MoS, "00")
-                    sAR = Split(pFrom, ",")
+                    If InStr(n, ",") = 0 Then
+                        n = Trim(n)
+                        j = InStrRev(n, " ")
+                        If j > InStr(n, " ") Then n = Left(n, j - 1) & "," & Mid(n, j)
+                    End If
+                    sAR = Split(n, ",")
                     DQ = UBound(sAR)
                     If DQ > 0 Then
                         For i = 0 To DQ
@@ -82,10 +87,10 @@ Partial Module CommonM
                     End If
                     ' A two-digit year gets "20" in front, so "99" becomes "2099".
                     If Len(sAR(1)) = 2 Then sAR(1) = "20" & sAR(1)
-                    i = InStr(pFrom, " ")
-                    DQ = InStr(i, pFrom, ",")
+                    i = InStr(n, " ")
+                    DQ = InStr(i, n, ",")
                     ' The day is the text between the first space and the next comma, e.g. "19".
-                    n = Trim(Mid(pFrom, i + 1, DQ - i - 1))
+                    n = Trim(Mid(n, i + 1, DQ - i - 1))
                     Day2 = Format(Val(n), "00")
                     Year4 = Format(Val(sAR(1)), "0000")
                     x = Month4 & "/" & Day2 & "/" & Year4
