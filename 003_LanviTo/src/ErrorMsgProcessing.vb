@@ -103,29 +103,29 @@ Module ErrorMsgProcessing
                                 Case 1
                                     ' iTrns also serves as the index into SSTab1.TabPages, so the
                                     ' Case numbers must stay in step with the tab order.
-                                    If .DoViewAddCustomers(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddCustomers(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case 2
-                                    If .DoViewAddItems(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddItems(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case 3
                                     sMethod = .SSTab1.TabPages.Item(iTrns).Text
                                     If UBound(Flds) > 3 Then sMethod = Flds(4)
-                                    If .DoViewAddOther(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, pDoingTrns, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddOther(Flds(0), WName, RefNo, TheAmtStr, TheDate, sMethod, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case 4
-                                    If .DoViewAddVendors(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddVendors(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case 5
-                                    If .DoViewAddOtherNames(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddOtherNames(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case 6
-                                    If .DoViewAddEmployees(Flds(0), WName, TheRefNo, TheAmt, TheDateStrOurFormat, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
+                                    If .DoViewAddEmployees(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
                                 Case Else
@@ -166,7 +166,7 @@ L0:
             ' The timestamp uses the current culture's date and time format.
             MyMsg = "" : MyMsg = Today & " " & TimeOfDay
             If ErrLogOpened = False Then OpenErrLog("APPEND", True, True, "")
-            PrintLine(122, MyMsg & vbTab & pMsg)
+            PrintLine(122, MyMsg & vbTab & WrkMsg)
         End With
 
         If pDisplay Then MsgBox(pMsg)   ' in addition to msgreturn
@@ -248,13 +248,13 @@ L0:
         ' File record layout is code, Rec#, name, ref no, message. WriteErr adds the date/time in
         ' front, matching the header columns written by OpenErrLog.
         Dim MsgFile As String = pErrCode & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & TheRefNo & vbTab & pMsg
-        Return DoErrorsNoReturnStd(pMsg, MsgFile, pMsgYesNo, pVbYesNo, pTermOn, pForce, pUseMyBox, True, 1, True)
+        Return DoErrorsNoReturnStd(pMsg, pErrCode, pMsgYesNo, pVbYesNo, pTermOn, pForce, pUseMyBox, True, 1, True)
     End Function
     Public Function DoErrorsNoReturnStd(ByRef pMsg As String, ByRef pErrCode As String, Optional ByRef pMsgYesNo As String = "Click YES to continue, NO to terminate", Optional ByRef pVbYesNo As MsgBoxStyle = MsgBoxStyle.YesNo, Optional ByRef pTermOn As Short = 7,
                                 Optional ByRef pForce As Boolean = False, Optional ByRef pUseMyBox As Boolean = False, Optional ByRef pDoDontAsk As Boolean = True, Optional ByRef pRetBDefault As Object = 1, Optional ByRef pSetSkip As Boolean = True) As Boolean
         Msg = Msg & vbNewLine & "Rec#=" & InCntWorkingOn & ", Name=" & TheName & " "      ' needed to force linefeed here on third level msg. VBCrLf works from first level 
         Dim MsgFile As String = pErrCode & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & TheRefNo & vbTab & pMsg
-        Return DoErrorsNoReturn(pMsg, MsgFile, pMsgYesNo, pVbYesNo, pTermOn, pForce, pUseMyBox, True, False)
+        Return DoErrorsNoReturn(pMsg, MsgFile, pMsgYesNo, pVbYesNo, pTermOn, pForce, pUseMyBox, True, pSetSkip)
     End Function
     Public Function DoErrorsNoReturnStdCancel(ByRef pMsg As String, ByRef pErrCode As String, Optional ByRef pMsgYesNo As String = "Click YES to continue, NO to terminate, Cancel to STOP ", Optional ByRef pVbYesNo As MsgBoxStyle = MsgBoxStyle.YesNoCancel, Optional ByRef pTermOn As Short = 7,
                                 Optional ByRef pForce As Boolean = False, Optional ByRef pUseMyBox As Boolean = False, Optional ByRef pDoDontAsk As Boolean = True, Optional ByRef pRetBDefault As Short = 1, Optional ByRef pSetSkip As Boolean = True) As Boolean
