@@ -438,7 +438,7 @@ ErrorHandler:
         ' Keeps two to five decimals. For example, 3 gives "3.00", 0.0125 gives "0.0125", and
         ' 0.123456 gives "0.12346".
         ExtFlds(ExtPtrsAR(Ptr.PriceEn)) = Format(ThePriceDbl, "0.00###")
-        ExtFlds(ExtPtrsAR(Ptr.PerEndDT)) = ThePONum '(from CustomField)
+        ExtFlds(ExtPtrsAR(Ptr.POEn)) = ThePONum '(from CustomField)
         ExtFlds(ExtPtrsAR(Ptr.ServQty)) = TheUsageTrueLng
 
 
