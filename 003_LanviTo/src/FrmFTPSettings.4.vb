@@ -85,6 +85,7 @@ DoCmd_Get_Files_In_Folder_List_Err:
             lstFTPFileIn.Items.Add(xFilename)
         Next
         lblMsg.Text = "Getting Files with pattern complete count=" & lstFTPFileIn.Items.Count
+        If OutReason <> "" Then lblMsg.Text = "Getting Files with pattern failed " & OutReason
 
 daExit:
         SetCtls(True)
@@ -125,12 +126,12 @@ DoCmd_Get_Files_In_Folder_By_Pattern_Err:
         ' Otherwise the result is an empty list.
         If i > -1 Or txtFTPRemotePath.Text <> Nothing Then
             ' A typed remote path takes precedence over the folder list selection. It is appended
-            ' directly to the URL text.
+            ' to the URL text after a trailing slash.
             If txtFTPRemotePath.Text <> Nothing Then
-                FTPURLBase = txtFTPURL.Text + txtFTPRemotePath.Text
+                FTPURLBase = CommonM.slashAddBack(txtFTPURL.Text, "/") + txtFTPRemotePath.Text
             Else
-                xFilename = lstFTPFolders.SelectedItem
-                FTPURLBase = txtFTPURL.Text + xFilename + "/"
+                xFilename = lstCompanyFolders.SelectedItem
+                FTPURLBase = CommonM.slashAddBack(txtFTPURL.Text, "/") + xFilename + "/"
             End If
             FTPURLBase = CommonM.slashAddBack(FTPURLBase, "/")
 
@@ -145,7 +146,7 @@ DoCmd_Get_Files_In_Folder_By_Pattern_Err:
             FTP.DoingWindowsNot = chkFTPWindowsNot.Checked
 
             ' turn on BinaryMode, so weird filenames work
-            If (FTP.GetFiles(FilesInFolderList, Nothing, Nothing, True, False, Nothing)) Then
+            If (FTP.GetFiles(FilesInFolderList, Nothing, pOutReason, True, False, Nothing)) Then
                 i = i
                 For Each xFilename In FilesInFolderList
                     File_Path_and_Pattern = pFileExtNoDot.ToUpper
