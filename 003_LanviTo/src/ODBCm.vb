@@ -395,7 +395,7 @@ zz:
         OrdersID = DBNameOrderID : If OrdersID = "" Then OrdersID = "orders_id"
         OrdersID = MyOrderPrefix & OrdersID
 
-        OrdersNo = DBNameOrderNo : If OrdersNo = "" Then OrdersID = "orders_id"
+        OrdersNo = DBNameOrderNo : If OrdersNo = "" Then OrdersNo = "orders_id"
         OrdersNo = MyOrderPrefix & OrdersNo
 
         sOrderDateCon = MyOrderPrefix & DBNameOrderDate
@@ -418,7 +418,7 @@ zz:
 
         ' A trailing ";" leaves an empty last element, which is dropped here.
         If SQLOrigAR(n) = "" Then ReDim Preserve SQLOrigAR(n - 1)
-        t = n
+        t = UBound(SQLOrigAR)
         ' Slots 1 to t hold the sub-queries. Slot 0 is not used for them.
         If t > UBound(SQLModAR) Then
             ReDim Preserve SQLModAR(t)
@@ -719,9 +719,9 @@ ZloopTop:
             fnDebug("Do ODBC Exec (123) SQL=" & SQLString, 5, False, True, True, False)
             WhereAT = "Do ODBC 99999999999 "
 
-            DOsqlString = SQLReplacements(SQLString2)
+            DOsqlString = SQLReplacements(SQLString)
 
-            ODBCRS2 = ODBCCon.Execute(SQLString2, iRecordsAffected)
+            ODBCRS2 = ODBCCon.Execute(DOsqlString, iRecordsAffected)
 
             iRs2 = 0
 
@@ -786,13 +786,13 @@ ZloopTop:
                     n = ODBCRSAR(SQLNdx).Fields.Count
                     For i = 0 To n - 1
                         FldCnt += 1
-                        Z = ODBCRSAR(SQLNdx).Fields(i).Value
+                        Z = "" : FldValue = ODBCRSAR(SQLNdx).Fields(i).Value : If IsDBNull(FldValue) = False Then Z = FldValue
                         ' Sub-query values drop CR and LF and turn tabs into spaces. Main-query
                         ' values escape them instead.
                         Z = Replace(Replace(Replace(Z, vbCr, ""), vbLf, ""), vbTab, " ")
                         Rec = Rec & Z & vbTab
                     Next i
-                    If k > DBOptsMaxFieldsAR(SQLNdx - 1) Then Exit Do
+                    If k >= DBOptsMaxFieldsAR(SQLNdx - 1) Then Exit Do
 
                     ODBCRSAR(SQLNdx).MoveNext()
                 Loop
@@ -826,7 +826,7 @@ AfterSQL:
         PrintLine(pFileNo, Rec)
         iRs = iRs + 1
 
-        If Not ODBCRS2 Is Nothing Then If ODBCRS2.State <> 1 Then ODBCRS2.Close()
+        If Not ODBCRS2 Is Nothing Then If ODBCRS2.State = 1 Then ODBCRS2.Close()
         ODBCRS2 = Nothing
 
         For iFldNdx = 0 To ConfigRecsNdx - 1
@@ -936,6 +936,7 @@ ErrorGetOut:
                     L = pTimeDelaySecs : If L <= 0 Or L > 120 Then L = 2
                     frmMain.lblMsg.Text = "Sleeping for " & L & " seconds for retry " & Msg
                     Sleep(L * 1000)
+                    ODBCCon = New ADODB.Connection
                     ODBCCon.Open(ODBCConnString, "", "")
                     Resume
                 End If
@@ -1378,7 +1379,7 @@ ErrorGetOut:
             n = pCN.Errors.Count : Msg = ""
             If n > 0 Then
                 For i = 0 To pCN.Errors.Count - 1
-                    Msg = pCN.Errors.Item(i).Description & vbCrLf
+                    Msg = Msg & pCN.Errors.Item(i).Description & vbCrLf
                 Next
                 fnDebug(Msg, 5, False, True, True, False)
             Else
