@@ -306,6 +306,7 @@ Err1:
                 PoolInclAR(i, PoolNdx) = CInt(FixVal(t, False, True))
 
                 ' 
+                t = ""
                 V = ODBCRSPools.Fields(OverCol + i).Value
                 If Not IsDBNull(V) Then t = Trim(V)
                 If t <> "" AndAlso (Not IsNumeric(t) OrElse Val(t) < 0) Then       ' invalid
@@ -347,6 +348,7 @@ asdf:       ' inactive skip
         ODBCRSPools.Close()
         ODBCRSPools = Nothing
 L1:
+        If ODBCRSPools IsNot Nothing AndAlso ODBCRSPools.State = 1 Then ODBCRSPools.Close()
         fnDebug("Pool Build Arrays Exit " & CStr(LoadedOK) & " " & pOutReason & " Cnt=" & CStr(PoolNdx), 5, False, True, True, False)
         Return LoadedOK
 
@@ -399,6 +401,7 @@ Err1:
         Dim FirstRec1 As Integer = -1
         Dim FirstRec2 As Integer = -1
         Dim s As String = ""
+        Dim LastLineBol As Boolean = False
         Const funcNm As String = "Pool Get Usages"
         '
         On Error GoTo Err1
@@ -465,8 +468,8 @@ Err1:
                 tA7 = Trim(NxtCustomerQBName.ToUpper)
                 ' The loop goes on only while the following line has the same customer. When
                 ' Customer1InvoicesPerMachineBol is True it stops at the first row. This check
-                ' runs before the row's usage is added, so the row where the customer changes adds
-                ' nothing.
+                ' runs before the row's usage is added, and the row where the customer changes
+                ' still adds its usage before the loop stops.
                 If Customer1InvoicesPerMachineBol = False AndAlso tA1 = tA2 AndAlso
             (All1Bol OrElse tA5 = tA7) Then
 
@@ -478,11 +481,11 @@ Err1:
                             ' in which case the whole invoice for the customer must be done 
                             ' do it if the fuile blocks are different - if the ship to&address alternative code the the ship TO goes to the Qbo, otherwice it all goes into one apt Ship To
                             '   AND if CustomerShipToBus has a value that is used for the whole ShipTo Field
-                            Exit For     ' done with this invoice
+                            LastLineBol = True     ' done with this invoice
                         End If
                     End If
                 Else
-                    Exit For     ' the next line belongs to another invoice
+                    LastLineBol = True     ' the next line belongs to another invoice
                 End If
 
                 For InCnt2 = 0 To pgmFSetsCon - 1         ' for each of the color etc groups of blocks
@@ -523,7 +526,7 @@ Err1:
                             ' okay set the usage for the Pool ADD
                             ' 0=BW, 1=Color,2=BWTotal,3=ColorTotal ,4=total
                             If PoolUsageAR Is Nothing Then
-                                ReDim PoolUsageAR(4, 10)
+                                ReDim PoolUsageAR(4, ThisPoolNdx + 10)
                             ElseIf ThisPoolNdx >= PoolUsageAR.GetLength(1) Then
                                 ReDim Preserve PoolUsageAR(4, ThisPoolNdx + 10)
                             End If
@@ -540,6 +543,7 @@ Err1:
                     End If
 
                 Next
+                If LastLineBol Then Exit For
 
             Next
         End If
