@@ -172,8 +172,8 @@ CacheHouse2:
                 ' A field wrapped in quotes is unwrapped and doubled quotes are collapsed. For
                 ' example, "A ""B""" becomes A "B".
                 If Left(Flds(i), 1) = """" And Right(Flds(i), 1) = """" Then
-                    CacheFilN = Trim(Mid(Flds(i), 2, Len(Flds(i)) - 2))
-                    Flds(i) = Trim(Replace(CacheFilN, """""", """"))  ' replace all doubled quotes with just one
+                    Flds(i) = Trim(Mid(Flds(i), 2, Len(Flds(i)) - 2))
+                    Flds(i) = Trim(Replace(Flds(i), """""", """"))  ' replace all doubled quotes with just one
                 End If
             Next
 
@@ -189,10 +189,10 @@ CacheHouse2:
                 CacheFilN = "01/01/90"
                 CreateDTime = "00:00"
 
-                ' When field 1 does not begin with "QBFileName", the last-query date and time come
+                ' When field 1 is not this program's name, the last-query date and time come
                 ' from the cache file's last write time instead.
-                If Left(Flds(1), Len("QBFileName")) = "QBFileName" Then
-                    CacheFilN = Flds(2)
+                If Flds(CacheHdrPgmNameEn) = My.Application.Info.AssemblyName Then
+                    CacheFilN = Flds(CacheHdrDateTimeEn)
                     ' The date and time are split at the first space. Both parts must parse as
                     ' dates, or the pickers keep their current values.
                     i = InStr(CacheFilN, " ")
@@ -203,7 +203,8 @@ CacheHouse2:
 
                     If IsDate(CacheFilN) And IsDate(CreateDTime) Then
                         frmSettingsBase.dtpCacheLastQDate.Value = CDate(CacheFilN)
-                        frmSettingsBase.dtpCacheLastQTime.Value = CDate(CreateDTime)
+                        ' A time alone converts to a date in year 1, which the picker refuses.
+                        frmSettingsBase.dtpCacheLastQTime.Value = CDate(CacheFilN & " " & CreateDTime)
                     End If
 
                 Else
@@ -241,8 +242,9 @@ CacheHouse2:
                         Prompt = "WARNING" & vbTab & vbTab & vbTab & Msg
                         BuildUsingS = "Click YES to continue, NO to terminate, Cancel to cancel operation"
                         Call DoErrorsNoReturn(Msg, Prompt, BuildUsingS, MsgBoxStyle.YesNoCancel, 7, True, False, True, False)
-                        If retB = vbCancel Then Exit Function
+                        If retB = vbCancel Then FileClose(FileNum) : Exit Function
                         If retB <> vbYes Then
+                            FileClose(FileNum)
                             frmSettingsBase.chkCacheEnabled.CheckState = CheckState.Unchecked
                             CacheStatusOrigStr = "D"        'Disabled
                             Exit Function
@@ -290,6 +292,7 @@ CacheHouse2:
         Loop
 
         FileClose(FileNum)
+        FileNum = 0
         Call fnDebug("Build List AR From Cache Exit ")
         lblMsgCurr.Text = "Build Lists From Cache Complete"
 
@@ -307,6 +310,7 @@ BuildListARsFromCache_Error:
             Stop
             Resume
         End If
+        If FileNum > 0 Then FileClose(FileNum)
         DoErrorsNoReturn(Msg, "CRITICAL" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
 
     End Function
@@ -381,13 +385,13 @@ BuildListARsFromCache_Error:
             ItemCollection.Add(Nothing)
 
             If InvItemTypeS = "GRP" Then
-                'set current group/assembly type as group and set the array entry itemtype
-                InGroupBol = True
+                'cache rows are flat, so a group starts no member skipping; set the array entry itemtype
+                InGroupBol = False
                 ItemXITypeAR(ItemXndx) = ENORItemRet.orirItemGroupRet
             ElseIf InvItemTypeS = "ASSEMBLY" Then
-                ' Both GRP and ASSEMBLY set InGroupBol, so member skipping after either one ends
-                ' only at an ENDGRP row.
-                InGroupBol = True
+                ' Cache rows are flat and carry no end-of-group rows, so neither GRP nor ASSEMBLY
+                ' starts member skipping.
+                InGroupBol = False
                 ItemXITypeAR(ItemXndx) = ENORItemRet.orirItemInventoryAssemblyRet
             Else
                 ItemXITypeAR(ItemXndx) = GetOrirFromIIFInvType(InvItemTypeS)
@@ -549,7 +553,7 @@ DoVendorBuildIIF_Error:
             ' The date and time are joined with a space because the reader splits this field at
             ' the first space.
             PrintLine(FileNum, "!HDR" & vbTab & My.Application.Info.AssemblyName & vbTab & qbCommon.qbCompanyFileNameCurr & vbTab & _
-            frmSettingsBase.dtpCacheLastQDate.Value & " " & frmSettingsBase.dtpCacheLastQTime.Value & vbTab & QBCompanyName)
+            frmSettingsBase.dtpCacheLastQDate.Value.ToString("yyyy-MM-dd") & " " & frmSettingsBase.dtpCacheLastQTime.Value.ToString("HH:mm:ss") & vbTab & QBCompanyName)
 
             If frmSettingsBase.chkCacheCustomers.CheckState = CheckState.Checked Then
                 For RecCounter = 0 To CustNdx - 1
@@ -571,7 +575,7 @@ DoVendorBuildIIF_Error:
 
                 For RecCounter = 0 To ItemXndx - 1
                     If RecCounter = 0 Then
-                        CacheFilN = Replace("!INVITEM,NAME,LISTID,INVITEMTYPE,PRICE,COST,SALESTAXCODE,PREFVENDOR,VENDOR,MPN", ",", vbTab)
+                        CacheFilN = Replace("!INVITEM,NAME,LISTID,INVITEMTYPE,PRICE,COST,SALESTAXCODE,PREFVENDOR,MPN", ",", vbTab)
 
                         PrintLine(FileNum, CacheFilN)
                     End If
@@ -792,7 +796,7 @@ GetIIFInvTypeFromOrir_Error:
                 '--upd delta
                 Call fnDebug("Cache Add Delta Customers doing delta query " & .dtpCacheLastQDate.Value & " " & .dtpCacheLastQTime.Value)
                 ret = CustomerQuerySub(Nothing, "", "", CustomerDeltaCollection, False, Nothing, Nothing, Nothing, "", "", _
-                        VB6.Format(.dtpCacheLastQDate.Value, "yyyy-MM-dd"), VB6.Format(.dtpCacheLastQTime, "yyyy-MM-dd"), _
+                        VB6.Format(.dtpCacheLastQDate.Value, "yyyy-MM-dd"), VB6.Format(.dtpCacheLastQTime.Value, "hh:mm:ss"), _
                         "", "", True, 500, -88, False, False, "")
                 If ret = False Then iOfDelta = iOfDelta
 
@@ -905,7 +909,7 @@ GetIIFInvTypeFromOrir_Error:
                         Qvar = "N"
                     End If
 
-                    CustomerCollection.Add(CustomerDeltaRet)
+                    If Qvar = "N" Then CustomerCollection.Add(CustomerDeltaRet)
 
                     If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = Qvar
 
@@ -1086,7 +1090,7 @@ Add_Delta_Cust_Error:
                         Qvar = "N"
                     End If
 
-                    VendorCollection.Add(VendorDeltaRet)
+                    If Qvar = "N" Then VendorCollection.Add(VendorDeltaRet)
 
                     If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = Qvar
 
@@ -1229,11 +1233,10 @@ Add_Delta_Error:
             End If
 
             Call fnDebug("Cache Add Delta Items doing delta query " & .dtpCacheLastQDate.Value & " " & .dtpCacheLastQTime.Value)
-            ' An empty or non-numeric iteration max makes CShort fail and sends control to the
-            ' error handler.
+            ' An empty or non-numeric iteration max is read as 0, meaning no iteration.
             ret = ItemQuerySub("", "", .dtpCacheLastQDate, CStr(Today), "", "", "", Nothing, Nothing, Nothing, _
                                 "", False, "", "", _
-                                .dtpCacheLastQTime.Value, CStr(TimeOfDay), Val(frmSettingsBase.txtIterationMax.Text) > 0, CShort(frmSettingsBase.txtIterationMax.Text), ItemDeltaCollection, False, False, "")
+                                .dtpCacheLastQTime.Value, CStr(TimeOfDay), Val(frmSettingsBase.txtIterationMax.Text) > 0, CShort(Val(frmSettingsBase.txtIterationMax.Text)), ItemDeltaCollection, False, False, "")
             If ret = False Then iOfDelta = iOfDelta
 
             ' The last-query pickers are moved to now here and nowhere else in the delta routines.
@@ -1354,8 +1357,8 @@ Add_Delta_Error:
                         End If
                     Next
 
-                    ' Matched items skip the new-entry block and only reach the collection add
-                    ' below.
+                    ' Matched items skip the new-entry block, and the collection add below finds
+                    ' their slot already filled.
                     If ThisCacheItemNdx >= 0 Then GoTo Cache_ItemX_Entry_Exists
                 End If
 
@@ -1379,7 +1382,7 @@ Add_Delta_Error:
 
 Cache_ItemX_Entry_Exists:
 
-                ItemCollection.Add(ORItemDeltaRet)
+                If ItemCollection.Count <= ThisCacheItemNdx Then ItemCollection.Add(ORItemDeltaRet)
 
                 If Not IsNothing(pOutIndAR) Then pOutIndAR(iOutRows) = Qvar
                 iOutRows = iOutRows + 1 'increment outrow
