@@ -83,6 +83,7 @@ Module QBCacheTrans
             End If
         Next
         FileClose(FFn)
+        CacheTransRptNdx = Ndx
 
         RetB = True
 
@@ -96,6 +97,7 @@ Err_Renamed:
         Ern = Err.Number : Erd = Err.Description : Msg = "Cache Trans Rpt File Load Err=" & CStr(Ern) & " " & Erd
         ' With MyTesting set, Resume reruns the failing statement after the debugger stop.
         If MyTesting = True Then Stop : Resume
+        If FFn <> 0 Then FileClose(FFn)
         Msg = "Internal problem with Cache Transactions - Being Disabled" & vbCrLf & vbCrLf & Msg
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, , , True)
         ' Lookup and add return early while this box is unchecked, so one error stops both until
@@ -135,6 +137,7 @@ Err_Renamed:
             FileOpen(FFx, QBCacheTransRptFFn, OpenMode.Output)
             Str = ""
             For Col = 0 To UBound(CacheTransRptColDescAR)
+                If CacheTransRptColDescAR(Col) = "TxnID" Then Exit For
                 Str = Str & CacheTransRptColDescAR(Col) & vbTab
 
             Next
@@ -241,6 +244,7 @@ Err_Renamed:
         CacheTransRptAR(CacheTransRptNdx, CacheTransRptNameCol) = CStr(pName)
         CacheTransRptAR(CacheTransRptNdx, CacheTransRptDateCol) = CStr(pDate)
         CacheTransRptAR(CacheTransRptNdx, CacheTransRptAmtCol) = CStr(pAmt)
+        CacheTransRptNdx += 1 : RetB = True
         CacheTransAddTo = RetB
         Exit Function
 
@@ -376,7 +380,7 @@ Err_Renamed:
         ' With report columns 0 to 5, TxnID is 6, EditSequence is 7 and the column upper bound
         ' becomes 10. ReDim Preserve also gives the cache its own array, apart from ReportDataAR.
         Ndx += 2 : ReDim Preserve CacheTransRptAR(UBound(CacheTransRptAR), Ndx)
-        CacheTransRptNdx = UBound(CacheTransRptAR)
+        CacheTransRptNdx = UBound(CacheTransRptAR) + 1
 
         CacheTransRptLoadReport = True
 
