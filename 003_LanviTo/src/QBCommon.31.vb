@@ -55,7 +55,7 @@ Partial Module qbCommon
         End If
 
         If Not IsNothing(pResponseMsgSet) Then
-            If pRequestMsgSet IsNot Nothing Then QBMsgSetResponse = pResponseMsgSet
+            If pResponseMsgSet IsNot Nothing Then QBMsgSetResponse = pResponseMsgSet
         End If
         If Not QBOpen("", ENOpenMode.omSingleUser, "", "") Then Exit Function
 
@@ -169,9 +169,9 @@ ERH:
         QBSetVal(JournalEntryAdd.Memo, pMemo, False, False, False, "")
 
         If pDoBothAndQB Then
-            If Not JournalEntryLineAddSub(pName, pDocNum, pAmt, pAccnt, pDate, pMemo, pClass, False) Then Exit Function
+            If Not JournalEntryLineAddSub(pAccnt, pAmt, pDate, pMemo, pName, pDocNum, pClass) Then Exit Function
             ' CDbl raises on an empty or non-numeric pAmt, which jumps to ERH.
-            If Not JournalEntryLineAddSub(pName, pDocNum, -CDbl(pAmt), pAccnt2, pDate, pMemo, pClass, True) Then Exit Function
+            If Not JournalEntryLineAddSub(pAccnt2, -CDbl(pAmt), pDate, pMemo, pName, pDocNum, pClass) Then Exit Function
         Else ' If pDoNown We doing it from the Dobothrow
             If pDoNow And Not pDoBothAndQB Then  'we are not doing both yet
                 If Not qbDoRequest("JEAS", False, RequestMsgSetI, ResponseMsgSetI, True, True, Nothing, False, Nothing, ResID, Nothing, False, Nothing, "") Then
@@ -271,6 +271,7 @@ ERH:
         ' 40 becomes -40, which is sent as a credit of 40.
         If pDC <> "" Then
             DebCred = UCase(pDC)
+            If DebCred = "C" Then DoThisAmt = -Val(DoThisAmt)
         Else
             If DebCredIn <> "" Then
                 DebCred = DebCredIn
