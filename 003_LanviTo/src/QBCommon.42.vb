@@ -61,7 +61,7 @@ Partial Module qbCommon
         ' RequestMsgSet is not cleared by a tax-code query.
         RequestMsgSetC.ClearRequests()
         'Set the message set request object to request only active tax codes
-        RequestMsgSet.Attributes.OnError = QBFC16.ENRqOnError.roeStop
+        RequestMsgSetC.Attributes.OnError = QBFC16.ENRqOnError.roeStop
         SalesTaxCodeQuery = RequestMsgSetC.AppendSalesTaxCodeQueryRq()
 
         QBSetVal(SalesTaxCodeQuery.ORListQuery.ListFilter.ActiveStatus, pActive)
@@ -162,7 +162,9 @@ err_:
         Dim tQBOpen As QBFC16.ENOpenMode = QBFC16.ENOpenMode.omDontCare
         Dim tAppID As String = ""
         Dim tAppName As String = ""
-        QBOpen(tQBFileName, tQBOpen, tAppID, tAppName)
+        If Not QBOpen(tQBFileName, tQBOpen, tAppID, tAppName) Then
+            Exit Function
+        End If
 
         ' Drops any request already pending, so the set holds only this one charge.
         RequestMsgSet.ClearRequests()
@@ -300,7 +302,9 @@ err_:
         Dim tQBOpen As QBFC16.ENOpenMode = QBFC16.ENOpenMode.omDontCare
         Dim tAppID As String = ""
         Dim tAppName As String = ""
-        QBOpen(tQBFileName, tQBOpen, tAppID, tAppName)
+        If Not QBOpen(tQBFileName, tQBOpen, tAppID, tAppName) Then
+            Exit Function
+        End If
 
         RequestMsgSet.ClearRequests()
         RequestMsgSet.Attributes.OnError = QBFC16.ENRqOnError.roeStop
