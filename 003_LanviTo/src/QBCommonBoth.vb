@@ -27,9 +27,9 @@ Partial Module qbCommon
         mName = pName
         mWk = mName
         mFlds = Split(mWk, ":") : iFlds = UBound(mFlds)
-        ' A blank name splits to an empty array. It returns here before SomeIndex is raised, so no
-        ' bump back is needed.
-        If iFlds < 0 Then msg = "Blank row # " & InCnt : DoErrorsNoReturn(msg, "WARNING" & vbTab & InCnt & vbTab & msg, "Click YES to continue, NO to terminate", vbYesNo, 7, False, True, True) : Return mRet
+        ' A blank name splits to a single empty element. It returns here before SomeIndex is
+        ' raised, so no bump back is needed.
+        If iFlds < 0 OrElse Trim(mWk) = "" Then msg = "Blank row # " & InCnt : DoErrorsNoReturn(msg, "WARNING" & vbTab & InCnt & vbTab & msg, "Click YES to continue, NO to terminate", vbYesNo, 7, False, True, True) : Return mRet
         mFld = mFlds(iFlds)
         SomeIndex = SomeIndex + 1
         If iFlds > 0 Then
@@ -114,10 +114,10 @@ DoAgain:
                 If My.Settings.AutoInc And mHit = False Then
                     mHit = True
                     ' For example, "Smith" under "Acme" becomes "Smith-C", and the caller is given
-                    ' "Acme-C:Smith-C".
+                    ' "Acme:Smith-C".
                     mName = mName & "-C"
                     mWk1 = mName
-                    If mParent <> "" Then mParent = mParent & "-C" : mWk1 = mParent & ":" & mName
+                    If mParent <> "" Then mWk1 = mParent & ":" & mName
                     If IsNothing(pOutNewName) = False Then pOutNewName = mWk1
                     If IsNothing(pOutListID) = False Then pOutListID = ListID
                     CustomerAdd.Name.SetValue(mName)
@@ -134,6 +134,7 @@ DoAgain:
         If IsNothing(CustomerAdd.ParentRef) = False Then QBGetValFN(CustomerAdd.ParentRef, mParent, False) : fnDebug("Customer Add Sub Com Hdr Already in Use ParentName=" & mParent)
         If Len(mParent) > 0 Then
             mWk = mParent & ":" & mName
+        Else : mWk = mName
         End If
         fnDebug("Customer Add Sub Com Doing Query for mWk=" & mWk)
         ' If that lookup also fails, the record is reported as an error and the function returns
@@ -175,11 +176,11 @@ Yes:
 AfterCustomerCollection:
         WhereAT = "After Customer Collection"
 ExitIt:
-        If Len(ListID) = 0 Then ListID = CustomerRet.ListID.GetValue() : EditSequence = CustomerRet.EditSequence.GetValue()
+        If Len(ListID) = 0 AndAlso IsNothing(CustomerRet) = False Then ListID = CustomerRet.ListID.GetValue() : EditSequence = CustomerRet.EditSequence.GetValue()
 ExitOut:
-        ' On every exit, a supplied out name is replaced by Arr(0), which is filled only by a
-        ' nested parent add.
-        If IsNothing(pOutNewName) = False Then pOutNewName = Arr(0)
+        ' On exit without a suffix retry, a supplied out name is replaced by Arr(0), which is
+        ' filled only by a nested parent add.
+        If IsNothing(pOutNewName) = False AndAlso mHit = False Then pOutNewName = Arr(0)
         ' This undoes the increment made on entry, so the caller's slot index stays right.
         SomeIndex -= 1 'bump back
         Return mf1
