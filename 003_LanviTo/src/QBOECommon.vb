@@ -38,8 +38,7 @@ Module QBOECommon
 		qbCommon.QBClose()
 		' The named company's ticket and install id become the active ones; the company is not
 		' reopened here.
-		SwapQBOERegistryEntries("LanviTo", "", pCompany, True, True)
-		bOK = True
+		bOK = SwapQBOERegistryEntries("LanviTo", "", pCompany, True, True)
 
 		DoQBOEChangeCompany = bOK
 		Exit Function
@@ -73,10 +72,10 @@ ErrorHandler:
 		myQBCompanyReg = QBOEKeyCon & cAppName
 		If GetQBConnTktFromRegistry(QBOEKeyConnTktCon, myQBCompanyReg, Startupcompany) = False Then Exit Function
 		QBOECurrentName = QBCompanyName
+		' Stays negative when no row holds the active ticket, which leaves the combo on its
+		' blank item.
+		QBOECurrentNdx = -332
 		If QBOECurrentConnTkt <> "" Then
-			' Stays negative when no row holds the active ticket, which leaves the combo on its
-			' blank item.
-			QBOECurrentNdx = -332
 			For ndx = 0 To UBound(QBOECompRegistryAR, 2)
 				If QBOECurrentConnTkt = QBOECompRegistryAR(QBOECompConnEN, ndx) Then
 					QBOECurrentNdx = ndx
@@ -113,7 +112,7 @@ ErrorHandler:
 			End If
 		Else
 			If Startupcompany = 1 Then 'only one company in list
-				fm.cboCompanyCurr.Items.Add(QBOECompRegistryAR(QBOECompNameEN, 0))
+				If Not fm.cboCompanyCurr.Items.Contains(QBOECompRegistryAR(QBOECompNameEN, 0)) Then fm.cboCompanyCurr.Items.Add(QBOECompRegistryAR(QBOECompNameEN, 0))
 				fm.cboCompanyCurr.Text = QBOECompRegistryAR(QBOECompNameEN, 0)
 			End If
 		End If
@@ -425,8 +424,9 @@ ErrorHandler:
 
 		' Each hive is tried and reported separately, so one failure does not stop the other
 		' delete.
-		If regDelete_A_Key(HKEY_CURRENT_USER, QBOEKeyCon, pAppName) = False Then MsgBox("Failed to delete requested HKEY_CURRENT_USER key!", MsgBoxStyle.Exclamation, "Registry Key Delete")
-		If regDelete_A_Key(HKEY_LOCAL_MACHINE, QBOEKeyCon, pAppName) = False Then MsgBox("Failed to delete requested HKEY_LOCAL_MACHINE key!    ", MsgBoxStyle.Exclamation, "Registry Key Delete")
+		DeleteqbOERegistryEntries = True
+		If regDelete_A_Key(HKEY_CURRENT_USER, QBOEKeyCon, pAppName) = False Then MsgBox("Failed to delete requested HKEY_CURRENT_USER key!", MsgBoxStyle.Exclamation, "Registry Key Delete") : DeleteqbOERegistryEntries = False
+		If regDelete_A_Key(HKEY_LOCAL_MACHINE, QBOEKeyCon, pAppName) = False Then MsgBox("Failed to delete requested HKEY_LOCAL_MACHINE key!    ", MsgBoxStyle.Exclamation, "Registry Key Delete") : DeleteqbOERegistryEntries = False
 		fnDebug("Delete qbOE Registry Entries Exit ", 5, False, True, True, False)
 		Exit Function
 	End Function
