@@ -36,7 +36,7 @@ Module Stub2Delete
         If Left(TempCHar, 1) = """" Then
             TempCHar = Replace(TempCHar, """", "")
             If IsDate(pDt) = True Then
-                strRet = Format(pDt, TempCHar)
+                strRet = Format(CDate(pDt), TempCHar)
             Else
                 strRet = pDt
             End If
@@ -84,7 +84,7 @@ Module Stub2Delete
 
                         DateToSave = pDt
                         strRet = YYYYmmDDTime(DateToSave, , "T")
-                        strRet = "smalldatetime, " & strRet & ")"
+                        strRet = "Convert (smalldatetime, " & strRet & ")"
 
                     Else
                         Msg = "The date field is not a date for UTC conversion pDT=" & pDt
@@ -104,7 +104,7 @@ Module Stub2Delete
                 Case "VAR"
                     If pDoDate = False Then
                         strRet = "Convert (smalldatetime, " & pDt & ") "
-                        Exit Function
+                        Return strRet
                     End If
                     If IsDate(pDt) = True Then
                         strRet = " Convert (smalldatetime, '" & pDt & "') "
