@@ -183,8 +183,9 @@ Module _000WorkingOn
             End If
 
             TmpReason = ""
-            ' SetFor3Tier reports through its own reason, which is never copied into pOutReason.
+            ' SetFor3Tier reports through its own reason, which is copied into pOutReason.
             SetFor3Tier(TmpReason)
+            If TmpReason <> "" Then pOutReason = TmpReason
 
         Catch ex As Exception
             pOutReason = "Reset For Xerox Err = " & Err.Number & " " & ex.Message
