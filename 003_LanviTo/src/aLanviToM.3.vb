@@ -68,8 +68,8 @@ Partial Module aLanviToM
             ReDim CreditRemAmt(j)
             ReDim TxnIds(j)
             CurCredMemo = 0
-            ReDim CrCreditAmtApplied(CurCredMemo + 1)
-            ReDim CrMemoName(CurCredMemo + 1)
+            ReDim CrCreditAmtApplied(j)
+            ReDim CrMemoName(j)
             Cnt = 0
             j = QBCommonBoth.CreditMemoCollection.Count
             For Each qbCommon.CreditMemoRet In QBCommonBoth.CreditMemoCollection
@@ -94,7 +94,7 @@ Partial Module aLanviToM
                     End If
                     pOutCreditAmtApplied = pOutCreditAmtApplied + CreditRemAmt(I)
                     Success = True
-                    Exit Function
+                    GoTo ExitHere
                 End If
             Next I
             ' When option 1 is checked, only an exact single match is accepted; otherwise the
@@ -137,7 +137,7 @@ Partial Module aLanviToM
                 ' Third pass: the remaining memos are taken in collection order until the
                 ' amount is met or passed.
                 For I = 0 To UBound(CreditRemAmt)
-                    If Not (TxnIds(I) = "") And CreditRemAmt(I) > 0 Then
+                    If Not (TxnIds(I) = "") And CreditRemAmt(I) > 0 And CurCredAmt > 0 Then
                         If Not pCreate Then
                         Else
                             CrCreditAmtApplied(CurCredMemo) = CreditRemAmt(I)
@@ -149,7 +149,7 @@ Partial Module aLanviToM
                         CreditRemAmt(I) = -CreditRemAmt(I)
                         If CurCredAmt = 0 Then
                             Success = True
-                            Exit Function
+                            GoTo ExitHere
                         ElseIf CurCredAmt < 0 Then
                             Exit For
                         End If
