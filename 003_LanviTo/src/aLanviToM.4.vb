@@ -169,12 +169,11 @@ Partial Module aLanviToM
                         GoTo GetInvNos
                     ElseIf frmInternal.optDoAutoApply.Checked Then
                         SkipSPLs = True
-                        ' On Error GoTo 0 turns off the DoError handler for the rest of this call.
-                        ' After this line, a runtime error on this path goes to the caller instead
-                        ' of DoError.
+                        ' An error while clearing the requests is ignored. After that, the DoError
+                        ' handler is active again for the rest of this path.
                         On Error Resume Next
                         qbCommon.RequestMsgSet.ClearRequests()
-                        On Error GoTo 0
+                        On Error GoTo DoError
                         QBCommonBoth.Doing = ""
                         RPTotalSoFarDbl = RPTotalSoFarDbl + PayAmtDbl
                         If qbCommon.ReceivePaymentLineAddSub(pAmt _
@@ -190,7 +189,6 @@ Partial Module aLanviToM
                         GoTo GetInvNos
                     Else
                         '~~~~ paying OTHER transactions (non-invnos [FEes]), (i.e., DMOs, etc.) If you map to these, you must add the code here to either ADD, or APPLY to them.
-                        RPTotalSoFarDbl = RPTotalSoFarDbl + PayAmtDbl
                         ' GoSubRet stands in for a GoSub return address. NotNoSub jumps back to
                         ' GoSubReturn when it finishes.
                         GoSubRet = "1"
@@ -383,6 +381,7 @@ NotNoSub:
                                         End If
                                         AppliedOne = True
                                         RPTotalSoFarDbl = RPTotalSoFarDbl + AmtLeftSegDbl
+                                        AmtLeftSegDbl = 0
                                         QBCommonBoth.TxnIDAR(Ndx) = "~" & QBCommonBoth.TxnIDAR(Ndx)
                                         dTrnsAmtAR(Ndx) = 0
                                         Exit For
@@ -397,10 +396,10 @@ NotNoSub:
                                     QBCommonBoth.TxnIDAR(Ndx) = "~" & QBCommonBoth.TxnIDAR(Ndx)
                                     dTrnsAmtAR(Ndx) = 0
                                     ' When applying by transaction, the first fully paid invoice
-                                    ' ends the loop. The batch total is then forced to the whole
-                                    ' payment amount, and nothing is left unapplied.
+                                    ' ends the loop. The rest of the payment amount is then added
+                                    ' to the batch total, and nothing is left unapplied.
                                     If .optRPApplyByTrans.Checked Then
-                                        RPTotalSoFarDbl = Val(pAmt)
+                                        RPTotalSoFarDbl = RPTotalSoFarDbl + AmtLeftSegDbl
                                         qbCommon.ReceivePaymentAdd.TotalAmount.SetValue(CDbl(pAmt))
                                         AmtLeftSegDbl = 0
                                         Exit For
@@ -417,9 +416,8 @@ NotNoSub:
                     AmtLeftSegDbl = Math.Round(AmtLeftSegDbl, 2)
                     Diff = AmtLeftSegDbl
                     ' Diff is the unapplied amount in cents. A value of 0 means the payment was
-                    ' fully applied. Below 0.01 but not 0 is reported as an overpayment. Above
-                    ' 0.01 is reported as an underpayment. A leftover of exactly 0.01 matches none
-                    ' of these branches and no message is shown.
+                    ' fully applied. Below 0.01 but not 0 is reported as an overpayment. From
+                    ' 0.01 up is reported as an underpayment.
                     If AppliedOne And Diff = 0 Then
                         i = i
                     ElseIf AppliedOne And Diff < 0.01 And Diff <> 0 Then
@@ -456,7 +454,7 @@ NotNoSub:
                             qbCommon.RequestMsgSet.ClearRequests()
                             GoTo BypassAll
                         End If
-                    ElseIf AppliedOne And Diff > 0.01 Then
+                    ElseIf AppliedOne And Diff >= 0.01 Then
                         Msg = "The Payment amount was less than the Invoice balances. Cust=" & CustName & " inv=" & InvNoStr _
                             & ", Payment Amt#=" & pAmt & " Not applied=" & Format(AmtLeftSegDbl, "#,##0.00") _
                             & ", apx row=" & InCntWorkingOn & ", Date=" & pTrnsDate & ", rec#=" & InCnt
@@ -500,10 +498,6 @@ NotNoSub:
                     If .chkRPDoPartialPayments.Checked = False Then
                         qbCommon.RequestMsgSet.ClearRequests()
                     End If
-                    GoTo BypassAll
-                End If
-                If qbCommon.ReceivePaymentLineAddSub(pAmt, "", "", True, "", CustName, pTrnsDate, "", pMemo _
-                                                     , QBCommonBoth.Accnt2, UsePaymentARAccnt) = False Then
                     GoTo BypassAll
                 End If
                 SkipSPLs = True
