@@ -66,8 +66,8 @@ Partial Module aLanviToM
             End If
         End If
 
-        ' This starts from the module-level PaymentAmtDbl. pAmt is only used in messages and in
-        ' one unapplied line further down.
+        ' This starts from the module-level PaymentAmtDbl. pAmt is only used in messages and is
+        ' not added to any line.
         PaymentAmtAvailDbl = PaymentAmtDbl
 
         ' Get_Invoices_From_Cust
@@ -281,6 +281,7 @@ Partial Module aLanviToM
 
                             Else
 
+                                PaymentAmtAllocatedDbl = PaymentAmtAvailDbl
                                 lclLoopT = lclLoopT - 1
 
                                 PaymentARAcctStr = TrnsARAccntAR(i)
@@ -289,7 +290,7 @@ Partial Module aLanviToM
 
                                 PaymentAmtAvailDbl = PaymentAmtAvailDbl - PaymentAmtAllocatedDbl
                                 RPTotalSoFarDbl = RPTotalSoFarDbl + PaymentAmtAllocatedDbl
-                                ' add SPL transaction for this invoice line number using its full amount
+                                ' add SPL transaction for this invoice line number using what is left of the payment
                                 ' passing the appropriate Account for this customer:invoice to be charged to split line
                                 If ReceivePaymentLineAddSub(-PaymentAmtAllocatedDbl, TxnIDAR(i), "", False, "", "", pName, "", "", Accnt2, PaymentARAcctStr) = False Then
                                     ' already has set an error message no more to do
@@ -300,6 +301,7 @@ Partial Module aLanviToM
                                     TxnIDAR(i) = "~" & TxnIDAR(i)
                                     TrnsBalAmtAR(i) = 0
                                     PaymentAmtAllocatedDbl = 0
+                                    GoTo AutoApplyOk
                                 End If
 
                             End If
@@ -363,6 +365,7 @@ Partial Module aLanviToM
                                                 GoTo baddone
                                             End If
 
+                                            qbCommon.ReceivePaymentAdd.TotalAmount.SetValue(CDbl(Format(RPTotalSoFarDbl, "0.00")))
                                             returnCode = True
                                             GoTo baddone
                                         End If
@@ -431,7 +434,7 @@ AutoApplyOk:
 
 
             Else
-                If DoAutoApply(pName, True, Format(TrnsBalAmtAR(i), AmtFormat), False, pInvNoStr, "") Then
+                If DoAutoApply(pName, True, Format(PaymentAmtDbl, AmtFormat), False, pInvNoStr, "") Then
                     GoTo NextTry
                 End If
 
@@ -557,7 +560,7 @@ AutoApplyOk:
                 If frmInternal.chkRPAAifErr.Checked Then
                     ' Without the option, a failed auto apply is reported, and this payment's
                     ' remaining lines are skipped.
-                    ReceivePaymentLineAddSub(pAmt, "", "", True, "", "", "", "", "", Accnt2, UsePaymentARAccnt)
+                    ReceivePaymentLineAddSub(-PaymentAmtAvailDbl, "", "", True, "", "", "", "", "", Accnt2, UsePaymentARAccnt)
 
                     SkipSPLs = True ' just skip the rest of processing for this trans
                 Else
