@@ -174,6 +174,7 @@ L16:
                     ' Without a ListID, an item already in ItemXFNAR, matched case-insensitively,
                     ' is not queried again.
                     If RepItemListIDAR(CntrI) = "" Then
+                        ThisItemListID = ""
                         For tmp = 0 To ItemXndx - 1
                             If tmp2 = UCase(ItemXFNAR(tmp)) Then
                                 GoTo L3
@@ -197,7 +198,7 @@ L16:
                         End If
                         ' Misses are collected and reported once after the loop. The record number
                         ' is 1-based.
-                        OutRet = OutRet & RepItemAR(CntrI) & tmp64 & ", Rep Rec#" & CntrI + 1
+                        OutRet = OutRet & RepItemAR(CntrI) & tmp64 & ", Rep Rec#" & CntrI + 1 & vbCrLf
                     End If
                 End If
 L3:
@@ -356,6 +357,7 @@ myerror:
             Resume
         End If
 
+        If tmp <> 0 Then FileClose(tmp)
         Msg = "Put Repl File err=" & Ern & " " & Erd
         Call DoErrorsNoReturn(Msg, "CRITICAL" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
