@@ -33,6 +33,7 @@ Partial Module aLanviToM
         ReDim pRepAR(pNdx + 0)
         Msg = ""
         x = ""
+        Val1 = ""
         FF = FF
         ' The company-specific file, with dots removed from the company name, is tried first. The
         ' generic pFtype.rep is the fallback.
@@ -58,7 +59,7 @@ Partial Module aLanviToM
                     ' The header starts with ";", so loading skips it as data and reads it only to
                     ' look for a LISTID column.
                     PrintLine(FF, ";Store" & vbTab & "QB" & vbTab & "Opts")
-                    FileClose(1)
+                    FileClose(FF)
                     frmMain.lblMsg.Text = "Created " & TheFFN
                     ' Gives callers eleven empty slots to index, even though no rows were loaded.
                     ReDim pFndAR(pNdx + 10)
@@ -145,7 +146,7 @@ Partial Module aLanviToM
                     For cnt = 0 To iFlds
                         Flds(cnt) = Trim(Flds(cnt))
                         If Right(Flds(cnt), 1) = Chr(34) And Left(Flds(cnt), 1) = Chr(34) Then Flds(cnt) = Mid(Flds(cnt), 2, Len(Flds(cnt)) - 2)
-                        If Right(Flds(cnt), 1) = "'" Then Flds(cnt) = Mid(Flds(cnt), 2)
+                        If Right(Flds(cnt), 1) = "'" Then Flds(cnt) = Left(Flds(cnt), Len(Flds(cnt)) - 1)
 
                     Next cnt
                 End If
@@ -169,9 +170,8 @@ Partial Module aLanviToM
                     pRepAR(pNdx) = Trim(Flds(1))
                     T = UCase(Flds(1))
                     If fnd > 0 Then
-                        If iFlds >= fnd Then pOutListIDAR(Ln - 2) = Flds(fnd)
+                        If iFlds >= fnd Then pOutListIDAR(pNdx) = Flds(fnd)
                     End If
-                    Val1 = ""
                     If Not PaymentMethodCollection Is Nothing Then
                         cnt = PaymentMethodCollection.Count
                         If cnt > 0 Then
@@ -184,7 +184,7 @@ Partial Module aLanviToM
                                     If UCase(S) = T Then Exit For
                                 End If
                             Next cnt
-                            If cnt > PaymentMethodCollection.Count Then Val1 = Val1 & S & " "
+                            If cnt > PaymentMethodCollection.Count Then Val1 = Val1 & pRepAR(pNdx) & " "
                         End If
                     End If
                     pNdx = pNdx + 1
@@ -201,7 +201,7 @@ Partial Module aLanviToM
         End If
 
         If Trim(Val1) <> "" Then
-            Msg = "The following Payment Method replacement values were not found in " & AccntAP & " and may cause an import error if not corrected" & vbCrLf & x
+            Msg = "The following Payment Method replacement values were not found in " & AccntAP & " and may cause an import error if not corrected" & vbCrLf & Val1
             DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel + vbDefaultButton1, vbNo)
             ' Cancel returns False and stops the import.
             If retB = vbCancel Then
@@ -219,6 +219,7 @@ Err8:   'THIS HANDLES IF FILE NOT FOUND
         Msg = "Get Repl File err=" & Ern & " " & Erd
         ' In testing mode, this breaks into the debugger and retries the failing line.
         If MyTesting Then Stop : Resume
+        FileClose(1)
         DoErrorsNoReturn(Msg, "CRITICAL" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, vbNo)
         End With
         Exit Function
