@@ -34,7 +34,7 @@ Friend Class frmBox
     Function CapLen(ByRef Str_Renamed As Object) As Object
         Dim ln As Object
         ln = Len(Str_Renamed)
-        CapLen = Imax * 100
+        CapLen = ln * 100
     End Function
 
     Function Logical_Form_Load() As Boolean
@@ -83,8 +83,8 @@ Friend Class frmBox
         Me.Left = VB6.TwipsToPixelsX(BoxM.gLft)
         Me.Top = VB6.TwipsToPixelsY(BoxM.gTp)
         Me.UboundBoxAR = 0
-        ' CapLen returns Imax*100 twips, so the floor of 80 gives 8000.
-        lbl(0).Width = VB6.TwipsToPixelsX(CapLen(BoxM.gLbl))
+        ' The label is Imax*100 twips wide, so the floor of 80 gives 8000.
+        lbl(0).Width = VB6.TwipsToPixelsX(Imax * 100)
 
         Me.UboundBoxAR = 0
         caNdx = 0
