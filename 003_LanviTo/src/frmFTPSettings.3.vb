@@ -101,7 +101,7 @@ Partial Public Class frmFTPSettings
                 fnRast(arCnt) = lstFTPFileIn.Items(arCnt).ToString
                 If arCnt >= (QtyFiles - 1) And QtyFiles > 0 Then Exit For
             Next
-            ReDim Preserve fnRast(arCnt)
+            ReDim Preserve fnRast(Math.Min(arCnt, lstFTPFileIn.Items.Count - 1))
 
             Dim dlFTPClient As New CyleTra.FTPClient(Trim(txtFTPURL.Text),
                                                               Trim(txtFTPUser.Text),
@@ -109,7 +109,7 @@ Partial Public Class frmFTPSettings
             FTPClient = dlFTPClient
             If dlFTPClient.DownloadFiles(fnRast, Nothing, OSCommon.DataPath,
                                          chkFTPOverwrite.Checked, Nothing, pOutReason) Then
-                lblMsg.Text = "FTP Downloading completed file count=" & Microsoft.VisualBasic.Strings.Format(lstFTPFileIn.Items.Count, "#,###,##0")
+                lblMsg.Text = "FTP Downloading completed file count=" & Microsoft.VisualBasic.Strings.Format(UBound(fnRast) + 1, "#,###,##0")
                 lblMsg.Refresh()
                 frmMain.lblMsg.Text = lblMsg.Text
                 frmMain.lblMsg.Refresh()
@@ -362,7 +362,7 @@ Err_cmd:
         FTP.UserName = txtFTPUser.Text
         FTP.Password = DecodePSWD(txtFTPPw.Text)
 
-        If FTP.Delete(fn, False, Nothing) Then
+        If FTP.Delete(fn, False, ofil) Then
             lblMsg.Text = "Deleted " & fn
         Else
             lblMsg.Text = ofil & " trying to delete " & fn
