@@ -23,6 +23,7 @@ Partial Friend Class frmInternal
 			BE = True
 			CommonM.CreateCtlCollection((Me), -3)
 			CommonM.ReadIni((Me), True, True, Nothing, False)
+			iniRead = True
 		End If
 	End Sub
 
