@@ -226,12 +226,12 @@ Partial Public Class frmMain
 
             FieldNm = "LeaseAmt"
             FileNm = ODBCm.DBTabNameCustomerItems
+            pOutPriceDblAR(9) = 0
             If IsInAR(FieldNm, CustomerItemsFieldNmsAR, True, -3, -3, TheMissingFields) Then 'as of 7-25-2012 not there yet 
                 objAns = Nothing
                 objAns = DBGetIfThere(FieldNm, ODBCRSCustomerItems, drCustomerItemsCurrent, "", True, False, True, pOutReason)
+                If Not IsDBNull(objAns) Then pOutPriceDblAR(9) = Val(DBCleanFld(objAns, False))
             End If
-            pOutPriceDblAR(9) = 0
-            If Not IsDBNull(objAns) Then pOutPriceDblAR(9) = Val(DBCleanFld(objAns, False))
 
             objAns = Nothing
             FieldNm = "MonoOverPrice"
@@ -439,7 +439,7 @@ Partial Public Class frmMain
                 If TheContractDateEffective = DateNil Then pOutReason = "Contract Effectve date is missing "
                 If TheContractDateEnd = DateNil Then pOutReason &= "Contract end date is missing "
                 ' A missing contract date ends the lookup with False after the warning.
-                If pOutReason <> "" Then
+                If TheContractDateEffective = DateNil OrElse TheContractDateEnd = DateNil Then
                     pOutReason &= " for customer " & pCust & " ser=" & pSerialNo & " device=" & pDevice
                     DoErrorsNoReturnCancelStop(pOutReason, "WARNING" & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
                     Exit Try
