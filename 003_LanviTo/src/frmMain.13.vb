@@ -426,12 +426,12 @@ Partial Public Class frmMain
 
 
                         s = GetDBFldFromRSIfThere(ODBCRSCustomerItems, "Active", CustomerItemsFieldNmsAR, CommonM.B3, "CustomerItems", pOutReason)
-                        ' Only the first character, upper-cased, is compared, so "Yes", "y"
-                        ' and "no" all count as inactive values.
+                        ' Only the first character, upper-cased, is compared, so "No", "n"
+                        ' and "false" count as inactive values, as in pass 2.
                         s = Microsoft.VisualBasic.Left(UCase(s), 1)
 
 
-                        CustomerInactiveBol = s = "I" OrElse s = "1" OrElse s = "N" OrElse s = "Y"
+                        CustomerDeviceInactiveBol = s = "I" OrElse s = "0" OrElse s = "N" OrElse s = "F"
 
                         ' ---------------------------------------------------
 
@@ -556,7 +556,7 @@ NoDBrec:
 
 
                                     End If
-                                    For i = 0 To UBound(CustomerFNAR) - 1
+                                    For i = 0 To UBound(CustomerFNAR)
                                         If s = UCase(CustomerFNAR(i)) Then
                                             ' We ALREADY HAVE THIS NAME
                                             GoTo NxtRow1
