@@ -284,9 +284,9 @@ Partial Public Class frmMain
                     If GetCustomerByName(CustomerNm, pOutReason) Then  ' told to me to use name, even when We have account #
                         s = GetDBFldFromRSIfThere(ODBCRSCustomer, "Active", CustomerFieldNmsAR, CommonM.B3, "Customers", pOutReason)
 
-                        ' Any of I, 1, N or Y counts as inactive. The whole string is
+                        ' Any of I, 0, N or F counts as inactive. The whole string is
                         ' compared, case-sensitive.
-                        CustomerInactiveBol = s = "I" OrElse s = "1" OrElse s = "N" OrElse s = "Y"
+                        CustomerInactiveBol = s = "I" OrElse s = "0" OrElse s = "N" OrElse s = "F"
                         If CustomerInactiveBol Then
                             WarMsg = "INFO" & vbTab & CommonM.InCntWorkingOn & vbTab & CustomerNm & vbTab & "Pass1 Skipping Inactivate customer " & CustomerNm
                             WriteLog(WarMsg, False, False, "", "", "", "", "", "")
@@ -411,7 +411,7 @@ Partial Public Class frmMain
                         s = GetDBFldFromRSIfThere(ODBCRSCustomer, "Active", CustomerFieldNmsAR, CommonM.B3, "Customers", pOutReason)
 
 
-                        CustomerInactiveBol = s = "I" OrElse s = "1" OrElse s = "N" OrElse s = "Y"
+                        CustomerInactiveBol = s = "I" OrElse s = "0" OrElse s = "N" OrElse s = "F"
 
                         ' ---------------------------------------------------
                         If CustomerInactiveBol AndAlso optPurchaseNeither.Checked Then

@@ -163,7 +163,7 @@ Partial Public Class frmMain
                 ' An inactive customer is skipped at NxtRec02 and never reaches ProcessTheRecord.
                 If DataBaseM.GetCustomerByName(CustomerNm, pOutReason) Then
                     t = GetDBFldFromRSIfThere(ODBCRSCustomer, "Active", CustomerFieldNmsAR, B3, "Customers", pOutReason)
-                    CustomerInactiveBol = If(t <> "I" AndAlso t <> "1" AndAlso t <> "N", t = "Y", True)
+                    CustomerInactiveBol = If(t <> "I" AndAlso t <> "0" AndAlso t <> "N", t = "F", True)
                     If CustomerInactiveBol Then
                         WriteLog("INFO" & vbTab & InCntWorkingOn & vbTab & CustomerNm & vbTab & "Pass2 Skipping Inactivate customer " & CustomerNm, False, False)
                         GoTo NxtRec02
@@ -284,7 +284,7 @@ Partial Public Class frmMain
                               AndAlso Not doingMergeFiles)
                 GetFldIfThere(TheManuf, pgmFMake, False, 0, Nothing)
                 GetFldIfThere(PrevSerNo, pgmFSerialNo, False, 0, PrevFlds)
-                GetFldIfThere(CurrentMonth, pgmFInvoicePeriodEnd, False, 0, nxtFlds)
+                GetFldIfThere(CurrentMonth, pgmFInvoicePeriodEnd, False, 0, PrevFlds)
 
                 ' PrevFlds comes from the previous pass. On the first record it holds whatever was
                 ' left before the loop.
@@ -391,7 +391,7 @@ Partial Public Class frmMain
                             ' Unlike the earlier inactive check, this path still reaches
                             ' ProcessTheRecord, with payables turned off.
                             t = UCase(Strings.Left(GetDBFldFromRSIfThere(ODBCRSCustomer, "Active", CustomerFieldNmsAR, B3, "Customers", pOutReason), 1))
-                            CustomerInactiveBol = If(t <> "I" AndAlso t <> "1" AndAlso t <> "N", t = "Y", True)
+                            CustomerInactiveBol = If(t <> "I" AndAlso t <> "0" AndAlso t <> "N", t = "F", True)
                             If CustomerInactiveBol Then
                                 WriteLog("INFO" & vbTab & vbTab & CustomerNm & vbTab & "Process the File Pass 2 Sorted Skipping Inactive customer " & CustomerNm, False, False)
                                 pDOPayablesOnly = False
@@ -478,7 +478,7 @@ Partial Public Class frmMain
 
                                 TheWorkStr = ""
                                 minValue = Nothing
-                                minValue = UCase(Strings.Left(GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason), 1))
+                                TheWorkStr = UCase(Strings.Left(GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason), 1))
                                 CustomerIgnoreFileShipToBol = If(TheWorkStr <> "T" AndAlso TheWorkStr <> "1" AndAlso TheWorkStr <> "Y", lstOptSettingsInvoice.GetItemChecked(9), True)
                                 If lstOptSettingsInvoice.GetItemChecked(9) Then CustomerIgnoreFileShipToBol = True      'ignore shipto customer field in the billing file
                                 WhereAT = "PTF, XABD, afT CI A "
@@ -511,7 +511,7 @@ Partial Public Class frmMain
                                                 GoTo NxtRec01
                                             End If
                                             MyFrequencyCIStr = DBGetIfThere("Frequency", ODBCRSCustomerItems, drCustomerItemsCurrent, "", True, False, True, pOutReason)
-                                            MyFrequencyCustStr = DBGetIfThere("Frequency", ODBCRSCustomerItems, drCustomerItemsCurrent, "", True, False, True, pOutReason)
+                                            MyFrequencyCustStr = DBGetIfThere("Frequency", ODBCRSCustomer, drCustomersCurrent, "", True, False, True, pOutReason)
                                             If MyFrequencyCIStr = "" Then MyFrequencyCIStr = MyFrequencyCustStr
                                             CustomerFrequencyNo = 1
                                             If MyFrequencyCustStr = "S" Then
