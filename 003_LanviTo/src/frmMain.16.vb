@@ -421,20 +421,25 @@ GotCust:
             End If
         End If
 GetOut:
+        If Not InputTextStream Is Nothing Then
+            InputTextStream.Close()
+            InputTextStream = Nothing
+        End If
         ' A stop or cancel marks the file again as "Stopped/Canceled" over the earlier "OK" mark.
         If bStop OrElse (retB = vbCancel AndAlso CommonM.Fn <> "") Then
             s = "Stopped/Canceled"
             If Not FileNameMarkDone(Pth & Fn, s, lblMsg.Text, QBCompanyName, pOutReason) Then
                 If retB = vbCancel Then
-                    GoTo GetOut
+                    GoTo GetOutMarked
                 End If
             End If
             If Not WriteDoneArray(Date.MinValue, "OLD", CInt(Val(FormSettingsBase.cboFileNameDoneDays.Text)), pOutReason) Then
                 If retB = vbCancel Then
-                    GoTo GetOut
+                    GoTo GetOutMarked
                 End If
             End If
         End If
+GetOutMarked:
         ' Online purchase lines are cleared on every exit so the next run starts with none.
         If DoingQBOE AndAlso Not IPPLinePurchaseAR Is Nothing Then
             IPPLinePurchaseAR.Clear()
