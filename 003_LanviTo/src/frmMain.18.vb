@@ -117,7 +117,7 @@ Partial Public Class frmMain
                 End If
             End With
 
-            DoWriteLog(sName, "", "", "", "Vendor", ListID, Nothing, "Added")
+            DoWriteLog(sName, "", "", "", "Vendor", ListID, Nothing, "Modified")
         Else 'an ADD
             ' Only an add gets a default. A blank terms column falls back to the cboTerms(1)
             ' selection.
@@ -143,7 +143,7 @@ Partial Public Class frmMain
                     For GCount = 0 To .cboCFCust.Count - 1
                         If .cboCFCust(GCount).Text <> "" Then 'a pick list item
                             If .cboColCFCust(GCount).Text <> "" Then 'a column in the spreadsheet
-                                GetIfThereEither(GValue, GCount, False, .cboColCFCust, Nothing, False, False, "")
+                                GetIfThereEither(GValue, GCount, False, .cboColCFCust(GCount), Nothing, False, False, "")
                                 GItem = .cboCFCust(GCount).Text
                                 If GValue <> "" Then
                                     If Not qbCommon.DataExtAddListSub(GItem, GValue, ListID, Interop.QBFC16.ENListDataExtType.ldetVendor, "0", False) Then

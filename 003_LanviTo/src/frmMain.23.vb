@@ -426,7 +426,7 @@ Partial Public Class frmMain
                         End If
                     Next i43
                 End If
-                Call DoWriteLog("", "", "", "", "Customer", QBCommonBoth.ListID, Nothing, "Added")
+                Call DoWriteLog("", "", "", "", "Customer", QBCommonBoth.ListID, Nothing, "Modified")
 
             End With
 		Else
