@@ -204,7 +204,7 @@ Partial Public Class frmMain
             End If
 
             ' This check does not save the choice, so a Yes here affects only the current session.
-            If DoingQBOE = False And cboQBCountry.Text = "US" Then
+            If DoingQBOE = False And cboQBCountry.Text = "US" And frmSpecial.chkInuitAsked.Checked = False Then
                 ACCDir = ProgramFiles & "Intuit"
                 If My.Computer.FileSystem.DirectoryExists(ACCDir) = False Then
                     Msg = "Is this for QuickBooks Online Edition?" & vbCrLf & vbCrLf & "The normal Intuit folder was not found" & vbCrLf & vbCrLf & ACCDir
@@ -516,12 +516,11 @@ Partial Public Class frmMain
                 End If
             End If
 
+            Me.lblMsg.Text = "Ready, Bld " & AppVer
             If QBCountry <> OSCountry Then
                 Me.lblMsg.Text = "Warning - QB Country " & QBCountry & " is not the same as the OS Country " & OSCountry
             End If
 
-
-            Me.lblMsg.Text = "Ready, Bld " & AppVer
             Me.SSTab1.Enabled = True
             SetCtls(True)
             If pvTrial = False Then
