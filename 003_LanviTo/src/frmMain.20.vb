@@ -411,6 +411,7 @@ SkipAP:
 
 					' In Like patterns "%" is a literal character, so the second test matches only
 					' the exact text %LocID%.
+					InCustFldVal = ""
 					If CustFldColNm Like "--TheLocID--" Or CustFldColNm Like "%LocID%" Then
 						InCustFldVal = TheLocID
 					End If
