@@ -44,10 +44,10 @@ Partial Public Class frmMain
                         fieldName = CommonM.sAR(0)
                         fieldValue = CommonM.sAR(1)
                         If fieldName <> "" AndAlso fieldValue <> "" Then
-                            ' The whole "name|value" entry is passed, not just the value, and the
+                            ' Only the value parsed from the "name|value" entry is passed, and the
                             ' result becomes the return value, so the first failed write stops the
                             ' loop and returns False.
-                            DoInvoiceCustomFieldsAfter = qbCommon.DataExtAddTxnSub(fieldName, s, txnID, "", Interop.QBFC16.ENTxnDataExtType.tdetInvoice, "0", True, True, True, False)
+                            DoInvoiceCustomFieldsAfter = qbCommon.DataExtAddTxnSub(fieldName, fieldValue, txnID, "", Interop.QBFC16.ENTxnDataExtType.tdetInvoice, "0", True, True, True, False)
                             If Not DoInvoiceCustomFieldsAfter Then
                                 Exit For
                             End If
