@@ -149,9 +149,9 @@ Partial Public Class frmMain
 		i = i
 		
 		If pDoMod Then
-			pOutAddOrMod = "A"
+			pOutAddOrMod = "M"
 		Else
-            pOutAddOrMod = "M"
+            pOutAddOrMod = "A"
 		End If
 
 		tTaxId = ""
@@ -302,7 +302,7 @@ Partial Public Class frmMain
                         tVal = ""
                         Call QBGetVal(CustomerRet.BillAddress.State, tVal, False, False, False)
                         If CStr(tVal) <> "" Then
-                            sAR(13) = CStr(tVal)
+                            sAR(14) = CStr(tVal)
                         End If
                         tVal = ""
                         ' A failure reading Addr5 is ignored. tVal stays empty and the compare
@@ -364,7 +364,7 @@ Partial Public Class frmMain
                         tVal = ""
                         Call QBGetVal(CustomerRet.ShipAddress.State, tVal, False, False, False)
                         If CStr(tVal) <> "" Then
-                            sAR(13) = CStr(tVal)
+                            sAR(14) = CStr(tVal)
                         End If
                         tVal = ""
                         On Error Resume Next
@@ -443,7 +443,7 @@ Partial Public Class frmMain
                     For i43 = 0 To .cboCFCust.Count() - 1
                         If .cboCFCust(i43).Text <> "" Then
                             If .cboColCFCust(i43).Text <> "" Then
-                                Call CommonM.GetIfThereEither(tVal, i43, False, .cboColCFCust, Nothing, False, False, "")
+                                Call CommonM.GetIfThereEither(tVal, i43, False, .cboColCFCust(i43), Nothing, False, False, "")
                                 sCFNm = .cboCFCust(i43).Text
                                 If tVal <> "" Then
                                     ' After a failed add of a custom field, retB = 2 (cancel) ends
