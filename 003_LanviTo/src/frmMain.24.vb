@@ -163,8 +163,8 @@ ErrorHandler:
             End If
         End If
         TaxCode = DefaultNonTaxableSalesTaxCode
-        ' An item is taxable when PaySalesTax is above -1 or pTaxable starts with F or N.
-        If PaySalesTax > -1 Or UCase(Strings.Left(pTaxable, 1)) = "F" Or UCase(Strings.Left(pTaxable, 1)) = "N" Then
+        ' An item is taxable when PaySalesTax is above -1 and pTaxable is blank or starts with T or Y.
+        If PaySalesTax > -1 And (pTaxable = "" Or UCase(Strings.Left(pTaxable, 1)) = "T" Or UCase(Strings.Left(pTaxable, 1)) = "Y") Then
             TaxCode = DefaultTaxableSalesTaxCode
         Else
             TaxCode = DefaultNonTaxableSalesTaxCode
@@ -303,7 +303,7 @@ ErrorHandler:
                 If UCase(Strings.Left(pItemType, 1)) = "N" Then
                     pOutOrItemType = ENORItemRet.orirItemNonInventoryRet
                     ' Non-inventory and service items take pAE as their expense account.
-                    rc1 = ItemNonInventoryAddSub(thisdata, oListId, Desc, PriceStr, pAI, pAE, TaxCode, pCost, ThisMfgNo)
+                    rc1 = ItemNonInventoryAddSub(thisdata, oListId, Desc, pPrice, pAI, pAE, TaxCode, pCost, ThisMfgNo)
                     If rc1 = False And retB = 2 Then Exit Function
                     ItemNonInventoryRet = Response.Detail
                     pOutObj = ItemNonInventoryRet
