@@ -30,8 +30,8 @@ Partial Public Class frmMain
         cboAccnt1Default.Items.Add("")
         cboAccnt2Default.Items.Clear()
         cboAccnt2Default.Items.Add("")
-        cboAccnt2Default.Items.Clear()
-        cboAccnt2Default.Items.Add("")
+        cboAccnt3Default.Items.Clear()
+        cboAccnt3Default.Items.Add("")
         cboAccntExpense.Items.Clear()
         cboAccntExpense.Items.Add("")
         cboAccntBank.Items.Clear()
@@ -61,14 +61,14 @@ Partial Public Class frmMain
                     ' and bank lists hold the bare full name instead.
                     CBO.Items.Add(AcctFullName & "       ~" & typeAR)
                     cboSpecAccnt2(i).Items.Add(AcctFullName & "       ~" & typeAR)
-                    If Cnt = 0 Then
+                    If i = 0 Then
                         ' The receivable, payable and bank branches do nothing here. Only expense
                         ' and cost-of-goods-sold accounts are added to the expense list.
                         If qbCommon.AccountRet.AccountType.GetValue() = ENAccountType.atAccountsReceivable Then
                         ElseIf qbCommon.AccountRet.AccountType.GetValue() = ENAccountType.atAccountsPayable Then
                         ElseIf qbCommon.AccountRet.AccountType.GetValue() = ENAccountType.atBank Then
                         ElseIf qbCommon.AccountRet.AccountType.GetValue() = ENAccountType.atExpense OrElse qbCommon.AccountRet.AccountType.GetValue() = ENAccountType.atCostOfGoodsSold Then
-                            cboAccntExpense.Items.Add(AcctFullName & "       ~" & typeAR)
+                            If Cnt = 0 Then cboAccntExpense.Items.Add(AcctFullName & "       ~" & typeAR)
                         End If
 
                         cboAccnt1Default.Items.Add(AcctFullName & "       ~" & typeAR)
@@ -80,6 +80,7 @@ Partial Public Class frmMain
                 ' passes.
                 Cnt += 1
             Next
+            i += 1
         Next
         For Each vAcct In QBCommonBoth.AccountCollection
             qbCommon.AccountRet = vAcct
@@ -104,8 +105,8 @@ Partial Public Class frmMain
         For Each CBO In cboAccnt
             CBO.Items.Clear()
             CBO.Items.Add("")
-            cboAccnt(Ndx).Items.Clear()
-            cboAccnt(Ndx).Items.Add("")
+            CBO.Items.Clear()
+            CBO.Items.Add("")
             'CHECK ALL ACCNTs  - COLLECTION or QUERY
             For Each vAcct In QBCommonBoth.AccountCollection
                 qbCommon.AccountRet = vAcct
@@ -250,6 +251,7 @@ ERH:
                 lblMsg.Text = "Canceled (UOMQ004693) " & Msg
             End If
         End If
+        SetCtls(True)
     End Function
 
     ''' <summary>
