@@ -323,8 +323,8 @@ ErrPaneHandler:
                 optStopOnError.Checked = True
             ElseIf FormSettings.optStopOnWarningMonitoring.Checked Then
                 optStopOnWarning.Checked = True
-            ElseIf optStopOnAll.Checked Then
-                FormSettings.optStopOnAlMonitoring.Checked = True
+            ElseIf FormSettings.optStopOnAlMonitoring.Checked Then
+                optStopOnAll.Checked = True
             End If
 
             Dim i As Short ' short is ok as only 32k files can be in a dir due to windows limit
