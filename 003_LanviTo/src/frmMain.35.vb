@@ -63,7 +63,7 @@ Partial Public Class frmMain
                     ' A "METER START DATE" column shifts mono readings one further right. With
                     ' pgmFContractID=5 this gives begin 8, end 10, usage 11, overage 12; otherwise
                     ' 7, 9, 10, 11.
-                    If StrComp(UCase(DirectCast(a2, Object(,))(RowStart, 7).ToString), "METER START DATE") = 0 Then
+                    If StrComp(UCase(Convert.ToString(DirectCast(a2, Object(,))(RowStart, 7))), "METER START DATE") = 0 Then
                         pgmFMonoBeg = pgmFContractID + 3
                         pgmFMonoEnd = pgmFMonoBeg + 2
                         pgmFMonoUsage = pgmFMonoEnd + 1
@@ -94,7 +94,7 @@ Partial Public Class frmMain
                     'We do not have this sort of data in Connect/TonerCenter - yet - so we do not look
                     Ndx = Array.IndexOf(HdrFlds, "ColorLevel3")
                     ' IndexOf gives -1 when absent. More than 60 slots means at least 60 columns.
-                    DoingFileTypeAR(2) = Ndx > 1 OrElse HdrFlds.Length > 60
+                    DoingFileTypeAR(2) = Ndx > 0 OrElse HdrFlds.Length > 60
                 End If
 
                 Success = True
