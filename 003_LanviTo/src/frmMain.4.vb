@@ -313,11 +313,11 @@ Partial Public Class frmMain
         aLanviToM.cboItemsListOf.Add(cboItemUsageColor2)
         aLanviToM.cboItemsListOf.Add(cboItemUsageColor3)
 
-        aLanviToM.cboItemsListOf.Add(cboItemServMono)
-        aLanviToM.cboItemsListOf.Add(cboItemServColor)
-        aLanviToM.cboItemsListOf.Add(cboItemServColor1)
-        aLanviToM.cboItemsListOf.Add(cboItemServColor2)
-        aLanviToM.cboItemsListOf.Add(cboItemServColor3)
+        aLanviToM.cboItemsListOf.Add(cboItemOverMono)
+        aLanviToM.cboItemsListOf.Add(cboItemOverColor)
+        aLanviToM.cboItemsListOf.Add(cboItemOverColor1)
+        aLanviToM.cboItemsListOf.Add(cboItemOverColor2)
+        aLanviToM.cboItemsListOf.Add(cboItemOverColor3)
 
         aLanviToM.cboItemsListOf.Add(cboItemSupMono)
         aLanviToM.cboItemsListOf.Add(cboItemSupColor)
