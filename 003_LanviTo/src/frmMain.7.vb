@@ -349,7 +349,7 @@ Partial Public Class frmMain
                                     PoolInclAmtLeftAR(poolPtr) -= TheUsageTrueLng
 
                                     If PoolInclAmtLeftAR(poolPtr) < 0 Then
-                                        PoolInclAmtLeftAR(pServicePtr) = 0
+                                        PoolInclAmtLeftAR(poolPtr) = 0
                                     End If
                                     i = i
                                 End If ' has pool
@@ -364,9 +364,10 @@ Partial Public Class frmMain
                     TheOverQtyDbl = TheOverQtyDbl
                     ' A negative included quantity keeps the overage read from the file's overage
                     ' column. Otherwise overage is usage less included, never below 0. For
-                    ' example, 2,500 − 2,000 = 500, while 1,500 − 2,000 gives 0.
+                    ' example, 2,500 − 2,000 = 500, while 1,500 − 2,000 gives 0. The usage
+                    ' is the confirmed one; when the readings gave none (0), the file usage.
                     If TheIncl >= 0 Then
-                        TheOverQtyDbl = TheUsageLng - TheIncl
+                        TheOverQtyDbl = If(TheUsageTrueLng <> 0, TheUsageTrueLng, TheUsageLng) - TheIncl
                         If TheOverQtyDbl < 0 Then
                             TheOverQtyDbl = 0
                         End If
@@ -467,9 +468,6 @@ Partial Public Class frmMain
                                 TheDevQtyAR(2) += TheOverQtyDbl
                                 TheDevQtyAR(0) += TheUsageTrueLng
                                 TheDevQtyAR(1) += TheIncl
-                                TheTrnsQtyAR(2) += TheOverQtyDbl
-                                TheTrnsQtyAR(0) += TheUsageTrueLng
-                                TheTrnsQtyAR(1) += TheIncl
                                 i = i
 
                                 ' This adds the item, qty, price, total and the rest of the info as symbols
@@ -549,6 +547,7 @@ Partial Public Class frmMain
                         ' usage "IN" the file
                         GetFldIfThere(strBeg, pgmFMonoOverage + pMyFldOffsset, False, 0, Nothing, False)
                         i = Val(strBeg) + MyAdj ' Adjust the overage by the adjustment 12/26/22
+                        If MyAdj <> 0 Then strBeg = CStr(i)
 
                         Desc = DescReplace(Desc, "")
                         y = CustomerNm
