@@ -78,7 +78,7 @@ Partial Public Class frmMain
                         If Mid(R, K, 1) = " " AndAlso Mid(R, K, 1) <> "=" Then Exit For
                     Next
 
-                    MyU = Trim(Mid(R, K, I - K))
+                    MyU = Trim(Mid(R, Math.Max(K, 1), I - Math.Max(K, 1)))
                     ' If the word before the placeholder does not end in "%", it is taken as
                     ' the site label and is dropped along with the placeholder. For example,
                     ' "Copies Site %LocID%" becomes "Copies". If it does end in "%", it is
