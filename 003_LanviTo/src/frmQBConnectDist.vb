@@ -17,6 +17,7 @@ Friend Class frmQBConnectDist
 	Public QBConnectTimerVal As Integer = 3000
 	Dim IniRead As Boolean
 	Dim TextOrig As String = ""
+	Dim QBConnectTimerStart As Integer = 0
 
 	Public Sub New()
 		InitializeComponent()
@@ -91,7 +92,7 @@ Friend Class frmQBConnectDist
 			' once, and a later reload cannot make one click run DoConnDisconn twice.
 			If TextOrig = "" Then AddHandler cmdManageConnection.Click, AddressOf manageConnection_Click
 
-			TextOrig = Text
+			If TextOrig = "" Then TextOrig = Text
 
 			' The stored profile is read only when no state is pending, no new company is
 			' requested, and the profile name does not start with "--None". Otherwise the profile
@@ -185,7 +186,7 @@ Out:
 		Dim pOutReason = ""
 		' The button is disabled while DoConnDisconn runs, so a second click cannot open another
 		' authorization popup.
-		cmdManageConnection.Enabled = False : DoConnDisconn("", True, False, cboBrowser.Text, pOutReason) : cmdManageConnection.Enabled = True : cmdManageConnectionDisconnect.Visible = Not cmdManageConnection.Enabled
+		cmdManageConnection.Enabled = False : DoConnDisconn("", True, False, cboBrowser.Text, pOutReason) : cmdManageConnection.Enabled = True : cmdManageConnectionDisconnect.Visible = Not cmdManageConnection.Visible
 	End Sub
 
 	''' <summary>
@@ -426,6 +427,8 @@ L1:
 		txtConnectionMessage.Text = "You're connected to QuickBooks!"
 
 		cmdContinue.BackColor = Color.ForestGreen : cmdContinue.Text = "Continue in 10 Secs" : Timer1.Interval = 1000
+		If QBConnectTimerStart = 0 Then QBConnectTimerStart = QBConnectTimerVal
+		QBConnectTimerVal = QBConnectTimerStart
 		If MyTesting Then
 		End If
 		cmdFreeze.Enabled = True
