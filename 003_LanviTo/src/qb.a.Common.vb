@@ -336,6 +336,7 @@ Again:      ' Clear previous request
             SalesReceiptQuery = RequestMsgSet.AppendSalesReceiptQueryRq
 
             If Len(pRefNo) > 0 Then SalesReceiptQuery.ORTxnQuery.RefNumberList.Add(CStr(pRefNo))
+            If Len(pTxnID) > 0 Then SalesReceiptQuery.ORTxnQuery.TxnIDList.Add(CStr(pTxnID))
 
             QBAddVal(SalesReceiptQuery.ORTxnQuery.TxnFilter.EntityFilter.OREntityFilter.FullNameList, pCust, False)
             QBSetVal(SalesReceiptQuery.ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.FromTxnDate, pFromTxnDate, False, False, False, "")
