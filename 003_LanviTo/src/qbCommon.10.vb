@@ -107,11 +107,11 @@ Partial Module qbCommon
 
         'Loop on Iterator
         If DoIterate Then
-            ' Ern is reset so an error raised by SetEmpty can be seen. The handler sets Ern and
+            ' Ern is reset so an error raised by starting the iterator can be seen. The handler sets Ern and
             ' resumes at the next If, which then skips MaxReturned.
             Ern = 0
             If Ern = 0 Then
-                BillQuery.iteratorID.SetEmpty()
+                BillQuery.iterator.SetValue(ENiterator.itStart)
                 If Ern = 0 Then
                     ' When paging, pIterationMax replaces any pMaxNum cap set above.
                     BillQuery.ORBillQuery.BillFilter.MaxReturned.SetValue(pIterationMax)
@@ -218,6 +218,7 @@ NextBill:
                 RequestMsgSetI.ClearRequests()
                 RequestMsgSetI.Attributes.OnError = ENRqOnError.roeContinue
                 BillQuery = RequestMsgSetI.AppendBillQueryRq
+                BillQuery.iterator.SetValue(ENiterator.itContinue)
                 BillQuery.iteratorID.SetValue(iteratorID)
                 BillQuery.ORBillQuery.BillFilter.MaxReturned.SetValue(pIterationMax)
             Else

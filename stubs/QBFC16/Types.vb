@@ -347,11 +347,17 @@ Namespace Interop.QBFC16
     ReadOnly Property IncludeLinkedTxns As Object
     ReadOnly Property ORBillQuery As Object
     ReadOnly Property iteratorID As Object
+    ReadOnly Property iterator As Object
   End Interface
 
   Friend Class BillQueryObj
     Inherits QBObj
     Implements IBillQuery
+    Public ReadOnly Property iterator As Object Implements IBillQuery.iterator
+      Get
+        Return Child("iterator")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IBillQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
