@@ -307,7 +307,7 @@ ExitIt:
         'V2.4.0.21 Also need the item account override
         QBSetValFN(ChargeAdd.OverrideItemAccountRef, pAccnt)
 
-        QBSetVal(ChargeAdd.BilledDate, pBilledDate)
+        QBSetVal(ChargeAdd.BilledDate, cBilledDate)
 
         ' Returns True without sending. The request stays in RequestMsgSet until a later call
         ' sends the set.
