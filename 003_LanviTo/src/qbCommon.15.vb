@@ -113,10 +113,13 @@ Partial Module qbCommon
         If Len(pIsTaxable) > 0 Then
             sTmp = UCase(Left(pIsTaxable, 1))
             If sTmp = "T" Or sTmp = "Y" Then
-                sVal = DefaultNonTaxableSalesTaxCodeRef
-            ElseIf sTmp = "F" Or sTmp = "N" Then
                 sVal = DefaultTaxableSalesTaxCode
+            ElseIf sTmp = "F" Or sTmp = "N" Then
+                sVal = DefaultNonTaxableSalesTaxCodeRef
             End If
+        End If
+        If sVal <> "" And ItemType <> CType(11, ENORItemRet) Then
+            QBSetVal(SalesOrderLineAdd.SalesTaxCodeRef.FullName, sVal, False, False, False, "")
         End If
         SalesOrderLineAddSub = True
         Exit Function
@@ -163,8 +166,8 @@ Err_Renamed:
         DataExtName = ""
         DataExtType = 0
         DataExtValue = ""
-        ' Each pass overwrites the module fields, so afterwards they hold only the last custom
-        ' field; with no list they stay "" and 0.
+        ' Each pass overwrites the module fields, so afterwards they hold the named custom field
+        ' if found, else the last one; with no list they stay "" and 0.
         If Not CustomerRet.DataExtRetList Is Nothing Then
             For I = 0 To CustomerRet.DataExtRetList.Count - 1
                 DataExtRet = CustomerRet.DataExtRetList.GetAt(I)
@@ -173,6 +176,10 @@ Err_Renamed:
                 DataExtName = DataExtRet.DataExtName.GetValue()
                 DataExtType = DataExtRet.DataExtType.GetValue()
                 DataExtValue = Trim(DataExtRet.DataExtValue.GetValue())
+                If Len(CStr(pName)) > 0 AndAlso DataExtName = CStr(pName) Then
+                    GetCustomFields = DataExtValue
+                    Exit For
+                End If
             Next I
         End If
         F = Nothing

@@ -5799,11 +5799,17 @@ Namespace Interop.QBFC16
     ReadOnly Property ItemRef As Object
     ReadOnly Property ORRatePriceLevel As Object
     ReadOnly Property UnitOfMeasure As Object
+    ReadOnly Property SalesTaxCodeRef As Object
   End Interface
 
   Friend Class SalesOrderLineAddObj
     Inherits QBObj
     Implements ISalesOrderLineAdd
+    Public ReadOnly Property SalesTaxCodeRef As Object Implements ISalesOrderLineAdd.SalesTaxCodeRef
+      Get
+        Return Child("SalesTaxCodeRef")
+      End Get
+    End Property
     Public ReadOnly Property Amount As Object Implements ISalesOrderLineAdd.Amount
       Get
         Return Child("Amount")
