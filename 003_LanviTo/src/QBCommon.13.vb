@@ -356,10 +356,10 @@ Partial Module qbCommon
                 Msg = UCase(Left(pIsTaxableStr, 1))
 
                 If Msg = "T" OrElse Msg = "Y" Then
-                    VariableName = DefaultNonTaxableSalesTaxCodeRef
+                    VariableName = DefaultTaxableSalesTaxCode
 
                 ElseIf Msg = "F" OrElse Msg = "N" Then
-                    VariableName = DefaultTaxableSalesTaxCode
+                    VariableName = DefaultNonTaxableSalesTaxCodeRef
 
                 End If
             End If

@@ -102,10 +102,10 @@ Partial Module qbCommon
         If Len(pIsTaxable) > 0 Then
             ItemXITemName = UCase(Left(pIsTaxable, 1))
             If ItemXITemName = "T" Or ItemXITemName = "Y" Then
-                SalesTaxCodeRef = DefaultNonTaxableSalesTaxCodeRef
+                SalesTaxCodeRef = DefaultTaxableSalesTaxCode
             Else
                 If ItemXITemName = "F" Or ItemXITemName = "N" Then
-                    SalesTaxCodeRef = DefaultTaxableSalesTaxCode
+                    SalesTaxCodeRef = DefaultNonTaxableSalesTaxCodeRef
                 End If
             End If
         End If
