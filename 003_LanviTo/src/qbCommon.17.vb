@@ -52,7 +52,7 @@ Partial Module qbCommon
                         sWork1 = PS(n)
                         sWork2 = ParentN
                         'sub itm does not exist so add it. Then after add, requery it.
-                        Dim added As Boolean = ItemInventoryAddSub(sWork1, sWork2, pDesc, "", pAccnt, pAccntCOGS, pAccntAsset, pTaxCode, "", "") 'this adds parent item here
+                        Dim added As Boolean = ItemInventoryAddSub(sWork1, sWork2, "", "", pAccnt, pAccntCOGS, pAccntAsset, pTaxCode, "", "") 'this adds parent item here
                         ParentN = sWork2
                         PS(n) = sWork1
                         If Not added Then
