@@ -91,9 +91,9 @@ Partial Module qbCommon
         If Len(pIsTaxable) > 0 Then
             ErrStr = UCase(Left(pIsTaxable, 1))
             If ErrStr = "T" Or ErrStr = "Y" Then
-                taxRef = DefaultNonTaxableSalesTaxCodeRef
-            ElseIf ErrStr = "F" Or ErrStr = "N" Then
                 taxRef = DefaultTaxableSalesTaxCode
+            ElseIf ErrStr = "F" Or ErrStr = "N" Then
+                taxRef = DefaultNonTaxableSalesTaxCodeRef
             End If
         End If
         ' Each call appends exactly one line, either an item line or a group line.
@@ -282,6 +282,7 @@ ErrorHandler:
             QBSetVal(EstimateAdd.CustomerRef.FullName, pName, False, False, False, "")
         End If
         QBSetVal(EstimateAdd.TxnDate, pDate, False, False, False, "")
+        QBSetVal(EstimateAdd.Memo, pMemo, False, False, False, "")
         QBSetValFN(EstimateAdd.ClassRef, pClass)
         QBSetVal(EstimateAdd.RefNumber, pRefNo, False, False, False, "")
         QBSetVal(EstimateAdd.FOB, pFOB, False, False, False, "")
@@ -290,7 +291,7 @@ ErrorHandler:
         QBSetValFN(EstimateAdd.CustomerMsgRef, pMsg)
         ' A pending estimate is sent as inactive.
         EstimateAdd.IsActive.SetValue(Not tempObj)
-        DoSalesAddr(EstimateAdd, pBAddrAR, Nothing) 'Setup BillAddress as SalesBilladdress
+        DoSalesAddr(EstimateAdd, pBAddrAR, pSAddrAR) 'Setup BillAddress as SalesBilladdress
         QBSetVal(EstimateAdd.PONumber, pPO, False, False, False, "")
         QBSetVal(EstimateAdd.DueDate, pDueDate, False, False, False, "")
         ' Sales rep is not set when DoingQBOE.

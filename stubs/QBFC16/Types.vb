@@ -2148,11 +2148,17 @@ Namespace Interop.QBFC16
     ReadOnly Property TemplateRef As Object
     ReadOnly Property TermsRef As Object
     ReadOnly Property TxnDate As Object
+    ReadOnly Property Memo As Object
   End Interface
 
   Friend Class EstimateAddObj
     Inherits QBObj
     Implements IEstimateAdd
+    Public ReadOnly Property Memo As Object Implements IEstimateAdd.Memo
+      Get
+        Return Child("Memo")
+      End Get
+    End Property
     Public ReadOnly Property ClassRef As Object Implements IEstimateAdd.ClassRef
       Get
         Return Child("ClassRef")
