@@ -89,7 +89,7 @@ Partial Module qbCommon
 
         ' And binds tighter than Or: exit when there is no TxnID and no auto-apply, or when the
         ' amount is empty.
-        If (Trim(pTxnID) = "") And Not pAutoApply Or (pAmt = "") Then Exit Function
+        If (Trim(pTxnID) = "") And Not pAutoApply Or (CStr(pAmt) = "") Then Exit Function
 
         ' A new add request is appended to the same set, and ReceivePaymentAdd now refers to it.
         ReceivePaymentAdd = RequestMsgSet.AppendReceivePaymentAddRq()
