@@ -145,7 +145,7 @@ lbErrHandler:
 
         If DoingQBOE = True Then
 
-            Return qbCommonQBOV3.aQBCom.ClassQuerySub(ClassCollection, pName, pListID, "", "", Nothing, Nothing, Nothing, "", Nothing, pFNAR, pNameAR, pOutReason)
+            Return qbCommonQBOV3.aQBCom.ClassQuerySub(If(pCol Is Nothing, ClassCollection, pCol), pName, pListID, "", "", Nothing, Nothing, Nothing, "", Nothing, pFNAR, pNameAR, pOutReason)
         End If
 
 
