@@ -67,7 +67,7 @@ Partial Module qbCommon
         ' A full-list query (no name and no ListID) or pClear starts the output lists fresh; named
         ' or ID lookups append to what is there.
         If pClear OrElse (pName = "" AndAlso pListID = "") Then
-            If pCol Is Nothing Then Call CollectionClear(pCol)
+            If pCol IsNot Nothing Then Call CollectionClear(pCol)
             If pUseCustArrayNotStd Then
                 If pName = "" AndAlso pListID = "" Then
                     ReDim pOutAR(nI)
@@ -209,7 +209,7 @@ Partial Module qbCommon
                     Dim IsInAR As Boolean = False
                     Dim IsInCol As Boolean = False
                     If Not doPrintOut Then
-                        For nI = 0 To CustNdx - 1
+                        For nI = 0 To Math.Min(CustNdx - 1, UBound(ARCustNameTest))
                             If CustName = ARCustNameTest(nI) Then
                                 IsInAR = True
                                 Exit For
@@ -346,6 +346,7 @@ ErrorHandler:
             ReDim PayMethListIDAR(PayMNdx + 5)
             ReDim PayMethEditSequenceAR(PayMNdx + 5)
             Call CollectionClear(PaymentMethodCollection)
+            PayMNdx = 0
         End If
         Dim ItemNm As String
         Dim PayMethType As Object
