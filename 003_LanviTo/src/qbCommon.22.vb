@@ -58,8 +58,8 @@ Partial Module qbCommon
                 QBAddVal(.ORTxnQuery.TxnFilter.EntityFilter.OREntityFilter.FullNameList, pName, False)
             End If
             QBSetVal(.IncludeLineItems, pGetLines, False, False, False, "")
-            .ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.FromTxnDate.SetValue(pFromDate)
-            .ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.ToTxnDate.SetValue(pToDate)
+            QBSetVal(.ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.FromTxnDate, pFromDate, False, False, False, "")
+            QBSetVal(.ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.ToTxnDate, pToDate, False, False, False, "")
             ' Line items are always requested, whatever pGetLines holds, because this runs after
             ' the QBSetVal above.
             .IncludeLineItems.SetValue(True)
@@ -213,10 +213,14 @@ L0:
         ' first response is read.
         RequestMsgSetCM.ClearRequests()
         CreditMemoQuery = RequestMsgSetCM.AppendCreditMemoQueryRq
+        If Len(pTxnID) > 0 Then
+            QBAddVal(CreditMemoQuery.ORTxnQuery.TxnIDList, pTxnID, False)
+        Else
         QBSetVal(CreditMemoQuery.ORTxnQuery.TxnFilter.MaxReturned, pMaxNum, False, False, False, "")
         QBAddVal(CreditMemoQuery.ORTxnQuery.TxnFilter.EntityFilter.OREntityFilter.FullNameList, pName, False)
         QBSetVal(CreditMemoQuery.ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.FromTxnDate, pFromDate, False, False, False, "")
         QBSetVal(CreditMemoQuery.ORTxnQuery.TxnFilter.ORDateRangeFilter.TxnDateRangeFilter.ORTxnDateRangeFilter.TxnDateFilter.ToTxnDate, pToDate, False, False, False, "")
+        End If
         QBSetVal(CreditMemoQuery.IncludeLinkedTxns, pGetLinked, False, False, False, "")
 
 TryQBCreditMemoQuery:
@@ -249,7 +253,7 @@ TryQBCreditMemoQuery:
                 cName = ""
                 ' When pOpened is True, memos with less than 0.01 credit remaining are skipped.
                 ' For example, 0.004 is dropped and 0.01 is kept.
-                If pOpened <> "" Then
+                If CStr(pOpened) <> "" Then
                     B = pOpened
                     If B Then
                         QBGetVal(CreditMemoRet.CreditRemaining, D, False, False, False)
@@ -385,9 +389,9 @@ TryQBSalesRepQuery:
             End If
         Next
 
-        ' This is reached whatever the status code was, so True here doesn't mean any rep was
+        ' True here means the service reported no error; it doesn't mean any rep was
         ' found.
-        SalesRepQuerySub = True
+        If Response.StatusCode <= 1 Then SalesRepQuerySub = True
 
 
         Exit Function
