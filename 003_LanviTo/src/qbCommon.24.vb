@@ -202,7 +202,7 @@ ConvCustomerMsgQueryE:
                     Next
                 Else
                 End If
-                If Len(pName) > 0 Then Exit Function
+                If Len(pName) > 0 Then Return VendorSupplied
             End If
         Catch ex As Exception
             ' After the dialog, execution falls through to the final Return. VendorSupplied may
@@ -250,7 +250,7 @@ ConvCustomerMsgQueryE:
             Case ENORItemRet.orirItemOtherChargeRet
                 rtn = "ItemOtherChargeRet"
             Case ENORItemRet.orirItemSubtotalRet
-                rtn = "ItemItemSubtotalRet"
+                rtn = "ItemSubtotalRet"
         End Select
         If pUCase Then rtn = UCase(rtn)
         Return rtn
@@ -299,7 +299,7 @@ ConvCustomerMsgQueryE:
             Next
             ' If the name was not found, the item is queried and added to the arrays. This call
             ' still returns -4.
-            If chkBypassItemQueryLogical Then
+            If chkBypassItemQueryLogical AndAlso ThisItemNdx < 0 Then
                 If pItem = "" Then
                     Msg = "Check Reg Item - pItem is blank err"
                     DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate",
