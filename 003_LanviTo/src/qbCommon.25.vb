@@ -100,7 +100,7 @@ Partial Module qbCommon
         StatusMessage = Response.StatusMessage
 
         If Not (Response.StatusCode = 0) Then
-            If Not (Response.StatusCode = 1) And Not (Response.StatusCode = 300) And (Not (StatusCode = 1030) And DoingQBOE) Then          ' can't change audit fields on proposals
+            If Not (Response.StatusCode = 1) And Not (Response.StatusCode = 300) And Not (StatusCode = 1030 And DoingQBOE) Then          ' can't change audit fields on proposals
 
                 fnDebug(Msg, 5, False, True, True, False)
                 fnDebug("ResponseXML " & ResponseMsgSet.ToXMLString, 5, False, True, True, False)
