@@ -189,7 +189,9 @@ DidIt:
             fnDebug(Msg, 5, False, True, True)
             fnDebug("ResponseXML " & ResponseMsgSetC.ToXMLString, 5)
 
-            fnDebug("RequestXML " & RequestMsgSetC.ToXMLString, 5)
+            If pCreditCard = "" Then
+                fnDebug("RequestXML " & RequestMsgSetC.ToXMLString, 5)
+            End If
 
             If Not bClipBoardDisabled Then
                 On Error GoTo ERowError
@@ -197,6 +199,7 @@ DidIt:
 
             ' Per its message, status 3100 means the customer already exists. This path
             ' returns False whatever the user picks in the dialog.
+            n = pName
             If Response.StatusCode = 3100 Then 'linking error cannot be fixed without user input
                 Msg = "Cucstomer Add failed, Customer Already Defined " & n & ", rec#=" & InCntWorkingOn & vbCrLf & Msg
                 fnDebug(Msg, 5)
@@ -209,7 +212,7 @@ DidIt:
                 Return False
             End If
             n = "Customer " & n & " in  transaction () not defined in " & AccntAP & ". Please correct and redo(CustAddComHdr)" & vbCrLf & "Continue? "
-            DoErrorsNoReturn(Msg, "ERROR" & vbTab & Row & vbTab & vbTab,
+            DoErrorsNoReturn(Msg & vbCrLf & n, "ERROR" & vbTab & Row & vbTab & vbTab,
                 "Click YES to continue, NO to terminate, Cancel to cancel operation",
                 MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
 
@@ -237,7 +240,7 @@ BypassErr:
 
         OutVariantObj = Response.Detail
 
-        If IsNothing(pOutRetObj) Then
+        If IsNothing(CustomerRet) Then
         Else
             pOutRetObj = CustomerRet
         End If
