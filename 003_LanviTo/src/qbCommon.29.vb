@@ -12,6 +12,7 @@ Partial Module qbCommon
                            Optional ByRef pServiceDate As Object = "", Optional ByRef pGroup As Boolean = False) As Boolean
         On Error GoTo L0
 
+        Dim WantOutLine As Boolean = Not IsNothing(pOutLineObj)
         If Not IsNothing(pOutLineObj) Then
             pOutLineObj = Nothing
         End If
@@ -54,7 +55,7 @@ Partial Module qbCommon
         If QBCountry = "US" Then
         ElseIf QBCountry = "CA" Then
         End If
-        If Not IsNothing(pOutLineObj) Then
+        If WantOutLine Then
             pOutLineObj = CreditMemoLineAdd
         End If
         CreditMemoLineAddSub = True
