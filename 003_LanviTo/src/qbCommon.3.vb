@@ -420,8 +420,8 @@ gotOne:
             ParseCompanyQueryRs(ResponseMsgSet, QBCountry)
             RequestMsgSet.ClearRequests()
             ' If the custom-field query fails, control goes straight to the invoice probes and
-            ' custom fields are not loaded. The label is also reached by falling through.
-            On Error GoTo ErrDataExt
+            ' custom fields are not loaded. The label is also reached when the query succeeds.
+            On Error GoTo ErrDataExtH
 
             DataExtDefQ = RequestMsgSet.AppendDataExtDefQueryRq()
 
@@ -435,6 +435,9 @@ gotOne:
             If Not DoingQBOE Then
                 GetDataExtentions(ResponseMsgSet, "")
             End If
+            GoTo ErrDataExt
+ErrDataExtH:
+            Resume ErrDataExt
 ErrDataExt:
             ' Probe only. Setting Other raises an error when the negotiated version lacks the
             ' field. The request is discarded at the ClearRequests below and never sent.
@@ -463,7 +466,7 @@ ErrDataExt:
             bQBLineDEsNotSupported = True
             fnDebug("QB Open Line Data Extent test  " & Ern & " " & Erd, 5, False, True, True, False)
             If Ern Then
-                bQBLineDEsNotSupported = False
+                bQBLineDEsNotSupported = True
                 If Ern <> qbErrNotInVer Then
                     CommonM.Msg = "Line Custom Fields not supported " & Ern & " " & Erd
                     fnDebug(Msg, 5, False, True, True, False)
@@ -540,7 +543,7 @@ ErrDataExt:
                                     B = CObj(PreferencesRet).TaxPreferences Is Nothing
                                     Ern = Err.Number
                                     Erd = Err.Description
-                                    If CObj(PreferencesRet).TaxPreferences IsNot Nothing Then
+                                    If Ern = 0 AndAlso Not B Then
                                         PaySalesTax = CShort(-22)
                                         DefaultItemSalesTax = ""
                                         DefaultNonTaxableSalesTaxCode = ""
