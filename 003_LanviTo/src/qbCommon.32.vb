@@ -55,7 +55,7 @@ ErrHand:
         If Err.Number = qbErrNotInVer Then
             Resume Next
         End If
-        Msg = "Unable to process JE Debit Line row#=& row"
+        Msg = "Unable to process JE Debit Line row#=" & Row & vbCrLf & Msg
         DoErrorsNoReturn(Msg, $"ERROR{vbTab}{vbTab}{Msg}", $"Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Exit Function
     End Function
@@ -91,7 +91,7 @@ ErrHand:
         If Err.Number = qbErrNotInVer Then
             Resume Next
         End If
-        Msg = "Unable to process JE Credit Line row#=& row"
+        Msg = "Unable to process JE Credit Line row#=" & Row & vbCrLf & Msg
         DoErrorsNoReturn(Msg, $"ERROR{vbTab}{vbTab}{Msg}", $"Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         Exit Function
 
@@ -190,7 +190,8 @@ ExitRtn:
 
 ErrMemo:
         ' Memo over the limit. The limit is looked up by edition; any QBCountry other than US, CA
-        ' or UK is treated as Australia. Leaving through ExitRtn skips IsToBePrinted.
+        ' or UK is treated as Australia. The limit is reported, the print flag is still set, and
+        ' the function returns False.
         If Err.Number = -2147220732 Then '' memo too long
             Dim eType
 
@@ -212,13 +213,18 @@ ErrMemo:
             On Error Resume Next
             i = CheckAdd.Memo.GetMaxLengthByEdition(eType)
 
-            Ern = CInt(Ern = Err.Number)
+            Ern = Err.Number
             Erd = Err.Description
             If Ern Then
                 i = CheckAdd.Memo.GetMaxLength()
             End If
 
             On Error GoTo ErrHandler
+            pOutReason = "Check memo is longer than the maximum of " & i & " characters, row=" & Row
+            DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & Row & vbTab & vbTab & pOutReason, $"Click YES to continue, NO to terminate",
+                             MsgBoxStyle.YesNo, 7, False, False, True, False)
+            CheckAdd.IsToBePrinted.SetValue(pToPrint)
+            Exit Function
         Else
             retB = MsgBox("Program error in Check Add MEMO, err=" & Err.Number & " " & Err.Description)
             CloseEnd()
