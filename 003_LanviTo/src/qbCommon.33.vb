@@ -36,7 +36,7 @@ Partial Module qbCommon
             Dim c As Collection = Nothing
             AccountQuerySub = aQBCom.AccountQuerySub(c, "", pAccnt, "", "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID", True, True, "", True, "", "", "true", pOutReason)
             If AccountQuerySub Then
-                pOutAccnt = c.Item(1).AccountType
+                pOutAccnt = c.Item(1).Name
                 pOutAccntType = c.Item(1).AccountType
             End If
 
