@@ -79,7 +79,7 @@ Partial Module qbCommon
         If Not IsNothing(pColLines) Then Call CollectionClear(pColLines)
         ' A TxnID lookup ignores the reference number and date filters.
         If Len(pTxnID) > 0 Then
-            CObj(SalesOrderQuery).ORSalesOrderQuery.TxnIDList.Add(pTxnID)
+            SalesOrderQuery.ORTxnNoAccountQuery.TxnIDList.Add(pTxnID)
         Else
             If Len(pRefNo) = 0 And Len(pTxnID) = 0 Then
 
@@ -164,7 +164,7 @@ goforloop:
             SalesOrderRet = SalesOrderRetList.GetAt(I)
             If Len(pShipMeth) > 0 Then
                 Call QBGetValFN(SalesOrderRet.ShipMethodRef, ShipMeth)
-                If UCase(ShipMeth) = UCase(pShipMeth) Then
+                If UCase(ShipMeth) <> UCase(pShipMeth) Then
                     Continue For
                 End If
             End If
@@ -274,11 +274,11 @@ ERH:    'Resume also
         ' Error 438 means the object does not support that property or method; execution carries
         ' on with the next statement instead of stopping the query.
         If Ern = qbErrFldNotSupported Then Resume Next
+        SalesOrderQuerySub = False
         Msg = "Unable to complete transaction " & vbCrLf & Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", _
                     MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-        ' A Cancel answer (2) leaves with whatever result was set so far, which can be True if an
-        ' order was already collected.
+        ' A Cancel answer (2) leaves with a False result.
         If retB = 2 Then FormMain.lblMsg.Text = "Operation aborted (UUE38)" : Exit Function
 
     End Function 'SalesOrderQuerySub(
