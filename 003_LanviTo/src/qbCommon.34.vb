@@ -307,7 +307,7 @@ ERH:    'Resume also
         ' Reports use their own message set, so a pending sales order query is not cleared.
         RequestMsgSetRpt.ClearRequests()
 
-        ' The column dimension passed to the build is fixed at 23; pDim2 is passed only to the
+        ' The summarize option passed to the build is fixed at 23; pDim2 is passed only to the
         ' parse.
         If Not BuildCustomDetailReportQuerySub(pName, pTxnNo, pFromModDate, pToModDate, pFromRepDate, pToRepDate, pJob, pMaxNum, pGetLineItems, pGetLinkedTxns, _
                                                pTypeBefore, pTypeAfter, pDoTypeAfter, pDetailLevel, pDisplay, pColumnsAR, 23, pPostingStatus) Then

@@ -113,7 +113,7 @@ Partial Module qbCommon
 				End If
 
 				'SummarizeRowsBy
-				.SummarizeRowsBy.SetValue(CType(23, ENSummarizeRowsBy))
+				.SummarizeRowsBy.SetValue(CType(pSummarize, ENSummarizeRowsBy))
 
 				'have not seen any use for this function yet so could not test.....
 
@@ -210,7 +210,7 @@ ERR_Renamed:
 				If Not IsNothing(pOutTypeCode) Then pOutTypeCode = "X"
 
 			Case TypeCode.ItemSalesTaxGroupRet
-				rv = "ItemSalesGroupTaxRet"
+				rv = "ItemSalesTaxGroupRet"
 				If Not IsNothing(pOutTypeCode) Then pOutTypeCode = "XG"
 
 			Case TypeCode.ItemPaymentRet
