@@ -84,7 +84,7 @@ GetORItemRetTypeError:
 BillAddError:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "Bill Add Sub Err=" & Erd & " " & Erd & " " & WhereAT
+        Msg = "Bill Add Sub Err=" & Ern & " " & Erd & " " & WhereAT
         If MyTesting Then Stop : Resume
         ' Errors 438 and qbErrNotInVer come from a field that this SDK or file version lacks, so
         ' that one field is skipped and the rest of the bill is still built.
@@ -129,7 +129,7 @@ BillAddError:
 VendorCreditAddError:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "VendorCredit Add Sub Err=" & Erd & " " & Erd & " " & WhereAT
+        Msg = "VendorCredit Add Sub Err=" & Ern & " " & Erd & " " & WhereAT
         If MyTesting Then Stop : Resume
         If (Ern = qbErrNotInVer Or Ern = qbErrFldNotSupported) Then Resume Next
         Msg = "An internal error has prevented this transactions from being imported" & vbCrLf & Msg
@@ -158,8 +158,8 @@ VendorCreditAddError:
                 D = FixVal(pAmt)
                 If pAmt <> "" Then
                     SS = VB6.Format(D, AmtFormat)
-                    ' The amount is passed as the raw string the caller gave.
-                    ExpenseLineAdd.Amount.SetValue(pAmt)
+                    ' The amount is passed as the cleaned and formatted value.
+                    ExpenseLineAdd.Amount.SetValue(SS)
                 Else
                 End If
             End If
