@@ -116,6 +116,8 @@ Partial Module qbCommon
 
         k = RetList.Count
         CFndx = 0
+        cf4Indx = 0
+        cf4Cndx = 0
 
         ' Arrays hold at least 21 slots and at least k + 1; 35 definitions give bounds 0..35, 8
         ' definitions still give 0..20.
