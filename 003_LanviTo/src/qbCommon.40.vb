@@ -214,7 +214,7 @@ oops:
             End If
         End If
 
-        If Len(pListIDAR) Then
+        If pListIDAR IsNot Nothing AndAlso pListIDAR.Length > 0 Then
             doingListID = True
             For i = 0 To UBound(pListIDAR)
                 ItemDiscountQuery.ORListQueryWithOwnerIDAndClass.ListIDList.Add(pListIDAR(i))
@@ -289,9 +289,9 @@ DoneRecSub:
         If MyTesting Then
         End If
 
-        fnDebug(RequestMsgSet.ToXMLString, 5, False, True, True)
+        fnDebug(RequestMsgSetD.ToXMLString, 5, False, True, True)
 
-        fnDebug(ResponseMsgSet.ToXMLString, 5, False, True, True)
+        fnDebug(ResponseMsgSetD.ToXMLString, 5, False, True, True)
 
         ' The user is told only when a specific name was asked for and reporting was requested.
         If Len(pItem) > 0 And pReportErr Then
