@@ -73,7 +73,8 @@ Partial Module qbCommon
         ' outputs the caller passes in are filled.
         If Not IsNothing(pCol) Then CollectionClear(pCol)
         If Not IsNothing(pAR) Then ReDim pAR(0)
-        If Not IsNothing(pOutObjRet) Then pOutObjRet = Nothing
+        Dim WantObjRet As Boolean = Not IsNothing(pOutObjRet)
+        If WantObjRet Then pOutObjRet = Nothing
         UseIteration = False
 
         ItemSubTotalQuerySub = False
@@ -166,7 +167,7 @@ Partial Module qbCommon
                 If Not IsNothing(pCol) Then pCol.Add(ItemSubTotalRet)
                 ' pAR indexes match the order of items added to pCol.
                 If Not IsNothing(pAR) Then pAR(iCntr) = ItemSubTotalRet.Name.GetValue
-                If Not IsNothing(pOutObjRet) Then pOutObjRet = Nothing
+                If WantObjRet Then pOutObjRet = ItemSubTotalRet
                 Msg = ""
                 Item = ""
             Next iCntr
