@@ -72,9 +72,9 @@ ErrorHandler:   '  Err.Number
         ' When left out, pByCreditCard is Nothing, which tests as False, so the check path is
         ' taken.
         If pByCreditCard Then
-            Return BillPaymentCreditCardLineAddSub(pAmtStr, pTxnID, pLineTxnID, pAutoApply, pSetCredit)
+            Return BillPaymentCreditCardLineAddSub(pAmtStr, pTxnID, pLineTxnID, pAutoApply, pSetCredit, pJustSet)
         Else
-            Return BillPaymentCheckLineAddSub(pAmtStr, pTxnID, pLineTxnID, pAutoApply, pSetCredit)
+            Return BillPaymentCheckLineAddSub(pAmtStr, pTxnID, pLineTxnID, pAutoApply, pSetCredit, pJustSet)
         End If
     End Function
 
