@@ -117,7 +117,7 @@ Partial Module qbCommon
         If Left(toPrint, 1) = "Y" Then
             BillPaymentCheckAdd.ORCheckPrint.IsToBePrinted.SetValue(True)
         Else
-            BillPaymentCheckAdd.ORCheckPrint.RefNumber.SetValue(refNum)
+            BillPaymentCheckAdd.ORCheckPrint.RefNumber.SetValue(Left(refNum, 20))
         End If
         ' Memo failures are ignored so a bad memo does not stop the payment. The handler is
         ' restored after the memo is set.
@@ -242,7 +242,7 @@ ErrExit:
         ' A to-print value of exactly "Y" leaves RefNumber unset.
         If fldVal = "Y" Then
         Else
-            QBSetValNdx(BillPaymentCreditCardAdd.RefNumber, fDOCNUM, False, False)
+            QBSetVal(BillPaymentCreditCardAdd.RefNumber, docNum, False, False, False, "")
         End If
         On Error Resume Next
         QBSetValNdx(BillPaymentCreditCardAdd.Memo, pgmFMemo, False, False)
@@ -262,8 +262,9 @@ ErrExit:
         If MyTesting Then Stop : Resume
 
         If Ern = qbErrNotInVer Then Resume Next
-        On Error GoTo 0
-        Resume
+        CommonM.Msg = "Unable to process Bill Payment " & vbNewLine & vbNewLine & CommonM.Msg
+        ErrorMsgProcessing.DoErrorsNoReturn(CommonM.Msg, "ERROR" & vbTab & CStr(InCnt) & vbTab & vbTab & CommonM.Msg,
+                                     "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
 
     ''' <summary>
@@ -372,10 +373,10 @@ ErrExit:
     ''' </summary>
     Function DoClearedStatus(ByRef pTxnID As String, ByRef pRetObj As Object, Optional ByRef pLineTxnID As Object = "", Optional ByRef pStatus As Object = 0) As Boolean
         Dim RetStr As String
+        On Error GoTo ErrExit
         RetStr = pTxnID
         If RetStr = "" Then RetStr = pRetObj.TxnID.getValue
         DoClearedStatus = ClearedStatusModSub(RetStr, pLineTxnID, pStatus)
-        On Error GoTo ErrExit
 
         Exit Function
 ErrExit:
