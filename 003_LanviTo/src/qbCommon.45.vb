@@ -28,11 +28,12 @@ Partial Module qbCommon
             If pVal <> 0 Then NdxFill = pVal
             NdxCur = pVal
         End If
-        ' Starting fresh resets VendorNdx and sizes all three arrays to pInitVal. With the default
-        ' of 500 that gives indices 0 to 500, and any earlier contents are lost.
+        ' Starting fresh resets VendorNdx and sizes all three arrays to pInitVal, or to NdxFill when
+        ' that is larger. With the default of 500 that gives indices 0 to 500, and any earlier contents are lost.
         If pNew Or Ern = 9 Then
             VendorNdx = 0
             nNewBound = pInitVal
+            If NdxFill > nNewBound Then nNewBound = NdxFill
 
             ReDim VendorNameAR(nNewBound)
             ReDim VendorListIDAR(nNewBound)
