@@ -88,8 +88,8 @@ Partial Module qbCommon
         End If
         'VENDOR COMN ADD MOD
         'BIG MACRO CALL
-        vendorB = VendorCommonAddModSub(VendorAdd, pName, pOutRetObj, pAddrAR, "", "", pPhone, pPhone2, pContact, pContact2,
-            pEmail, pFax, "", pCompany, pFName, pLName, pMName, pAccntNo, pTaxID, pType, pMobile, pPager, "", pListID, "", "",
+        vendorB = VendorCommonAddModSub(VendorAdd, pName, pOutRetObj, pAddrAR, "", pTerms, pPhone, pPhone2, pContact, pContact2,
+            pEmail, pFax, "", pCompany, pFName, pLName, pMName, pAccntNo, pTaxID, pType, pMobile, pPager, "", pListID, "", pOutListID,
             VendorAdd, pNameOn)
         ' On failure the function returns its default False and the add is not counted.
         If vendorB = False Then
