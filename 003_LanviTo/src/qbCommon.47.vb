@@ -144,6 +144,7 @@ Partial Module qbCommon
                 If Not bClipBoardDisabled Then On Error GoTo ErrExit
                 ' A duplicate vendor name returns False right after the prompt and does not run
                 ' the steps that follow.
+                lNOC = pName
                 If (Response.StatusCode = 3100) Then                     ' vendor exists
                     Msg = "Vendor Add failed, Vendor Already Defined " & lNOC & ", rec#=" & InCntWorkingOn & vbCrLf & Msg
                     Call fnDebug(Msg, 5, False, True, True, False)
@@ -154,7 +155,7 @@ Partial Module qbCommon
                     Exit Function
                 End If
                 lNOC = "Vendor " & lNOC & " in  transaction () not defined in " & AccntAP & ". Please correct and redo(CustAddComHdr)" & vbCrLf & "Continue? "
-                Call DoErrorsNoReturn(Msg, "ERROR" & vbTab & ExcelStuffM.Row & vbTab & vbTab, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
+                Call DoErrorsNoReturn(Msg & vbCrLf & lNOC, "ERROR" & vbTab & ExcelStuffM.Row & vbTab & vbTab, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
                 If retB = 2 Then
                     aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (CAS123)"
                     Exit Function
@@ -166,7 +167,7 @@ Partial Module qbCommon
         WhereAT = "CAMSCH - err fnd"
         Dim pResponseDetail As Object
         pResponseDetail = Response.Detail
-        If Not IsNothing(pOutRetObj) Then
+        If pVRet IsNot Nothing Then
             pOutRetObj = pVRet
         End If
         Exit Function
