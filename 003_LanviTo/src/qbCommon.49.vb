@@ -162,7 +162,7 @@ ErrorHandler:
             ' last name "Smith". Without a comma the first word is the first name and the rest is
             ' the last name: "John Q Smith" gives "John" and "Q Smith".
             If sarCnt > 0 Then
-                EmployeeAdd.FirstName.SetValue(sAR(sarCnt))
+                EmployeeAdd.FirstName.SetValue(Trim(sAR(sarCnt)))
                 EmployeeAdd.LastName.SetValue(sAR(0))
             Else
                 EmployeeAdd.FirstName.SetValue(sAR2(0))
