@@ -202,7 +202,7 @@ ErrHand:
         For y = 0 To ItemXndx - 1
             If ItemName = UCase(ItemXFNAR(y)) Then
                 CustomerNdxY = y
-                If Not pDoItemQuery Then Exit Function
+                If Not pDoItemQuery Then Return CustomerNdxY
                 Exit For
             End If
         Next y
