@@ -18,10 +18,10 @@ Partial Module qbCommon
                         Optional ByRef pVal As Object = Nothing,
                         Optional ByRef pForceReDim As Object = False
                      ) As Boolean
-        ' Error 9 (subscript out of range) here means ItemXNameAR has never been dimensioned. That
+        ' Error 9 (subscript out of range) here means UOMSetNameAR has never been dimensioned. That
         ' is treated below as a request to size the arrays from scratch.
         On Error Resume Next
-        Dim UBnd As Integer = UBound(ItemXNameAR)
+        Dim UBnd As Integer = UBound(UOMSetNameAR)
         Ern = Err.Number
         Erd = Err.Description
         On Error GoTo L0
@@ -70,9 +70,9 @@ Partial Module qbCommon
         Else
 
 
-            ' The arrays grow only once the working index reaches ItemXNameAR's upper bound,
+            ' The arrays grow only once the working index reaches UOMSetNameAR's upper bound,
             ' unless a resize is forced.
-            If (WrkItemXNdx >= UBound(ItemXNameAR)) Or pForceReDim Then 'maybe need to redim
+            If (WrkItemXNdx >= UBound(UOMSetNameAR)) Or pForceReDim Then 'maybe need to redim
 
                 ' Grows with headroom. For example, index 2000 with increment 1000 gives bound
                 ' 3000.
@@ -216,14 +216,6 @@ L0:     Ern = Err.Number
         If Not OREntity Is Nothing Then
             pOutEditSequence = OREntity.EditSequence.getValue()
             pOutListID = OREntity.ListID.getValue()
-            If pDoReverseAlso And pFullName <> "" And OREntityRetList.Count = 1 Then
-                TypeStr = pName
-                If UCase(TypeStr) = UCase(pFullName) Then
-                    pOutIsOrigCustNm = False
-                ElseIf UCase(TypeStr) = UCase(pName) Then
-                    pOutIsOrigCustNm = True
-                End If
-            End If
             ' Name is read first and then replaced by FullName. Errors are ignored so that an
             ' entity with only one of these still yields a name.
             On Error Resume Next
@@ -231,6 +223,14 @@ L0:     Ern = Err.Number
 
             pOutName = OREntity.FullName.getValue()
             On Error GoTo L0
+            If pDoReverseAlso And pFullName <> "" And OREntityRetList.Count = 1 Then
+                TypeStr = pOutName
+                If UCase(TypeStr) = UCase(pFullName) Then
+                    pOutIsOrigCustNm = False
+                ElseIf UCase(TypeStr) = UCase(pName) Then
+                    pOutIsOrigCustNm = True
+                End If
+            End If
             pOutType = OREntityRet.ortype
             pOutRetType = OREntity.Type.getValue
             pOutRetTypeStr = OREntity.Type.GetAsString
@@ -316,7 +316,7 @@ L0:
         If MyTesting Then Stop : Resume
 
         Msg = "An internal problem as occurred " & vbNewLine & Msg
-        DoErrorsNoReturnCancel(Msg, "CRITICAL" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNo, 7, False, False, True)
+        DoErrorsNoReturnCancel(Msg, "CRITICAL" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNoCancel, 7, False, False, True)
 
     End Function
     ''' <summary>
