@@ -105,6 +105,7 @@ Partial Module qbCommon
 
             If qbDoRequest("Payroll Item Wage", False, Nothing, Nothing, True, True, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
                 WalkPayrollItemWageQueryRs(ResponseMsgSet)
+                PayrollItemWageQuerySub = True
             End If
         Catch myErr As Exception
             MessageBox.Show(myErr.Message, "Error")
@@ -118,8 +119,8 @@ Partial Module qbCommon
 
         PayrollItemWageQueryRq = requestMsgSet.AppendPayrollItemWageQueryRq
         myChoice = "ListIDList"
-        ' The filter asks only for inactive wage items.
-        PayrollItemWageQueryRq.ORListQuery.ListFilter.ActiveStatus.SetValue(ENActiveStatus.asInactiveOnly)
+        ' The filter asks for all wage items, active and inactive.
+        PayrollItemWageQueryRq.ORListQuery.ListFilter.ActiveStatus.SetValue(ENActiveStatus.asAll)
 
         Exit Sub
 ErrHand:
@@ -272,7 +273,6 @@ ErrHand:
             ' roeStop halts the set at the first failing request.
             RequestMsgSetC.Attributes.OnError = ENRqOnError.roeStop
             EmployeeQuery = RequestMsgSetC.AppendEmployeeQueryRq
-            EmployeeQuery.OwnerIDList.Add("0")
 
 
             ' A ListID takes precedence, and the name is then ignored.
@@ -324,9 +324,8 @@ ErrHand:
 
                     lvEmployeeName = EmployeeRet.Name.GetValue
                     EmployeeName = lvEmployeeName
-                    ' pCol must be supplied whenever employees come back, because Add on Nothing
-                    ' raises an error that goes to ERRHAND.
-                    pCol.Add(EmployeeRet)
+                    ' Employees are added to pCol only when the caller supplies it.
+                    If pCol IsNot Nothing Then pCol.Add(EmployeeRet)
 
                     pOutNameAR(i) = lvEmployeeName
                     pOutListIDAR(i) = ListID
