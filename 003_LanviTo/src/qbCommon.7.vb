@@ -40,7 +40,7 @@ Partial Module qbCommon
         Dim RetList As Object = pRequestMsgSet.RequestList.GetAt(0).Detail
         Dim w
         Dim ORItemLineAddList As QBFC16.IORInvoiceLineAddList
-        If Left(RespType, 1) = "I" Then
+        If Left(RespType, 1) = "I" And Left(RespType, 5) <> "ItemR" Then
             IDR = pRequestMsgSet.RequestList.GetAt(0).Detail
             ORItemLineAddList = RetList.ORInvoiceLineAddList
             w = RetList.ORInvoiceLineAddList
@@ -405,16 +405,27 @@ ShipMethodAddSubHdrErr:
         QBSetVal(DataExtAdd.ORListTxnWithMacro.TxnDataExtWithMacro.TxnLineID, pLineTxnID, False, False, False, "")
         DataExtAdd.DataExtValue.SetValue(pData)
 
-        ' After a failed add, nothing is retried here and the result stays Nothing. On success,
-        ' pDoModIfFails = True also leaves the result as Nothing.
-        If qbDoRequest("Data Ext Add", False, RequestMsgSetDE, ResponseMsgSetD, True, True, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
+        ' After a failed add, a mod is tried when pDoModIfFails = True. On success the result is True.
+        If Not qbDoRequest("Data Ext Add", False, RequestMsgSetDE, ResponseMsgSetD, True, True, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
             If retB = qbcON_QB_NOT_RUNNING Then ''      2 set by qbConnectQBSS
                 Exit Function
             End If
             If pDoModIfFails = True Then
-            Else
-                DataExtAddSub = True
+                RequestMsgSetDE.ClearRequests()
+                Dim DataExtMod As QBFC16.IDataExtMod
+                DataExtMod = RequestMsgSetDE.AppendDataExtModRq()
+                DataExtMod.OwnerID.SetValue(pOwner)
+                DataExtMod.DataExtName.SetValue(pField)
+                DataExtMod.ORListTxn.TxnDataExt.TxnID.SetValue(pTxnID)
+                DataExtMod.ORListTxn.TxnDataExt.TxnDataExtType.SetValue(pTxnType)
+                QBSetVal(DataExtMod.ORListTxn.TxnDataExt.TxnLineID, pLineTxnID, False, False, False, "")
+                DataExtMod.DataExtValue.SetValue(pData)
+                If qbDoRequest("Data Ext Mod", False, RequestMsgSetDE, ResponseMsgSetDE, True, True, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
+                    DataExtAddSub = True
+                End If
             End If
+        Else
+            DataExtAddSub = True
         End If
 
     End Function
