@@ -44,6 +44,7 @@ Partial Module qbCommon
         Dim RemainingCount As Integer
         Dim xmlText As Object
         Dim MyForm As frmMain
+        Dim WantRetObj As Boolean = False
 
         fnDebug("Invoice Query Sub " & pName & ", " & pRefNo & ", " & pFromTxnNo & ", " & pToTxnNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & MyTesting, 5, False, True, True, False)
 
@@ -69,6 +70,7 @@ Partial Module qbCommon
             CollectionClear(pColLinked)
         End If
         If Not IsNothing(pOutRetObj) Then
+            WantRetObj = True
             pOutRetObj = Nothing
         End If
 
@@ -141,12 +143,12 @@ Partial Module qbCommon
         End If
 
         If pName <> "" Then
-            If pWithChild Then
+            If Not pWithChild Then
                 InvoiceQuery.ORInvoiceQuery.InvoiceFilter.EntityFilter.OREntityFilter.FullNameList.Add(pName)
             Else
-                InvoiceQuery.ORInvoiceQuery.InvoiceFilter.EntityFilter.OREntityFilter.FullNameWithChildren.Add(pName)
+                InvoiceQuery.ORInvoiceQuery.InvoiceFilter.EntityFilter.OREntityFilter.FullNameWithChildren.SetValue(pName)
             End If
-        Else 'pName = ""
+        ElseIf pRefNo <> "" Then 'pName = ""
             InvoiceQuery.ORInvoiceQuery.RefNumberList.Add(pRefNo)
         End If 'pName <> ""
 
@@ -179,6 +181,10 @@ Partial Module qbCommon
 
             If pGetLines Then
                 InvoiceQuery.IncludeLineItems.SetValue(True)
+            End If
+
+            If pGetLinked Then
+                InvoiceQuery.IncludeLinkedTxns.SetValue(True)
             End If
 
             xmlText = RequestMsgSetQ.ToXMLString
@@ -237,7 +243,7 @@ ICS_ListReady:
                 fnDebug("invndx=" & ndx, 5, False, True, True, False)
                 InvoiceRet = invoiceList.GetAt(CInt(ndx))
 
-                If Not IsNothing(pOutRetObj) Then
+                If WantRetObj Then
                     pOutRetObj = InvoiceRet
                 End If
 
@@ -295,10 +301,9 @@ ICS_ListReady:
                     Next linkNdx
                 End If
 
-                ' ICnt counts lines across all invoices in the current page and is reset at the
-                ' start of each page. For example, 200 invoices of 151 lines each reach 30200 and
-                ' end the program.
+                ' ICnt counts the lines of the current invoice and is reset for each invoice.
                 If Not InvoiceRet.ORInvoiceLineRetList Is Nothing Then 'prevents an empty OInvoiceLineRetList with a count=0
+                    ICnt = 0
                     For LineIndx = 0 To InvoiceRet.ORInvoiceLineRetList.Count - 1
                         If (InvoiceRet.ORInvoiceLineRetList.Count <= 0) Or (LineIndx < 0) Then
                             'condition can only occur due to an internal program change that must be corrected
@@ -340,7 +345,7 @@ ICS_ListReady:
                     Next LineIndx
                 End If
 
-                If InvoiceRet.ORInvoiceLineRetList Is Nothing = False Then
+                If InvoiceRet.ORInvoiceLineRetList Is Nothing = False AndAlso InvoiceRet.ORInvoiceLineRetList.Count > 0 AndAlso InvoiceLineRet Is Nothing = False Then
                     If InvoiceLineRet.DataExtRetList Is Nothing = False Then 'prevents an empty DataExtRetList with a count=0
                         For LineDataExtIndx = 0 To orInvoiceLineRet.InvoiceLineRet.DataExtRetList.Count - 1
 

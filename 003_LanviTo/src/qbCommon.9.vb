@@ -101,6 +101,7 @@ Partial Module qbCommon
         End If
 
         If pGetLines Then ChargeQuery.IncludeLineItems.setValue(True)
+        If pGetLinked Then ChargeQuery.IncludeLinkedTxns.SetValue(True)
 
         If Len(pName) > 0 Then
             ChargeQuery.ORChargeQuery.ChargeFilter.EntityFilter.OREntityFilter.FullNameList.Add(pName)

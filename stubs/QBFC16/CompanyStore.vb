@@ -828,11 +828,14 @@ Namespace Interop.QBFC16
       Return False
     End Function
 
-    ''' <summary>A stored record as a query returns it: lines only with IncludeLineItems, custom fields only with OwnerIDList.</summary>
+    ''' <summary>A stored record as a query returns it: lines only with IncludeLineItems, linked transactions only with IncludeLinkedTxns, custom fields only with OwnerIDList.</summary>
     Private Function QueryRet(ByVal pRec As XElement, ByVal pRq As QBObj, ByVal pTxn As Boolean, ByVal pWrap As String) As QBObj
       Dim r As New XElement(pRec)
       If pTxn AndAlso LCase(FieldText(pRq, "IncludeLineItems")) <> "true" Then
         r.Elements.Where(Function(x) x.Name.LocalName.EndsWith("LineRetList") OrElse x.Name.LocalName.EndsWith("LineRet")).Remove()
+      End If
+      If pTxn AndAlso LCase(FieldText(pRq, "IncludeLinkedTxns")) <> "true" Then
+        r.Elements.Where(Function(x) x.Name.LocalName = "LinkedTxnList" OrElse x.Name.LocalName = "LinkedTxn").Remove()
       End If
       If Values(FindDeep(pRq, "OwnerIDList")).Count = 0 Then r.Descendants("DataExtRetList").Remove()
       If pWrap <> "" Then r = New XElement(pWrap, r)

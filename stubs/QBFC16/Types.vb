@@ -574,11 +574,17 @@ Namespace Interop.QBFC16
     ReadOnly Property IncludeLineItems As Object
     ReadOnly Property ORChargeQuery As Object
     ReadOnly Property OwnerIDList As Object
+    ReadOnly Property IncludeLinkedTxns As Object
   End Interface
 
   Friend Class ChargeQueryObj
     Inherits QBObj
     Implements IChargeQuery
+    Public ReadOnly Property IncludeLinkedTxns As Object Implements IChargeQuery.IncludeLinkedTxns
+      Get
+        Return Child("IncludeLinkedTxns")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IChargeQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
@@ -2954,11 +2960,17 @@ Namespace Interop.QBFC16
     ReadOnly Property OwnerIDList As Object
     ReadOnly Property iterator As Object
     ReadOnly Property iteratorID As Object
+    ReadOnly Property IncludeLinkedTxns As Object
   End Interface
 
   Friend Class InvoiceQueryObj
     Inherits QBObj
     Implements IInvoiceQuery
+    Public ReadOnly Property IncludeLinkedTxns As Object Implements IInvoiceQuery.IncludeLinkedTxns
+      Get
+        Return Child("IncludeLinkedTxns")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IInvoiceQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
