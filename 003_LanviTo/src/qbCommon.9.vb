@@ -33,6 +33,7 @@ Partial Module qbCommon
         If Not IsNothing(pColTrns) Then CollectionClear(pColTrns)
         If Not IsNothing(pColLines) Then CollectionClear(pColLines)
         If Not IsNothing(pColLinked) Then CollectionClear(pColLinked)
+        Dim wantRet As Boolean = Not IsNothing(pOutRetObj)
         If Not IsNothing(pOutRetObj) Then pOutRetObj = Nothing
 
         If pDoCollection Then
@@ -160,7 +161,7 @@ FoundJoBDeleteFlag:
         For j = 0 To ChargeList.Count - 1
             fnDebug("invndx=" & j)
             ChargeRet = ChargeList.GetAt(j)
-            If Not IsNothing(pOutRetObj) Then pOutRetObj = ChargeRet
+            If wantRet Then pOutRetObj = ChargeRet
             TxnId = ChargeRet.TxnID.GetValue
             EditSequence = ChargeRet.EditSequence.GetValue
             If Not IsNothing(pColTrns) Then
@@ -179,7 +180,7 @@ FoundJoBDeleteFlag:
             If Len(pShipMeth) > 0 Then
 
                 QBGetValFN(ChargeRet.ShipMethodRef, i)
-                If UCase(i) = UCase(pShipMeth) Then
+                If UCase(i) <> UCase(pShipMeth) Then
                     GoTo nextChargeRet
                 End If
             End If
@@ -219,6 +220,7 @@ EndSub:
             Stop
             Resume
         End If
+        ChargeQuerySub = False
         CloseWmsg(Msg)
         myForm = Nothing
         Exit Function
