@@ -69,7 +69,7 @@ Module qbCommonOAuth2
                 request.Parameters.Add(New Parameter("Email", Encrypt(Oauth2user, TheCyberKey), ParameterType.QueryString)) 'v7.7.4
                 request.Parameters.Add(New Parameter("realmID", qbCommonQBOV3._ippRealmOAuthProfile.realmId, ParameterType.QueryString))
                 Dim irestresp As IRestResponse = client.Execute(request)
-                If irestresp.Content <> "" AndAlso irestresp.Content.ToString().Contains("""An error has occurred""") Then
+                If irestresp.Content <> "" AndAlso irestresp.Content.ToString().Contains("""An error has occurred.""") Then
                     Oauth2Profiles = Nothing
                     pOutReason = "Call Service Error has occurred " & irestresp.Content.ToString()
                     Exit Try
@@ -199,7 +199,7 @@ get_out:
         Else
             ' File.Create truncates an existing user file. No Try is used here, so IO errors
             ' propagate to the caller, and SaveUser then never reaches the log line.
-            Using fss As Object = IO.File.Create(OSCommon.ProdPath & UserFn)
+            Using fss As IO.FileStream = IO.File.Create(OSCommon.ProdPath & UserFn)
                 ' ReadUser splits the decrypted text on "~" and compares fields 1 and 2 with the
                 ' CPU and disk IDs. SecurityData therefore has to supply "~cpu~disk" for that
                 ' machine check to apply. Without at least three fields, the check is skipped.
@@ -320,14 +320,16 @@ TryAgain:
                     Exit Try
                 End If
                 ' An empty body, the literal "null", or an HTML page (DOCTYPE within the first 50
-                ' characters) is taken to mean the service URL is wrong. In that case the saved
-                ' user file is deleted and the profile list is cleared. Because this check comes
-                ' first, the retry block below is only reached when the body parses to an empty
-                ' list such as "[]".
+                ' characters) is taken to mean the service URL is wrong. The saved user file is deleted
+                ' and the profile list is cleared, except for an empty body during a refresh (the
+                ' service briefly unreachable). Because this check comes first, the retry block
+                ' below is only reached when the body parses to an empty list such as "[]".
                 If irestresp.Content = "" OrElse irestresp.Content = "null" OrElse Left(irestresp.Content, 50).ToUpper().Contains("DOCTYPE") Then  'v7.7.4 invalid URL
                     pOutReason = "Invalid URL DOCTYPE " & irestresp.Content & " "
-                    Deleteuser()
-                    Oauth2Profiles = Nothing
+                    If irestresp.Content <> "" OrElse Not IsRefresh Then
+                        Deleteuser()
+                        Oauth2Profiles = Nothing
+                    End If
                     retB = False
                     GoTo get_out
                 Else
@@ -565,6 +567,9 @@ get_out:
             End If
             oauthValidator = New Intuit.Ipp.Security.OAuth2RequestValidator(_ippRealmOAuthProfile.accessToken)
             TheContext = New Intuit.Ipp.Core.ServiceContext(_ippRealmOAuthProfile.realmId, Intuit.Ipp.Core.IntuitServicesType.QBO, oauthValidator)
+            If isSandBox Then
+                TheContext.IppConfiguration.BaseUrl.Qbo = "https://sandbox-quickbooks.api.intuit.com/"
+            End If
             TheDataService = New Intuit.Ipp.DataService.DataService(TheContext)
 
             'v6.2.0.2 begin intialization just in case
@@ -708,13 +713,13 @@ get_out:
             fnDebug(sMsg, 5, False, True, True, False)
             I = I 'v3.1.37.122
 
-            ' The duplicate message does not stop the add. The name is appended to the combo box
-            ' and to the array again.
+            ' A name already listed is only reported; it is not added to the combo box or the
+            ' array again.
             If lCompanyFound > -1 Then
                 pOutReason = "Company name has already been added Name=" & QBCompanyName
                 FormMain.lblMsg.Text = pOutReason
                 MsgBox(pOutReason)
-            End If
+            Else
             FormMain.cboCompanyCurr.Items.Add(QBCompanyName)
             FormMain.cboCompanyCurr.SelectedIndex = FormMain.cboCompanyCurr.Items.Count - 1
             sMsg = "QBOE Add Company company=" & QBCompanyName
@@ -723,9 +728,9 @@ get_out:
             If QBCompanySelectedFromFormAR Is Nothing Then  'v6.5.4
                 GetFilesFromDirectory(ProdPath, OAuthProfileFnPattern, IO.SearchOption.TopDirectoryOnly, QBCompanySelectedFromFormAR, pOutReason)
                 ' The ReDim without Preserve discards what GetFilesFromDirectory put in the array;
-                ' the array is rebuilt from the combo box items.
-                ReDim QBCompanySelectedFromFormAR(FormMain.cboCompanyCurr.Items.Count - 1)
-                For I = 0 To FormMain.cboCompanyCurr.Items.Count - 1
+                ' the array is rebuilt from the combo box items before the one just added.
+                ReDim QBCompanySelectedFromFormAR(FormMain.cboCompanyCurr.Items.Count - 2)
+                For I = 0 To FormMain.cboCompanyCurr.Items.Count - 2
                     QBCompanySelectedFromFormAR(I) = FormMain.cboCompanyCurr.Items.Item(I).ToString
                 Next
             End If
@@ -737,6 +742,7 @@ get_out:
 
             FormMain.lblMsg.Text = QBCompanyName & " has been added to Company Names "
             fnDebug(FormMain.lblMsg.Text, 5, False, True, True, False)
+            End If
         End If  ' NO
 
         If lCompanyFound > -1 Then
@@ -761,8 +767,11 @@ get_out:
             If QBCompanySelectedFromFormAR.Length = 0 Then
                 ReDim QBCompanySelectedFromFormAR(0)
             End If
-            ' This overwrites the last name read from disk instead of appending. An empty result
+            ' The name is appended after the names read from disk. An empty result
             ' from disk still leaves one slot for the company.
+            If QBCompanySelectedFromFormAR(QBCompanySelectedFromFormAR.Length - 1) <> "" Then
+                ReDim Preserve QBCompanySelectedFromFormAR(QBCompanySelectedFromFormAR.Length)
+            End If
             QBCompanySelectedFromFormAR(QBCompanySelectedFromFormAR.Length - 1) = QBCompanyName 'v3.1.37.122
             ' The combo box is cleared and refilled from the array so names are not listed twice;
             ' blank entries are skipped.
@@ -946,9 +955,8 @@ ErrHandler:
                     QBAPIV3Cl.TheDataService = TheDataService
                     ' retAB and QBOpened become True before aQBCom.QBOpen, the preferences read
                     ' and the company query run. A failed QBOpen is ignored, a failed preferences
-                    ' read is only logged, and the early exits after CompanyQuerySub reach
-                    ' get_out_F with retAB still True. Only ParseCompanyRet at the end can set it
-                    ' back to False.
+                    ' read is only logged, and retAB is cleared before CompanyQuerySub, so only a
+                    ' successful ParseCompanyRet at the end leaves it True.
                     retAB = True
                     QBOpened = True
                     aQBCom.QBOpened = True
@@ -1151,6 +1159,7 @@ ErrHandler:
                 Dim comp As List(Of Intuit.Ipp.Data.Company) = aQBCom.CompanyRetList 'v6.4.3.4
                 Dim CompanyInfo As Intuit.Ipp.Data.CompanyInfo
                 Dim Preferences As Dictionary(Of String, String)
+                retAB = False
                 If Not aQBCom.CompanyQuerySub(comp, Nothing, QBCompanyName, CompanyInfo, Nothing, Preferences, pOutReason) Then
                     i = i
                     GoTo get_out_F
