@@ -137,7 +137,7 @@ L3:
                     TxnId = EstimateRet.TxnID.GetValue()
                     EditSequence = EstimateRet.EditSequence.GetValue()
 
-                    If Not IsNothing(pCol) Then pCol.Add(EstimateAdd, TxnId)
+                    If Not IsNothing(pCol) Then pCol.Add(EstimateRet, TxnId)
 
                 End If
                 NotFound = True
@@ -168,7 +168,7 @@ L3:
                         orEstimateLineRet = EstimateRet.OREstimateLineRetList.GetAt(ix)
                         EstimateLineRet = orEstimateLineRet.EstimateLineRet 'alias for shorter/readability
                         'we are now using Txn/TxnLineID together as part of the Estimate Line Stream so just one one.
-                        If Len(TxnLineID) = 0 Then TxnLineID = EstimateLineRet.TxnLineID.GetValue
+                        If Not EstimateLineRet Is Nothing AndAlso Len(TxnLineID) = 0 Then TxnLineID = EstimateLineRet.TxnLineID.GetValue
                         If EstimateLineRet Is Nothing Then 'can't do anything
                         Else
                             If Not orEstimateLineRet.EstimateLineRet.ItemRef Is Nothing Then _
@@ -189,8 +189,8 @@ L3:
                 End If 'estimate header row
                 ' EstimateLineRet still holds the last line from the loop above, so only that
                 ' line's DataExt entries are read.
-                If Not EstimateRet.OREstimateLineRetList Is Nothing Then
-                    If Not EstimateLineRet.DataExtRetList Is Nothing Then
+                If Not EstimateRet.OREstimateLineRetList Is Nothing AndAlso EstimateRet.OREstimateLineRetList.Count > 0 Then
+                    If Not EstimateLineRet Is Nothing AndAlso Not EstimateLineRet.DataExtRetList Is Nothing Then
                         For ix2 = 0 To orEstimateLineRet.EstimateLineRet.DataExtRetList.Count - 1
                             'column name same as QB OwnerID
                             DataExtRet = EstimateLineRet.DataExtRetList.GetAt(ix2)
@@ -210,6 +210,7 @@ L3:
                 End If 'EstimateRet.OREstimateLineRetList Is Nothing
             Next iEst
             fnDebug("Estimate Query Sub Exit OK", 5, False, True, True, False)
+            EstimateQuerySub = True
         End If 'QBStatus <> 0
         Exit Function
 ErrRtn:
@@ -236,7 +237,7 @@ ErrRtn:
     ''' </summary>
     Public Function TxnDelSub(ByVal pTxnID As String, ByVal pTxnDelType As qbCommonQBOV3.ENTxnDelType, ByVal pTxnDelList As List(Of Object), Optional ByVal pClear As Boolean = True,
                                Optional pDoNow As Boolean = True, Optional ByVal pJustDo As Boolean = False,
-                               Optional ByRef pOutDelCnt As Integer = 0, Optional ByVal pOutNotDelCnt As Integer = 0, Optional ByRef pOutReason As String = "") As Boolean
+                               Optional ByRef pOutDelCnt As Integer = 0, Optional ByRef pOutNotDelCnt As Integer = 0, Optional ByRef pOutReason As String = "") As Boolean
         Dim DelOk As Boolean
         Dim i As Integer = 0
         Dim StatCode As Integer = 0
@@ -285,7 +286,7 @@ L1:
                 pOutNotDelCnt = pOutNotDelCnt + 1
             Else
                 i = ResponseList.Count()
-                pOutNotDelCnt = pOutNotDelCnt + i
+                pOutDelCnt = pOutDelCnt + i
                 pOutReason = ""
                 For i = 0 To ResponseList.Count - 1
                     Response = ResponseList.GetAt(i)
@@ -293,7 +294,8 @@ L1:
                     StatusMsg = Response.StatusMessage
                     StatusSev = Response.StatusSeverity
                     If StatCode <> 0 Then
-                        pOutReason = pOutReason & 2 & " " & StatusMsg & " " & StatusSev & " "
+                        pOutReason = pOutReason & StatCode & " " & StatusMsg & " " & StatusSev & " "
+                        pOutDelCnt = pOutDelCnt - 1 : pOutNotDelCnt = pOutNotDelCnt + 1
                     End If
                 Next i
             End If
