@@ -83,6 +83,7 @@ Module WebCommon
             ' The completion handler checks FileBegingDownloaded, not pFFn, so that global must
             ' name the target before this call.
             If pAsync Then
+                FileBegingDownloaded = pFFn
                 ' Add async handler
                 AddHandler myWebClient.DownloadProgressChanged, AddressOf client_DownloadProgressChanged
                 AddHandler myWebClient.DownloadFileCompleted, AddressOf client_DownloadFileCompleted
