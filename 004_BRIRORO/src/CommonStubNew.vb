@@ -315,6 +315,7 @@ Module CommonStubNew
         fnDebug = False
         ifnDebug = 0
 
+        If pReset Then BypassDebug = False
         If BypassDebug Then Exit Function
         If NowClosed Then Exit Function
 
@@ -523,8 +524,8 @@ ERH:
         ' open.
         SaveStatement = SaveStatement & ELParms & "===" & Msg & NL
 
-        ' After RetNum failures, BypassDebug turns the log off for the rest of the run. The check
-        ' at the top of the function exits before pReset is read.
+        ' After RetNum failures, BypassDebug turns the log off until a call passes pReset. The
+        ' check at the top of the function reads pReset first.
         If DebugRetryCnt >= RetNum Then   'Upd 147
             BypassDebug = True
             MsgBox(Msg, vbCritical)
@@ -726,17 +727,17 @@ ERH:
 
 
     ''' <summary>
-    ''' Single quotes are escaped with a backslash for query values, so "Joe's Cafe" becomes "Joe\'s
-    ''' Cafe".
+    ''' Backslashes and single quotes are escaped with a backslash for query values, so "Joe's Cafe"
+    ''' becomes "Joe\'s Cafe".
     ''' </summary>
     Public Function EscapeQBOFld(ByVal pS As String) As String
 
         Dim i As Integer = 0
         Dim RetS As String = pS
-        Dim TheEscapeCharsStr As String = "'"
+        Dim TheEscapeCharsStr As String = "\'"
         Dim TheEscapeCharsStrLast As Integer = Len(TheEscapeCharsStr)
         For i = 1 To TheEscapeCharsStrLast
-            RetS = Replace(pS, Mid(TheEscapeCharsStr, i, 1), "\" & Mid(TheEscapeCharsStr, i, 1))
+            RetS = Replace(RetS, Mid(TheEscapeCharsStr, i, 1), "\" & Mid(TheEscapeCharsStr, i, 1))
         Next
 
         Return RetS

@@ -249,7 +249,7 @@ Partial Public Class QBAPIV3Cl
                     ' WhereAt marks progress so the error handler can show which step was
                     ' running.
                     WhereAt = "QBCMCS SELEECT "
-                    myName = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"
+                    myName = Convert.ToString("SELECT * FROM Term WHERE Name = '") & EscapeQBOFld(pTerms) & "' MaxResults 1"
                     queryService = New QueryService(Of Term)(theContext)
                     WhereAt = "QBCMCS TRY TERMS RESUME"
 

@@ -63,11 +63,11 @@ Partial Public Class QBAPIV3Cl
 			' A given Id overrides every other filter, because all the other clauses are built
 			' only in the Else branch.
 			If pId <> "" Then
-				sql1 = sql1 & sWhereIs & " Id = '" & Replace(pId, "'", "\'") & "' "
+				sql1 = sql1 & sWhereIs & " Id = '" & EscapeQBOFld(pId) & "' "
 				sWhereIs = " AND "
 			Else
 				If (pNameId <> "") Then
-					sql1 = sql1 & sWhereIs & " CustomerRef = '" & Replace(pNameId, "'", "\'") & "' "
+					sql1 = sql1 & sWhereIs & " CustomerRef = '" & EscapeQBOFld(pNameId) & "' "
 					sWhereIs = " AND "
 				ElseIf pName <> "" Then
 					' For a qualified name, only the last colon-separated part is looked up, e.g.
@@ -85,11 +85,11 @@ Partial Public Class QBAPIV3Cl
 						pOutReason = "Name was not found " & pName
 						GoTo fini
 					End If
-					sql1 = sql1 & sWhereIs & " CustomerRef= '" & Replace(pNameId, "'", "\'") & "' "
+					sql1 = sql1 & sWhereIs & " CustomerRef= '" & EscapeQBOFld(pNameId) & "' "
 					sWhereIs = " AND "
 				End If
 				If pDocNum <> "" Then
-					sql1 = sql1 & sWhereIs & " DocNumber = '" & Replace(pDocNum, "'", "\'") & "'  "
+					sql1 = sql1 & sWhereIs & " DocNumber = '" & EscapeQBOFld(pDocNum) & "'  "
 					sWhereIs = " AND "
 				End If
 
@@ -266,11 +266,11 @@ fini:
 		Try
 			' A given Id overrides every other filter, including sort order and paid status.
 			If pId <> "" Then
-				sql1 = sql1 & WhereIs & " Id = '" & Replace(pId, "'", "\'") & "' "
+				sql1 = sql1 & WhereIs & " Id = '" & EscapeQBOFld(pId) & "' "
 				WhereIs = " AND "
 			Else
 				If (pNameId <> "") Then
-					sql1 = sql1 & WhereIs & " CustomerRef = '" & Replace(pNameId, "'", "\'") & "' "
+					sql1 = sql1 & WhereIs & " CustomerRef = '" & EscapeQBOFld(pNameId) & "' "
 					WhereIs = " AND "
 				ElseIf pName <> "" Then
 					If pName.Contains(":") Then
@@ -287,20 +287,20 @@ fini:
 							pOutReason = "Name was not found " & pName
 							GoTo fini
 						End If
-						sql1 = sql1 & WhereIs & " CustomerRef= '" & Replace(pNameId, "'", "\'") & "' "
+						sql1 = sql1 & WhereIs & " CustomerRef= '" & EscapeQBOFld(pNameId) & "' "
 						WhereIs = " AND "
 					End If
 				End If
 				If pDocNum <> "" Then
-					sql1 = sql1 & WhereIs & " DocNumber = '" & Replace(pDocNum, "'", "\'") & "'  "
+					sql1 = sql1 & WhereIs & " DocNumber = '" & EscapeQBOFld(pDocNum) & "'  "
 					WhereIs = " AND "
 				Else
 					If pDocNumFrom <> "" Then
-						sql1 = sql1 & WhereIs & " DocNumber >= '" & Replace(pDocNumFrom, "'", "\'") & "'  "
+						sql1 = sql1 & WhereIs & " DocNumber >= '" & EscapeQBOFld(pDocNumFrom) & "'  "
 						WhereIs = " AND "
 					End If
 					If pDocNumTo <> "" Then
-						sql1 = sql1 & WhereIs & " DocNumber <= '" & Replace(pDocNumTo, "'", "\'") & "'  "
+						sql1 = sql1 & WhereIs & " DocNumber <= '" & EscapeQBOFld(pDocNumTo) & "'  "
 						WhereIs = " AND "
 					End If
 				End If

@@ -413,10 +413,10 @@ QBAPIValueRef1Error:
             If String.IsNullOrEmpty(TmpTaxCodeId) Then
                 ' Single quotes are escaped with a backslash for the query text, and MaxResults 1
                 ' keeps only the first match.
-                fctmps2 = "Select * From TaxCode Where Name='" + Replace(pTaxCode, "'", "\'") + "' MaxResults 1"
+                fctmps2 = "Select * From TaxCode Where Name='" + EscapeQBOFld(pTaxCode) + "' MaxResults 1"
                 TheTaxCodeitem = TheTaxCode.ExecuteIdsQuery(fctmps2, QueryOperationType.query).FirstOrDefault()
             Else
-                fctmps2 = "Select * From TaxCode Where Id ='" + Replace(TmpTaxCodeId, "'", "\'") + "' MaxResults 1"
+                fctmps2 = "Select * From TaxCode Where Id ='" + EscapeQBOFld(TmpTaxCodeId) + "' MaxResults 1"
                 TheTaxCodeitem = TheTaxCode.ExecuteIdsQuery(fctmps2, QueryOperationType.query).FirstOrDefault()
             End If
 

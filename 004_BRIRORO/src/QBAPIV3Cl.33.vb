@@ -76,7 +76,7 @@ Partial Public Class QBAPIV3Cl
             mMaxResults = "2"
             ' Single quotes are escaped with a backslash before the value is put inside the quoted
             ' query literal. The same rule applies to every user value below.
-            mSelStr = "SELECT * FROM SalesReceipt WHERE Id = '" & Replace(pId, "'", "\'") & "' "
+            mSelStr = "SELECT * FROM SalesReceipt WHERE Id = '" & EscapeQBOFld(pId) & "' "
             mWhereStr = " AND "
         Else
 
@@ -92,18 +92,18 @@ Partial Public Class QBAPIV3Cl
                     pOutReason = "Name not found " & pName
                     GoTo SubExit
                 End If
-                mSelStr = mSelStr & mWhereStr & " CustomerRef = '" & Replace(pNameId, "'", "\'") & "' "
+                mSelStr = mSelStr & mWhereStr & " CustomerRef = '" & EscapeQBOFld(pNameId) & "' "
                 mWhereStr = " AND "
                 mMaxResults = QBOGetLimit
             ElseIf pNameId <> "" Then
-                mSelStr = mSelStr & mWhereStr & " CustomerRef = '" & Replace(pNameId, "'", "\'") & "' "
+                mSelStr = mSelStr & mWhereStr & " CustomerRef = '" & EscapeQBOFld(pNameId) & "' "
                 mWhereStr = " AND "
                 mMaxResults = QBOGetLimit
             End If
             ' ====================================
             If pDocNum <> "" Then
                 mMaxResults = QBOGetLimit
-                mSelStr = mSelStr & mWhereStr & " DocNumber = '" & Replace(pDocNum, "'", "\'") & "' "
+                mSelStr = mSelStr & mWhereStr & " DocNumber = '" & EscapeQBOFld(pDocNum) & "' "
                 mWhereStr = " AND "
             End If
             If pTxnDateFrom <> "" Or pTxnDateTo <> "" Then
@@ -392,9 +392,9 @@ L1:
 
         Try
             If pId <> "" Then
-                strSQL = Convert.ToString("SELECT * FROM Company WHERE Id = '") & Replace(pId, "'", "\'") & "' MaxResults 2"
+                strSQL = Convert.ToString("SELECT * FROM Company WHERE Id = '") & EscapeQBOFld(pId) & "' MaxResults 2"
             ElseIf pName <> "" Then
-                strSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & Replace(pName, "'", "\'") & "'  MaxResults 1000 "
+                strSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & EscapeQBOFld(pName) & "'  MaxResults 1000 "
                 strSQL = strSQL & " MaxResults 2"
             ElseIf pName = "" And pId = "" Then
                 ' Listing all companies returns straight to SubExit, so the single-row query below

@@ -251,9 +251,9 @@ Err:
         If pId <> "" Then
             ' Single quotes are escaped with a backslash before the value goes inside the quoted
             ' query literal. This branch only builds the query text; it runs further down.
-            cursql = ("SELECT * FROM RefundReceipt WHERE Id = '" & Replace(pId, "'", "\'") & "' MaxResults 2 ")
+            cursql = ("SELECT * FROM RefundReceipt WHERE Id = '" & EscapeQBOFld(pId) & "' MaxResults 2 ")
         ElseIf pDocNum <> "" Then
-            cursql = ("SELECT * FROM RefundReceipt WHERE DocNumber = '" & Replace(pDocNum, "'", "\'") & "'  MaxResults 1000 ")
+            cursql = ("SELECT * FROM RefundReceipt WHERE DocNumber = '" & EscapeQBOFld(pDocNum) & "'  MaxResults 1000 ")
             ' The document number path fills both pOutCollection and the returned list, then
             ' returns without logging.
             pOutCollection = qrysvc.ExecuteIdsQuery(cursql)

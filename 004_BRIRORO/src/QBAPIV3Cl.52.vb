@@ -260,7 +260,7 @@ gota:
                 If String.IsNullOrEmpty(vDeptIdr) Then
                     ' A single quote in the name is escaped with a backslash for the query text.
                     ' MaxResults 1 keeps only the first match.
-                    vQueryStr = Convert.ToString("SELECT * FROM Department WHERE Name = '") & (pDepartment.Replace("'", "\'") & "' MaxResults 1")
+                    vQueryStr = Convert.ToString("SELECT * FROM Department WHERE Name = '") & (EscapeQBOFld(pDepartment) & "' MaxResults 1")
                     Dim vQueryService1 As New QueryService(Of Intuit.Ipp.Data.Department)(vContext)
                     Try
                         ' When no department matches, FirstOrDefault gives Nothing and reading Id

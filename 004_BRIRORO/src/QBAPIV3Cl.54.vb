@@ -283,7 +283,7 @@ Partial Public Class QBAPIV3Cl
                 If pSourceCodeAR IsNot Nothing AndAlso pSourceCodeAR.Length = 1 Then
                     ' ndx is still 0 here. Single quotes are escaped with a backslash, as the
                     ' QuickBooks query language expects.
-                    SQL = SQL & ReasonAdd & " SourceCurrencyCode ='" & pSourceCodeAR(ndx).Replace("'", "\'") & "' "
+                    SQL = SQL & ReasonAdd & " SourceCurrencyCode ='" & EscapeQBOFld(pSourceCodeAR(ndx)) & "' "
                     ReasonAdd = " AND "
                 ElseIf pSourceCodeAR IsNot Nothing AndAlso pSourceCodeAR.Length > 1 Then
                     SQL = SQL & ReasonAdd & " SourceCurrencyCode  IN ("
@@ -292,7 +292,7 @@ Partial Public Class QBAPIV3Cl
                         ' Blank codes are skipped, and the trailing comma is trimmed before the
                         ' list is closed.
                         If pSourceCodeAR(ndx) <> "" Then
-                            SQL = SQL & "'" & pSourceCodeAR(ndx).Replace("'", "\'") & "',"
+                            SQL = SQL & "'" & EscapeQBOFld(pSourceCodeAR(ndx)) & "',"
                             ReasonAdd = ","
                         End If
                     Next

@@ -246,7 +246,7 @@ Partial Public Class QBAPIV3Cl
                 End If
 
                 ' Single quotes are escaped for the query text, so O'Neil becomes O\'Neil.
-                vQueryStr = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                vQueryStr = Convert.ToString("SELECT * FROM Department WHERE Name = '") & EscapeQBOFld(pDepartment) & "' MaxResults 1"
                 Dim theDepartmentQueryService As New QueryService(Of Department)(vContext)
 
                 Try

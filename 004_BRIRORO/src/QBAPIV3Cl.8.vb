@@ -229,7 +229,7 @@ Partial Public Class QBAPIV3Cl
                     pOutReason = "Department/Location not found " & pDepartment
                     Return False
                 Else
-                    sSQL = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                    sSQL = Convert.ToString("SELECT * FROM Department WHERE Name = '") & EscapeQBOFld(pDepartment) & "' MaxResults 1"
                     Dim qbQueryDepartment As QueryService(Of Department) = New QueryService(Of Department)(localContext)
                     Try
                         ' If the query returns no row, reading Id throws and is caught. The

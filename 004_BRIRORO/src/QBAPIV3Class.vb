@@ -453,7 +453,7 @@ ExitFunc:
                     Dim qs1 As New QueryService(Of Intuit.Ipp.Data.Item)(theContext)
                     OutSql = "Select * From Item StartPosition 1 MaxResults 1"
                     ' Single quotes in the name are escaped with a backslash for the query text.
-                    OutSql = "Select * From Item WHERE Name = '" + Replace(pItemName, "'", "\'") + "' MaxResults 1"
+                    OutSql = "Select * From Item WHERE Name = '" + EscapeQBOFld(pItemName) + "' MaxResults 1"
                     pOutReason = "Adding Invoice Line for item=" & pItemName & " SQL=" & OutSql
                     ' FirstOrDefault gives Nothing when no item matches, so the next line throws
                     ' and the outer Catch returns False with the failure text.
@@ -528,7 +528,7 @@ ExitFunc:
             If (Not String.IsNullOrEmpty(pClass) OrElse Not String.IsNullOrEmpty(pClassID)) Then
                 ClassID = pClassID
                 If (String.IsNullOrEmpty(ClassID)) Then
-                    OutSql = System.Convert.ToString("SELECT * FROM Class WHERE Name = '") + Replace(pClass, "'", "\'") + "' MaxResults 1"
+                    OutSql = System.Convert.ToString("SELECT * FROM Class WHERE Name = '") + EscapeQBOFld(pClass) + "' MaxResults 1"
                     Dim classQuery As New QueryService(Of Intuit.Ipp.Data.[Class])(theContext)
                     Try
                         ' When no class matches, FirstOrDefault returns Nothing and .Id throws.
