@@ -41,7 +41,7 @@ Public Class IPPRestCalls
             ' default pURL, realm 123 and an empty query, the address is
             ' ".../v3/company/123/reports/AgedPayables".
             If pType = "reports" Then
-                uri = pURL & pType & "/{1}" & pSubType
+                uri = pURL & pType & "/" & pSubType & If(query <> "", "?{1}", "")
                 uri = String.Format(uri, realmId, vQueryurl)
             Else
                 ' The test address ignores query and sends testQuery exactly as written.
@@ -54,7 +54,7 @@ Public Class IPPRestCalls
 
             End If
 
-            If QBAPIV3Cl.MinorVersion <> "" Then uri = uri & "&minorversion=" & QBAPIV3Cl.MinorVersion
+            If QBAPIV3Cl.MinorVersion <> "" Then uri = uri & If(uri.Contains("?"), "&", "?") & "minorversion=" & QBAPIV3Cl.MinorVersion
             fnDebug("Execute V3 Rest Query URI=" & uri, 5, False, True, True, False, False)
 
             Dim httpRequest As HttpWebRequest = TryCast(WebRequest.Create(uri), HttpWebRequest)
@@ -63,7 +63,9 @@ Public Class IPPRestCalls
 
             ' The signature covers this request's method and full address, so uri, including the
             ' minor version, must be final before this line.
-            httpRequest.Headers.Add("Authorization", GetDevDefinedOAuthHeader(QBAPIV3Cl.TheConsumerKey, QBAPIV3Cl.TheConsumerSecret, QBAPIV3Cl.accessToken, QBAPIV3Cl.accessTokenSecret, httpRequest, Nothing, pOutReason))
+            Dim vAuthHeader As String = GetDevDefinedOAuthHeader(consumerKey, consumerSecret, accessToken, accessTokenSecret, httpRequest, Nothing, pOutReason)
+            If String.IsNullOrEmpty(vAuthHeader) Then GoTo V3CallExit
+            httpRequest.Headers.Add("Authorization", vAuthHeader)
 
             Dim webResponse As HttpWebResponse = Nothing
 
@@ -74,6 +76,7 @@ Public Class IPPRestCalls
                 webResponse = TryCast(httpRequest.GetResponse(), HttpWebResponse)
             Catch e As Exception
                 V = e
+                If TypeOf e Is WebException AndAlso DirectCast(e, WebException).Response IsNot Nothing Then DirectCast(e, WebException).Response.Close()
                 pOutReason = "Execute V3 Query Failed " & e.ToString
                 If e.InnerException IsNot Nothing Then pOutReason = pOutReason & " " & e.InnerException.Message
                 ' This skips reading the reply, so the result is Nothing and only the reason
