@@ -63,13 +63,13 @@ Partial Public Class QBAPIV3Cl
             fnDebug(T, 5, False, False, False, False, False)
             T = "Preference CustomTxn=" & ThePreferences.SalesFormsPrefs.CustomTxnNumbers
             fnDebug(T, 5, False, False, False, False, False)
-            T = "Preference CustomFldsCount=" & ThePreferences.SalesFormsPrefs.CustomField.Count()
+            T = "Preference CustomFldsCount=" & If(ThePreferences.SalesFormsPrefs.CustomField Is Nothing, 0, ThePreferences.SalesFormsPrefs.CustomField.Count())
             fnDebug(T, 5, False, False, False, False, False)
             ' At least two entries are needed because each line reads from entries 0 and 1. i
             ' indexes the inner CustomField arrays of both entries.
             If Not ThePreferences.SalesFormsPrefs.CustomField Is Nothing AndAlso ThePreferences.SalesFormsPrefs.CustomField.Length > 1 Then
                 Dim i As Integer
-                For i = 0 To ThePreferences.SalesFormsPrefs.CustomField.Length - 1
+                For i = 0 To Math.Min(DirectCast(ThePreferences.SalesFormsPrefs.CustomField(0), IntuitEntity).CustomField.Length, DirectCast(ThePreferences.SalesFormsPrefs.CustomField(1), IntuitEntity).CustomField.Length) - 1
 
                     ' Entry 1 supplies the first value, and entry 0 supplies the second value and
                     ' the name.
@@ -122,7 +122,7 @@ Partial Public Class QBAPIV3Cl
 
                         If Ern = 0 Then
                             AutomatedSalesTaxSupported = True
-                            AutomatedSalesTaxSetup = True
+                            AutomatedSalesTaxSetup = ThePreferences.TaxPrefs.UsingSalesTax
                             T = "Preferences using new sales taxes (AST) setup=" & ThePreferences.TaxPrefs.UsingSalesTax
                             fnDebug(T, 5, False, True, True, False, False)
                         Else
@@ -386,10 +386,12 @@ Partial Public Class QBAPIV3Cl
                 End If
                 GoTo ExitAdd
             End If
-            pTimeActivityAdd.ItemRef = New ReferenceType() With {
-                .name = pItem,
-                .Value = tmpItemId
-            }
+            If tmpItemId <> "" Then
+                pTimeActivityAdd.ItemRef = New ReferenceType() With {
+                    .name = pItem,
+                    .Value = tmpItemId
+                }
+            End If
 
             ' Exactly one of employee or vendor must be present, because NameOf and
             ' AnyIntuitObject can hold only one.
