@@ -126,6 +126,7 @@ Partial Public Class QBAPIV3Cl
                 End If
             End If
         End If
+        AB = (pOutReason = "")
         Dim theDebMess As String = "Get QuickBooks Ids Exit " & AB & " " & pOutReason
         fnDebug(theDebMess)
         Return AB
@@ -279,7 +280,7 @@ Partial Public Class QBAPIV3Cl
                     Dim TheTerm As Term
                     If String.IsNullOrEmpty(pTermsId) Then
                         WhereAt = "QBCMCS SELEECT "
-                        TheClassID = Convert.ToString("SELECT * FROM Term WHERE Name = '") & pTerms.Replace("'", "\'") & "' MaxResults 1"
+                        TheClassID = Convert.ToString("SELECT * FROM Term WHERE Name = '") & EscapeQBOFld(pTerms) & "' MaxResults 1"
                         Dim termQs As QueryService(Of Term) = New QueryService(Of Term)(theContext)
                         WhereAt = "QBCMCS TRY TERMS RESUME"
                         TheTerm = termQs.ExecuteIdsQuery(TheClassID).FirstOrDefault()
@@ -357,8 +358,7 @@ L0:
         ElseIf OAuthProfileFFn <> "" Then
             TheFFn = OAuthProfileFFn
         End If
-        ' The chosen path becomes the remembered path here, before the file is written.
-        OAuthProfileFFn = TheFFn
+        ' The chosen path becomes the remembered path only after the file is written.
         Dim AB As Boolean
         ' File.Create overwrites any existing file. Exceptions are not caught in this method and
         ' reach the caller.
