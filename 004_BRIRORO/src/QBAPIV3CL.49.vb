@@ -89,7 +89,7 @@ L1:
                 retS = "ItemSalesTax"
                 pOutTypeCode = "X"
             Case Intuit.Ipp.Data.ItemTypeEnum.TaxGroup
-                retS = "ItemSalesGroupTax"
+                retS = "ItemSalesTaxGroup"
                 pOutTypeCode = "XG"
             Case Intuit.Ipp.Data.ItemTypeEnum.Payment
                 retS = "ItemPayment"
@@ -320,7 +320,7 @@ GotItem:
                 pOutItemTypeEnum = ItemXTypeAR(FoundNdx)
                 ConfirmedRecent = ItemXConfirmedRecentAR(FoundNdx)
                 pOutItemName = ItemXFNAR(FoundNdx)
-                If pDoQuery = False Then GoTo LXit
+                If pDoQuery = False AndAlso Not (pDoQueryIfNotRecent AndAlso ConfirmedRecent = False) Then GoTo LXit
             End If
 
             Dim OutItem1 As Intuit.Ipp.Data.Item = Nothing
@@ -331,8 +331,8 @@ GotItem:
             Dim MatchCnt As Integer = 0
 
             ' A cache miss queries the service by default because pDoQueryIfNotInArray defaults to
-            ' True. A hit with pDoQuery False has already left at 306.
-            If pDoQuery OrElse (pDoQueryIfNotRecent AndAlso ConfirmedRecent = True) OrElse (ItemNdx < 0 AndAlso pDoQueryIfNotInArray = True) Then
+            ' True. A hit with pDoQuery False has already left at 306 unless it is not recent and pDoQueryIfNotRecent is set.
+            If pDoQuery OrElse (pDoQueryIfNotRecent AndAlso ConfirmedRecent = False) OrElse (ItemNdx < 0 AndAlso pDoQueryIfNotInArray = True) Then
                 pOutQueryJustDoneBol = True
 
                 ' Cleared first so it holds only the names gathered by this query.
