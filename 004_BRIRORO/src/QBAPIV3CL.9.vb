@@ -209,15 +209,15 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(lDeptID) Then 'go find..
                 ' Single quotes in the name are escaped with a backslash for the query text.
                 ' MaxResults 1 takes only the first match.
-                lsel = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                lsel = Convert.ToString("SELECT * FROM Department WHERE Name = '") & EscapeQBOFld(pDepartment) & "' MaxResults 1"
                 Dim lQueryService5 As QueryService(Of Department) = New QueryService(Of Department)(lTheContext)
                 Try
                     ' If no department matches, FirstOrDefault yields Nothing and reading .Id
-                    ' throws. The catch records the reason and the order goes on without a
-                    ' DepartmentRef.
+                    ' throws. The catch records the reason and the call returns False.
                     lDeptID = lQueryService5.ExecuteIdsQuery(lsel).FirstOrDefault().Id
                 Catch ex As Exception
                     pOutReason = " Dept/loc query failed " & ex.Message()
+                    GoTo get_out
                 End Try
             End If
             If Not String.IsNullOrEmpty(lDeptID) Then
@@ -262,8 +262,7 @@ Partial Public Class QBAPIV3Cl
         ' an unset status.
         pOutPurchaseOrder.POStatus = pPOStatus
 
-        ' Without pDoLineTest the order is built but never sent, and True is returned. pOutReason
-        ' may still hold a department query failure, because that failure does not stop the build.
+        ' Without pDoLineTest the order is built but never sent, and True is returned.
         If Not pDoLineTest Then
             Return True
         End If
@@ -276,6 +275,10 @@ Partial Public Class QBAPIV3Cl
         ' Test.
         lsel = "Select * From Item Where Name='Test'  MaxResults 1"
         theFirstItem = lQueryService3.ExecuteIdsQuery(lsel).FirstOrDefault()
+        If theFirstItem Is Nothing Then
+            pOutReason = " Test item not found"
+            GoTo get_out
+        End If
         lErrNum = 3
 
         Dim PodetailList As List(Of Line)
@@ -322,7 +325,7 @@ Partial Public Class QBAPIV3Cl
             End If
         Catch ex As Exception
             Dim lFDetail As String = ""
-            Dim lInErr As IdsException = ex.InnerException
+            Dim lInErr As IdsException = TryCast(ex.InnerException, IdsException)
             ' When the inner IdsException carries nested errors, its message is appended on a new
             ' line.
             If Not lInErr Is Nothing AndAlso Not lInErr.InnerExceptions Is Nothing AndAlso lInErr.InnerExceptions.Count > 0 Then lFDetail = vbCrLf & lInErr.Message
