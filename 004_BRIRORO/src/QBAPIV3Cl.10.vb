@@ -155,9 +155,9 @@ Partial Public Class QBAPIV3Cl
                     pOutReason = "Payment method not found " & pPaymentMethod
                     Return lGood
                 End If
-                pOutSalesReceipt.PaymentMethodRef = New ReferenceType
-                pOutSalesReceipt.PaymentMethodRef.Value = pOutInPaymentMethodId
             End If
+            pOutSalesReceipt.PaymentMethodRef = New ReferenceType
+            pOutSalesReceipt.PaymentMethodRef.Value = pOutInPaymentMethodId
         End If
 
         If aIsNotNil(pShipDate) Then
@@ -204,7 +204,7 @@ Partial Public Class QBAPIV3Cl
                 ' sent as O\'Brien. A query that finds nothing makes FirstOrDefault return
                 ' Nothing, and reading .Id then throws. The Catch records the message in
                 ' pOutReason, no department is set, and the receipt is still built.
-                lFilterText = Convert.ToString("SELECT * FROM Department WHERE Name = '") & pDepartment.Replace("'", "\'") & "' MaxResults 1"
+                lFilterText = Convert.ToString("SELECT * FROM Department WHERE Name = '") & EscapeQBOFld(pDepartment) & "' MaxResults 1"
 
                 Dim lQueryServiceDepart As New Intuit.Ipp.QueryFilter.QueryService(Of Department)(lServiceContext)
                 Try
@@ -255,10 +255,14 @@ Partial Public Class QBAPIV3Cl
         Dim lQueryServiceItem As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Item)(lServiceContext)
 
         lFilterText = "Select * From Item StartPosition 1 MaxResults 1"
-        ' An item named 'Test' must exist, because lItem.Name is read below outside the Try.
+        ' An item named 'Test' must exist, or the line test returns False with a reason.
         lFilterText = "Select * From Item Where Name='Test'  MaxResults 1"
 
         Dim lItem As Intuit.Ipp.Data.Item = lQueryServiceItem.ExecuteIdsQuery(lFilterText).FirstOrDefault()
+        If lItem Is Nothing Then
+            pOutReason = "Item not found Test"
+            Return lGood
+        End If
 
         lNdx = 3        'To add to list only good Line was created
 
