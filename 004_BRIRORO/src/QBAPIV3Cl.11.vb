@@ -166,7 +166,7 @@ Partial Public Class QBAPIV3Cl
             End If
 
             '3.6.1 Start
-            If ProjectsEnabled AndAlso pProjectID = "" AndAlso pOutInCustomerRet Is Nothing Then '3.6.6c
+            If ProjectsEnabled AndAlso pProjectID = "" AndAlso pOutInCustomerRet Is Nothing AndAlso pName <> "" Then '3.6.6c
                 Dim wkFullName As String = pName '3.5.5
                 sAR = pName.Split(CChar(":")) '3.5.4b
                 Dim projName As String '3.5.4b
@@ -314,7 +314,7 @@ Partial Public Class QBAPIV3Cl
             ' CBool accepts "True", "False" or a number. Other text throws and ends in the Catch
             ' below.
             If QBCountry <> "US" AndAlso pTaxIncludedStr <> "" AndAlso CBool(pTaxIncludedStr) Then  '3.4.6c
-                pOutInCommonSalesAddObj.GlobalTaxCalculation = Intuit.Ipp.Data.GlobalTaxCalculationEnum.TaxExcluded '3.4.6
+                pOutInCommonSalesAddObj.GlobalTaxCalculation = Intuit.Ipp.Data.GlobalTaxCalculationEnum.TaxInclusive '3.4.6
                 pOutInCommonSalesAddObj.GlobalTaxCalculationSpecified = True '3.4.6
             Else
                 Ndx = Ndx
@@ -494,7 +494,7 @@ Partial Public Class QBAPIV3Cl
                     ' Single quotes in the term name are escaped with a backslash for the query
                     ' text. For example, "Net 30" becomes SELECT * FROM Term WHERE Name = 'Net 30'
                     ' MaxResults 1.
-                    sARStr = Convert.ToString("SELECT * FROM Term WHERE Name = '") & Replace(pTerms, "'", "\'") & "' MaxResults 1"  '3.5.0e
+                    sARStr = Convert.ToString("SELECT * FROM Term WHERE Name = '") & EscapeQBOFld(pTerms) & "' MaxResults 1"  '3.5.0e
                     Dim QueryServiceT As Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Term) = New Intuit.Ipp.QueryFilter.QueryService(Of Term)(theContext) '3.4.8.8n
                     WhereAt = "Terms Not Found " & pTerms
                     Dim termRet As Term
@@ -517,8 +517,8 @@ Partial Public Class QBAPIV3Cl
             End If
 
             If pPaymentMethod <> "" OrElse pOutInPaymentMethodId <> "" Then '3.4.8.8p
-                ' PaymentMethodRef is set only in the lookup branch. When the caller supplies an
-                ' id, no payment method reference is added.
+                ' A name alone is looked up. When the caller supplies an id, it is used without a
+                ' lookup.
                 If pOutInPaymentMethodId = "" Then             '1.2.6 3.4.8.8p  '3.4.8.9s
                     Dim PaymentMethodQueryRetAR As List(Of Intuit.Ipp.Data.PaymentMethod) = QBAPIPaymentMethodQuerySub(pPaymentMethod, Nothing, pOutInPaymentMethodId, pOutReason) '3.4.9
                     If CommonStubNew.aIsNothingOrEmpty(PaymentMethodQueryRetAR) Then
@@ -528,6 +528,8 @@ Partial Public Class QBAPIV3Cl
                         pOutInPaymentMethodId = PaymentMethodQueryRetAR.Item(0).Id  '3.4.8.8p 3.4.9
                         pOutInCommonSalesAddObj.PaymentMethodRef = New Intuit.Ipp.Data.ReferenceType With {.Value = pOutInPaymentMethodId, .name = PaymentMethodQueryRetAR.Item(0).Name} '3.4.8.3n
                     End If
+                Else
+                    pOutInCommonSalesAddObj.PaymentMethodRef = New Intuit.Ipp.Data.ReferenceType With {.Value = pOutInPaymentMethodId, .name = pPaymentMethod}
                 End If
             End If
 
@@ -588,9 +590,8 @@ Partial Public Class QBAPIV3Cl
                 pOutInCommonSalesAddObj.ExchangeRateSpecified = True
             End If '3.8.0
 
-            ' This type is only set when the caller supplied the object. For objects created here
-            ' it stays blank, so these payment flags are only set on a caller's Invoice.
-            If pOutInCommonSalesAddObjType = "Invoice" Then '3.8.9a
+            ' These payment flags are set on any Invoice, whether supplied or created here.
+            If TypeOf pOutInCommonSalesAddObj Is Intuit.Ipp.Data.Invoice Then '3.8.9a
                 pOutInCommonSalesAddObj.AllowIPNPayment = pAllowIPNPayment '3.4.2
                 pOutInCommonSalesAddObj.AllowIPNPaymentSpecified = True '3.4.2
                 pOutInCommonSalesAddObj.AllowOnlineACHPayment = pAllowACHPayment '3.8.9

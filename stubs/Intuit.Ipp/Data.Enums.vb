@@ -77,6 +77,7 @@ Namespace Intuit.Ipp.Data
 
   Public Enum GlobalTaxCalculationEnum
     TaxExcluded
+    TaxInclusive
     NotApplicable
   End Enum
 
