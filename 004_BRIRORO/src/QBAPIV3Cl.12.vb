@@ -44,11 +44,11 @@ Partial Public Class QBAPIV3Cl
         Try
             tmpStr = "QB API Attach Entered TxnID=" & pTxnID & " Type-" & pTransType
             CommonStubNew.fnDebug(tmpStr, 5, False, True, True, False, False)
-            If pDoFunction Then
+            If pDoFunction Or pDoUploadFunction Then
                 If dataService Is Nothing Then
                     ' dataService is a fresh local, so this check always passes and the
                     ' housekeeper rebuilds the service context on every call that has pDoFunction
-                    ' set.
+                    ' or pDoUploadFunction set.
                     If QBAPIHouseKeeper(pCompanyID, pBaseUrl, pAppToken, pConsKey, pConsSecret, serviceContext, dataService, pDesktop, _ippRealmOAuthProfile, pOutReason) = False Then
                         GoTo EarlyExit
                     End If
@@ -96,7 +96,7 @@ Partial Public Class QBAPIV3Cl
                 If pFFn <> "" Then
                 End If
             End If
-            attachArray = New AttachableRef(1) {}
+            attachArray = New AttachableRef(0) {}
             attachableRef = New AttachableRef
             attachableRef.EntityRef = New ReferenceType
             attachableRef.EntityRef.type = pTransType
