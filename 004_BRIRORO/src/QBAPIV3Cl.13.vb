@@ -66,7 +66,6 @@ Partial Public Class QBAPIV3Cl
                 Else
                     pOutReason = "invoice could not be updated "
                 End If
-                ok = True
             Catch ex As Exception
                 Dim innerMsg As String = ""
                 ' The service's message is appended on a new line only when the inner exception is
@@ -103,7 +102,7 @@ Partial Public Class QBAPIV3Cl
         ' The outputs are reset first so a failed call never hands back values from an earlier
         ' call.
         pOutReason = ""
-        pOutPaymentAdd = Nothing
+        If Not pAddLineOnly AndAlso Not pDoRequestOnly Then pOutPaymentAdd = Nothing
         pOutId = ""
         pOutSyncToken = ""
         pOutPaymentRet = Nothing
@@ -268,7 +267,7 @@ Partial Public Class QBAPIV3Cl
                                 Exit Try
                             End If
                         Else
-                            Dim rateDate As Date = CDate(pTxnDate)
+                            Dim rateDate As Date = If(pAsOfDate = Date.MinValue, CDate(pTxnDate), pAsOfDate)
                             ' A Date parameter left at Nothing equals Date.MinValue, so the
                             ' transaction date is used unless pAsOfDate is given. The key is the
                             ' code followed by the date as yyyy-MM-dd, e.g. "EUR" plus
@@ -351,7 +350,7 @@ SendRequest:
                 innerMsg = vbCrLf & idsEx.Message
             End If
             pOutReason = Convert.ToString(" " & ex.Message) & innerMsg
-            pOutReason = "AB API Payment Add Sub " & ex.Message
+            pOutReason = "AB API Payment Add Sub " & ex.Message & innerMsg
             ' The stack trace is appended only in testing mode.
             If MyTesting AndAlso ex.StackTrace IsNot Nothing Then
                 pOutReason = pOutReason & " " & ex.StackTrace.ToString()
@@ -420,8 +419,8 @@ SendRequest:
             linkedList = New List(Of LinkedTxn)
             linked = New LinkedTxn
             linked.TxnId = pPayingId
-            ' The link type is always Invoice here.
-            linked.TxnType = "Invoice"
+            ' The link type comes from pPayingType.
+            linked.TxnType = pPayingType
             linkedList.Add(linked)
             lineList = New List(Of Line)
             payLine.LinkedTxn = New LinkedTxn(0) {}
