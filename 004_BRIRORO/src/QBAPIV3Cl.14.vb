@@ -57,7 +57,7 @@ Partial Public Class QBAPIV3Cl
         '************* Reference data
 
         pOutEstimate.CustomerRef = New ReferenceType()
-        pOutEstimate.CustomerRef.name = "Sam Sample"
+        pOutEstimate.CustomerRef.name = pName
         pOutEstimate.CustomerRef.Value = pCustId
 
         '************* Transactional data
@@ -117,7 +117,8 @@ Partial Public Class QBAPIV3Cl
         ' pDoTax defaults to True, so tax detail is requested unless the caller sets it False
         ' and pTaxAmt is 0; pTaxAmt itself is not passed on.
         If pTaxAmt <> 0 OrElse pDoTax = True Then
-            wTxnTaxDtl = QBAPITaxLineAdd(pTaxCode, pTaxCodeID, "", "", False, "")
+            pOutReason = ""
+            wTxnTaxDtl = QBAPITaxLineAdd(pTaxCode, pTaxCodeID, "", "", False, pOutReason)
             If Not wTxnTaxDtl Is Nothing Then
                 pOutEstimate.TxnTaxDetail = wTxnTaxDtl    ' hand off total for tax section
             Else
