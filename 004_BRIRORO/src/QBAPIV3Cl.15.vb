@@ -86,6 +86,7 @@ Partial Public Class QBAPIV3Cl
         End If
 
         lContext = theContext
+        If myds Is Nothing Then myds = New DataService(lContext)
         Dim qs As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.TaxCode)(lContext)
         ' if we have customer Name and not CustomerRef then get customer id
 
@@ -97,7 +98,12 @@ Partial Public Class QBAPIV3Cl
         Dim myCust As Customer
         If String.IsNullOrEmpty(pCustId) Then
             ' A customer looked up by name takes the first match.
-            myCust = QBAPICustomerQuerySub(pName)(0)
+            Dim custList = QBAPICustomerQuerySub(pName)
+            If custList Is Nothing OrElse custList.Count < 1 Then
+                pOutReason = "creditMemo Customer not found " & pName
+                Return rc
+            End If
+            myCust = custList(0)
             pCustId = myCust.Id
         End If
 
@@ -105,7 +111,7 @@ Partial Public Class QBAPIV3Cl
 
         ' Fill associate object
         creditMemo.CustomerRef = New ReferenceType()
-        creditMemo.CustomerRef.name = "Sam Example"
+        creditMemo.CustomerRef.name = pName
         creditMemo.CustomerRef.Value = pCustId
 
         If pDocNum IsNot Nothing Then creditMemo.DocNumber = QBTrunc(pDocNum, 21)
@@ -232,7 +238,7 @@ Partial Public Class QBAPIV3Cl
             If String.IsNullOrEmpty(pDepartmentRef) Then
                 ' Single quotes in the name are escaped with a backslash so the name stays inside
                 ' the quoted query literal.
-                qstr = "SELECT * FROM Department WHERE Name = '" & Replace(pDepartment, "'", "\'") & "' MaxResults 1"
+                qstr = "SELECT * FROM Department WHERE Name = '" & EscapeQBOFld(pDepartment) & "' MaxResults 1"
                 Dim qsdept As New Intuit.Ipp.QueryFilter.QueryService(Of Department)(theContext)
                 Try
                     ' If no department matches, FirstOrDefault gives Nothing and reading Id
@@ -255,7 +261,7 @@ Partial Public Class QBAPIV3Cl
             pTermsRef = pTermsID
             If String.IsNullOrEmpty(pTermsRef) Then
                 ' The same quote escaping as the department query.
-                qstr = "SELECT * FROM Term WHERE Name = '" & Replace(pTerms, "'", "\'") & "' MaxResults 1"
+                qstr = "SELECT * FROM Term WHERE Name = '" & EscapeQBOFld(pTerms) & "' MaxResults 1"
                 Dim qsdtl As New Intuit.Ipp.QueryFilter.QueryService(Of Term)(theContext)
                 Try
                     Dim trm As Term = qsdtl.ExecuteIdsQuery(qstr).FirstOrDefault()
