@@ -113,7 +113,7 @@ Partial Public Class QBAPIV3Cl
             samt = 0
             sunitprice = 0
             pOutReason = "Adding Item Based Exp for item=" & pItemName
-            If aIsNotNil(pItemName) OrElse aIsNotNil(pItemId) Then
+            If aIsNotNil(pItemName) Then
                 Dim tTheItemName As String = pItemName
                 Dim tId = QBAPIItemQuerySub(tTheItemName, Nothing, "", False, -1, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
                 If tId Is Nothing OrElse tId.Count < 1 Then
@@ -155,7 +155,6 @@ Partial Public Class QBAPIV3Cl
                     pSLine.ItemElementName = ItemChoiceType.UnitPrice
                 End If
             End If
-            If String.IsNullOrEmpty(pQty) Then pQty = "1"
 
             If String.IsNullOrEmpty(pAmt) Then
                 If String.IsNullOrEmpty(pQty) AndAlso String.IsNullOrEmpty(pUnitPrice) Then
@@ -173,8 +172,10 @@ Partial Public Class QBAPIV3Cl
                 Else
                     NdxCustomer = 2
                     pOutReason = "Invalid Amt " & pAmt
+                    GoTo Returning
                 End If
             End If
+            If String.IsNullOrEmpty(pQty) Then pQty = "1"
 
             pOutReason = " Do Taxes"
             ' VB string comparison treats Nothing as "", so an omitted tax code leaves TaxCodeRef
