@@ -68,12 +68,12 @@ Partial Public Class QBAPIV3Cl
 
             ' A name lookup happens only when neither an id nor an item object was passed.
             If String.IsNullOrEmpty(pItemId) AndAlso pItemObj2 Is Nothing Then
-                If pItemName IsNot Nothing OrElse pItemName = "" Then
+                If Not String.IsNullOrEmpty(pItemName) Then
                     Dim TheQueryItemService As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.Item)(myContext)
                     mySQL = "Select * From Item StartPosition 1 MaxResults 1"
                     ' Single quotes are escaped with a backslash for the service's query language,
                     ' so a name such as O'Brien still matches.
-                    mySQL = "Select * From Item WHERE Name = '" & Replace(pItemName, "'", "\'") & "' MaxResults 1"
+                    mySQL = "Select * From Item WHERE Name = '" & EscapeQBOFld(pItemName) & "' MaxResults 1"
                     pOutReason = "Adding Invoice Line for item=" & pItemName & " SQL=" & mySQL
                     ' With no matching item, FirstOrDefault gives Nothing and the next statement
                     ' throws. The outer Catch then returns False with "Failed to create
@@ -93,6 +93,11 @@ Partial Public Class QBAPIV3Cl
                     .name = pItemName,
                     .Value = pItemId
                 }
+            ElseIf pItemObj2 IsNot Nothing Then
+                outPaymentLineDet.ItemRef = New ReferenceType With {
+                    .name = pItemObj2.Name,
+                    .Value = pItemObj2.Id
+                }
             End If
 HaveItem:
             WhereAt = "Doing Invoice line add item=" & pItemName & " Have item "
@@ -104,14 +109,15 @@ HaveItem:
             outPaymentLine.DetailType = LineDetailTypeEnum.PaymentLineDetail
             outPaymentLine.DetailTypeSpecified = True
 
-            If String.IsNullOrEmpty(pQty) Then pQty = "1"
-
 
             If String.IsNullOrEmpty(pAmt) Then
                 If String.IsNullOrEmpty(pQty) AndAlso String.IsNullOrEmpty(pUnitPrice) Then
                     pOutReason = "No Amount, Price or Qty "
                     Return False
                 End If
+                If String.IsNullOrEmpty(pQty) Then pQty = "1"
+                Decimal.TryParse(pUnitPrice, woPrice)
+                Decimal.TryParse(pQty, baseAmount)
                 outAmount = woPrice * baseAmount
                 outPaymentLine.Amount = outAmount
                 outPaymentLine.AmountSpecified = True
@@ -120,6 +126,7 @@ HaveItem:
                 outPaymentLine.AmountSpecified = True
             Else
                 pOutReason = "Invalid Amt " & pAmt
+                Return False
             End If
 
             pOutReason = "Invoice Do Taxes"
@@ -131,7 +138,7 @@ HaveItem:
             If Not String.IsNullOrEmpty(pClass) OrElse Not String.IsNullOrEmpty(pClassID) Then
                 classId = pClassID
                 If String.IsNullOrEmpty(classId) Then
-                    mySQL = "SELECT * FROM Class WHERE Name = '" & Replace(pClass, "'", "\'") & "' MaxResults 1"
+                    mySQL = "SELECT * FROM Class WHERE Name = '" & EscapeQBOFld(pClass) & "' MaxResults 1"
                     Dim TheQueryClassService As New Intuit.Ipp.QueryFilter.QueryService(Of [Class])(myContext)
                     Try
                         ' No matching class makes FirstOrDefault return Nothing, so .Id throws
@@ -221,7 +228,7 @@ HaveItem:
             QBAPIVendorModSubFromVendorObj = pOutVendor IsNot Nothing
         Catch exc As Exception
             Dim Msg2 As String = ""
-            Dim icex As Intuit.Ipp.Exception.IdsException = exc.InnerException
+            Dim icex As Intuit.Ipp.Exception.IdsException = TryCast(exc.InnerException, Intuit.Ipp.Exception.IdsException)
             If icex IsNot Nothing AndAlso icex.InnerExceptions IsNot Nothing AndAlso icex.InnerExceptions.Count > 0 Then
                 Msg2 = vbCrLf & icex.Message
             End If
@@ -302,8 +309,8 @@ HaveItem:
 
 
         ' A False result only replaces pOutReason; the update below is still sent.
-        If (Not QBAPIVendorAddModCommonSub(pVendor, pName, pLName, pFName, pMName, pTitle, pSuffix, "", False, pPrintOnName, Nothing, Nothing, Nothing, pPhone, pPhoneAlt, Nothing,
-                                           pPhoneMobile, pFax, pBAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, Nothing, Nothing, "", pNotes, False, Nothing, Nothing, pTerms, pTermsId, Nothing, pTaxNumber,
+        If (Not QBAPIVendorAddModCommonSub(pVendor, pName, pLName, pFName, pMName, pTitle, pSuffix, "", False, pPrintOnName, pCompany, pParent, pParentId, pPhone, pPhoneAlt, Nothing,
+                                           pPhoneMobile, pFax, pBAddrAR, pEmail, pWeb, pActive, pContact, pContactAlt, TaxCode, Nothing, "", pNotes, False, Nothing, Nothing, pTerms, pTermsId, Nothing, pTaxNumber,
                                            pAccntNo, p1099Str, "", "", False, pOutReason)) Then
             pOutReason = " Add/Mod failed"
         End If
@@ -314,7 +321,7 @@ HaveItem:
             QBAPIVendorModSub = pOutVendor IsNot Nothing
         Catch ex As Exception
             pOutReason = ex.Message & " "
-            Dim exc As Intuit.Ipp.Exception.IdsException = ex.InnerException
+            Dim exc As Intuit.Ipp.Exception.IdsException = TryCast(ex.InnerException, Intuit.Ipp.Exception.IdsException)
             If Not exc Is Nothing AndAlso Not exc.InnerExceptions Is Nothing AndAlso exc.InnerExceptions.Count > 0 Then pOutReason = pOutReason & vbCrLf & exc.Message
 
             If (Not pVendor Is Nothing) Then
@@ -437,12 +444,13 @@ HaveItem:
             If exc.InnerException IsNot Nothing Then
                 pOutReason = pOutReason & " " & exc.InnerException.Message
             End If
-            Dim icex As Intuit.Ipp.Exception.IdsException = exc
+            Dim icex As Intuit.Ipp.Exception.IdsException = TryCast(exc, Intuit.Ipp.Exception.IdsException)
             Dim eob As Object = exc
-            ' Late binding through Object reads InnerExceptions without a typed cast. Only the
+            ' InnerExceptions is read through a typed cast of the inner exception. Only the
             ' first inner error is appended.
-            If eob.InnerException IsNot Nothing AndAlso eob.InnerException.InnerExceptions IsNot Nothing Then
-                pOutReason = pOutReason & " " & eob.InnerException.innerexceptions(0).ToString
+            Dim innerIds As Intuit.Ipp.Exception.IdsException = TryCast(exc.InnerException, Intuit.Ipp.Exception.IdsException)
+            If innerIds IsNot Nothing AndAlso innerIds.InnerExceptions IsNot Nothing AndAlso innerIds.InnerExceptions.Count > 0 Then
+                pOutReason = pOutReason & " " & innerIds.InnerExceptions(0).ToString
             End If
 
             Dim tData As String = Right(exc.StackTrace, 10)
