@@ -75,6 +75,7 @@ Partial Public Class QBAPIV3Cl
             ' set below are sent.
             If pSyncToken <> "" Then
                 pCustomer.sparse = True
+                pCustomer.sparseSpecified = True
             End If
         End If
         If pCustomer Is Nothing Then
@@ -84,6 +85,7 @@ Partial Public Class QBAPIV3Cl
                 pOutReason = "Not object and ID or SyncToken is blank "
                 GoTo JustLeave
             End If
+            pCustomer = New Customer With {.Id = pId, .SyncToken = pSyncToken, .sparse = True, .sparseSpecified = True}
         End If
         If Not QBAPICustomerAddModCommonSub(pCustomer,
                                            pName, pLName, pFName, pMName, pTitle, pSuffix, pDisplayName,
@@ -109,7 +111,7 @@ Partial Public Class QBAPIV3Cl
             End If
         Catch ex As Exception
             pOutReason = "AB API Customer Mod Sub Err=" & ex.Message
-            Dim idsEx As Intuit.Ipp.Exception.IdsException = ex.InnerException
+            Dim idsEx As Intuit.Ipp.Exception.IdsException = TryCast(ex.InnerException, Intuit.Ipp.Exception.IdsException)
             If MyTesting Then L = 0 : Debugger.Break()
             If Not idsEx Is Nothing AndAlso Not idsEx.InnerExceptions Is Nothing AndAlso idsEx.InnerExceptions.Count > 0 Then
                 pOutReason &= vbCrLf & idsEx.Message
@@ -178,9 +180,9 @@ OutOfHere:
                 pOutReason = "Invalid Date Time Create From " & pDateTimeCreateFromStr
                 GoTo JustLeave
             End If
-            ' The create range filters on TxnDate. Values are sent as yyyy-MM-ddTHH:mm:ss with no
+            ' The create range filters on MetaData.CreateTime. Values are sent as yyyy-MM-ddTHH:mm:ss with no
             ' time zone offset.
-            SQL += Chr & " TxnDate >='" & Replace(Format(DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+            SQL += Chr & " MetaData.CreateTime >='" & Replace(Format(DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
             Chr = " AND "
         End If
         If pDateTimeCreateToStr <> "" Then
@@ -188,7 +190,7 @@ OutOfHere:
                 pOutReason = "Invalid Date Time Create To " & pDateTimeCreateToStr
                 GoTo JustLeave
             End If
-            SQL += Chr & " TxnDate <='" & Replace(Format(DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+            SQL += Chr & " MetaData.CreateTime <='" & Replace(Format(DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
             Chr = " AND "
         End If
         'Metadata.LastUpdatedTime >= '2011-03-21T04:30:49-08:00' ORDERBY Id ASC STARTPOSITION 1 MAXRESULTS 1000
@@ -217,8 +219,8 @@ OutOfHere:
         Dim GetLimVar As Integer = CInt(Val(MaxLim))
         For z As Integer = 0 To 99999
             ' The placeholder is replaced on each page. With a limit of 1000 the start positions
-            ' are 0, 1000, 2000 and so on. A query without the placeholder runs only once.
-            ThisSQL = SQL.Replace("%start%", Format((z * GetLimVar), "0"))
+            ' are 1, 1001, 2001 and so on. A query without the placeholder runs only once.
+            ThisSQL = SQL.Replace("%start%", Format((z * GetLimVar) + 1, "0"))
             Try
                 ThisEnty = QyService.ExecuteIdsQuery(ThisSQL)
             Catch exp As Intuit.Ipp.Exception.IdsException

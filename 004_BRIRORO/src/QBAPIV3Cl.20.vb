@@ -85,8 +85,8 @@ Partial Public Class QBAPIV3Cl
             End If
             For PageNum = 0 To 9999
                 ' Only the full-list query contains %start%. With PageSize 1000, page 3
-                ' substitutes 3000; other queries run unchanged.
-                dim tempsetting = CurSQL.Replace("%start%", format( pagenum * pagesize ,"0") )
+                ' substitutes 3001; other queries run unchanged.
+                dim tempsetting = CurSQL.Replace("%start%", format( pagenum * pagesize + 1 ,"0") )
                 vobjs = QService.ExecuteIdsQuery(tempsetting)
                 If vobjs Is Nothing Then Exit For
                 If vobjs.count = 0 Then Exit For

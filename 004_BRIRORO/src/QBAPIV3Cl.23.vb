@@ -217,9 +217,9 @@ Partial Public Class QBAPIV3Cl
             Dim iSubTot As Integer = 0 ' For those that are greater than the QBO Limit
 
             Do
-                ' Offset is page count times page size: pass 0 gives 0, pass 1 gives 1000, pass 2
-                ' gives 2000.
-                sSQL = sStr.Replace("%start%", Format((iSubTot * iQBOGetLimit), "0"))
+                ' Offset is page count times page size: pass 0 gives 1, pass 1 gives 1001, pass 2
+                ' gives 2001.
+                sSQL = sStr.Replace("%start%", Format((iSubTot * iQBOGetLimit) + 1, "0"))
                 fnDebug("AB API Account Query Sub SQL=" & sSQL, 5, False, True, True, False, False)
                 CustomerArray = querySvc.ExecuteIdsQuery(sSQL)
                 If (CustomerArray Is Nothing OrElse CustomerArray.count = 0) AndAlso pName = "" AndAlso pAccountNo <> "" AndAlso QueryIter < 2 Then

@@ -217,7 +217,7 @@ Partial Public Class QBAPIV3Cl
             Dim aItem As Bill = Nothing
             Dim aCurCnt = 0
             Do
-                aFinalSQL = aSQL.Replace("%start%", Format(aCurCnt * aMaxInt, "0"))
+                aFinalSQL = aSQL.Replace("%start%", Format(aCurCnt * aMaxInt + 1, "0"))
                 fnDebug("AB API Bill Query Sub SQL=" & aFinalSQL, 5, False, True, True, False, False)
                 aDataSvcResults = aQueryService.ExecuteIdsQuery(aFinalSQL)
                 ' For paged queries, an empty or missing result page is the normal way out of the

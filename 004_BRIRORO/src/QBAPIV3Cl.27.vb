@@ -196,9 +196,9 @@ Partial Public Class QBAPIV3Cl
             Dim lCreditMemo As VendorCredit = Nothing
             For lCnt As Integer = 0 To 99999
                 ' Page n starts at n times the page size, so with a limit of 1000 the third pass
-                ' (lCnt = 2) sends STARTPOSITION 2000. When lLimit is empty, Val gives 0, but then
+                ' (lCnt = 2) sends STARTPOSITION 2001. When lLimit is empty, Val gives 0, but then
                 ' the query has no placeholder and only one pass runs.
-                lSQL2 = lSQL.Replace("%start%", Format(lCnt * lLimitNum, "0"))
+                lSQL2 = lSQL.Replace("%start%", Format(lCnt * lLimitNum + 1, "0"))
 
 
                 fnDebug("AB API Vendor Credit Query Sub SQL=" & lSQL2, 5, False, True, True, False, False)
@@ -362,7 +362,7 @@ ExitTry:
             Dim lLimitNum As Integer = Val(lLimit)
             Dim lCreditMemo As CreditMemo = Nothing
             For lCnt As Integer = 0 To 99999
-                lSQL2 = lSQL.Replace("%start%", Format(lCnt * lLimitNum, "0"))
+                lSQL2 = lSQL.Replace("%start%", Format(lCnt * lLimitNum + 1, "0"))
 
                 fnDebug("AB API Credit Memo Query Sub SQL=" & lSQL2, 5, False, True, True, False, False)
                 qr = lQueryService.ExecuteIdsQuery(lSQL2)

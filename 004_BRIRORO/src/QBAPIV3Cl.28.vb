@@ -170,8 +170,8 @@ Partial Public Class QBAPIV3Cl
 			bigCt = 0
 			Do
 				' Batch n starts at n * page size. For example, bigCt 2 with page size 1000 gives
-				' STARTPOSITION 2000.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum, "0"))
+				' STARTPOSITION 2001.
+				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Estimate Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)
@@ -417,8 +417,8 @@ fini:
 			bigCt = 0
 			Do
 				' Batch n starts at n * page size. For example, bigCt 2 with page size 1000 gives
-				' STARTPOSITION 2000.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum, "0"))
+				' STARTPOSITION 2001.
+				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Invoice Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)

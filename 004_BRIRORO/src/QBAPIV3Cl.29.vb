@@ -211,10 +211,10 @@ Partial Public Class QBAPIV3Cl
             End If
             Dim rec As TimeActivity = Nothing
             ' Pages are fetched until one comes back empty. The "%start%" placeholder is rewritten
-            ' as page index times the page size: with the 1000 limit, the offsets are 0, 1000,
-            ' 2000 and so on. 99999 caps the number of pages.
+            ' as page index times the page size: with the 1000 limit, the offsets are 1, 1001,
+            ' 2001 and so on. 99999 caps the number of pages.
             For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount, "0"))
+                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
                 trc = "AB API TimeActivity Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)
@@ -403,7 +403,7 @@ Catch1:
             End If
             Dim rec As Intuit.Ipp.Data.Payment = Nothing
             For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount, "0"))
+                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
                 trc = "AB API Payment Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)

@@ -187,9 +187,9 @@ GetXML:
             Dim tJEC As Intuit.Ipp.Data.JournalEntry
             Dim tloopcnt As Integer = 0
             Do
-                ' Start positions step by the page size: with a limit of 1000 they are 0, 1000,
-                ' 2000 and so on.
-                tSQL = tWhereStr.Replace("%start%", Format(tloopcnt * tQueryMax1, "0"))
+                ' Start positions step by the page size: with a limit of 1000 they are 1, 1001,
+                ' 2001 and so on.
+                tSQL = tWhereStr.Replace("%start%", Format(tloopcnt * tQueryMax1 + 1, "0"))
                 fnDebug("AB API Journal Entry Query Sub SQL=" & tSQL, 5, False, True, True, False, False)
                 tQueryR = tServiceJournalEntry.ExecuteIdsQuery(tSQL)
                 ' An empty or missing page ends the paging. Loop While also caps it at 99999

@@ -147,8 +147,8 @@ Partial Public Class QBAPIV3Cl
             End If
             For iPage As Integer = 0 To 99999
                 ' Each page starts at the page number times the page size. With size 1000, page 2
-                ' starts at 2000.
-                sSQLReal = sSQL.Replace("%start%", Format(iPage * iNMax, "0"))
+                ' starts at 2001.
+                sSQLReal = sSQL.Replace("%start%", Format(iPage * iNMax + 1, "0"))
                 fnDebug("AB API Purchase Query Sub SQL=" & sSQLReal, 5, False, True, True, False, False)
                 aRet = purchaseQueryService.ExecuteIdsQuery(sSQLReal)
                 ' An empty or missing result ends the paging.

@@ -243,14 +243,14 @@ Partial Public Class QBAPIV3Cl
         Dim tFeed As String = ""
 
         ' The page size comes from the limit, and page i starts at i times that size. With a limit
-        ' of 1000, pages start at 0, 1000, 2000 and so on. A non-numeric limit gives 0.
+        ' of 1000, pages start at 1, 1001, 2001 and so on. A non-numeric limit gives 0.
         Dim avail As Integer = Val(mMaxResults)
         Dim voca As SalesReceipt = Nothing
 
         ' The loop ends on the first empty page. It also ends after one page when the query has no
         ' placeholder, because every request would then be identical.
         For i = 0 To 99999
-            tFeed = mSelStr.Replace("%start%", Format(i * avail, "0"))
+            tFeed = mSelStr.Replace("%start%", Format(i * avail + 1, "0"))
             fnDebug("AB API Sales Receipt Query Sub SQL=" & tFeed, 5, False, True, True, False, False)
             srCol = ippe.ExecuteIdsQuery(tFeed)
 

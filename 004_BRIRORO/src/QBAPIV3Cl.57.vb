@@ -217,8 +217,8 @@ ErrHandler:
     Dim PageSize As Integer = CInt(Val(MaxStr))
     Dim PageNo As Integer = 0
     Do
-      ' The page offset is PageNo * PageSize, so page 2 with a size of 1000 starts at 2000.
-      SQLPage = SQL.Replace("%start%", Format(PageNo * PageSize, "0"))
+      ' The page offset is PageNo * PageSize, so page 2 with a size of 1000 starts at 2001.
+      SQLPage = SQL.Replace("%start%", Format(PageNo * PageSize + 1, "0"))
       Try
         ' Only IdsException is caught here; any other exception goes to the caller.
         QueryResult = QS.ExecuteIdsQuery(SQLPage, QueryOperationType.query)
