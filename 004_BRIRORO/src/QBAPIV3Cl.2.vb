@@ -218,8 +218,8 @@ ErrorHandler:
         TheTermRet.sparse = True
         TheTermRet.Id = pId
         TheTermRet.SyncToken = pOutInSyncToken
-        ' Name is always sent, even when pName is empty.
-        TheTermRet.Name = pName
+        ' Name is sent only when pName is given.
+        If pName <> "" Then TheTermRet.Name = pName
         TheTermRet.Type = pType ' Standard is explicit type
 
         If pDiscPct <> "" Then
@@ -237,10 +237,12 @@ ErrorHandler:
         End If
 
         ' if there is a due Days indicated use it otherwise if they want the complex terms terms type calls for it 
-        vStandTermDays = Val(pDueDays)
+        If pDueDays <> "" Then
+            vStandTermDays = Val(pDueDays)
 
-        TheTermRet.AnyIntuitObjects = New Object() {vStandTermDays}
-        TheTermRet.ItemsElementName = New ItemsChoiceType() {ItemsChoiceType.DueDays}
+            TheTermRet.AnyIntuitObjects = New Object() {vStandTermDays}
+            TheTermRet.ItemsElementName = New ItemsChoiceType() {ItemsChoiceType.DueDays}
+        End If
 
         If pDueDays <> "" AndAlso pType = "STANDARD" Then
             vStandTermDays = Val(pDueDays)
@@ -268,7 +270,7 @@ ErrorHandler:
             If pDateMinDays <> "" Then
                 anyintuitObj.Add(pDateMinDays)
                 vHasOption += 1
-                itemselementname.Add(ItemsChoiceType.DiscountDays) ' Looks wrtong
+                itemselementname.Add(ItemsChoiceType.DueDays) ' same element as the Add method
             End If
 
             If anyintuitObj IsNot Nothing AndAlso anyintuitObj.Count > 0 Then
@@ -313,12 +315,12 @@ ErrorHandler:
             pOutReason &= " " & ex.InnerException.Message
         End If
         Dim TheErr As IdsException = TryCast(ex, IdsException)
-        ' Typing as Object lets the late-bound calls read InnerExceptions from whatever inner
-        ' exception type is present. Only the first entry is appended.
-        Dim ex1 As Object = ex
+        ' InnerExceptions is read only when the inner exception is an IdsException. Only the
+        ' first entry is appended.
+        Dim ex1 As IdsException = TryCast(ex.InnerException, IdsException)
 
-        If ex1.InnerException IsNot Nothing AndAlso ex1.InnerException.InnerExceptions IsNot Nothing Then
-            pOutReason &= " " & ex1.InnerException.innerexceptions(0).ToString
+        If ex1 IsNot Nothing AndAlso ex1.InnerExceptions IsNot Nothing AndAlso ex1.InnerExceptions.Count > 0 Then
+            pOutReason &= " " & ex1.InnerExceptions(0).ToString
         End If
 
         pOutReason &= " where=" & WhereAt
@@ -367,6 +369,9 @@ ErrorHandler:
 
         If theContext Is Nothing Then
             If QBAPIHouseKeeper(vAuthEncUrl, vOauthConsumerKey, vOauthConsumerSecret, vQBTokenKey, vTokenSecret, vcontext, vDataService, skip, Nothing, pOutReason) = False Then Return False
+        Else
+            vcontext = theContext
+            vDataService = TheDataService
         End If
 
         ' Need to have a customer, terms (must be foreign and forieg must have exchange rate). 
