@@ -24,7 +24,7 @@ Partial Public Class QBAPIV3Cl
     ''' when both are empty. Each row found is also recorded in the local arrays.
     ''' </summary>
     Public Shared Function QBAPIClassQuerySub(ByVal pName As String, Optional ByVal pId As String = Nothing,
-                                          Optional pOutSyncToken As String = Nothing,
+                                          Optional ByRef pOutSyncToken As String = Nothing,
                                           Optional pActive As String = "",
                                           Optional ByRef pCol As Collection = Nothing, Optional ByRef pOutRetObj As Intuit.Ipp.Data.Class = Nothing, Optional ByRef pOutID As String = Nothing,
                                           Optional pUseSubName As Boolean = False, Optional ByRef pOutReason As String = "") As List(Of Intuit.Ipp.Data.Class)
@@ -234,8 +234,8 @@ Partial Public Class QBAPIV3Cl
                     GoTo ErrorExit
                 End If
             Else
-                pOutID = ClassIDAR(custNdx)
-                pOutSyncToken = ClassSyncTokenAR(custNdx)
+                pOutInParentId = ClassIDAR(custNdx)
+                pOutParentSyncToken = ClassSyncTokenAR(custNdx)
             End If
         End If
 
@@ -248,10 +248,10 @@ Partial Public Class QBAPIV3Cl
                     pOutReason = "Parent (" & pParent & "/" & pOutInParentId & ") not found for " & pName
                     GoTo ErrorExit
                 End If
-            End If
 
-            pParent = ClassFNAR(Level)
-            pOutInParentId = ClassIDAR(Level)
+                pParent = ClassFNAR(Level)
+                pOutInParentId = ClassIDAR(Level)
+            End If
 
 
             WhereAt = "CAS, parent=" + pParent + " level=" + CStr(s)
