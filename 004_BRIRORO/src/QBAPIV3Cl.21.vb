@@ -26,7 +26,7 @@ Partial Public Class QBAPIV3Cl
 
 #Region "Department Borrowed from Classes"
     Shared Function QBAPIDepartmentAddSub(ByVal pName As String, Optional ByVal pParent As String = "", Optional ByRef pOutID As String = "",
-                    Optional ByVal pOutSyncToken As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Department = Nothing,
+                    Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Department = Nothing,
                     Optional ByRef pOutReason As String = "") As Boolean
 
 
@@ -78,6 +78,10 @@ Partial Public Class QBAPIV3Cl
             held = Join(sAR, ":")
             '      see if the parent department exists because if not we need to add it
             LGD = QBAPIDepartmentQuerySub(held, Nothing, "", "", Nothing, pOutReason)
+            If CommonStubNew.aIsNothingOrEmpty(LGD, "") = True AndAlso pOutReason <> "" Then
+                pOutReason = "Failed to add Department Parent Query failed Name=" & pName & "Parent=" & held & " " & pOutReason
+                GoTo NoDup
+            End If
             If CommonStubNew.aIsNothingOrEmpty(LGD, "") = True Then
                 ' theParent is passed as pOutID, so it receives the Id of the parent just created,
                 ' which becomes ParentRef.Value below.
@@ -100,6 +104,9 @@ Partial Public Class QBAPIV3Cl
             With pOutRetObj.ParentRef
                 QBSetVal(.name, pParent, False, False, False, True, False, -4, "")
             End With
+            If theParent = "" Then
+                QBAPIDepartmentQuerySub(pParent, Nothing, theParent, "", Nothing, pOutReason)
+            End If
             pOutRetObj.ParentRef.Value = theParent
         End If
         ' The returned object carries the Id and SyncToken assigned by the service.
@@ -568,10 +575,10 @@ NoResponses:
                         pCCO.ActiveSpecified = True
                     End If
 
-                    ' This path matches pActiveStr case-sensitively on a leading "T" or "F" only.
-                    ' Any other non-empty value, such as "Y" or "1", excludes every record, unlike
-                    ' the SQL path.
-                    If pActiveStr = "" OrElse ((pActiveStr.StartsWith("T") AndAlso pCCO.Active) OrElse (pActiveStr.StartsWith("F") AndAlso pCCO.Active = False)) Then
+                    ' As in the SQL path, only the first character of pActiveStr counts, in any
+                    ' case: "T", "Y" or "1" selects active records, anything else inactive ones.
+                    TmpFlagStr = UCase(Left(pActiveStr, 1))
+                    If pActiveStr = "" OrElse ((TmpFlagStr = "T" OrElse TmpFlagStr = "Y" OrElse TmpFlagStr = "1") = pCCO.Active) Then
                         If codeVal <> "" Then
                             pCCO.Code = codeVal
                         End If
