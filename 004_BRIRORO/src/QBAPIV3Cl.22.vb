@@ -34,9 +34,10 @@ Partial Public Class QBAPIV3Cl
         Dim QueryService = New QueryService(Of Employee)(theContext)
         Dim ent As Object = Nothing
         Try
-            ' No name and no id lists all employees. Otherwise id wins, then employee number, then
-            ' a name with a colon is matched against FullyQualifiedName, else against DisplayName.
-            If (pName = "" AndAlso pId = "") Then
+            ' No name, id or employee number lists all employees. Otherwise id wins, then employee
+            ' number, then a name with a colon is matched against FullyQualifiedName, else against
+            ' DisplayName.
+            If (pName = "" AndAlso pId = "" AndAlso pAccntNo = "") Then
                 Querystr = "SELECT * FROM employee "
             ElseIf pId <> "" Then
                 Querystr = "SELECT * FROM employee WHERE Id = '" & EscapeQBOFld(pId) & "' MaxResults 1"
@@ -59,10 +60,11 @@ Partial Public Class QBAPIV3Cl
                 For Each item As Object In ent
                     retObjAR.Add(DirectCast(item, Employee))
                 Next
-            End If
-            retObj = QueryService.ExecuteIdsQuery(Querystr).FirstOrDefault()
-            If retObj IsNot Nothing Then
-                retObjAR.Add(retObj)
+            Else
+                retObj = QueryService.ExecuteIdsQuery(Querystr).FirstOrDefault()
+                If retObj IsNot Nothing Then
+                    retObjAR.Add(retObj)
+                End If
             End If
 
             ' The single-object output is set only when exactly one employee was found.
@@ -82,7 +84,7 @@ Partial Public Class QBAPIV3Cl
     ''' Creates an account from a plain or colon-separated full name, adding missing parents first
     ''' when pAddParents is True. Returns True when the service accepts it.
     ''' </summary>
-    Public Shared Function QBAPIAccountAddSub(ByVal pName As String, ByVal pAccountType As Intuit.Ipp.Data.AccountTypeEnum, Optional ByVal pAccountSubType As String = "", Optional ByVal pAccntNum As String = "", Optional ByVal pBankNum As String = "", Optional ByVal pDesc As String = "", Optional ByVal pParent As String = "", Optional ByVal pOpenBalAmtStr As String = "", Optional ByVal pOpenBalDate As String = "", Optional ByRef pOutID As String = "", Optional ByVal pOutSyncToken As String = "", Optional ByRef pOutRetObj As Account = Nothing, Optional ByVal pAddParents As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPIAccountAddSub(ByVal pName As String, ByVal pAccountType As Intuit.Ipp.Data.AccountTypeEnum, Optional ByVal pAccountSubType As String = "", Optional ByVal pAccntNum As String = "", Optional ByVal pBankNum As String = "", Optional ByVal pDesc As String = "", Optional ByVal pParent As String = "", Optional ByVal pOpenBalAmtStr As String = "", Optional ByVal pOpenBalDate As String = "", Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Account = Nothing, Optional ByVal pAddParents As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
         ' Nesting depth of recursive calls, shown as Level in the exit log.
         Static QBAPIL As Integer
         Dim IsOK As Boolean
@@ -105,6 +107,7 @@ Partial Public Class QBAPIV3Cl
         ' "Assets : Bank" becomes "Assets:Bank".
         pName = Replace(Replace(pName, " :", ":", , , CompareMethod.Text), ": ", ":", , , CompareMethod.Text)
         SaveParentsForFailure = pParent
+        QBAPIL += 1
         subName = Trim(pName)
         If pName = "" Then
             pOutReason = "Account Name Missing "
@@ -115,7 +118,6 @@ Partial Public Class QBAPIV3Cl
             pOutReason = "Account Type (" & CInt(pAccountType) & ") Invalid Name=" & pName
             GoTo xit
         End If
-        QBAPIL += 1
         pOutTmpId12 = ""
         pOutTmpSyncToken12 = ""
         ' The last segment becomes the new account's name and the rest becomes its parent path.
@@ -242,7 +244,8 @@ Partial Public Class QBAPIV3Cl
                 Stop
             End If
 
-            ' Returning here skips the exit log and the depth decrement at xit.
+            ' Returning here skips the exit log at xit.
+            QBAPIL -= 1
             Return IsOK
         End Try
 xit:
@@ -312,7 +315,7 @@ xit:
                     End If
                 End If
                 ' With no name, slot 0 is treated like a failed lookup.
-                If pName = "" AndAlso pOutInNdx <= 0 Then
+                If pOutInNdx < 0 OrElse (pName = "" AndAlso pOutInNdx <= 0) Then
                     pOutReason = "Account Ndx missing for update " & pName
                     GoTo xit
                 End If
@@ -348,8 +351,10 @@ xit:
             If IsOK = True Then
                 pOutID = pOutAccount.Id
                 pOutInSyncToken = pOutAccount.SyncToken
-                ' The cache slot at pOutInNdx is refreshed from the server's reply, so the index
-                ' must be a valid slot here.
+                ' The cache slot at pOutInNdx is refreshed from the server's reply when the index
+                ' is a valid slot.
+                If pOutInNdx < 0 Then GoTo xit
+                Dim oldFN As String = AccountFNAR(pOutInNdx)
                 AccountRetAR(pOutInNdx) = pOutAccount
                 AccountSyncTokenAR(pOutInNdx) = pOutInSyncToken
                 AccountNameAR(pOutInNdx) = pOutAccount.Name
@@ -362,16 +367,16 @@ xit:
                 If AccountTypeAR(pOutInNdx) <> pOutAccount.AccountType Then
                     ' kill old typ entry
                     If AccountTypeAR(pOutInNdx) = AccountTypeEnum.Bank Then
-                        arNdx = Array.IndexOf(AccountBanksAR, pOutInSyncToken)
+                        arNdx = Array.IndexOf(AccountBanksAR, oldFN)
                         If arNdx > -1 Then AccountBanksAR(arNdx) = ""
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.CreditCard Then
-                        arNdx = Array.IndexOf(AccountCreditCardsAR, pOutInSyncToken)
+                        arNdx = Array.IndexOf(AccountCreditCardsAR, oldFN)
                         If arNdx > -1 Then AccountCreditCardsAR(arNdx) = ""
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsPayable Then
-                        arNdx = Array.IndexOf(AccountAPsAR, pOutInSyncToken)
+                        arNdx = Array.IndexOf(AccountAPsAR, oldFN)
                         If arNdx > -1 Then AccountAPsAR(arNdx) = ""
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsReceivable Then
-                        arNdx = Array.IndexOf(AccountARsAR, pOutInSyncToken)
+                        arNdx = Array.IndexOf(AccountARsAR, oldFN)
                         If arNdx > -1 Then AccountARsAR(arNdx) = ""
                     End If
 
@@ -383,21 +388,25 @@ xit:
                             ReDim Preserve AccountBanksAR(AccountBanksNdx + 2)
                         End If
                         AccountBanksAR(AccountBanksNdx) = pOutAccount.FullyQualifiedName
+                        AccountBanksNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.CreditCard Then
                         If AccountCreditCardsNdx >= AccountCreditCardsAR.Length - 1 Then
                             ReDim Preserve AccountCreditCardsAR(AccountCreditCardsNdx + 2)
                         End If
                         AccountCreditCardsAR(AccountCreditCardsNdx) = pOutAccount.FullyQualifiedName
+                        AccountCreditCardsNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsPayable Then
                         If AccountAPsNdx >= AccountAPsAR.Length - 1 Then
                             ReDim Preserve AccountAPsAR(AccountAPsNdx + 2)
                         End If
                         AccountAPsAR(AccountAPsNdx) = pOutAccount.FullyQualifiedName
+                        AccountAPsNdx += 1
                     ElseIf AccountTypeAR(pOutInNdx) = AccountTypeEnum.AccountsReceivable Then
                         If AccountARsNdx >= AccountARsAR.Length - 1 Then
                             ReDim Preserve AccountARsAR(AccountARsNdx + 2)
                         End If
                         AccountARsAR(AccountARsNdx) = pOutAccount.FullyQualifiedName
+                        AccountARsNdx += 1
                     End If
                 End If
             End If
