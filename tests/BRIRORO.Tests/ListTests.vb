@@ -134,4 +134,15 @@ Public Class ListTests
     Assert.Equal(cust.Id, pOutRet.Id)
   End Sub
 
+  <Fact>
+  Public Sub DepartmentQuerySub_NameEndingWithBackslash_FindsIt()
+    Dim sReason As String = ""
+    Dim sName As String = "Dock " & Guid.NewGuid().ToString("N").Substring(0, 6) & "\"
+    Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = sName})
+
+    Dim found = QBAPIV3Cl.QBAPIDepartmentQuerySub(sName, Nothing, "", "", Nothing, sReason)
+    Assert.True(found IsNot Nothing AndAlso found.Count = 1, sReason)
+    Assert.Equal(dept.Id, found(0).Id)
+  End Sub
+
 End Class
