@@ -159,4 +159,17 @@ Public Class TxnTests
     Assert.Empty(New Intuit.Ipp.QueryFilter.QueryService(Of Customer)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Customer WHERE Id = '" & cust.Id & "'"))
   End Sub
 
+  <Fact>
+  Public Sub ItemBasedExpenseLine_WithoutAmountPriceOrQty_IsRefused()
+    Dim sReason As String = ""
+    Dim sIncome = "Parts Sales " & Tag
+    AddAccount(sIncome, AccountTypeEnum.Income)
+    AddServiceItem("Toner " & Tag, sIncome)
+
+    Dim lines As New List(Of Line)
+    Assert.False(QBAPIV3Cl.QBAPIAddItemBasedExpenseLine(lines, "Toner " & Tag, "", "Toner", "", "", "", pOutReason:=sReason))
+    Assert.Contains("No Amount, Price or Qty", sReason)
+    Assert.Empty(lines)
+  End Sub
+
 End Class
