@@ -67,6 +67,13 @@ Public Class DesktopCompanyTests
     Return XDocument.Load(CompanyFile).Root.Elements(pName).ToList()
   End Function
 
+  ' Records a test needs on top of the seeded company, written before the company is opened.
+  Private Sub AddToStore(ByVal ParamArray pRecords As XElement())
+    Dim doc As XDocument = XDocument.Load(CompanyFile)
+    doc.Root.Add(pRecords)
+    doc.Save(CompanyFile)
+  End Sub
+
   <Fact>
   Public Sub OpenReadsCompanyThenInvoiceIsPostedAndBackedOut()
     OpenCompany(CompanyFile)
@@ -102,5 +109,17 @@ Public Class DesktopCompanyTests
     Assert.False(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason))
     Assert.Equal(3140, QBCommonBoth.StatusCode)
     Assert.Empty(StoreRecords("InvoiceRet"))
+  End Sub
+
+  ' As the vendor import adds a vendor: the terms it is given go with it and its ListID comes back.
+  <Fact>
+  Public Sub VendorIsAddedWithItsTermsAndItsListIDComesBack()
+    AddToStore(<StandardTermsRet><Name>Net 30</Name><StdDueDays>30</StdDueDays></StandardTermsRet>)
+    OpenCompany(CompanyFile)
+    Dim listId As String = ""
+    Assert.True(qbCommon.VendorAddSub("Harbor Toner Co", Nothing, Nothing, "Net 30", pOutListID:=listId))
+    Dim vendor As XElement = StoreRecords("VendorRet").Single()
+    Assert.Equal("Net 30", vendor.Element("TermsRef").Element("FullName").Value)
+    Assert.Equal(vendor.Element("ListID").Value, listId)
   End Sub
 End Class
