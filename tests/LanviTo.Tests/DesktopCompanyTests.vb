@@ -122,4 +122,18 @@ Public Class DesktopCompanyTests
     Assert.Equal("Net 30", vendor.Element("TermsRef").Element("FullName").Value)
     Assert.Equal(vendor.Element("ListID").Value, listId)
   End Sub
+
+  ' As the payroll item list is loaded for its drop-down: every wage item, active or not.
+  <Fact>
+  Public Sub PayrollWageItemsAreLoadedActiveAndInactive()
+    AddToStore(<PayrollItemWageRet><Name>Hourly Regular</Name><WageType>wtHourly</WageType></PayrollItemWageRet>,
+               <PayrollItemWageRet><Name>Old Salary</Name><IsActive>false</IsActive><WageType>wtSalary</WageType></PayrollItemWageRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.PayrollItemWageQuerySub())
+    Dim names As New List(Of String)
+    For Each wage As Object In qbCommon.PayrollItemWageCol
+      names.Add(CStr(wage.Name.GetValue))
+    Next
+    Assert.Equal({"Hourly Regular", "Old Salary"}, names)
+  End Sub
 End Class
