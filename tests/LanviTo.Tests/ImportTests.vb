@@ -657,4 +657,41 @@ Public Class ImportTests
     End Using
     Assert.Single(StoreRecords("InvoiceRet"))
   End Sub
+
+  ' The item lists kept in the cache file (written as the settings are saved, read back by the
+  ' next load when the item query is bypassed): the items after a group item come back too, each
+  ' with its part number.
+  <Fact>
+  Public Sub CachedItemsAfterAGroupItemAreReadBackWithTheirPartNumbers()
+    Dim s As frmSettingsBase = aLanviToM.FormSettingsBase
+    Dim boxes As System.Windows.Forms.CheckBox() = {s.chkCacheEnabled, s.chkCacheItems, s.chkBypassItemQuery,
+      s.chkCacheCustomers, s.chkCacheVendors, s.chkBypassCustomerQuery}
+    Dim saved As Boolean() = boxes.Select(Function(b) b.Checked).ToArray()
+    Try
+      For i As Integer = 0 To boxes.Length - 1
+        boxes(i).Checked = i < 3 ' the items only
+      Next
+      qbCommon.CheckItemXBounds(True, 100, 100, -33)
+      Dim items = {("Copier Kit", Interop.QBFC16.ENORItemRet.orirItemGroupRet, ""),
+                   ("Lease", Interop.QBFC16.ENORItemRet.orirItemServiceRet, "L-100"),
+                   ("Mono Copies", Interop.QBFC16.ENORItemRet.orirItemServiceRet, "M-200")}
+      For i As Integer = 0 To items.Length - 1
+        QBCommonBoth.ItemXFNAR(i) = items(i).Item1
+        QBCommonBoth.ItemXListIDAR(i) = "80000" & i & "-1"
+        qbCommon.ItemXITypeAR(i) = items(i).Item2
+        QBCommonBoth.ItemXMPNAR(i) = items(i).Item3
+      Next
+      QBCommonBoth.ItemXndx = items.Length
+      Assert.True(QBCache.WriteQBCacheFromAR(), ErrLog())
+
+      qbCommon.CheckItemXBounds(True, 100, 100, -33)
+      Assert.True(QBCache.BuildListARsFromCache(), ErrLog())
+      Assert.Equal(items.Select(Function(x) x.Item1), QBCommonBoth.ItemXFNAR.Take(QBCommonBoth.ItemXndx))
+      Assert.Equal(items.Select(Function(x) x.Item3), QBCommonBoth.ItemXMPNAR.Take(QBCommonBoth.ItemXndx))
+    Finally
+      For i As Integer = 0 To boxes.Length - 1
+        boxes(i).Checked = saved(i)
+      Next
+    End Try
+  End Sub
 End Class
