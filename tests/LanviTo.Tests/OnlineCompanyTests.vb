@@ -252,4 +252,26 @@ Public Class OnlineCompanyTests
     Assert.Contains("Unauthorized-401", sReason)
     Assert.False(QBCommonBoth.QBOpened)
   End Sub
+
+  ' A saved token past its time, and the sign-in service (a closed local port) not answering the
+  ' renewal: the open is refused, and the saved user stays for the next try.
+  <Fact>
+  Public Sub ExpiredTokenWithTheServiceUnreachableKeepsTheSavedUser()
+    Dim savedURL As String = qbCommonOAuth2.OAuth2URL
+    qbCommonOAuth2.OAuth2URL = "http://127.0.0.1:9/"
+    Try
+      qbCommonOAuth2.Oauth2user = "office@bayside.example"
+      Assert.True(qbCommonOAuth2.SaveUser(""))
+      Dim userFile As String = OSCommon.ProdPath & qbCommonOAuth2.UserFn
+      qbCommonQBOV3._ippRealmOAuthProfile = New IppRealmOAuthProfile With {
+        .accessToken = Token, .realmId = Realm, .expirationDateTime = DateTime.Now.AddHours(-1)}
+      Dim sReason As String = ""
+      Assert.False(qbCommonOAuth2.TestIfRefreshRequired(False, "", 5, sReason))
+      Assert.Contains("Refresh Token Failed", sReason)
+      Assert.True(File.Exists(userFile))
+    Finally
+      qbCommonOAuth2.OAuth2URL = savedURL.Replace("oauth2login/", "").Replace("oauth2logintest/", "")
+      qbCommonOAuth2.Oauth2user = ""
+    End Try
+  End Sub
 End Class
