@@ -136,4 +136,28 @@ Public Class DesktopCompanyTests
     Next
     Assert.Equal({"Hourly Regular", "Old Salary"}, names)
   End Sub
+
+  ' As the payment import applies a payment by transaction: the line's negative amount starts the
+  ' payment for that amount, applied to the invoice.
+  <Fact>
+  Public Sub PaymentLineStartsThePaymentAndAppliesItToTheInvoice()
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31", "March meter read"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pDoTax:=False))
+    Dim txnId As String = "", reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+
+    Dim f As frmMain = aLanviToM.FormMain
+    Try
+      f.optRPApplyByTrans.Checked = True
+      QBCommonBoth.Doing = ""
+      Assert.True(qbCommon.ReceivePaymentLineAddSub(-18.0, txnId, "", False, "", "Bayside Dental", "2025-04-15"))
+      Assert.True(qbCommon.qbDoRequest("Payment", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Finally
+      f.optRPApplyAuto.Checked = True
+    End Try
+    Dim pmt As XElement = StoreRecords("ReceivePaymentRet").Single()
+    Assert.Equal(18D, CDec(pmt.Element("TotalAmount").Value))
+    Assert.Equal(txnId, pmt.Descendants("AppliedToTxnRet").Single().Element("TxnID").Value)
+  End Sub
 End Class
