@@ -160,4 +160,15 @@ Public Class DesktopCompanyTests
     Assert.Equal(18D, CDec(pmt.Element("TotalAmount").Value))
     Assert.Equal(txnId, pmt.Descendants("AppliedToTxnRet").Single().Element("TxnID").Value)
   End Sub
+
+  ' As the payment by credit memo asks for the customer's open memos: the used-up one is left out.
+  <Fact>
+  Public Sub OpenCreditMemosOfTheCustomerAreFound()
+    AddToStore(<CreditMemoRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate>2025-03-01</TxnDate><RefNumber>C1</RefNumber><CreditRemaining t="n">25.00</CreditRemaining></CreditMemoRet>,
+               <CreditMemoRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate>2025-02-01</TxnDate><RefNumber>C2</RefNumber><CreditRemaining t="n">0.00</CreditRemaining></CreditMemoRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.CreditMemoQuerySub("Bayside Dental", "", "", "", "", "", "", True))
+    Dim memo As Object = Assert.Single(QBCommonBoth.CreditMemoCollection.Cast(Of Object)())
+    Assert.Equal("C1", CStr(memo.RefNumber.GetValue))
+  End Sub
 End Class
