@@ -171,4 +171,15 @@ Public Class DesktopCompanyTests
     Dim memo As Object = Assert.Single(QBCommonBoth.CreditMemoCollection.Cast(Of Object)())
     Assert.Equal("C1", CStr(memo.RefNumber.GetValue))
   End Sub
+
+  ' A bill query in pages: the bills after the first page are read too.
+  <Fact>
+  Public Sub BillQueryReadsEveryPage()
+    AddToStore(<BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-01</TxnDate><RefNumber>B1</RefNumber></BillRet>,
+               <BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-02</TxnDate><RefNumber>B2</RefNumber></BillRet>,
+               <BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-03</TxnDate><RefNumber>B3</RefNumber></BillRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.BillQuerySubFromIIF("", pDoCollection:=True, pIterationMax:=2))
+    Assert.Equal(3, QBCommonBoth.BillCollection.Count)
+  End Sub
 End Class
