@@ -407,6 +407,31 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub InvoiceFileCountsEachDevicesUsageOnce()
+    ' "Write Invoices data to file" (Platinum): the invoice's row carries its usage totals, each
+    ' copy once.
+    Dim f As frmMain = aLanviToM.FormMain
+    CommonM.thisPV = 8
+    Dim outDir As String = Directory.CreateDirectory(Path.Combine(Dir, "out")).FullName
+    f.lblExternFileFolder.Text = VB6CommonM.SlashAdd(outDir.Replace("/"c, "\"c))
+    f.chkExternalFileWrite.Checked = True
+    Try
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' The import closes the file at its end.
+      Dim lines As String() = File.ReadAllLines(Assert.Single(Directory.GetFiles(outDir, "LorveTorLanviTo_*.tdt")))
+      Dim hdr As String() = lines(0).Split(CChar(vbTab))
+      Dim h As String() = lines.Skip(1).Select(Function(l) l.Split(CChar(vbTab))).First(Function(r) r(0) = "H")
+      Assert.Equal("2000", h(Array.IndexOf(hdr, "TotalQty")))
+      Assert.Equal("2000", h(Array.IndexOf(hdr, "TotalOverQty")))
+    Finally
+      f.chkExternalFileWrite.Checked = False
+      f.lblExternFileFolder.Text = ""
+      CommonM.thisPV = 7
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub VendorBillCarriesTheUsageQuantities()
     ' Silver and up: the same rows also make one bill for the vendor, each usage line at cost.
     Dim f As frmMain = aLanviToM.FormMain
@@ -519,6 +544,7 @@ Public Class ImportTests
       Assert.True(f.QBInit())
       Dim why As String = ""
       Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' The import closes the file at its end.
       Assert.Single(XDocument.Load(named).Root.Elements("InvoiceRet"))
       Assert.Empty(StoreRecords("InvoiceRet"))
     Finally
