@@ -140,6 +140,22 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
+  Public Sub PriceTableWithoutALeaseColumnGivesNoLeasePrice()
+    ' A price table from before the LeaseAmt column: the lease slot stays 0, not the base price.
+    Using cn = OpenDb()
+      Using cmd = cn.CreateCommand()
+        cmd.CommandText = "ALTER TABLE CustomerItems DROP COLUMN LeaseAmt"
+        cmd.ExecuteNonQuery()
+      End Using
+    End Using
+    Dim args As Object() = Nothing
+    Assert.True(PriceDevice("12/31/2025", args), CStr(args(12)))
+    Dim prices As Double() = DirectCast(args(3), Double())
+    Assert.Equal(45.0, prices(5))
+    Assert.Equal(0.0, prices(9))
+  End Sub
+
+  <Fact>
   Public Sub InvoiceAfterTheContractEndFindsNoPrice()
     Dim args As Object() = Nothing
     Assert.False(PriceDevice("1/31/2026", args))
