@@ -63,4 +63,16 @@ Public Class VB6ScriptingTests
     Assert.Equal("Senor Cafe", CommonCharReplace.ReplaceChars2Norm("Señor Café"))
   End Sub
 
+  ' A table file ending in a line break reads one empty entry more, an odd count: the table is
+  ' dropped, and the curly quotes still become plain ones while plain quotes stay as they are.
+  <Fact>
+  Public Sub LoadReplaceCharsDat_TableWithOddEntriesStillStraightensCurlyQuotes()
+    OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
+    File.WriteAllBytes(Path.Combine(Dir, "ReplaceChars2Norm.dat"), Encoding.GetEncoding(1252).GetBytes("é,e" & vbCrLf & "ñ,n" & vbCrLf))
+
+    CommonCharReplace.LoadReplaceCharsDat()
+
+    Assert.Equal("Say ""hi"" and ""bye""", CommonCharReplace.ReplaceChars2Norm("Say ""hi"" and " & Chr(147) & "bye" & Chr(148)))
+  End Sub
+
 End Class
