@@ -182,6 +182,23 @@ Public Class DatabaseTests
     Assert.False(DataBaseM.GetCustomerBySerial("XRX999", reason))
   End Sub
 
+  ''' <summary>The pool table as the import loads it: a pool with an included colour quantity and no
+  ''' colour overage price prices colour at 0, not at its included quantity.</summary>
+  <Fact>
+  Public Sub PoolWithoutAnOveragePriceIsNotPricedAtItsIncludedQuantity()
+    Using cn = OpenDb()
+      Insert(cn, "INSERT INTO Pools (PoolName, CustomerName, Active, MonoInclQty, ColorInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+             "Colour pool", "Bayside Dental", "Y", 1000, 300, 0.02)
+    End Using
+    Dim reason As String = ""
+    Assert.True(CBool(Pooling.PoolBuildArrays(reason)), reason)
+    Dim ndx As Integer = Array.IndexOf(Pooling.PoolNamesAR, "COLOUR POOL") ' names are kept upper-cased
+    Assert.InRange(ndx, 0, Pooling.PoolNdx - 1)
+    Assert.Equal(0.02, Pooling.PoolOverDblAR(0, ndx))
+    Assert.Equal(300, Pooling.PoolInclAR(1, ndx))
+    Assert.Equal(0.0, Pooling.PoolOverDblAR(1, ndx))
+  End Sub
+
   <Fact>
   Public Sub UntickingTheExcelInterfaceLetsTheProgramGoOn()
     Dim f As frmMain = aLanviToM.FormMain
