@@ -228,7 +228,7 @@ Friend Class frmProductUpdate
         If pDoRequestVer Then
             Dim tmpReason As String = ""
             If Not ProductUpdateRequestVer(thepgm, tmpReason) Then
-                pOutReason = "Product Update Request Ver failed " & pOutReason
+                pOutReason = "Product Update Request Ver failed " & tmpReason
                 GoTo DoneMain
             End If
         End If
