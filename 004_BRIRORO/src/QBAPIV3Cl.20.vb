@@ -24,7 +24,7 @@ Partial Public Class QBAPIV3Cl
     ''' when both are empty. Each row found is also recorded in the local arrays.
     ''' </summary>
     Public Shared Function QBAPIClassQuerySub(ByVal pName As String, Optional ByVal pId As String = Nothing,
-                                          Optional pOutSyncToken As String = Nothing,
+                                          Optional ByRef pOutSyncToken As String = Nothing,
                                           Optional pActive As String = "",
                                           Optional ByRef pCol As Collection = Nothing, Optional ByRef pOutRetObj As Intuit.Ipp.Data.Class = Nothing, Optional ByRef pOutID As String = Nothing,
                                           Optional pUseSubName As Boolean = False, Optional ByRef pOutReason As String = "") As List(Of Intuit.Ipp.Data.Class)
@@ -85,8 +85,8 @@ Partial Public Class QBAPIV3Cl
             End If
             For PageNum = 0 To 9999
                 ' Only the full-list query contains %start%. With PageSize 1000, page 3
-                ' substitutes 3000; other queries run unchanged.
-                dim tempsetting = CurSQL.Replace("%start%", format( pagenum * pagesize ,"0") )
+                ' substitutes 3001; other queries run unchanged.
+                dim tempsetting = CurSQL.Replace("%start%", format( pagenum * pagesize + 1 ,"0") )
                 vobjs = QService.ExecuteIdsQuery(tempsetting)
                 If vobjs Is Nothing Then Exit For
                 If vobjs.count = 0 Then Exit For
@@ -234,8 +234,8 @@ Partial Public Class QBAPIV3Cl
                     GoTo ErrorExit
                 End If
             Else
-                pOutID = ClassIDAR(custNdx)
-                pOutSyncToken = ClassSyncTokenAR(custNdx)
+                pOutInParentId = ClassIDAR(custNdx)
+                pOutParentSyncToken = ClassSyncTokenAR(custNdx)
             End If
         End If
 
@@ -248,10 +248,10 @@ Partial Public Class QBAPIV3Cl
                     pOutReason = "Parent (" & pParent & "/" & pOutInParentId & ") not found for " & pName
                     GoTo ErrorExit
                 End If
-            End If
 
-            pParent = ClassFNAR(Level)
-            pOutInParentId = ClassIDAR(Level)
+                pParent = ClassFNAR(Level)
+                pOutInParentId = ClassIDAR(Level)
+            End If
 
 
             WhereAt = "CAS, parent=" + pParent + " level=" + CStr(s)

@@ -347,11 +347,17 @@ Namespace Interop.QBFC16
     ReadOnly Property IncludeLinkedTxns As Object
     ReadOnly Property ORBillQuery As Object
     ReadOnly Property iteratorID As Object
+    ReadOnly Property iterator As Object
   End Interface
 
   Friend Class BillQueryObj
     Inherits QBObj
     Implements IBillQuery
+    Public ReadOnly Property iterator As Object Implements IBillQuery.iterator
+      Get
+        Return Child("iterator")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IBillQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
@@ -568,11 +574,17 @@ Namespace Interop.QBFC16
     ReadOnly Property IncludeLineItems As Object
     ReadOnly Property ORChargeQuery As Object
     ReadOnly Property OwnerIDList As Object
+    ReadOnly Property IncludeLinkedTxns As Object
   End Interface
 
   Friend Class ChargeQueryObj
     Inherits QBObj
     Implements IChargeQuery
+    Public ReadOnly Property IncludeLinkedTxns As Object Implements IChargeQuery.IncludeLinkedTxns
+      Get
+        Return Child("IncludeLinkedTxns")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IChargeQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
@@ -2142,11 +2154,17 @@ Namespace Interop.QBFC16
     ReadOnly Property TemplateRef As Object
     ReadOnly Property TermsRef As Object
     ReadOnly Property TxnDate As Object
+    ReadOnly Property Memo As Object
   End Interface
 
   Friend Class EstimateAddObj
     Inherits QBObj
     Implements IEstimateAdd
+    Public ReadOnly Property Memo As Object Implements IEstimateAdd.Memo
+      Get
+        Return Child("Memo")
+      End Get
+    End Property
     Public ReadOnly Property ClassRef As Object Implements IEstimateAdd.ClassRef
       Get
         Return Child("ClassRef")
@@ -2942,11 +2960,17 @@ Namespace Interop.QBFC16
     ReadOnly Property OwnerIDList As Object
     ReadOnly Property iterator As Object
     ReadOnly Property iteratorID As Object
+    ReadOnly Property IncludeLinkedTxns As Object
   End Interface
 
   Friend Class InvoiceQueryObj
     Inherits QBObj
     Implements IInvoiceQuery
+    Public ReadOnly Property IncludeLinkedTxns As Object Implements IInvoiceQuery.IncludeLinkedTxns
+      Get
+        Return Child("IncludeLinkedTxns")
+      End Get
+    End Property
     Public ReadOnly Property IncludeLineItems As Object Implements IInvoiceQuery.IncludeLineItems
       Get
         Return Child("IncludeLineItems")
@@ -5793,11 +5817,17 @@ Namespace Interop.QBFC16
     ReadOnly Property ItemRef As Object
     ReadOnly Property ORRatePriceLevel As Object
     ReadOnly Property UnitOfMeasure As Object
+    ReadOnly Property SalesTaxCodeRef As Object
   End Interface
 
   Friend Class SalesOrderLineAddObj
     Inherits QBObj
     Implements ISalesOrderLineAdd
+    Public ReadOnly Property SalesTaxCodeRef As Object Implements ISalesOrderLineAdd.SalesTaxCodeRef
+      Get
+        Return Child("SalesTaxCodeRef")
+      End Get
+    End Property
     Public ReadOnly Property Amount As Object Implements ISalesOrderLineAdd.Amount
       Get
         Return Child("Amount")

@@ -140,6 +140,22 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
+  Public Sub PriceTableWithoutALeaseColumnGivesNoLeasePrice()
+    ' A price table from before the LeaseAmt column: the lease slot stays 0, not the base price.
+    Using cn = OpenDb()
+      Using cmd = cn.CreateCommand()
+        cmd.CommandText = "ALTER TABLE CustomerItems DROP COLUMN LeaseAmt"
+        cmd.ExecuteNonQuery()
+      End Using
+    End Using
+    Dim args As Object() = Nothing
+    Assert.True(PriceDevice("12/31/2025", args), CStr(args(12)))
+    Dim prices As Double() = DirectCast(args(3), Double())
+    Assert.Equal(45.0, prices(5))
+    Assert.Equal(0.0, prices(9))
+  End Sub
+
+  <Fact>
   Public Sub InvoiceAfterTheContractEndFindsNoPrice()
     Dim args As Object() = Nothing
     Assert.False(PriceDevice("1/31/2026", args))
@@ -164,6 +180,23 @@ Public Class DatabaseTests
     Assert.True(DataBaseM.GetCustomerByName("Bayside Dental", reason), reason)
     Assert.Equal("Y", CStr(ODBCm.ODBCRSCustomer.Fields("Active").Value))
     Assert.False(DataBaseM.GetCustomerBySerial("XRX999", reason))
+  End Sub
+
+  ''' <summary>The pool table as the import loads it: a pool with an included colour quantity and no
+  ''' colour overage price prices colour at 0, not at its included quantity.</summary>
+  <Fact>
+  Public Sub PoolWithoutAnOveragePriceIsNotPricedAtItsIncludedQuantity()
+    Using cn = OpenDb()
+      Insert(cn, "INSERT INTO Pools (PoolName, CustomerName, Active, MonoInclQty, ColorInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3, @p4, @p5)",
+             "Colour pool", "Bayside Dental", "Y", 1000, 300, 0.02)
+    End Using
+    Dim reason As String = ""
+    Assert.True(CBool(Pooling.PoolBuildArrays(reason)), reason)
+    Dim ndx As Integer = Array.IndexOf(Pooling.PoolNamesAR, "COLOUR POOL") ' names are kept upper-cased
+    Assert.InRange(ndx, 0, Pooling.PoolNdx - 1)
+    Assert.Equal(0.02, Pooling.PoolOverDblAR(0, ndx))
+    Assert.Equal(300, Pooling.PoolInclAR(1, ndx))
+    Assert.Equal(0.0, Pooling.PoolOverDblAR(1, ndx))
   End Sub
 
   <Fact>

@@ -67,6 +67,13 @@ Public Class DesktopCompanyTests
     Return XDocument.Load(CompanyFile).Root.Elements(pName).ToList()
   End Function
 
+  ' Records a test needs on top of the seeded company, written before the company is opened.
+  Private Sub AddToStore(ByVal ParamArray pRecords As XElement())
+    Dim doc As XDocument = XDocument.Load(CompanyFile)
+    doc.Root.Add(pRecords)
+    doc.Save(CompanyFile)
+  End Sub
+
   <Fact>
   Public Sub OpenReadsCompanyThenInvoiceIsPostedAndBackedOut()
     OpenCompany(CompanyFile)
@@ -102,5 +109,77 @@ Public Class DesktopCompanyTests
     Assert.False(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason))
     Assert.Equal(3140, QBCommonBoth.StatusCode)
     Assert.Empty(StoreRecords("InvoiceRet"))
+  End Sub
+
+  ' As the vendor import adds a vendor: the terms it is given go with it and its ListID comes back.
+  <Fact>
+  Public Sub VendorIsAddedWithItsTermsAndItsListIDComesBack()
+    AddToStore(<StandardTermsRet><Name>Net 30</Name><StdDueDays>30</StdDueDays></StandardTermsRet>)
+    OpenCompany(CompanyFile)
+    Dim listId As String = ""
+    Assert.True(qbCommon.VendorAddSub("Harbor Toner Co", Nothing, Nothing, "Net 30", pOutListID:=listId))
+    Dim vendor As XElement = StoreRecords("VendorRet").Single()
+    Assert.Equal("Net 30", vendor.Element("TermsRef").Element("FullName").Value)
+    Assert.Equal(vendor.Element("ListID").Value, listId)
+  End Sub
+
+  ' As the payroll item list is loaded for its drop-down: every wage item, active or not.
+  <Fact>
+  Public Sub PayrollWageItemsAreLoadedActiveAndInactive()
+    AddToStore(<PayrollItemWageRet><Name>Hourly Regular</Name><WageType>wtHourly</WageType></PayrollItemWageRet>,
+               <PayrollItemWageRet><Name>Old Salary</Name><IsActive>false</IsActive><WageType>wtSalary</WageType></PayrollItemWageRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.PayrollItemWageQuerySub())
+    Dim names As New List(Of String)
+    For Each wage As Object In qbCommon.PayrollItemWageCol
+      names.Add(CStr(wage.Name.GetValue))
+    Next
+    Assert.Equal({"Hourly Regular", "Old Salary"}, names)
+  End Sub
+
+  ' As the payment import applies a payment by transaction: the line's negative amount starts the
+  ' payment for that amount, applied to the invoice.
+  <Fact>
+  Public Sub PaymentLineStartsThePaymentAndAppliesItToTheInvoice()
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31", "March meter read"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pDoTax:=False))
+    Dim txnId As String = "", reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+
+    Dim f As frmMain = aLanviToM.FormMain
+    Try
+      f.optRPApplyByTrans.Checked = True
+      QBCommonBoth.Doing = ""
+      Assert.True(qbCommon.ReceivePaymentLineAddSub(-18.0, txnId, "", False, "", "Bayside Dental", "2025-04-15"))
+      Assert.True(qbCommon.qbDoRequest("Payment", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Finally
+      f.optRPApplyAuto.Checked = True
+    End Try
+    Dim pmt As XElement = StoreRecords("ReceivePaymentRet").Single()
+    Assert.Equal(18D, CDec(pmt.Element("TotalAmount").Value))
+    Assert.Equal(txnId, pmt.Descendants("AppliedToTxnRet").Single().Element("TxnID").Value)
+  End Sub
+
+  ' As the payment by credit memo asks for the customer's open memos: the used-up one is left out.
+  <Fact>
+  Public Sub OpenCreditMemosOfTheCustomerAreFound()
+    AddToStore(<CreditMemoRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate>2025-03-01</TxnDate><RefNumber>C1</RefNumber><CreditRemaining t="n">25.00</CreditRemaining></CreditMemoRet>,
+               <CreditMemoRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate>2025-02-01</TxnDate><RefNumber>C2</RefNumber><CreditRemaining t="n">0.00</CreditRemaining></CreditMemoRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.CreditMemoQuerySub("Bayside Dental", "", "", "", "", "", "", True))
+    Dim memo As Object = Assert.Single(QBCommonBoth.CreditMemoCollection.Cast(Of Object)())
+    Assert.Equal("C1", CStr(memo.RefNumber.GetValue))
+  End Sub
+
+  ' A bill query in pages: the bills after the first page are read too.
+  <Fact>
+  Public Sub BillQueryReadsEveryPage()
+    AddToStore(<BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-01</TxnDate><RefNumber>B1</RefNumber></BillRet>,
+               <BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-02</TxnDate><RefNumber>B2</RefNumber></BillRet>,
+               <BillRet><VendorRef><FullName>Copier Supply Co</FullName></VendorRef><TxnDate>2025-03-03</TxnDate><RefNumber>B3</RefNumber></BillRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.BillQuerySubFromIIF("", pDoCollection:=True, pIterationMax:=2))
+    Assert.Equal(3, QBCommonBoth.BillCollection.Count)
   End Sub
 End Class

@@ -407,6 +407,31 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub InvoiceFileCountsEachDevicesUsageOnce()
+    ' "Write Invoices data to file" (Platinum): the invoice's row carries its usage totals, each
+    ' copy once.
+    Dim f As frmMain = aLanviToM.FormMain
+    CommonM.thisPV = 8
+    Dim outDir As String = Directory.CreateDirectory(Path.Combine(Dir, "out")).FullName
+    f.lblExternFileFolder.Text = VB6CommonM.SlashAdd(outDir.Replace("/"c, "\"c))
+    f.chkExternalFileWrite.Checked = True
+    Try
+      Dim why As String = ""
+      Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' The import closes the file at its end.
+      Dim lines As String() = File.ReadAllLines(Assert.Single(Directory.GetFiles(outDir, "LorveTorLanviTo_*.tdt")))
+      Dim hdr As String() = lines(0).Split(CChar(vbTab))
+      Dim h As String() = lines.Skip(1).Select(Function(l) l.Split(CChar(vbTab))).First(Function(r) r(0) = "H")
+      Assert.Equal("2000", h(Array.IndexOf(hdr, "TotalQty")))
+      Assert.Equal("2000", h(Array.IndexOf(hdr, "TotalOverQty")))
+    Finally
+      f.chkExternalFileWrite.Checked = False
+      f.lblExternFileFolder.Text = ""
+      CommonM.thisPV = 7
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub VendorBillCarriesTheUsageQuantities()
     ' Silver and up: the same rows also make one bill for the vendor, each usage line at cost.
     Dim f As frmMain = aLanviToM.FormMain
@@ -519,6 +544,7 @@ Public Class ImportTests
       Assert.True(f.QBInit())
       Dim why As String = ""
       Assert.True(Import(WriteMeterFile("Aug.tdt", Device("5001", "Bayside Dental", "XRX100", "50.00", 1000, 3000, 0, "0.01", "70.00")), why), why & ErrLog())
+      ' The import closes the file at its end.
       Assert.Single(XDocument.Load(named).Root.Elements("InvoiceRet"))
       Assert.Empty(StoreRecords("InvoiceRet"))
     Finally
@@ -656,5 +682,42 @@ Public Class ImportTests
       Assert.Contains("previously imported", answers.Seen(1))
     End Using
     Assert.Single(StoreRecords("InvoiceRet"))
+  End Sub
+
+  ' The item lists kept in the cache file (written as the settings are saved, read back by the
+  ' next load when the item query is bypassed): the items after a group item come back too, each
+  ' with its part number.
+  <Fact>
+  Public Sub CachedItemsAfterAGroupItemAreReadBackWithTheirPartNumbers()
+    Dim s As frmSettingsBase = aLanviToM.FormSettingsBase
+    Dim boxes As System.Windows.Forms.CheckBox() = {s.chkCacheEnabled, s.chkCacheItems, s.chkBypassItemQuery,
+      s.chkCacheCustomers, s.chkCacheVendors, s.chkBypassCustomerQuery}
+    Dim saved As Boolean() = boxes.Select(Function(b) b.Checked).ToArray()
+    Try
+      For i As Integer = 0 To boxes.Length - 1
+        boxes(i).Checked = i < 3 ' the items only
+      Next
+      qbCommon.CheckItemXBounds(True, 100, 100, -33)
+      Dim items = {("Copier Kit", Interop.QBFC16.ENORItemRet.orirItemGroupRet, ""),
+                   ("Lease", Interop.QBFC16.ENORItemRet.orirItemServiceRet, "L-100"),
+                   ("Mono Copies", Interop.QBFC16.ENORItemRet.orirItemServiceRet, "M-200")}
+      For i As Integer = 0 To items.Length - 1
+        QBCommonBoth.ItemXFNAR(i) = items(i).Item1
+        QBCommonBoth.ItemXListIDAR(i) = "80000" & i & "-1"
+        qbCommon.ItemXITypeAR(i) = items(i).Item2
+        QBCommonBoth.ItemXMPNAR(i) = items(i).Item3
+      Next
+      QBCommonBoth.ItemXndx = items.Length
+      Assert.True(QBCache.WriteQBCacheFromAR(), ErrLog())
+
+      qbCommon.CheckItemXBounds(True, 100, 100, -33)
+      Assert.True(QBCache.BuildListARsFromCache(), ErrLog())
+      Assert.Equal(items.Select(Function(x) x.Item1), QBCommonBoth.ItemXFNAR.Take(QBCommonBoth.ItemXndx))
+      Assert.Equal(items.Select(Function(x) x.Item3), QBCommonBoth.ItemXMPNAR.Take(QBCommonBoth.ItemXndx))
+    Finally
+      For i As Integer = 0 To boxes.Length - 1
+        boxes(i).Checked = saved(i)
+      Next
+    End Try
   End Sub
 End Class
