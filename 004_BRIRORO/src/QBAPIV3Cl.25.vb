@@ -76,6 +76,7 @@ Partial Public Class QBAPIV3Cl
         Dim createdDate As DateTime
         Dim upperName As String
         Dim itemIndex As Integer
+        Dim notTypeStr As String = ""
         Try
             CommonStubNew.fnDebug("QB API Item Query Sub Entered Name=" & pName & " Fn=" & pFn & " Type=" & pTypeStr, 5, False, True, True, False, False)
             whereJoin = " WHERE "
@@ -168,6 +169,24 @@ Partial Public Class QBAPIV3Cl
                     whereJoin = " AND "
                     maxResults = QBOGetLimit
                 End If
+                If pToCreatedDate <> "" Then
+                    If Not DateTime.TryParse(pToCreatedDate, createdDate) Then
+                        pOutReason = "Invalid created date " & pToCreatedDate
+                        Exit Try
+                    End If
+                    sSQL = sSQL & whereJoin & "MetaData.CreateTime <= '" & createdDate.ToString("yyyy-MM-ddTHH:mm:ss") & "' "
+                    whereJoin = " AND "
+                    maxResults = QBOGetLimit
+                End If
+                If pToModDate <> "" Then
+                    If pToModTime <> "" Then
+                        sSQL = sSQL & whereJoin & "MetaData.LastUpdatedTime <= '" & CommonStubNew.EscapeQBOFld(pToModDate) & " " & CommonStubNew.EscapeQBOFld(pToModTime) & "' "
+                    Else
+                        sSQL = sSQL & whereJoin & "MetaData.LastUpdatedTime <= '" & CommonStubNew.EscapeQBOFld(pToModDate) & "' "
+                    End If
+                    whereJoin = " AND "
+                    maxResults = QBOGetLimit
+                End If
                 ' A non-empty pTypeStr takes precedence over pType. Only four enum values map to a
                 ' type name; any other value above -1 ends the call with a reason.
                 If (pTypeStr <> "" AndAlso Not pTypeStr.Contains(",")) OrElse pType > -1 Then
@@ -185,7 +204,9 @@ Partial Public Class QBAPIV3Cl
                             Exit Try
                         End If
                     End If
-                    If pTypeStr <> "" Then
+                    If pTypeStr <> "" AndAlso pTypeNot Then
+                        notTypeStr = pTypeStr
+                    ElseIf pTypeStr <> "" Then
                         sSQL = sSQL & whereJoin & " Type='" & CommonStubNew.EscapeQBOFld(pTypeStr) & "' "
                         whereJoin = " AND "
                     End If
@@ -193,11 +214,14 @@ Partial Public Class QBAPIV3Cl
                     If pTypeStr.Contains(",") Then
                         CommonStubNew.sAR = Split(pTypeStr, ",")
                         ' The loop reuses pTypeStr as its variable, so the caller's comma list is
-                        ' overwritten. Every type after the first is joined with OR.
+                        ' overwritten. The types go to one IN list, joined with AND to the other filters.
+                        sSQL = sSQL & whereJoin & "Type IN ("
+                        whereJoin = ""
                         For Each pTypeStr In CommonStubNew.sAR
-                            sSQL = sSQL & whereJoin & "Type = '" & CommonStubNew.EscapeQBOFld(pTypeStr) & "' "
-                            whereJoin = " OR "
+                            sSQL = sSQL & whereJoin & "'" & CommonStubNew.EscapeQBOFld(Trim(pTypeStr)) & "'"
+                            whereJoin = ","
                         Next
+                        sSQL = sSQL & ") "
                     ElseIf Not pTypeNot Then
                         sSQL = sSQL & whereJoin & "Type = '" & CommonStubNew.EscapeQBOFld(pTypeStr) & "' "
                     End If
@@ -212,9 +236,10 @@ Partial Public Class QBAPIV3Cl
             CheckItemXBounds(False, 200, 100, -33, False, False, "")
             theItem = Nothing
             If pFirstOrDefault Then
-                theItem = queryService.ExecuteIdsQuery(sSQL).FirstOrDefault()
+                theItem = queryService.ExecuteIdsQuery(sSQL).FirstOrDefault(Function(i) notTypeStr = "" OrElse i.Type.ToString() <> notTypeStr)
                 If theItem IsNot Nothing Then
                     resultList.Add(theItem)
+                    pOutCnt = 1
                     pOutObj = theItem
                     pOutOrObj = theItem
                     If pAddToARAndCollection Then
@@ -237,7 +262,7 @@ Partial Public Class QBAPIV3Cl
                 End If
                 upperName = UCase(pName)
                 For Each theItem In queryResult
-                    If theItem IsNot Nothing Then
+                    If theItem IsNot Nothing AndAlso (notTypeStr = "" OrElse theItem.Type.ToString() <> notTypeStr) Then
                         ' A colon name was queried by its last segment only, so rows are kept only
                         ' when their FullyQualifiedName matches the whole given path, ignoring
                         ' case. For example, "Parts:Bolts" queries Name = 'Bolts' and keeps only
