@@ -90,8 +90,7 @@ Partial Public Class QBAPIV3Cl
 
                         End If
                     End If
-                    ' This runs even after a failed lookup, using whatever Id
-                    ' pOutInDiscountAccntId holds.
+                    ' This runs even after a failed lookup, but the line is then not returned.
                     mydl.DiscountAccountRef = New ReferenceType With {.Value = pOutInDiscountAccntId}
                 End If
 
@@ -100,7 +99,7 @@ Partial Public Class QBAPIV3Cl
                 myl.AmountSpecified = True
                 myl.DetailType = LineDetailTypeEnum.DiscountLineDetail
                 myl.DetailTypeSpecified = True
-                ourl = myl
+                If myndx > -1 Then ourl = myl
             End If
 
             DtlStr = "Nothing "
@@ -125,8 +124,10 @@ Partial Public Class QBAPIV3Cl
             fctmps = "AB API Discount Line Add Sub Err=" & ex.Message & fctmps
             Dim oExc As IdsException = TryCast(ex.InnerException, IdsException)
             If oExc IsNot Nothing AndAlso oExc.InnerExceptions IsNot Nothing AndAlso oExc.InnerExceptions.Count > 0 Then
-                fctmps = vbCrLf & oExc.Message
+                fctmps = fctmps & vbCrLf & oExc.Message
             End If
+            pOutReason = fctmps
+            fnDebug(fctmps, 5, False, True, True, False, False)
             ' Returns the line if it was built before the error, otherwise Nothing.
             QBAPIDiscountLineAddSub = ourl
 
