@@ -55,7 +55,7 @@ Partial Public Class QBAPIV3Cl
             ElseIf Not pDocNum = "" Then
                 tWhereStr = "SELECT * FROM JournalEntry WHERE DocNumber = '" & EscapeQBOFld(pDocNum) & "' "
                 If pType >= 0 Then
-                    tWhereStr &= " PaymentType = '" & pType.ToString & "' "
+                    tWhereStr &= " AND PaymentType = '" & pType.ToString & "' "
                 End If
                 tWhereStr &= "  MaxResults 1000 "
             ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
@@ -98,10 +98,9 @@ Partial Public Class QBAPIV3Cl
                     Else
                         ' The date and time text is converted when it is assigned. Only the date
                         ' part was checked by IsDate, so a time that fails to parse throws here
-                        ' and is reported by the Catch below. Only the date part reaches the
-                        ' filter.
+                        ' and is reported by the Catch below. A given time reaches the filter.
                         tDT1 = Trim(pCreateDateFrom & " " & pCreateTimeFrom)
-                        tWhereStr &= tAND & " MetaData.CreateTime >='" & Replace(Format(tDT1, "yyyy-MM-dd"), " ", "T") & "' "
+                        tWhereStr &= tAND & " MetaData.CreateTime >='" & Replace(Format(tDT1, If(pCreateTimeFrom <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                         tAND = " AND "
                     End If
                 End If
@@ -111,7 +110,7 @@ Partial Public Class QBAPIV3Cl
                         GoTo querysubx
                     Else
                         tDT2 = Trim(pCreateDateTo & " " & pCreateTimeTo)
-                        tWhereStr &= tAND & " MetaData.CreateTime <='" & Replace(Format(tDT2, "yyyy-MM-dd"), " ", "T") & "' "
+                        tWhereStr &= tAND & " MetaData.CreateTime <='" & Replace(Format(tDT2, If(pCreateTimeTo <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                         tAND = " AND "
                     End If
                 End If
@@ -143,7 +142,7 @@ Partial Public Class QBAPIV3Cl
             Else
                 ' With no criteria, one query of up to 1000 rows is run and returned at once. The
                 ' paging loop below is never reached.
-                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso pIDAR Is Nothing Then
                     'no selection criteria of note
                     '1.0.0.14
                     '1.13.0.8
@@ -159,7 +158,7 @@ Partial Public Class QBAPIV3Cl
                     Return QBAPIJournalEntryQuerySub
                 ElseIf pIDAR IsNot Nothing Then
                     tIDStr = Join(pIDAR, ",")
-                    tWhereStr &= " WHERE ID IN (" & tIDStr & ")"
+                    tWhereStr = "SELECT * FROM JournalEntry WHERE ID IN (" & tIDStr & ")"
                 End If
             End If
 
@@ -290,9 +289,9 @@ querysubx:
 
                     tX1 = tX1
                 End If
-                ' Always true here, because pId and pDocNum are empty in this branch. The base
+                ' pId and pDocNum are empty in this branch. Without a name or an ID list the base
                 ' SELECT is reset, and tAND is still WHERE.
-                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso pIDAR Is Nothing Then
                     '1.9.28
                     tWhereStr = "SELECT * FROM BillPayment   "
                     If pType >= 0 Then
@@ -328,7 +327,7 @@ querysubx:
                         pOutReason = "Invalid Txn from date " & pDateTimeLastUpdatedFromStr
                         GoTo querysubx
                     End If
-                    tWhereStr &= tAND & "LastUpdate >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    tWhereStr &= tAND & "MetaData.LastUpdatedTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     tAND = " AND "
                 End If
                 If Not String.IsNullOrEmpty(pDateTimeLastUpdatedToStr) Then
@@ -337,7 +336,23 @@ querysubx:
                         pOutReason = "Invalid LastUpdate To date " & pDateTimeLastUpdatedToStr
                         GoTo querysubx
                     End If
-                    tWhereStr &= tAND & "LastUpdateDate <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    tWhereStr &= tAND & "MetaData.LastUpdatedTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    tAND = " AND "
+                End If
+                If Not String.IsNullOrEmpty(pDateTimeCreatedFromStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedFromStr, DT1) Then
+                        pOutReason = "Invalid Created from date " & pDateTimeCreatedFromStr
+                        GoTo querysubx
+                    End If
+                    tWhereStr &= tAND & "MetaData.CreateTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    tAND = " AND "
+                End If
+                If Not String.IsNullOrEmpty(pDateTimeCreatedToStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedToStr, DT1) Then
+                        pOutReason = "Invalid Created To date " & pDateTimeCreatedToStr
+                        GoTo querysubx
+                    End If
+                    tWhereStr &= tAND & "MetaData.CreateTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     tAND = " AND "
                 End If
                 '1.3.49 adds from to
