@@ -90,7 +90,7 @@ Partial Public Class QBAPIV3Cl
                     qf = " AND "
                 End If
             Else
-                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso pIDAR Is Nothing Then
                     lSql = "SELECT * FROM Transfer   "
                     If pType >= 0 Then
                         lSql = lSql & " WHERE PaymentType = '" & pType.ToString & "' "
@@ -131,7 +131,7 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Invalid Txn from date " & pDateTimeLastUpdatedFromStr
                         GoTo GetOut
                     End If
-                    lSql = lSql & qf & "LastUpdate >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    lSql = lSql & qf & "MetaData.LastUpdatedTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     qf = " AND "
                 End If
 
@@ -140,7 +140,25 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Invalid LastUpdate To date " & pDateTimeLastUpdatedToStr
                         GoTo GetOut
                     End If
-                    lSql = lSql & qf & "LastUpdateDate <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    lSql = lSql & qf & "MetaData.LastUpdatedTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    qf = " AND "
+                End If
+
+                If Not String.IsNullOrEmpty(pDateTimeCreatedFromStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedFromStr, DT1) Then
+                        pOutReason = "Invalid Created from date " & pDateTimeCreatedFromStr
+                        GoTo GetOut
+                    End If
+                    lSql = lSql & qf & "MetaData.CreateTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    qf = " AND "
+                End If
+
+                If Not String.IsNullOrEmpty(pDateTimeCreatedToStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedToStr, DT1) Then
+                        pOutReason = "Invalid Created To date " & pDateTimeCreatedToStr
+                        GoTo GetOut
+                    End If
+                    lSql = lSql & qf & "MetaData.CreateTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     qf = " AND "
                 End If
 
@@ -295,7 +313,7 @@ GetOut:
                     qf = " AND "
                 End If
             Else
-                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                If pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso pIDAR Is Nothing Then
                     lSql = "SELECT * FROM Deposit   "
                     If pType >= 0 Then
                         lSql = lSql & " WHERE PaymentType = '" & pType.ToString & "' "
@@ -333,7 +351,7 @@ GetOut:
                         pOutReason = "Invalid Txn from date " & pDateTimeLastUpdatedFromStr
                         GoTo GetOut
                     End If
-                    lSql = lSql & qf & "LastUpdate >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    lSql = lSql & qf & "MetaData.LastUpdatedTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     qf = " AND "
                 End If
 
@@ -342,7 +360,25 @@ GetOut:
                         pOutReason = "Invalid LastUpdate To date " & pDateTimeLastUpdatedToStr
                         GoTo GetOut
                     End If
-                    lSql = lSql & qf & "LastUpdateDate <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    lSql = lSql & qf & "MetaData.LastUpdatedTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    qf = " AND "
+                End If
+
+                If Not String.IsNullOrEmpty(pDateTimeCreatedFromStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedFromStr, DT1) Then
+                        pOutReason = "Invalid Created from date " & pDateTimeCreatedFromStr
+                        GoTo GetOut
+                    End If
+                    lSql = lSql & qf & "MetaData.CreateTime >=  '" & Format(DT1, "yyyy-MM-dd") & "' "
+                    qf = " AND "
+                End If
+
+                If Not String.IsNullOrEmpty(pDateTimeCreatedToStr) Then
+                    If Not Date.TryParse(pDateTimeCreatedToStr, DT1) Then
+                        pOutReason = "Invalid Created To date " & pDateTimeCreatedToStr
+                        GoTo GetOut
+                    End If
+                    lSql = lSql & qf & "MetaData.CreateTime <=  '" & Format(DT1, "yyyy-MM-dd") & "' "
                     qf = " AND "
                 End If
 
