@@ -50,7 +50,7 @@ Partial Public Class QBAPIV3Cl
             If pId <> "" Then
                 tSQLStr = Convert.ToString("SELECT * FROM CompanyInfo WHERE Id = '") + EscapeQBOFld(pId) + "' MaxResults 2"
             ElseIf pName <> "" Then
-                tSQLStr = Convert.ToString("SELECT * FROM CompanyInfo WHERE Name = '") + EscapeQBOFld(pName) + "'  MaxResults 1000 "
+                tSQLStr = Convert.ToString("SELECT * FROM CompanyInfo WHERE Name = '") + EscapeQBOFld(pName) + "'"
                 tSQLStr += " MaxResults 2"
             ElseIf (pName = "" AndAlso pId = "") Then
                 tSQLStr = "SELECT * FROM CompanyInfo  MaxResults 1000 "
@@ -200,7 +200,7 @@ GoOut:
             If pId <> "" Then
                 tSQLStr = "SELECT * FROM Preferences WHERE Id = '" + EscapeQBOFld(pId) + "' MaxResults 2"
             ElseIf pName <> "" Then
-                tSQLStr = "SELECT * FROM Preferences WHERE Name = '" + EscapeQBOFld(pName) + "'  MaxResults 1000 "
+                tSQLStr = "SELECT * FROM Preferences WHERE Name = '" + EscapeQBOFld(pName) + "'"
                 tSQLStr += " MaxResults 2"
             ElseIf (pName = "" AndAlso pId = "") Then
                 tSQLStr = "SELECT * FROM Preferences  MaxResults 1000 "
@@ -307,6 +307,7 @@ GoOut:
                             Next
                         End If
                         WhereAt = " Pref 16183 "
+                        If Not ThePreferences.SalesFormsPrefs.CustomField Is Nothing AndAlso ThePreferences.SalesFormsPrefs.CustomField.Length > 0 Then
                         For tNdx = 0 To ThePreferences.SalesFormsPrefs.CustomField(0).CustomField.Length - 1
                             WhereAt = " Pref 16183 " + CStr(tNdx)
                             tCustField = ThePreferences.SalesFormsPrefs.CustomField(0).CustomField(tNdx).AnyIntuitObject
@@ -316,6 +317,7 @@ GoOut:
                             tCustFieldNo = Val(Right(tCustFieldName, 1))
                             fnDebug("ThePrefs CustomFld (Booleans) " + CStr(tNdx) + "=" + tKWValue + "/" + tCustField + "/" + tIPPField + "/" + tCustFieldName, 5, False, False, False, False, False)
                         Next
+                        End If
                         tNdx = tNdx
 GoOut:
                         WhereAt = " Pref 16199 Vendors "
