@@ -272,7 +272,7 @@ Jump3:
                 ' The counter starts at 0 while the Collection starts at 1. This holds only while
                 ' AccountCollection keeps the same order as AccountIDAR.
                 For Each currAccount As Account In AccountCollection
-                    If tMsg = currAccount.FullyQualifiedName.ToUpper Then
+                    If UCase(pName) = currAccount.FullyQualifiedName.ToUpper Then
                         tID = tBreakTheSeparator
                         tNameID = AccountIDAR(tID)
                         GoTo Jump1
@@ -329,10 +329,13 @@ Jump1:
                     For i = 1 To AccountCollection.Count
                         If AccountIDAR(tID) = AccountCollection(i).id Then
                             AccountCollection.Remove(i)
-                            ' The After argument must name an existing position, so after a
-                            ' removal near the end, i is clamped to the new Count.
-                            If AccountCollection.Count <= i Then i = AccountCollection.Count
-                            AccountCollection.Add(tAccountsList(0), tAccountsList(0).FullyQualifiedName, Nothing, i)
+                            ' The item goes back before the one that took its place, or at the
+                            ' end when it was the last one.
+                            If i <= AccountCollection.Count Then
+                                AccountCollection.Add(tAccountsList(0), tAccountsList(0).FullyQualifiedName, i)
+                            Else
+                                AccountCollection.Add(tAccountsList(0), tAccountsList(0).FullyQualifiedName)
+                            End If
                             Exit For
                         End If
                     Next i
