@@ -169,7 +169,7 @@ theExit:
                 ' Collection keys are case-insensitive, so names differing only in case count as
                 ' already present.
                 If Not VendorCollection.Contains(VendorFNAR(tNdx)) Then
-                    VendorCollection.Add(pOutReason, VendorFNAR(tNdx))
+                    VendorCollection.Add(pVendor, VendorFNAR(tNdx))
                 Else
                     pOutReason &= "Vendor already in collection " & VendorFNAR(tNdx)
                 End If
@@ -220,6 +220,7 @@ theExit:
             ClassIDAR = RemoveFromSTRArray(ClassIDAR, pNdx, pOutReason)
             ClassSyncTokenAR = RemoveFromSTRArray(ClassSyncTokenAR, pNdx, pOutReason)
             ClassConfirmedAR = RemoveFromBolArray(ClassConfirmedAR, pNdx, pOutReason)
+            tRemoved = True
 
         Catch ex As Exception
             ern = Err.Number
@@ -234,6 +235,7 @@ theExit:
 
         End Try
         fnDebug("Class Remove Entry Exit " & tRemoved & " " & pOutReason)
+        ClassRemoveEntry = tRemoved
     End Function
 
     Public Shared Function CheckClassBounds(Optional ByRef pNew As Boolean = False,
