@@ -75,7 +75,7 @@ Partial Public Class QBAPIV3Cl
             For iLocal = Index To CustomerNdx - 1
                 SubBusName = UCase(CustomerFNAR(iLocal))
                 If pListID <> "" Then
-                    LookForName = CustomerIDAR(iLocal)
+                    SubBusName = CustomerIDAR(iLocal)
                 End If
                 If LookForName = SubBusName OrElse (pDoStartingWith = True AndAlso LookforStr <> "" AndAlso SubBusName.StartsWith(LookforStr) = True) Then
                     ThisCustomerNdx = iLocal
@@ -182,7 +182,7 @@ GetCustEndFast:
                         If AddCustomerToARFromRet(CustomerRet, CustomerNdx, True, Nothing, True, "", B5, iResult, pOutReason) = False Then
                             iLocal = iLocal
                             pOutReason = "Add Customer To AR (18039) From Ret failed "
-                        Else
+                        ElseIf B5 = False Then
                             iResult = CustomerNdx - 1
                         End If
                         If iResult > -1 Then
