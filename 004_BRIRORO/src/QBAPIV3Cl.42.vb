@@ -342,12 +342,12 @@ Continue_GetItemRetFromOrType1:
                 s = ""
 
 
-                ' Split and Join on ":" give back FNm itself, so a nested name such as
-                ' "Parts:Bolts" stores "Parts:Bolts" here and a top-level name stores "". A single
-                ' trailing colon is trimmed, as in "A:B:" becoming "A:B". ParentRef, when present,
-                ' replaces this value.
+                ' The last segment of FNm is dropped, so a nested name such as "Parts:Bolts"
+                ' stores "Parts" here and a top-level name stores "". A single trailing colon is
+                ' trimmed, as in "A:B:" becoming "A:B". ParentRef, when present, replaces this value.
                 iAR = Split(FNm, ":")
                 If iAR.Length > 1 Then
+                    ReDim Preserve iAR(iAR.Length - 2)
                     s = Join(iAR, ":")
                     If Right(s, 1) = ":" Then s = Left(s, s.Length - 1)
                 End If
@@ -499,8 +499,7 @@ gInf_Error:
             ' When appending, ThisItemNdx becomes the slot just filled. ItemXndx itself is not
             ' advanced here.
             If pNdx < 0 Then
-                t = t + 1
-                ThisItemNdx = (t - 1)
+                ThisItemNdx = t
             End If
             If pAddToCol Then
 
@@ -512,10 +511,10 @@ gInf_Error:
                 GoTo Continue_ARandColl
             End If
 
-            ItemXNameUCAR(ItemXndx) = ItemXNameAR(ItemXndx).ToUpper()
-            ItemXFNUCAR(ItemXndx) = ItemXFNAR(ItemXndx).ToUpper()
-            If Not ItemXParentAR(ItemXndx) Is Nothing Then
-                ItemXParentUCAR(ItemXndx) = ItemXParentAR(ItemXndx).ToUpper()
+            ItemXNameUCAR(t) = ItemXNameAR(t).ToUpper()
+            ItemXFNUCAR(t) = ItemXFNAR(t).ToUpper()
+            If Not ItemXParentAR(t) Is Nothing Then
+                ItemXParentUCAR(t) = ItemXParentAR(t).ToUpper()
             End If
 
             ' If the inner add fails, the function exits with False, and the reason is logged at
@@ -567,8 +566,9 @@ gInf_Error:
 
             End If
             WhereAt = "After Items 222113"
-            ' This copies the shared Desc field, which this function does not set.
-            ItemXDescAR(t) = Desc
+            ' The shared Desc field (set by the item add, not by this function) only fills a slot
+            ' the item object left without a description; a queried item keeps its own.
+            If ItemXDescAR(t) = "" Then ItemXDescAR(t) = Desc
             WhereAt = "After Items 222114"
 
         End If
