@@ -68,7 +68,7 @@ Partial Public Class QBAPIV3Cl
 
                 ' A forced resize below the current count also pulls the count back, so it matches
                 ' the kept rows.
-                If CBool(pForceReDim) AndAlso (pVal < CompanyCurrencyNdx) Then
+                If CBool(pForceReDim) AndAlso (pVal > -1) AndAlso (pVal < CompanyCurrencyNdx) Then
                     CompanyCurrencyNdx = pVal
                 End If
 
@@ -230,9 +230,9 @@ L1:
                             Exit For
                         End If
 
-                        ' A cached match returns at once unless pDoQueryAlways asks for a fresh
+                        ' A cached match ends the search; pDoQueryAlways then asks for a fresh
                         ' copy from the service.
-                        Exit Try
+                        Exit For
                     End If
 
                 Next
@@ -288,6 +288,10 @@ L1:
                             ' next free slot becomes 6.
                             RetCnt = i3
                             EmployeeNdx = i3 + 1
+                            pOutRetObj = RetList(0)
+                            pOutId = pOutRetObj.Id
+                            pOutSyncToken = pOutRetObj.SyncToken
+                            pOutName = pOutRetObj.FullyQualifiedName
                             Exit Try
                         End If
                     End If
@@ -374,6 +378,7 @@ L1:
         If (EmployeeNameAR(EmployeeNdx) = "") Then
             EmployeeNameAR(EmployeeNdx) = pEmployee.DisplayName
         End If
+        EmployeeFNameAR(EmployeeNdx) = EmployeeNameAR(EmployeeNdx)
 
         EmployeeIDAR(EmployeeNdx) = pEmployee.Id
         EmployeeSyncTokenAR(EmployeeNdx) = pEmployee.SyncToken
@@ -466,7 +471,7 @@ L0:
                 ' A forced resize below the current count lowers EmployeeNdx, and the arrays are
                 ' then cut to exactly i2.
                 If (pForceReDim) Then
-                    If (pVal < EmployeeNdx) Then
+                    If (pVal > -1) AndAlso (pVal < EmployeeNdx) Then
                         EmployeeNdx = pVal
                     End If
                 End If
@@ -537,10 +542,11 @@ L1:
         ' Discards the cache and sizes it to 0 through pEmpList.Count, one more slot than the list
         ' holds. pEmpList must not be Nothing. Copying stops at the first row that fails.
         CheckEmployeeBounds(True, pEmpList.Count)
+        EmployeesCopyAllToARfromList = True
 
         For Each TmpEmployee In pEmpList
             If (EmployeeAdd2ArrayFromObj(TmpEmployee, pOutReason) = RetF) Then
-
+                EmployeesCopyAllToARfromList = RetF
                 Exit For
             End If
         Next
