@@ -75,7 +75,7 @@ Partial Public Class QBAPIV3Cl
                     ' A forced resize sets the upper bound to exactly J, which may be below the
                     ' current bound. Preserve then drops every entry above it, so the count is
                     ' pulled back to pVal when pVal is lower.
-                    If pForceReDim AndAlso pVal < PaymentMethodNdx Then
+                    If pForceReDim AndAlso pVal > -1 AndAlso pVal < PaymentMethodNdx Then
                         PaymentMethodNdx = pVal
 
                     End If
@@ -193,7 +193,7 @@ Error_Catch:             '5/22/2010;2010
             If J >= UBound(CustomerFNAR) OrElse pForceReDim Then
                 If pForceReDim OrElse J > lReDim Then
 
-                    If pForceReDim AndAlso pVal < CustomerNdx Then
+                    If pForceReDim AndAlso pVal > -1 AndAlso pVal < CustomerNdx Then
                         CustomerNdx = pVal
 
                     End If
@@ -426,8 +426,8 @@ Error_Catch:             '5/22/2010;2010
             If ((J >= UBound(TermNameAR)) OrElse pForceReDim) Then    ' March 1, 2009
                 lReDim = J + pIncrVal
                 lReDim = J    ' to make it under the x1000
-                If pVal < AccountNdx Then
-                    AccountNdx = pVal
+                If pVal > -1 AndAlso pVal < TermNdx Then
+                    TermNdx = pVal
                 End If
 
                 ReDim Preserve TermNameAR(lReDim)
