@@ -357,11 +357,11 @@ ErrHandlerGI:
 
 
             ' pCol is ByRef, so the caller gets the new Collection. Past this point pCol is never
-            ' Nothing, and it is pCol that gets cleared, scanned and updated.
+            ' Nothing, and it is pCol that gets scanned and updated.
             If pCol Is Nothing Then
                 pCol = New Collection
             End If
-            If ItemCollection Is Nothing Then
+            If ItemCollection Is Nothing AndAlso pCol Is Nothing Then
                 If pCol Is Nothing Then
                     CollectionClear(ItemCollection)
                 Else
@@ -377,11 +377,11 @@ ErrHandlerGI:
                     pORItemCol = pCol
                 End If
                 ' Array.IndexOf is case-sensitive, unlike the comparison below. The scan starts at
-                ' the item's array position, or at the first entry when it is not found.
+                ' the first entry.
                 ' Collection positions start at 1, hence i + 1.
                 pItemNdx = System.Array.IndexOf(ItemXFNAR, pItem)
                 If pItemNdx < 0 Then pItemNdx = 0
-                For i = pItemNdx To en - 1
+                For i = 0 To en - 1
                     pOr = pORItemCol(i + 1)
                     With pOr
                         If pOr IsNot Nothing Then
@@ -405,12 +405,12 @@ ErrHandlerGI:
                             ' entry held.
                             ItemCollection.Add(pOrItemObj, , i + 1)
                         Else
-                            ' Add with an After position past the end raises an error, so an empty
+                            ' Add with a Before position past the end raises an error, so an empty
                             ' or short collection is appended to instead.
                             If pCol.Count = 0 Then
                                 pCol.Add(pOrItemObj)
                             ElseIf i < pCol.Count Then
-                                pCol.Add(pOrItemObj, , , i + 1)
+                                pCol.Add(pOrItemObj, , i + 1)
                             Else
                                 pCol.Add(pOrItemObj)
                             End If
@@ -501,7 +501,7 @@ ExitingDAOrItem:
         ItemXDescAR(pItemXndxLocal) = ""
         ItemXPriceAR(pItemXndxLocal) = ""
         ItemXCostAR(pItemXndxLocal) = ""
-        ItemXSKUAR(ItemXndx) = ""
+        ItemXSKUAR(pItemXndxLocal) = ""
         If ItemXTypeAR(pItemXndxLocal) = CType(4, Intuit.Ipp.Data.ItemTypeEnum) OrElse ItemXTypeAR(pItemXndxLocal) = CType(0, Intuit.Ipp.Data.ItemTypeEnum) Then
             QBGetValFN(lItemObj.PrefVendorRef, ItemXPrefVendorAR(pItemXndxLocal), False, False)
             QBGetVal(lItemObj.ManPartNum, ItemXMPNAR(pItemXndxLocal), False, False, False)
