@@ -414,11 +414,11 @@ FTHErr:
         Dim TFound As Integer = 0
         Dim LocalAccount As Account = Nothing
 
-        Dim RealmID As String = ""
+        Dim RealmID As String = TheRealmID
         Dim AccessToken1 As String = ""
         Dim AccessTokenSecret1 As String = ""
-        Dim consumerKey As String = ""
-        Dim consumerSecret As String = ""
+        Dim consumerKey1 As String = ""
+        Dim consumerSecret1 As String = ""
         'Create a ServiceContext with OAuth tokens
         Dim MyDataService1 As DataService = Nothing
         Dim TBoolean As Boolean
@@ -429,8 +429,8 @@ FTHErr:
         pOutReason = ""
 
 
-        ' These local credential names hide the shared fields of the same name. The housekeeper
-        ' below receives these locals, and outside a web app the realm id is blank.
+        ' The housekeeper below receives the shared credentials and shared data service. The
+        ' realm id starts from the shared value and is replaced by the profile's in a web app.
         If ThisIsAWebApp Then
             RealmID = GetMyRestProfile().RealmId
         End If
@@ -438,7 +438,7 @@ FTHErr:
         ' When the housekeeper fails, the function returns False with the housekeeper's reason and
         ' writes no exit log.
         If theContext Is Nothing Then
-            If Not (QBAPIHouseKeeper(RealmID, AccessToken1, AccessTokenSecret1, consumerKey, consumerSecret, theContext, MyDataService1, False, Nothing, pOutReason)) Then
+            If Not (QBAPIHouseKeeper(RealmID, accessToken, accessTokenSecret, consumerKey, consumerSecret, theContext, TheDataService, False, Nothing, pOutReason)) Then
                 Exit Function
             End If
         End If
