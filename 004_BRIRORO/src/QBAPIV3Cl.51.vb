@@ -58,8 +58,8 @@ Partial Public Class QBAPIV3Cl
                 ' A forced resize sets the upper bound to exactly curNdx. Because ReDim Preserve
                 ' drops elements past the new bound, this can shrink the arrays.
                 If pForceReDim OrElse curNdx > newUb Then
-                    If pForceReDim AndAlso pVal < TaxCodeNdx Then
-                        TaxCodeNdx = pVal
+                    If pForceReDim AndAlso curNdx < TaxCodeNdx Then
+                        TaxCodeNdx = curNdx
                     End If
                     newUb = curNdx
                 ElseIf newUb < TaxCodeAR.Length - 1 Then
@@ -137,8 +137,8 @@ Err:
             newUb = curNdx + pIncrVal
             If curNdx >= UBound(TaxRateNmAR, 1) OrElse pForceReDim Then
                 If pForceReDim OrElse curNdx > newUb Then
-                    If pForceReDim AndAlso pVal < TaxRateNdx Then
-                        TaxRateNdx = pVal
+                    If pForceReDim AndAlso curNdx < TaxRateNdx Then
+                        TaxRateNdx = curNdx
                     End If
                     newUb = curNdx
                 ElseIf newUb < TaxRateNmAR.Length - 1 Then
@@ -240,7 +240,7 @@ Err:
             pOutCollection = qrysvc.ExecuteIdsQuery(cursql)
             If pOutCollection IsNot Nothing Then
                 For Each refundreceipt As RefundReceipt In pOutCollection
-                    custname = refundreceipt.CustomerRef.name
+                    If refundreceipt.CustomerRef IsNot Nothing Then custname = refundreceipt.CustomerRef.name
                     B = True
                     findrefundreceiptl.Add(refundreceipt)
                 Next
@@ -259,7 +259,7 @@ Err:
             pOutCollection = qrysvc.ExecuteIdsQuery(cursql)
             If pOutCollection IsNot Nothing Then
                 For Each refundreceipt As RefundReceipt In pOutCollection
-                    custname = refundreceipt.CustomerRef.name
+                    If refundreceipt.CustomerRef IsNot Nothing Then custname = refundreceipt.CustomerRef.name
                     B = True
                     findrefundreceiptl.Add(refundreceipt)
                 Next
@@ -312,6 +312,7 @@ Err:
             End If
         End If
 
+        Return findrefundreceiptl
     End Function
 
 End Class
