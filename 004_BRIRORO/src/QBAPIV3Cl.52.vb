@@ -99,6 +99,7 @@ Partial Public Class QBAPIV3Cl
         ' method falls through to getout and returns False with the housekeeper's reason.
         If theContext IsNot Nothing OrElse QBAPIHouseKeeper(vqsRealm, vqsDataSource, vqsToken, vqsTokenSecret, vAction, vContext, vDataService, False, Nothing, pOutReason) Then
             vContext = theContext
+            If vDataService Is Nothing Then vDataService = New Intuit.Ipp.DataService.DataService(vContext)
             vQueryService = New QueryService(Of TaxCode)(vContext)
             vRefType = New ReferenceType()
             pOutRefundReceipt = New Intuit.Ipp.Data.RefundReceipt()
@@ -142,7 +143,7 @@ Partial Public Class QBAPIV3Cl
 ' from the collection only when the lookup left it Nothing.
 gota:
                     If AccountRet Is Nothing Then
-                        If vAccntNdx + 1 < AccountCollection.Count Then
+                        If vAccntNdx + 1 <= AccountCollection.Count Then
                             AccountRet = DirectCast(AccountCollection.Item(vAccntNdx + 1), Intuit.Ipp.Data.Account)
                         End If
                     End If
@@ -315,6 +316,10 @@ gota:
             vQueryStr = "Select * From Item StartPosition 1 MaxResults 1"
             vQueryStr = "Select * From Item Where Name='Test'  MaxResults 1"
             vItem = vItemQuery.ExecuteIdsQuery(vQueryStr).FirstOrDefault()
+            If vItem Is Nothing Then
+                pOutReason = "Test item not found"
+                GoTo getout
+            End If
 
             v = 3
             vLineOList = New List(Of Intuit.Ipp.Data.Line)()
