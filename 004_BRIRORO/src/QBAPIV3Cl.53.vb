@@ -59,7 +59,7 @@ Partial Public Class QBAPIV3Cl
             ' removed explicitly when not wanted.
             If pAllowDupDocNum OrElse pIncludeQueryParam IsNot Nothing Then
                 If pIncludeQueryParam Is Nothing Then
-                    If pAllowDupDocNum AndAlso pIncludeQueryParam Is Nothing AndAlso Not theContext.Include.Contains("allowduplicatedocnum") Then
+                    If pAllowDupDocNum AndAlso pIncludeQueryParam Is Nothing AndAlso (theContext.Include Is Nothing OrElse Not theContext.Include.Contains("allowduplicatedocnum")) Then
                         pIncludeQueryParam = New List(Of String)
                         pIncludeQueryParam.Add("allowduplicatedocnum")
                         theContext.Include = pIncludeQueryParam
@@ -115,6 +115,10 @@ Partial Public Class QBAPIV3Cl
             End If
             If pVendorId = "" Then
                 ndx = GetVendorNdx(pVendor, False, True, pVendorId, ProductCommonHdr.pgmFCCRAVSStreet, Nothing, pVendorId, "", pOutReason)
+                If ndx < 0 Then
+                    pOutReason = "Vendor not found " & pVendor & " " & pOutReason
+                    GoTo L1
+                End If
             End If
             pOutBillPayment.VendorRef = New ReferenceType() With {.name = pVendor, .Value = pVendorId}
             pOutBillPayment.PayType = pPayType
@@ -165,9 +169,14 @@ Partial Public Class QBAPIV3Cl
                 pOutBillPayment.AnyIntuitObject = billPayCheck
             Else
                 Dim ccPay As New CreditCardPayment()
-                If Decimal.TryParse(CStr(ccPay.CreditChargeInfo.Amount), pAmtStr) Then
-                    pOutReason = "Check amount is invalid " & pAmtStr
-                    GoTo L1
+                ccPay.CreditChargeInfo = New CreditChargeInfo()
+                ' As with TotalAmt above, an empty amount is left unset.
+                If pAmtStr <> "" Then
+                    If Not Decimal.TryParse(pAmtStr, ccPay.CreditChargeInfo.Amount) Then
+                        pOutReason = "Check amount is invalid " & pAmtStr
+                        GoTo L1
+                    End If
+                    ccPay.CreditChargeInfo.AmountSpecified = True
                 End If
                 pOutBillPayment.AnyIntuitObject = ccPay
             End If
@@ -232,7 +241,7 @@ L2:
             pOutReason = "Account not specified "
         Else
             If theContext Is Nothing Then
-                If Not QBAPIHouseKeeper(hkArg1, hkArg2, hkArg3, hkArg4, hkArg5, hkContext, hkDataService, False, Nothing, pOutReason) Then
+                If Not QBAPIHouseKeeper(hkArg1, hkArg2, hkArg3, hkArg4, hkArg5, theContext, hkDataService, False, Nothing, pOutReason) Then
                     pOutReason = "abapi House Keeper Failed " & pOutReason
                     Return False
                 End If
@@ -261,7 +270,7 @@ L2:
                 ' AccountCollection is a Visual Basic Collection and so is 1-based, while the
                 ' arrays are 0-based: array index ndx is collection item ndx + 1 (index 0 is item
                 ' 1).
-                If AccountRet Is Nothing AndAlso acctNdx + 1 < AccountCollection.Count Then
+                If AccountRet Is Nothing AndAlso acctNdx + 1 <= AccountCollection.Count Then
                     AccountRet = CType(AccountCollection(acctNdx + 1), Account)
                 End If
             End If
@@ -403,7 +412,7 @@ L0:
                 ' arrays are still written, the counter still advances and the result is still
                 ' True, with the reason set.
                 If Not PaymentMethodCollection.Contains(PaymentMethodFNAR(ndx)) Then
-                    PaymentMethodCollection.Add(pOutReason, PaymentMethodFNAR(ndx))
+                    PaymentMethodCollection.Add(pPaymentMethod, PaymentMethodFNAR(ndx))
                 Else
                     pOutReason = "PaymentMethod already in collection " & PaymentMethodFNAR(ndx)
                 End If
