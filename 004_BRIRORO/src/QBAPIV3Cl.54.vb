@@ -80,9 +80,9 @@ Partial Public Class QBAPIV3Cl
                         Optional ByRef pId As String = "",
                Optional ByVal pSyncToken As String = "0",
                Optional ByVal pActive As Boolean = True,
-               Optional ByVal pOutObj As PaymentMethod = Nothing,
-               Optional ByVal pOutId As String = "",
-               Optional ByVal pOutSyncToken As String = "0",
+               Optional ByRef pOutObj As PaymentMethod = Nothing,
+               Optional ByRef pOutId As String = "",
+               Optional ByRef pOutSyncToken As String = "0",
                Optional ByRef pOutReason As String = "") As Boolean
 
         pOutObj = Nothing
@@ -307,7 +307,7 @@ Partial Public Class QBAPIV3Cl
             ' A lower bound date takes precedence, and the AsOfDate list is then ignored.
             ' #12:00:00 AM# is the default Date and means "no bound".
             If pDateGTEQ > #12:00:00 AM# Then
-                SQL = SQL & ReasonAdd & " AsOfDate >= " & Format(pDateGTEQ, "yyyy-MM-dd")
+                SQL = SQL & ReasonAdd & " AsOfDate >= '" & Format(pDateGTEQ, "yyyy-MM-dd") & "' "
                 ReasonAdd = " AND "
             Else
                 If pAsOfDateAR IsNot Nothing AndAlso pAsOfDateAR.Length = 1 Then
@@ -370,7 +370,7 @@ Partial Public Class QBAPIV3Cl
                             ExchangeRateNdx = ExchangeRateNdx + 1
                         End If
                         If pDoDict = True Then
-                            ExchangeRateDict.Add(KeyStr, ExchangeRateRateDecAR(AtPos))
+                            ExchangeRateDict.Add(KeyStr, CDec(Val(ReasonId)))
                         End If
                         ' A Nothing entry is added so that a count of 1 tells the caller a rate
                         ' was found; the rate itself is in the cache arrays.
@@ -415,10 +415,10 @@ Partial Public Class QBAPIV3Cl
                             If pDoArray = True Then
                                 CheckExchangeRateBounds(False, 50, 20, -33, False, False)
                                 If ExchangeRateKeyAR.Contains(KeyStr) = False Then
-                                    ExchangeRateKeyAR(AtPos) = KeyStr
-                                    ExchangeRateSourceCodeAR(AtPos) = Description.SourceCurrencyCode
-                                    ExchangeRateRateDecAR(AtPos) = Description.Rate
-                                    ExchangeRateAsOfDateAR(AtPos) = Description.AsOfDate
+                                    ExchangeRateKeyAR(ExchangeRateNdx) = KeyStr
+                                    ExchangeRateSourceCodeAR(ExchangeRateNdx) = Description.SourceCurrencyCode
+                                    ExchangeRateRateDecAR(ExchangeRateNdx) = Description.Rate
+                                    ExchangeRateAsOfDateAR(ExchangeRateNdx) = Description.AsOfDate
                                     ExchangeRateNdx = ExchangeRateNdx + 1
                                 Else
                                     pOutReason = "Array already contains " & KeyStr
@@ -435,7 +435,7 @@ Partial Public Class QBAPIV3Cl
                                 pOutReason = "Key already in collection " & KeyStr
                             End If
                             If pDoDict = True Then
-                                ExchangeRateDict.Add(KeyStr, ExchangeRateRateDecAR(AtPos))
+                                ExchangeRateDict.Add(KeyStr, Description.Rate)
                             End If
                             ' pOutRetObj gets the first rate returned.
                             If QBAPIExchangeRateQuerySub.Count = 1 Then
