@@ -352,7 +352,7 @@ ErrorHandler:
                             pTaxRateLO = TaxRateLO.Item(pNdx2)
                             ' pRetB only turns True once a rate detail is reached. With no active
                             ' code carrying details the function returns False without an error,
-                            ' and after a later exception it still returns True.
+                            ' and after a later exception it returns False.
                             pRetB = True
 
                             If pTaxRateLO.RateValueSpecified Then
@@ -386,6 +386,7 @@ ErrorHandler:
             End If
         Catch ex As Exception
             Ern = Err.Number : Erd = ex.Message
+            pRetB = False
             pOutReason = "Load Tax Code Err=" & Err.Number & " " & ex.Message
             If ex.InnerException IsNot Nothing Then
                 pOutReason = pOutReason & " " & ex.InnerException.Message
