@@ -81,6 +81,7 @@ Partial Public Class QBAPIV3Cl
 
             End If
         Catch ex As Exception
+            lb = False
             pOutReason = "Load Tax Rates Err=" & Err.Number & " " & ex.Message
             If ex.InnerException IsNot Nothing Then
                 pOutReason = pOutReason & " " & ex.InnerException.Message
@@ -91,7 +92,7 @@ Partial Public Class QBAPIV3Cl
             If MyTesting Then
                 Stop
             End If
-            ' After an error, the result is whatever lb held when the exception was raised.
+            ' After an error the result is False, so a partly built rate list is not taken as loaded.
             DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         End Try
         ltaxratename = ""
@@ -151,10 +152,10 @@ ExitProc:
             ' loaded from QuickBooks.
             retval = Array.IndexOf(TaxCodeAR, lnameupper)
         End If
-        If retval < 0 Then
+        If retval < 0 AndAlso pName <> "" Then
             li = TaxCodeAR.Length - 1
             For lcnt = 0 To li
-                ltaxcodearval = UCase(ltaxcodearval)
+                ltaxcodearval = UCase(TaxCodeAR(lcnt))
                 If lnameupper = ltaxcodearval Then
                     retval = lcnt
                     Exit For
@@ -219,7 +220,7 @@ ExitProc:
         If retval < 0 Then
             Dim li As Integer = TaxRateNmAR.Length - 1
             For lcnt = 0 To li
-                Lhold = UCase(Lhold)
+                Lhold = UCase(TaxRateNmAR(lcnt))
                 If lnameupper = Lhold Then
                     retval = lcnt
                     Exit For
@@ -249,6 +250,7 @@ ExitProc:
         Dim lservice As New Intuit.Ipp.QueryFilter.QueryService(Of Intuit.Ipp.Data.TaxCode)(theContext)
         Dim ltaxcodecol As Object = Nothing
         Dim ldetailcnt As Integer = 0
+        Dim ldetailndx As Integer = 0
         Dim ltaxcode As Intuit.Ipp.Data.TaxCode
 
         Try
@@ -322,9 +324,9 @@ ExitProc:
                                 ' entry, then restores it.
                                 lholdall = Left(lholdall, lholdall.Length - 3)
                                 ldetailcnt = ltaxcode.SalesTaxRateList.TaxRateDetail.Count - 1
-                                For lcnt = 0 To ldetailcnt
-                                    lholdall = lholdall & " Rate=" & ltaxcode.SalesTaxRateList.TaxRateDetail(lcnt).TaxRateRef.name & "/" & ltaxcode.SalesTaxRateList.TaxRateDetail(lcnt).TaxRateRef.Value
-                                Next lcnt
+                                For ldetailndx = 0 To ldetailcnt
+                                    lholdall = lholdall & " Rate=" & ltaxcode.SalesTaxRateList.TaxRateDetail(ldetailndx).TaxRateRef.name & "/" & ltaxcode.SalesTaxRateList.TaxRateDetail(ldetailndx).TaxRateRef.Value
+                                Next ldetailndx
                                 lholdall = lholdall & "|||"
                             End If
 
@@ -413,7 +415,7 @@ ExitProc:
                 End If
                 'can not use type false
             ElseIf pId <> "" Then
-                lquery = "SELECT * FROM TaxRate WHERE Id = '" & EscapeQBOFld(pId) & "' MaxResults 1"
+                lquery = "SELECT * FROM TaxRate WHERE Id = '" & EscapeQBOFld(pId) & "' "
                 lsupressoutput = " MaxResults 1 "
             ElseIf pName.Contains(":") Then
                 lquery = "SELECT * FROM TaxRate WHERE FullyQualifiedName" & " = '" & EscapeQBOFld(pName) & "' "
