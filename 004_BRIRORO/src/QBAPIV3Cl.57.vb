@@ -106,7 +106,7 @@ ExitSub:
         ' Collection keys must be unique, so a duplicate name keeps the first entry and only sets
         ' pOutReason. The function still returns True.
         If Not TaxRateCollection.Contains(TaxRateNmAR(Ndx)) Then
-          TaxRateCollection.Add(pOutReason, TaxRateNmAR(Ndx))
+          TaxRateCollection.Add(pTaxRateObj, TaxRateNmAR(Ndx))
         Else
           pOutReason = "TaxRate already in collection " & TaxRateNmAR(Ndx)
         End If
@@ -181,7 +181,7 @@ ErrHandler:
       ' Format puts a space between date and time; swapping it for "T" gives the
       ' yyyy-MM-ddTHH:mm:ss form used in the query text. Conj starts as WHERE and becomes AND
       ' after the first clause.
-      SQL = SQL & Conj & " TxnDate >='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+      SQL = SQL & Conj & " MetaData.CreateTime >='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
       Conj = " AND "
     End If
     If pDateTimeCreateToStr <> "" Then
@@ -189,7 +189,7 @@ ErrHandler:
         pOutReason = "Invalid Date Time Create To " & pDateTimeCreateToStr
         GoTo ExitSub
       End If
-      SQL = SQL & Conj & " TxnDate <='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+      SQL = SQL & Conj & " MetaData.CreateTime <='" & Replace(Format(CommonStubNew.DT1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
       Conj = " AND "
     End If
     If pDateTimeLastUpdatedFromStr <> "" Then
@@ -399,7 +399,7 @@ ErrHandler:
         ' The collection is keyed by the stored name. A repeat keeps the first entry and sets
         ' pOutReason, but the slot is still written.
         If Not TaxAgencyCollection.Contains(TaxAgencyFNAR(Ndx)) Then
-          TaxAgencyCollection.Add(pOutReason, TaxAgencyFNAR(Ndx))
+          TaxAgencyCollection.Add(pTaxAgency, TaxAgencyFNAR(Ndx))
         Else
           pOutReason = "TaxAgency already in collection " & TaxAgencyFNAR(Ndx)
         End If
