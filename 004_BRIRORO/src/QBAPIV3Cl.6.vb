@@ -230,7 +230,7 @@ Bye:
             pOutReason = "Account not specified "
         Else
             If theContext Is Nothing Then
-                If Not QBAPIHouseKeeper(aRealmID, aToken, aTokenSecret, cKey, cSecret, aContext, aDataService, False, Nothing, pOutReason) Then
+                If Not QBAPIHouseKeeper(TheRealmID, accessToken, accessTokenSecret, consumerKey, consumerSecret, theContext, TheDataService, False, Nothing, pOutReason) Then
                     pOutReason = "abapi House Keeper Failed " & pOutReason
                     Return False
                 End If
@@ -278,7 +278,7 @@ Bye:
 
                 ' Microsoft.VisualBasic.Collection is 1-based, hence wNdx + 1. Only the first
                 ' account resolved is kept.
-                If AccountRet Is Nothing AndAlso AccountCollection.Count > wNdx + 1 Then
+                If AccountRet Is Nothing AndAlso AccountCollection.Count >= wNdx + 1 Then
                     AccountRet = AccountCollection(wNdx + 1)               'We might need this one
                 End If
             End If
@@ -290,7 +290,7 @@ Bye:
                 wLinkedTxn.TxnLineId = "0"           'In most cases this value will be 0
 
                 wLine.LinkedTxn = New Intuit.Ipp.Data.LinkedTxn(ProductCommonHdr.pgmFAddToEachPrice10) {}
-                wLine.LinkedTxn(0) = pLinkedLstTrns
+                wLine.LinkedTxn(0) = wLinkedTxn
             End If
 
             ' A linked line with a zero amount leaves Amount unspecified. Any line without a link
@@ -320,7 +320,7 @@ Bye:
             ' query.
             If pEntity <> "" OrElse pOutInEntityID <> "" Then
 
-                If AccountTypeAR(wNdx) = AccountTypeEnum.AccountsReceivable Then
+                If wNdx >= 0 AndAlso AccountTypeAR(wNdx) = AccountTypeEnum.AccountsReceivable Then
                     ' pOutIsProject is set by this customer lookup only.
                     I1 = GetCustomerNdx(pEntity, True, False, pOutInEntityID, True, "", "", Nothing, wAccountCrntFullName, "", False, "", pOutIsProject, pOutReason)
                     If I1 < 0 Then
@@ -329,7 +329,7 @@ Bye:
                     End If
                     pEntity = CustomerFNAR(I1)
                     pOutInEntityID = CustomerIDAR(I1)
-                ElseIf AccountTypeAR(wNdx) = AccountTypeEnum.AccountsPayable Then
+                ElseIf wNdx >= 0 AndAlso AccountTypeAR(wNdx) = AccountTypeEnum.AccountsPayable Then
                     I1 = GetVendorNdx(pEntity, False, True, "", "", Nothing, pOutInAccountID, wAccountCrntFullName, pOutReason)
                     If I1 < 0 Then
                         pOutReason = "Vendor not found for deposit " & pEntity & "/" & pOutInEntityID
