@@ -114,6 +114,9 @@ Partial Public Class QBAPIV3Cl
                     Call QBSetVal(pBill.APAccountRef.name, pAccntAccPay, False, False, False, True, False, -4, "")
                 End If
             End If
+            If pBill.APAccountRef Is Nothing Then
+                pBill.APAccountRef = New ReferenceType With {.Value = pAccntAccPayId}
+            End If
         End If
 
         Try
@@ -303,18 +306,22 @@ Partial Public Class QBAPIV3Cl
             vQueryStr = "Select * From Item Where Name='Test'  MaxResults 1"    'v7 removed paging as error in SQL generator
 
             Dim theItem As Intuit.Ipp.Data.Item = theQueryService.ExecuteIdsQuery(vQueryStr).FirstOrDefault
+            If theItem Is Nothing Then
+                pOutReason = "Item not found Test"
+                GoTo lExit
+            End If
 
             vNdx = 3
             Dim vAllBillLines As New List(Of Intuit.Ipp.Data.Line)
             Dim vOneBillLine As New Intuit.Ipp.Data.Line
-            Dim vSubEntityItemLineDetail As New Intuit.Ipp.Data.SalesItemLineDetail
+            Dim vSubEntityItemLineDetail As New Intuit.Ipp.Data.ItemBasedExpenseLineDetail
             Dim lineDetailitemChoiceCount As Integer = 0
 
             ' 100 = Qty 4 × UnitPrice 25. Keep the three values consistent if any is changed.
             vOneBillLine.Amount = 100D
             vOneBillLine.AmountSpecified = True
             vOneBillLine.Description = "line 1"
-            vOneBillLine.DetailType = LineDetailTypeEnum.SalesItemLineDetail
+            vOneBillLine.DetailType = LineDetailTypeEnum.ItemBasedExpenseLineDetail
             vOneBillLine.DetailTypeSpecified = True
             vSubEntityItemLineDetail.Qty = 4
             vSubEntityItemLineDetail.QtySpecified = True
