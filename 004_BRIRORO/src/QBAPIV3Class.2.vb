@@ -384,7 +384,7 @@ ErrorHandler:
                 ' A forced resize to a smaller pVal moves DepartmentNdx back as well. With
                 ' DepartmentNdx 25 and pVal 12, the arrays become 0 To 12 and DepartmentNdx
                 ' becomes 12.
-                If pForceReDim = True AndAlso pVal < DepartmentNdx Then DepartmentNdx = pVal
+                If pForceReDim = True AndAlso pVal > 0 AndAlso pVal < DepartmentNdx Then DepartmentNdx = pVal
 
                 WhereAt = "CVD, pForceReDim " & i
 
