@@ -64,7 +64,7 @@ Partial Public Class QBAPIV3Cl
     ''' TaxCodeIDAR. Returns True only when the service hands back an object. Failures are reported
     ''' in pOutReason, not thrown.
     ''' </summary>
-    Public Shared Function TaxServiceAddSub(pTaxRate As String, pTaxAgencyId As String, pTaxCode As String, Optional ByRef pOutInTaxCodeID As String = "", Optional pTaxApplicableOn As String = "Sales", Optional ByRef pOutRetObj As TaxService = Nothing, Optional pTaxRateName As String = "TaxRateName", Optional pOutSyncToken As String = "", Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function TaxServiceAddSub(pTaxRate As String, pTaxAgencyId As String, pTaxCode As String, Optional ByRef pOutInTaxCodeID As String = "", Optional pTaxApplicableOn As String = "Sales", Optional ByRef pOutRetObj As TaxService = Nothing, Optional pTaxRateName As String = "TaxRateName", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutReason As String = "") As Boolean
 
         'AddTaxCode method is used for creating and adding sales taxes. SalesTaxService method is obsoleted.
         Dim X = New TaxService()
@@ -109,10 +109,12 @@ Partial Public Class QBAPIV3Cl
             X.TaxRateDetails = TaxRateDetailsList.ToArray
 
 
-            pOutRetObj = TaxSer.AddTaxCode(X)
-
-            theContext.IppConfiguration.Message.Request.SerializationFormat = tReqSer
-            theContext.IppConfiguration.Message.Response.SerializationFormat = tRespSer
+            Try
+                pOutRetObj = TaxSer.AddTaxCode(X)
+            Finally
+                theContext.IppConfiguration.Message.Request.SerializationFormat = tReqSer
+                theContext.IppConfiguration.Message.Response.SerializationFormat = tRespSer
+            End Try
 
             TaxServiceAddSub = (pOutRetObj IsNot Nothing)
             If TaxServiceAddSub Then
@@ -205,7 +207,7 @@ Partial Public Class QBAPIV3Cl
 
             'customers and employees do not have unique names, so have to search in IDs
 
-            pOutNdx = GetCustomerNdx(pName, True, False, "", True, pOutId, , pOutObj, pOutName, , , , pOutIsProject, pOutReason)
+            pOutNdx = GetCustomerNdx(pName, True, False, "", True, pOutId, pOutEditSequence, pOutObj, pOutName, , , , pOutIsProject, pOutReason)
             If pOutNdx > -1 Then
                 pOutTypeStr = "Customer"
             Else
