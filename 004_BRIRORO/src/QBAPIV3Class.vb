@@ -99,6 +99,7 @@ Partial Public Class QBAPIV3Cl
             ElseIf (UCase(pItemName) = SHIPPING_ITEM_ID) Then
                 oLine.DetailType = LineDetailTypeEnum.SalesItemLineDetail
                 pOutInItemId = SHIPPING_ITEM_ID
+                oItemLineDetail.ItemRef = New ReferenceType() With {.name = pItemName, .Value = SHIPPING_ITEM_ID}
             ElseIf (pOutInItemId <> "" Or pItemName <> "" Or pDesc <> "" Or pAmt <> "" Or pUnitPrice <> "" Or pSKU <> "") Then
                 Dim qs1 As New QueryService(Of Intuit.Ipp.Data.Item)(theContext)
                 ' This is reached when only the description is filled in. It adds a text-only line
@@ -282,10 +283,9 @@ Partial Public Class QBAPIV3Cl
 
             ''-----------------------------
             If (pAmtIncludesTax = True) Then
-                ' Val reads only the leading numeric part of the raw pAmt text and ignores
-                ' culture, so "1,234.50" gives 1 and "" gives 0. This is set on the item detail
+                ' The amount worked out above is used. This is set on the item detail
                 ' only, so group lines drop it.
-                oItemLineDetail.TaxInclusiveAmt = Val(pAmt)
+                oItemLineDetail.TaxInclusiveAmt = xAmt
                 oItemLineDetail.TaxInclusiveAmtSpecified = True
             End If
 
@@ -460,6 +460,8 @@ ExitFunc:
                     InObj = qs1.ExecuteIdsQuery(OutSql, QueryOperationType.query).FirstOrDefault()
                     oItemLineDetail.ItemRef = New ReferenceType() With {.name = InObj.Name, .Value = InObj.Id}
                 End If
+            ElseIf (InObj IsNot Nothing) Then
+                oItemLineDetail.ItemRef = New ReferenceType() With {.name = InObj.Name, .Value = InObj.Id}
             End If
             ' A passed item id replaces any ItemRef found by the name query.
             If (Not String.IsNullOrEmpty(pItemId)) Then oItemLineDetail.ItemRef = New ReferenceType() With {.name = pItemName, .Value = pItemId}
@@ -487,8 +489,10 @@ ExitFunc:
             End If
             ''-----------------------------
             ''-- Quantity, make sure not null
-            If (String.IsNullOrEmpty(pQty)) Then _
+            If (String.IsNullOrEmpty(pQty)) Then
                 pQty = "1"
+                xQty = 1
+            End If
 
             ''-----------------------------
             ''-- Amount 
@@ -517,6 +521,7 @@ ExitFunc:
             If (Not String.IsNullOrEmpty(pServiceDate) AndAlso DateTime.TryParse(pServiceDate, dateval)) Then
                 pOutReason = "Invoice Do Service Date"
                 oItemLineDetail.ServiceDate = dateval
+                oItemLineDetail.ServiceDateSpecified = True
             End If
             ''-----------------------------
             CommonStubNew.WhereAt = "Do Markup"
