@@ -195,7 +195,7 @@ Partial Public Class QBAPIV3Cl
 
             ' The first letter of pNameTypeStr picks the entity kind: C for customer, V for
             ' vendor, E for employee.
-            If pNameTypeStr.StartsWith("C") Then
+            If pNameTypeStr.ToUpper.StartsWith("C") Then
 
                 t = GetCustomerNdx(pName, True, False, pNameId, True,
                    pNameId, "", Nothing, "", "", False, "", pOutIsProject, pOutReason)
@@ -210,7 +210,7 @@ Partial Public Class QBAPIV3Cl
                     jdetail.Entity.Type = EntityTypeEnum.Customer
                 End If
 
-            ElseIf pNameTypeStr.StartsWith("V") Then
+            ElseIf pNameTypeStr.ToUpper.StartsWith("V") Then
 
                 t = GetVendorNdx(pName, False, True,
                               pNameId, "", Nothing, pNameId, "", pOutReason)
@@ -223,7 +223,7 @@ Partial Public Class QBAPIV3Cl
                     jdetail.Entity.Type = EntityTypeEnum.Vendor
                 End If
 
-            ElseIf pNameTypeStr.StartsWith("E") Then
+            ElseIf pNameTypeStr.ToUpper.StartsWith("E") Then
 
                 t = GetEmployeeNdx(pName, False, True, Nothing, pNameId, "", pNameId, "", "", False, False, pOutReason)
                 If t < 0 Then
@@ -232,6 +232,7 @@ Partial Public Class QBAPIV3Cl
                 Else
                     pName = EmployeeFNameAR(t)
                     pNameId = EmployeeIDAR(t)
+                    jdetail.Entity.Type = EntityTypeEnum.Employee
                 End If
             Else
                 pOutReason = "Unknown Name type " & pNameTypeStr

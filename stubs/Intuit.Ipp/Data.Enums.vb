@@ -73,6 +73,7 @@ Namespace Intuit.Ipp.Data
   Public Enum EntityTypeEnum
     Customer
     Vendor
+    Employee
   End Enum
 
   Public Enum GlobalTaxCalculationEnum
