@@ -146,6 +146,7 @@ Partial Public Class QBAPIV3Cl
                     If aIsNothingOrEmpty(DepartmentReadTemp, "") Then
                         GetDepartmentNdx = -1
                     Else
+                        ' QBAPIDepartmentQuerySub has already appended the queried department.
                         GetDepartmentNdx = DepartmentNdx - 1
                     End If
 
@@ -293,7 +294,7 @@ Err_Renamed:
                 If CurrencyTemp = UCase(CompanyCurrencyNameAR(lNdx)) Then
                     GetCurrencyNdx = lNdx
                     Exit For
-                ElseIf GetCurrencyNdx < 0 Then
+                ElseIf GetCurrencyNdx < 0 AndAlso lNdx = CompanyCurrencyNdx - 1 Then
                     If pDoQueryIfNotInNdx Then
 
 
@@ -302,10 +303,10 @@ Err_Renamed:
                             GetCurrencyNdx = -1
                             Exit For
                         Else
-                            If Not (AddCompanyCurrencyToARFromObj(CompanyCurrencyReadTemp.Item(0), True, True, pOutReason)) Then
+                            If AddCompanyCurrencyToARFromObj(CompanyCurrencyReadTemp.Item(0), True, True, pOutReason) Then
+                                GetCurrencyNdx = lNdx + 1
+                                CompanyCurrencyNdx = lNdx + 2
                             End If
-                            GetCurrencyNdx = lNdx
-                            CompanyCurrencyNdx = lNdx + 1
                         End If
                     End If
                 End If
@@ -345,7 +346,7 @@ Err_Renamed:
                                       Optional ByRef pOutInTermsId As String = "",
                                       Optional pDoQueryAlways As Boolean = False,
                                       Optional pDoQueryIfNotInNdx As Boolean = True,
-                                      Optional pOutTermRet As Intuit.Ipp.Data.Term = Nothing,
+                                      Optional ByRef pOutTermRet As Intuit.Ipp.Data.Term = Nothing,
                                       Optional ByRef pOutReason As String = "") As Integer
 
         'this returns the AR index given the FULLY QUALIFIED name
@@ -415,6 +416,7 @@ Err_Renamed:
                 For lNdx = 0 To TermNameAR.Length - 1
                     If pName = UCase(TermNameAR(lNdx)) Then
                         GetTermNdx = lNdx
+                        If pOutInTermsId = "" Then pOutInTermsId = TermIDAR(lNdx)
                         GoTo Cleanup
                     End If
                 Next
@@ -483,10 +485,10 @@ FoundInArray:
             ElseIf GetTermNdx > -1 Then
                 pOutInTermsId = TermIDAR(GetTermNdx)
             End If
-        ElseIf TermReadTemp IsNot Nothing Then
-            If Not (AddToTermArrayFromObj(TermReadTemp.Item(0), True, True, pOutReason)) Then
-                GetTermNdx = -3
-            End If
+        ElseIf TermReadTemp IsNot Nothing AndAlso GetTermNdx < 0 Then
+            ' QBAPITermQuerySub has already appended the queried term to the arrays.
+            GetTermNdx = Array.IndexOf(TermIDAR, TermReadTemp.Item(0).Id)
+            If GetTermNdx < 0 Then GetTermNdx = -3
         End If
 Cleanup:
 
