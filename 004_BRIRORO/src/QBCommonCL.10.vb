@@ -45,8 +45,6 @@ Partial Public Class QBCommonCL
         'Checks for duplicate transaction. If found then stops
         'then fills obj
 
-        Doing = "L"
-
         QBOpen("", True)
         On Error GoTo EndPgm
 
@@ -108,8 +106,12 @@ Partial Public Class QBCommonCL
                     GoTo EndIt
             End Select
         End If
+        If pPrintStatus = "" AndAlso pSetToPrint Then pPrintStatus = "NeedToPrint"
+        If pEmailStatus = "" AndAlso pSetToEmail Then pEmailStatus = "NeedToSend"
 
-        EstimateAddSub = QBAPICommonSalesAddSub("I", pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, pPrintStatus, pEmailStatus, Nothing, Nothing, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, FormMainchkRefNoBlankOKChecked, pPONum, pRep, False, Nothing, "", "", "", "", "", "", pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", pStatusStr, "", Nothing, "", False, pOutReason)
+        EstimateAddSub = QBAPICommonSalesAddSub("I", pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, pPrintStatus, pEmailStatus, Nothing, Nothing, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, False, Nothing, "", "", "", "", "", "", pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", pStatusStr, "", Nothing, "", False, pOutReason)
+        ' Doing is set only when the header add succeeds, so the next line retries a failed header.
+        If EstimateAddSub Then Doing = "L"
 
 EndIt:
 
