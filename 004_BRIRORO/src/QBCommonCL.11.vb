@@ -71,7 +71,6 @@ Partial Public Class QBCommonCL
         pPaymentStatus = ""
         If pEmailStatus <> "" Then pPaymentStatus = pEmailStatus Else If pSetToEmail Then pPaymentStatus = "NeedToSend"
 
-        Doing = "L"
         pCallingMeth = ""
         pNeedToOpen = True
         pNeedToClose = False
@@ -129,7 +128,9 @@ Partial Public Class QBCommonCL
 
         ' This is the only place pReturn is assigned, so it is False on every path that skips this
         ' call.
-        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pRefType, pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, FormMainchkRefNoBlankOKChecked, pPONum, pRep, False, Nothing, "", "", "", "", "", pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, pAllowACHPayment, pAllowOnlinePayment, pAllowCreditCardPayment, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, pDepositStr, "", "", Nothing, "", False, pOutReason)
+        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pRefType, pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, False, Nothing, "", "", "", "", "", pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, pAllowACHPayment, pAllowOnlinePayment, pAllowCreditCardPayment, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, pDepositStr, "", "", Nothing, "", False, pOutReason)
+        ' Doing is set only when the header add succeeds, so the next line retries a failed header.
+        If pReturn Then Doing = "L"
 
 ExitIt:
         fnDebug("Invoice Add sub Exit " & pReturn & " " & pOutReason, 5)
@@ -195,7 +196,6 @@ Err_Renamed:
             pPaymentStatus = ""
         End If
 
-        Doing = "L"
         pWork = ""
         QBOpen(pWork, True, False, "", False, True, "XML", "")
 
@@ -215,11 +215,12 @@ Err_Renamed:
             SalesCommonAdd.CustomerRef.Value = pOutInListId
         End If
 
-        pTxnStatusName = pPrintStatus
-        pPaymentStatus = pEmailStatus
+        If pPrintStatus <> "" Then pTxnStatusName = pPrintStatus
+        If pEmailStatus <> "" Then pPaymentStatus = pEmailStatus
 
-        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pType, SalesCommonAdd, pOutInListId, pName, pDate, pRefNo, "", False, pMemo, Nothing, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, Nothing, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, Nothing, 0, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, FormMainchkRefNoBlankOKChecked, pPONum, pRep, True, Nothing, "", "", "", "", "", "", False, Nothing, True, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "", Nothing, "", False, pOutReason)
+        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pType, SalesCommonAdd, pOutInListId, pName, pDate, pRefNo, "", False, pMemo, Nothing, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, Nothing, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, Nothing, 0, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, True, Nothing, "", "", "", "", "", "", False, Nothing, True, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "", Nothing, "", False, pOutReason)
 
+        If pReturn Then Doing = "L"
         ' TrnsAddObj is set even when the add returned False.
         TrnsAddObj = SalesCommonAdd
         Return pReturn
