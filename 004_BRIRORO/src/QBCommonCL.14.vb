@@ -65,7 +65,7 @@ Optional ByVal pTaxCode As String = "", Optional ByRef pOutInTaxCodeId As String
         CreditMemoLineAddSub = True
         GoTo L5
 L5:
-        Return True
+        Return CreditMemoLineAddSub
 L6:
         Ern = Err.Number
         Erd = Err.Description
