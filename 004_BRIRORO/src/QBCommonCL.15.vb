@@ -101,7 +101,8 @@ Partial Public Class QBCommonCL
             ' A price ending in "%" becomes a rate with the sign removed, so "12.5%" gives
             ' RatePercent 12.5. A non-numeric price raises a conversion error that goes to
             ' ErrorHandler.
-            If Right(pPrice, 1) <> "%" Then
+            If pPrice = "" Then
+            ElseIf Right(pPrice, 1) <> "%" Then
                 slid.AnyIntuitObject = CType(pPrice, Decimal)
                 slid.ItemElementName = ItemChoiceType.UnitPrice
             Else
@@ -131,7 +132,8 @@ Partial Public Class QBCommonCL
             QBSetValRV(slid.ClassRef, pLineClassListID, False)
 
             Dim cor As New Intuit.Ipp.Data.TxnTaxDetail
-            pAddObj.TxnTaxDetail = New Intuit.Ipp.Data.ReferenceType
+            If pAddObj.TxnTaxDetail Is Nothing Then pAddObj.TxnTaxDetail = cor
+            If pAddObj.TxnTaxDetail.TxnTaxCodeRef Is Nothing Then pAddObj.TxnTaxDetail.TxnTaxCodeRef = New Intuit.Ipp.Data.ReferenceType
             pAddObj.TxnTaxDetail.TxnTaxCodeRef.name = pTaxCode
         End If 'group false
         If bQBLineDEsNotSupported = False Then
@@ -140,6 +142,7 @@ Partial Public Class QBCommonCL
             End If
         End If
 
+        RetB = True
         If RetB = True Then
             SalesCommonLineAdd.AnyIntuitObject = slid
             pLineAR.Add(SalesCommonLineAdd)
