@@ -62,11 +62,11 @@ NxtTime:
             GoTo BailOutOfNo
         End If
         If pName = "" And pListID = "" Then
-            If pFromModTime <> "" AndAlso pFromModTime <> "" Then
+            If pFromModDate <> "" AndAlso pFromModTime <> "" Then
                 tmpStrDate = Year(CDate(pFromModDate)) & "-" & Format(Month(CDate(pFromModDate)), "00") & "-" & Format(Day(CDate(pFromModDate)), "00") & " " & Format(Hour(CDate(pFromModTime)), "00") & ":" & Format(Minute(CDate(pFromModTime)), "00") & ":" & Format(Second(CDate(pFromModTime)), "00")  'Format is 2010-05-11 00:01:00
             End If
 
-            If pToModTime <> "" AndAlso pToModTime <> "" Then
+            If pToModDate <> "" AndAlso pToModTime <> "" Then
                 tmpStrDate = Year(CDate(pToModDate)) & "-" & Format(Month(CDate(pToModDate)), "00") & "-" & Format(Day(CDate(pToModDate)), "00") & " " & Format(Hour(CDate(pToModTime)), "00") & ":" & Format(Minute(CDate(pToModTime)), "00") & ":" & Format(Second(CDate(pToModTime)), "00")  'Format is 2010-05-11 00:01:00
             End If
         End If
@@ -87,7 +87,7 @@ NxtTime:
         Do While Cnt <> 0
             'Bug 5648, moved down here
             If pFromModDate <> "" Then
-                If Not DateTime.TryParse(pFromModDate, pFromModDate) Then
+                If Not IsDate(pFromModDate) Then
                     pOutReason = "Invalid from mod date " & pFromModDate
                     GoTo BailOutOfNo
                 End If
