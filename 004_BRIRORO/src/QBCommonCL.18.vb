@@ -92,7 +92,6 @@ Partial Public Class QBCommonCL
 			pLineAR.Add(discln)
 		End If
 
-		TrnsDiscountLineAddSub = True
 		Reason = "Trans Discount Line Add Sub Exit " & TrnsDiscountLineAddSub & " " & pOutReason
 		fnDebug(Reason, 5, False, True, True, False, False)
 		Exit Function
@@ -109,7 +108,7 @@ CatchErr:
 			If L = 1 Then Exit Function
 			If L = 2 Then Resume Next
 		End If
-		pOutReason = Msg
+		Msg = pOutReason
 		fnDebug(pOutReason, 5, False, True, True, False, False)
 	End Function
 
@@ -161,7 +160,7 @@ CatchErr:
 										 pMPN, pActive, pParent, pParentId, pQty, pReOrderPoint, True, pListID, pEditSequence, pAccntAsset, pAccntAssetId, pSKU,
 										 "", pOutReason)
 
-		ItemModSub = True
+		pOutItemRet = itemout
 
 		GoTo Exitpt
 CatchErr:
