@@ -149,6 +149,8 @@ Err_:
                      Optional ByRef pOutReason As String = "") As Boolean
 
 
+        On Error GoTo Err_
+
         Dim RetB, tstPT As Boolean
         Dim U As String
         U = "ItemInventoryAssembly AddSub Entered "
@@ -160,11 +162,11 @@ Err_:
             ' caller.
             RetB = QBAPIItemAddSubWithSubs(ItemServiceRet,
                pName, ItemTypeEnum.Assembly,
-               pName, , pAccnt, , CStr(pAccntCOGS), , , , , , pPrice, pCost, , , , , , , , , , , , , , , , , , , , , , "", "", "", pOutReason)
+               pName, , pAccnt, , CStr(pAccntCOGS), , pAccntAsset, , pDesc, , pPrice, pCost, pTax, , , , , , , , , , , , pQty, , , , , , , , , "", "", "", pOutReason)
         Else
             RetB = QBAPIItemAddSub(ItemServiceRet,
                pName, ItemTypeEnum.Assembly,
-               pAccnt, , CStr(pAccntCOGS), , , , , , pPrice, pCost, , , , , , , , , , , , , , , , , , , , , , "", "", "", pOutReason)
+               pAccnt, , CStr(pAccntCOGS), , pAccntAsset, , pDesc, , pPrice, pCost, pTax, , , , , , , , , , , , pQty, , , , , , , , , "", "", "", pOutReason)
         End If
 
 
