@@ -74,7 +74,7 @@ Partial Public Class QBCommonCL
             CompanyState = pCompanyRet.CompanyAddr.CountrySubDivisionCode
             On Error GoTo ParseCompanyRetError
             If pCompanyRet.CompanyAddr.PostalCode IsNot Nothing Then CompanyPostalCode = pCompanyRet.CompanyAddr.PostalCode
-            If pCompanyRet.CompanyAddr.CountryCode IsNot Nothing Then CompanyCountry = pCompanyRet.CompanyAddr.Country
+            If pCompanyRet.CompanyAddr.Country IsNot Nothing Then CompanyCountry = pCompanyRet.CompanyAddr.Country
         End If
         WhereAt = "PCR, Legal Line "
         If pCompanyRet.LegalAddr IsNot Nothing Then
@@ -220,10 +220,12 @@ ParseCompanyRetError:
         Catch ex As System.Exception
             Ern = Err.Number
             Erd = ex.Message
-            ' Only the inner exception text is added to pOutReason; ex.Message goes to the debug
-            ' log only.
+            ' The inner exception text is added to pOutReason when there is one; otherwise
+            ' ex.Message is added.
             If ex.InnerException IsNot Nothing Then
                 pOutReason = pOutReason & " " & ex.InnerException.Message
+            Else
+                pOutReason = pOutReason & " " & ex.Message
             End If
             Dim LineInfo As String = Right(ex.StackTrace, 10)
             fnDebug("Item Category Query Sub Err = " & Err.Number & " " & ex.Message & " Line=" & LineInfo, 5, False, True, True, False, False)
