@@ -93,6 +93,7 @@ Optional ByRef pCost As String = "", Optional ByRef pOutReason As String = "") A
 
         yy = "Item Discount Add Sub Entered " & pName & "/" & pParent
         fnDebug(yy, 5, False, True, True, False, False)
+        On Error GoTo emod
 
         hr = QBAPIItemAddSub(ItemServiceRet, pName, ItemTypeEnum.Discount, pAccnt, , , , , , , , pPrice, , , , , , "", , , , , , , , , , False, True, "", Nothing, , , , , , , pOutReason)
 
@@ -100,6 +101,7 @@ Optional ByRef pCost As String = "", Optional ByRef pOutReason As String = "") A
         fnDebug(yy, 5, False, True, True, False, False)
         Return hr
 
+emod:
         Ern = Err.Number : Erd = Err.Description
         Msg = "Item Discount Add Sub err=" & Ern & " " & Erd & "/" & WhereAt
         If Err.Number = qbErrNotInVer Then 'version error - not in version
@@ -187,7 +189,7 @@ emod:
                     Optional ByVal pIncludedElements As String = "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID",
                  Optional ByVal pUseIncludedElements As Boolean = True, Optional ByVal pDoCol As Boolean = True,
                  Optional pListID As String = "", Optional ByVal pAddToCol As Boolean = False,
-            Optional ByVal pOutListID As String = "", Optional ByVal pOutEditSequence As String = "", Optional ByVal pActiveStr As String = "true",
+            Optional ByRef pOutListID As String = "", Optional ByRef pOutEditSequence As String = "", Optional ByVal pActiveStr As String = "true",
              Optional ByRef pOutReason As String = "") As Boolean
 
         Dim hr As Boolean
@@ -222,6 +224,7 @@ dm00:
                 On Error GoTo emod
                 Resume dm01
 dm01:
+            On Error GoTo emod
             ' Without pAddToCol a fresh collection replaces the caller's, so results are not
             ' appended to old entries.
             If Not pAddToCol Then pCol = New Collection
