@@ -181,9 +181,9 @@ L2:
 
             ReceivePaymentAddSub = QBAPIV3Cl.QBAPIPaymentAddSub(pOutRetObj, pOutReceivePaymentAdd, pListID, pName, pDate, pRefNo, False, pMemo, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, pAccntRec, Nothing, False, Nothing, True, Nothing, "", pTotalAmt, pPaymentMethod, "", pDepositTo, pDepositToId, pTxnID, Nothing, False, pDoQBReq, pOutTxnID, pOutEditSequence, pAddLine, pAddLineOnly, 0, pCurrencyCode, pExchangeRate, pAsOfDate, "Invoice", False, pLineAmt, pDoNotAddLine, "", False, pOutReason)
 
-            ' Set whenever the API call returns, even with False. It is skipped only when the call
-            ' throws.
-            Doing = "L"
+            ' Set only when the API call returns True. It is skipped when the call returns False
+            ' or throws.
+            If (ReceivePaymentAddSub) Then Doing = "L"
 
         Catch pEx As Exception
 
