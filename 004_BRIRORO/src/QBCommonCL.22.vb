@@ -53,7 +53,7 @@ Partial Public Class QBCommonCL
         pOutReason = "" : pOutAddObj = New Intuit.Ipp.Data.SalesReceipt
         Dim str, StrToDisplayActivity, ParamDesc As String
         str = "Sales Receipt Add Sub Entered " & pName & " TaxCode=" & pTaxCode & " TaxCodeId=" & pTaxCodeId : CommonStubNew.fnDebug(str, 5, False, True, True, False, False)
-        Doing = "L" : Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean
+        Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean
         Dim PrintInvFlagStr, EmailInvFlagStr As String : str = "" : ParamDesc = "XML" : Dim TheError As String = "", GoAhead As Boolean = True
 
         QBOpen(str, GoAhead, LogError, ShowMsg, CancelAddTrns, True, ParamDesc, TheError)
@@ -94,6 +94,9 @@ Partial Public Class QBCommonCL
                 , pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, True, True, True, True, Nothing _
                 , pPaymentRefNo, pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "" _
                 , TrnsAsISustomer, "", False, pOutReason)
+        ' Doing is set only when the header add succeeds, so a failed header is tried again by the
+        ' next line instead of lines being added to it.
+        If SalesReceiptAddSub Then Doing = "L"
 
 ExitNow:
         str = "Sales Receipt Add Sub Exit " & SalesReceiptAddSub & " " & pOutReason : CommonStubNew.fnDebug(str, 5, False, True, True, False, False)
@@ -237,7 +240,7 @@ ErrorHandler:
             Next
         End If
 
-        DepartmentQuerySub = Not pCol Is Nothing AndAlso pCol.Count > 0
+        DepartmentQuerySub = If(pName = "" AndAlso pListID = "", Not pCol Is Nothing AndAlso pCol.Count > 0, Not pOutListOf Is Nothing AndAlso pOutListOf.Count > 0)
 
 ContinueAfterError:
         ' Errors are ignored from here on, so the exit logging cannot re-enter the handler.
