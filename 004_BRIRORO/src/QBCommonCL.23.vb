@@ -33,7 +33,7 @@ Partial Public Class QBCommonCL
             lRet = ItemTypeEnum.NonInventory
         ElseIf InStr(lStr, "ITEMPAYMENT", vbTextCompare) <> 0 Then
             lRet = ItemTypeEnum.Payment
-        ElseIf InStr(lStr, "ItemSalesTAXGROUP", vbTextCompare) <> 0 Then
+        ElseIf InStr(lStr, "ItemSalesTAXGROUP", vbTextCompare) <> 0 OrElse InStr(lStr, "ITEMSALESGROUPTAX", vbTextCompare) <> 0 Then
             lRet = ItemTypeEnum.SalesTaxGroup
         ElseIf InStr(lStr, "ItemSalesTAX", vbTextCompare) <> 0 Then
             lRet = ItemTypeEnum.SalesTaxItem
