@@ -139,10 +139,9 @@ Partial Public Class QBCommonCL
                     Discount = (PPrc - SubTot) / SubTot
                     HalfTaxRt = System.Math.Round(SubTot * TaxRate, 2)
 
-                    ' This compares the unrounded product exactly. A subtotal of 10.01 at 7% gives
-                    ' 0.7007, which does not equal a 0.70 line, so it is reported here before the
-                    ' rounded check below.
-                    If ActualTaxAmt <> CalcTax Then
+                    ' This compares the product rounded to cents. A subtotal of 10.01 at 7% gives
+                    ' 0.7007, which rounds to 0.70 and so matches a 0.70 line.
+                    If ActualTaxAmt <> System.Math.Round(CalcTax, 2) Then
                         Msg = "Tax amount (" & pAmt & ") is not = tax rate (" & pPrice & ") * SubTotal (" & SubTot
                         pOutReason = Msg
                         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate", vbYesNo, vbNo, False, False, True, 1, True, Nothing)
@@ -237,7 +236,7 @@ AutoHere:
                 DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate", vbYesNo, vbNo, False, False, True, 1, True, Nothing)
             Else
                 If Len(Item) Then
-                    QBSetValFN(pLineObj.ItemRef, TNm, False)
+                    QBSetValFN(pLineObj.ItemRef, Me.Item, False)
 
                     If (Len(pAmt) > 0) Then
                         ' The amount is written positive with two decimals, e.g. "-8.25" becomes
