@@ -294,6 +294,7 @@ Trap1:
                                            , Optional ByRef pOutCnt As Integer = -3 _
                                            , Optional ByRef pOutReason As String = "") As Boolean
 
+        On Error GoTo Trap1
         ' Replaces the -3 default, so a caller sees 0 unless the query returns rows.
         pOutCnt = 0
 
@@ -305,8 +306,8 @@ Trap1:
         Dim tcnt As String
 
         retp = QBAPIV3Cl.QBAPIPaymentQuerySub(pName, pTxnID, pTransType _
-        , Nothing, pRefNum, pFromTxnDate, pToTxnDate, pFromModDate, pToModTime _
-        , Nothing, Nothing, Nothing, Nothing _
+        , Nothing, pRefNum, pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime _
+        , pToModDate, pToModTime, Nothing, Nothing _
         , Nothing, Nothing, Nothing, QBAPIV3Cl.enPaidStatus.All, ResponseStr, "", Objret, pColTrns, True, False, pOutReason)
 
         ' True only when the query returns a non-empty list; an empty or missing list gives False.
@@ -404,13 +405,13 @@ Trap1:
             pCol.Add(aTaxCode)
             pAR(u2) = aTaxCode.Name
             u2 = u2 + 1
+            Cnt = Cnt + 1
         Next
 
-        ' ReDim without Preserve leaves each of the three arrays with a single empty element, so
-        ' the names stored in the loop do not reach the caller; only pCol carries the tax codes
-        ' back.
+        ' pAR keeps the names stored in the loop, trimmed to one element per tax code; pTaxableAR
+        ' and pActiveAR are left with a single empty element.
         u2 = 0
-        ReDim pAR(u2)
+        ReDim Preserve pAR(Cnt - 1)
         ReDim pTaxableAR(u2)
         ReDim pActiveAR(u2)
 
