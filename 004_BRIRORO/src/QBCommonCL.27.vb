@@ -139,7 +139,7 @@ Partial Public Class QBCommonCL
                     If pFromModTime <> "" Then
                         TempStr = "T" & pFromModTime
                     End If
-                    TempStr = pFromModDate & "T" & pFromModTime
+                    TempStr = pFromModDate & TempStr
                 End If
 
 
@@ -151,7 +151,6 @@ Partial Public Class QBCommonCL
                 ActiveHold = ""
 
 
-                TempStr = ""
                 TempStr2 = ""
 
 
@@ -160,7 +159,7 @@ Partial Public Class QBCommonCL
                     If pToModTime <> "" Then
                         TempStr2 = "T" & pToModTime
                     End If
-                    TempStr2 = pToModDate & "T" & pToModTime
+                    TempStr2 = pToModDate & TempStr2
                 End If
 
                 '  LOOP REQUEST BACK AND BUILD TEMP ARRAY OF WANTED THINGS
@@ -481,7 +480,7 @@ ERROR_HANDLER:
                             Optional ByVal pListID As String = "",
                             Optional ByVal pActive As ENActiveStatus = ENActiveStatus.asAll,
                             Optional ByRef pColl As Collection = Nothing,
-                            Optional pOutLO As List(Of CustomerType) = Nothing,
+                            Optional ByRef pOutLO As List(Of CustomerType) = Nothing,
                             Optional ByRef pOutRet As CustomerType = Nothing,
                             Optional ByRef pOutListID As String = "",
                             Optional ByRef pOutName As String = "",
