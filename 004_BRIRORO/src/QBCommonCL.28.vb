@@ -12,8 +12,8 @@ Partial Public Class QBCommonCL
      
     Public TermsQuery As Intuit.Ipp.Data.Term
     ''' <summary>
-    ''' Looks up terms and adds them to pCol. The result is True when pCol holds any items after the
-    ''' call.
+    ''' Looks up terms and adds them to pCol. Listing all, the result is True when pCol holds any
+    ''' items after the call; a lookup by name or id is True only when the query finds the term.
     ''' </summary>
     Function TermsQuerySub(ByRef pCol As Collection, Optional pName As String = "", Optional pListID As String = "", Optional pActive As String = "", Optional ByRef pOutListOf As List(Of Term) = Nothing, Optional ByRef pOutListId As String = "", Optional ByRef pOutEditSequence As String = "", Optional ByRef pOutReason As String = "") As Boolean
 
@@ -55,12 +55,12 @@ Partial Public Class QBCommonCL
         End If
 
 
-        retval = pCol IsNot Nothing AndAlso pCol.Count > 0
+        retval = If(pName = "" AndAlso pListID = "", pCol IsNot Nothing AndAlso pCol.Count > 0, pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0)
 
         If retval Then
             ' ListID and EditSequence are taken from the first result only for a lookup by name or
             ' id; listing all leaves them unchanged.
-            If pName <> "" OrElse pListID <> "" Then
+            If (pName <> "" OrElse pListID <> "") AndAlso pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0 Then
                 ListID = pOutListOf(0).Id
                 pOutListId = pOutListOf(0).Id
                 EditSequence = pOutListOf(0).SyncToken
