@@ -163,13 +163,13 @@ Partial Public Class QBCommonCL
                     ' The string is built as yyyy-MM-dd HH:mm:ss, with the date taken from the
                     ' date argument and the time from the time argument. Each part is zero-padded,
                     ' so hour 7 becomes 07.
-                    If pFromModTime <> "" Then
+                    If pFromModDate <> "" AndAlso pFromModTime <> "" Then
                         TimeString = Year(CDate(pFromModDate)) & "-" & Format(Month(CDate(pFromModDate)), "00") & "-" & Format(Day(CDate(pFromModDate)), "00") _
                             & " " & Format(Hour(CDate(pFromModTime)), "00") & ":" & Format(Minute(CDate(pFromModTime)), "00") & ":" & Format(Second(CDate(pFromModTime)), "00")
                     ElseIf pFromModDate <> "" Then
                     End If
 
-                    If pToModTime <> "" Then
+                    If pToModDate <> "" AndAlso pToModTime <> "" Then
                         TimeString = Year(CDate(pToModDate)) & "-" & Format(Month(CDate(pToModDate)), "00") & "-" & Format(Day(CDate(pToModDate)), "00") _
                             & " " & Format(Hour(CDate(pToModTime)), "00") & ":" & Format(Minute(CDate(pToModTime)), "00") & ":" & Format(Second(CDate(pToModTime)), "00")
                     ElseIf pToModDate <> "" Then
@@ -188,7 +188,6 @@ Partial Public Class QBCommonCL
                 ItemsRet = (QBAPIItemQuerySub(pName, pListID, "", , pType,
                     pNameTypeStr, Nothing, , , , , , , , , , Nothing, , , , , , pAddToARandCollection,
                     , , , , , , pFromCreatedDate, , , , , , pOutReason))
-                pOutItemsLO.AddRange(ItemsRet)
 
                 ' The iterator ID and remaining count come from the shared Response after each
                 ' call.
@@ -205,6 +204,7 @@ Partial Public Class QBCommonCL
                     pOutReason = "IE/ ItemsRetList is nothing " & pOutReason
                     GoTo gotError
                 End If
+                pOutItemsLO.AddRange(ItemsRet)
 
                 WhereAt = "IQS, 2137 "
 
@@ -605,6 +605,8 @@ gotGoodType:
                         If sItemFN = "" Then
                             sItemFN = sItemName
                         End If
+                        pOutItemFNAR(pOutItemNdx) = sItemFN
+                        pOutItemNameAR(pOutItemNdx) = sItemName
 
                         WhereAt = "IQS, b4 Add to "
                         ' When pAddToARandCollection is True, that flag went to the query call
