@@ -63,11 +63,11 @@ Partial Public Class QBCommonCL 'VERSION32
                 Exit Try
             End If
 
-            BillAddSub = QBAPIV3Cl.QBAPIBillAddSub(pBillAdd, Nothing, pName, pTxnDate, pRefNo, Nothing, False, pMemo, Nothing, Nothing, Nothing,
+            BillAddSub = QBAPIV3Cl.QBAPIBillAddSub(pBillAdd, pListID, pName, pTxnDate, pRefNo, Nothing, False, pMemo, Nothing, Nothing, Nothing,
                                                    pClass, pClassListId, pDueDate, Nothing, Nothing, Nothing, Nothing,
                                                    pAccntPayable, pAccntPayableListId, False, Nothing, True,
                                                    pDepartment, pDepartmentListId,
-                                                   pTerms, pTermsListId, Nothing, Nothing, 0D, True, Nothing, Nothing, Nothing, pCust, pCust, False, pAmt, pAllowDupDocNum, pIncludeQueryParam, pOutReason)
+                                                   pTerms, pTermsListId, Nothing, Nothing, 0D, True, Nothing, Nothing, Nothing, pCust, pCustListId, False, pAmt, pAllowDupDocNum, pIncludeQueryParam, pOutReason)
 
 
         Catch ex As Exception
@@ -138,11 +138,11 @@ Partial Public Class QBCommonCL 'VERSION32
             GoTo VendorCreditAddSubExit
         End If
 
-        VendorCreditAddSub = QBAPIV3Cl.QBAPIVendorCreditAddSub(pOutVendorCreditAdd, Nothing, pName, pTxnDate, pRefNo, Nothing, False, Nothing, Nothing, Nothing, Nothing,
+        VendorCreditAddSub = QBAPIV3Cl.QBAPIVendorCreditAddSub(pOutVendorCreditAdd, pListID, pName, pTxnDate, pRefNo, Nothing, False, Nothing, Nothing, Nothing, Nothing,
                                        pClass, pClassListId, pDueDate, Nothing, Nothing, Nothing, Nothing,
                                        Nothing, Nothing, False, Nothing, True,
-                                       pDepartment, pDepartment,
-                                       pTerms, pTermsListId, Nothing, Nothing, 0D, True, Nothing, Nothing, Nothing, pCust, pCust, False, pOutReason)
+                                       pDepartment, pDepartmentListId,
+                                       pTerms, pTermsListId, Nothing, Nothing, 0D, True, Nothing, Nothing, Nothing, pCust, pCustListId, False, pOutReason)
 
 
 VendorCreditAddSubExit:
