@@ -77,9 +77,9 @@ Partial Public Class QBCommonCL
             End If
 
 
-            ' Item wins when both item and account names are given. Only the names choose the
-            ' branch, so an id alone passes the check above but adds no line.
-            If pItem <> "" Then
+            ' Item wins when both item and account names are given; an item list id alone also
+            ' takes the item branch.
+            If pItem <> "" Or pListID <> "" Then
                 PurchaseLineAddSub = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing,
                                                          pTaxCode, Nothing, pClass, pOutInClassListId, Nothing, Nothing, Nothing, Nothing, pCust, pOutInCustListId,
                                                          pClear, pBillable, False, pOutReason)
@@ -158,9 +158,9 @@ CloseNow:
 
         D08 = "Item Line Add Sub Exit " & D07Bool & " " & pOutReason
         Call fnDebug(D08, 5, False, True, True, False, False)
-        ' Always True, whatever the item line add returned; callers must read pOutReason or the
-        ' log to learn of a failure.
-        Return True
+        ' Returns the result of the item line add; pOutReason and the log give the reason for a
+        ' failure.
+        Return D07Bool
 
     End Function
     ''' <summary>
@@ -183,8 +183,8 @@ CloseNow:
 
         pOutReason = ""
         ' "L" marks an entry as open for lines; JournalEntryLineAddSub starts a new entry whenever
-        ' it finds any other value.
-        Doing = "L"
+        ' it finds any other value. It is set only once the header call succeeds.
+        Doing = ""
         QBOpen("", True, False, "", False, True, "XML", "")
         ' When no message set is passed, the class's RequestMsgSet is used.
         If pRequestMsgSet Is Nothing Then pRequestMsgSet = Me.RequestMsgSet
@@ -204,9 +204,8 @@ CloseNow:
         End If
 
         JournalEntryAddSub = QBAPIJournalEntryAddSub(pJournalEntryAdd, pDate, pRefNo, Nothing, Nothing, Nothing, pMemo, pClass, pClassListId, pDepartment, pDepartmentId, False, pOutReason)
-        ' This overwrites the result of QBAPIJournalEntryAddSub, so the function returns True once
-        ' the date passes, and any problem shows only in pOutReason.
-        JournalEntryAddSub = True
+        ' The result of QBAPIJournalEntryAddSub is returned, with any problem left in pOutReason.
+        If JournalEntryAddSub Then Doing = "L"
 
 
 CloseNow:
@@ -220,7 +219,7 @@ CloseNow:
 JEASErr:
         Ern = Err.Number
         Erd = Err.Description
-        pOutReason = "JEAS Err=" & Erd & " " & Erd
+        pOutReason = "JEAS Err=" & Ern & " " & Erd
         If MyTesting = True Then
             Stop
             ' Under MyTesting, Resume re-runs the failing statement after the break.
@@ -301,9 +300,9 @@ JEASErr:
         If Val(pAmt) = 0 And pAllowZero = False Then
             pOutReason = "Amt 0"
         ElseIf (Val(pAmt) < 0) Or (pDC = "C") Then
-            ' Negating flips the sign in both cases: "-250" becomes 250 for the credit line, while
-            ' "100" with pDC "C" becomes -100.
-            D08 = -pAmt
+            ' The credit line takes the absolute amount: "-250" gives 250, and "100" with pDC "C"
+            ' gives 100.
+            D08 = Math.Abs(CDbl(pAmt))
             JournalEntryLineAddSub = JournalEntryCreditLineAddSub(D08, pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID,
                                                         pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, pTaxCode, pTaxCodeId, Nothing, False, pTaxOnStr, pOutReason)
         Else
@@ -319,7 +318,7 @@ CloseNow:
 JEASErr:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "JEAS Err=" & Erd & " " & Erd
+        Msg = "JEAS Err=" & Ern & " " & Erd
         If MyTesting = True Then
             Stop
             Resume
