@@ -67,7 +67,7 @@ PROC_ERR:
         ' Resume Next continues after the failing statement. The return value keeps whatever was
         ' set before it, False by default.
         If Err.Number = qbErrNotInVer Then Resume Next
-        Msg = "Unable to process JE Debit Line row#=& row"
+        Msg = "Unable to process JE Debit Line row#=& row " & Msg
         pOutReason = Msg
         ' Any other error is reported through DoErrorsNoReturn. The function then ends with the
         ' return value still False unless the add call had already set it.
