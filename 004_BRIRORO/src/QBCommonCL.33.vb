@@ -22,7 +22,7 @@ Partial Public Class QBCommonCL
     ''' </summary>
     Public Function FindLineObjectInRequestMsgSet(ByRef pReq As Object,
                                                 ByRef pItemFN As String,
-                                                Optional ByRef pNdx As Int32 = 1,
+                                                Optional ByRef pNdx As Int32 = 0,
                                                 Optional ByRef pOutReason As String = "") As Object
         Dim CurrentObject As Object
         Dim CurrentRequest As Object
@@ -78,7 +78,6 @@ Partial Public Class QBCommonCL
                 GoTo vbExit
             End If
 
-            CurrentObject = CurrentRequest.InvoiceLineAdd
             If CurrentObject Is Nothing = False Then
                 ItemFNLine = CurrentObject.Itemref.name ' This is whats in the object created
                 ItemFNLine = UCase(ItemFNLine)
@@ -205,9 +204,9 @@ vbErrHandler:
                 pOutReason = "Amount is not numeric " & pAmt
                 GoTo vbExit
             End If
-            ' TryParse only screens the text; the value kept comes from Val, and Abs drops the
+            ' The value kept comes from TryParse, and Abs drops the
             ' sign, e.g. "-12.50" becomes 12.5 and is written back into pAmt as "12.5".
-            D = Math.Abs(Val(pAmt))
+            D = Math.Abs(valD)
             pAmt = CType(D, Decimal)
         End If
 
@@ -291,7 +290,7 @@ vbErrHandler:
                 pOutReason = "Amount is not numeric " & pAmt
                 GoTo vbExit
             End If
-            D = Math.Abs(Val(pAmt))
+            D = Math.Abs(valD)
             pAmt = CType(D, Decimal)
         End If
         ' The payment type is always CreditCard here, whatever the caller intends.
