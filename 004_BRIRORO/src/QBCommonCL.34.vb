@@ -62,7 +62,7 @@ Partial Public Class QBCommonCL
             End If
             ' The amount is always sent as a positive value, for example "-12.50" becomes 12.5.
             ' pAmt is ByVal, so the caller's string is not changed.
-            D = Math.Abs(Val(pAmt))
+            D = Math.Abs(dAmt)
             pAmt = CDec(D)
         End If
 
