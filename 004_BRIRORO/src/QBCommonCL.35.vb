@@ -91,7 +91,7 @@ L2:
 			RetB = 2 : Exit Function
 			Resume
 		End If
-		pOutReason = Msg
+		Msg = pOutReason
 		DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & pOutReason, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
 		Resume L1
 	End Function
@@ -110,7 +110,7 @@ L2:
 		On Error GoTo L2
 
 		pOutReason = ""
-		lTypeRRef = pTransRet.type.ToString
+		If pTransRet IsNot Nothing Then lTypeRRef = pTransRet.type.ToString
 		pOutLineFnAR = Nothing
 		pOutLineNamesAR = Nothing
 		pOutLineOrTypeAR = Nothing
@@ -231,7 +231,7 @@ L2:
 			Stop
 			Resume
 		End If
-		pOutReason = Msg
+		Msg = pOutReason
 		DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & pOutReason, "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
 		Resume L1
 	End Function
