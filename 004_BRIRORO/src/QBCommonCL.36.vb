@@ -79,8 +79,7 @@ Partial Public Class QBCommonCL
 			' Only without an explicit index does the shared index advance; ThisItemNdx keeps the
 			' slot just filled.
 			If pNdx < 0 Then
-				Ndx += 1
-				QBAPIV3Cl.ThisItemNdx = Ndx - 1
+				QBAPIV3Cl.ThisItemNdx = Ndx
 			End If
 
 			If pAddToCol Then tNdx = tNdx
@@ -138,6 +137,7 @@ Partial Public Class QBCommonCL
 			End If
 			WhereAt = "After Items 222113"
 			QBAPIV3Cl.ItemXDescAR(Ndx) = QBAPIV3Cl.Desc
+			If pNdx < 0 Then Ndx += 1
 
 			WhereAt = "After Items 222114"
 
