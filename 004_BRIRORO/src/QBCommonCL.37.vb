@@ -227,12 +227,12 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
             TheCountsAR(5) += 1 'AddedItem=true
             p2SendMsgObj = pOutObj
             ' ItemID is reused here to hold the object type name.
-            ItemID = pOutObj.Type
+            If pOutObj IsNot Nothing Then ItemID = pOutObj.GetType().Name
             ' The test matches any type whose name contains ITEM, group items included. Only these
             ' set ListID and EditSequence and go into the collection.
             If InStr(UCase(ItemID), "ITEM", CompareMethod.Text) > 0 Then  'Could be ItemGroup
                 ListID = p2SendMsgObj.Id
-                EditSequence = p2SendMsgObj.SyncToken.getValue
+                EditSequence = p2SendMsgObj.SyncToken
                 ' The result now reflects the collection add, not the service add.
                 ItemExists = AddItemToARandCollection(pItem, pParentItem, pOutOrItemType, p2SendMsgObj, -9999, False, Nothing, "")
             End If
