@@ -318,9 +318,9 @@ L0:
         If pAsString Then
             pObj.SetAsString(vTmpStr)
         Else
-            ' The formatted vTmpStr is used only on the SetAsString path; this replaces the
-            ' caller's object with the truncated pDat.
-            pObj = pDat
+            ' The formatted vTmpStr is used on both paths; this replaces the caller's object
+            ' with it.
+            pObj = vTmpStr
         End If
 L0:
         Exit Sub
