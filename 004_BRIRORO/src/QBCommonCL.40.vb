@@ -272,7 +272,7 @@ acx:
             Dim x As New XmlSerializer(pMyAddObj.GetType)
             x.Serialize(SW, pMyAddObj)
             SW.Close()
-            XmlSerializeObj = SW.ToString
+            XmlSerializeObj = IO.File.ReadAllText(pFFn)
         End If
     End Function
     Function aIsNotNil(ByVal pS As String) As Boolean
