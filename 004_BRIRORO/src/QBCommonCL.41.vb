@@ -82,6 +82,7 @@ G:
         Msg = "Terms Add Sub err=" & Ern & " " & Erd & vbCrLf & WhereAt
         If QBAPIV3Cl.MyTesting Then Stop : Resume
         If Err.Number = qbErrNotInVer Then Resume Next
+        pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process",
                                    3, 7, False, False, True, 1, True, Nothing)
         If QBAPIV3Cl.MyTesting Then Stop : Resume
@@ -165,6 +166,7 @@ G:
         Msg = "Terms Add Sub err=" & Ern & " " & Erd & vbCrLf & WhereAt
         If QBAPIV3Cl.MyTesting Then Stop : Resume
         If Err.Number = qbErrNotInVer Then Resume Next
+        pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process",
          3, 7, False, False, True, 1, True, Nothing)
         If QBAPIV3Cl.MyTesting Then Stop : Resume
