@@ -78,15 +78,15 @@ Partial Public Class QBCommonCL
                 ' Keeps 2 to 5 decimals: 3 gives "3.00", 1.234567 gives "1.23457".
                 sOut = Format$(Val(pDat), "0.00###")
             End If
-            ' Only this path uses the formatted sOut. A failed SetAsString is ignored and still
-            ' returns True.
+            ' Only this path uses the formatted sOut. A failed SetAsString is reported and
+            ' returns False.
             If (pAsString) Then
                 Try
                     pObj.SetAsString(sOut)
                     GoTo L0
                 Catch ex As Exception
                     iNop = iNop
-                    GoTo L0
+                    Throw
                 End Try
             End If
             Try
@@ -110,7 +110,7 @@ L0:
             Dim sSomeText As String = ex.StackTrace
             s = Microsoft.VisualBasic.Right(sSomeText, 10)
 
-            Msg = "Error - data (" & CStr(pDat) & ") is not acceptable to " & AccntAp & ", rec=" & InCntWorkingOn & vbCrLf &
+            Msg = "Error - data (" & Convert.ToString(pDat) & ") is not acceptable to " & AccntAp & ", rec=" & InCntWorkingOn & vbCrLf &
                                         CStr(Ern) & " " & Erd & " type=" & sX & " vartype=" & sVarTypeName & " " & CStr(sVarType)
 
             fnDebug(Msg, 5, False, True, True, False, False)
@@ -178,7 +178,7 @@ L0:
         Dim sVal As Double
         If Len(pDat) = 0 And pBlanksOK = False Then Exit Sub
         On Error Resume Next
-        sVal = pObj.FullyQualifiedName.GetMaxLength
+        sVal = pObj.value.GetMaxLength
         Ern = Err.Number
         Erd = Err.Description
         If Ern <> 0 Then
