@@ -144,7 +144,8 @@ WhatRetry:
 
         If formSpecialchkRepSpecCharsB4DoChecked Then
             If (formSpecialchkRepSpecCharsChecked Or frmSpecialchkRepAllSpecCharsChecked) Then
-                If qOK Then
+                If qOK And TempXML <> "" Then
+                    ArrayXML = TempXML
                     fnDebug("QuickBooks Do Request - Doing the Request XML string " & ArrayXML, 5, False, True, True, False, False)
 
                     pResponseMsgSet = QBSessionManager.DoRequestsFromXMLString(ArrayXML)
