@@ -23,23 +23,24 @@ Partial Public Class QBCommonCL
      Optional ByVal pAddCustomer As Boolean = True, Optional ByRef pReportErr As Object = False, Optional ByRef pOutReason As String = "") As Boolean
         'Not for QB Specific Errors
         Dim ItemToAdd As Boolean = False
+        Dim StatusMsg As String = If(Len(pStatusMessage) > 0, pStatusMessage, StatusMessage)
         fnDebug("Check If Not In List ", 5, False, True, True, False, False)
         ' The customer and item checks only apply to status 3140. Any other code is treated as a
         ' plain error.
         If pStatusCode = 3140 Then
-            If InStr(LCase(StatusMessage), "invalid reference to " + LCase(AccntAp) + " customer") > 0 Then  '11.7.2
+            If InStr(LCase(StatusMsg), "invalid reference to " + LCase(AccntAp) + " customer") > 0 Then  '11.7.2
                 ' A customer counts as missing only when both phrases appear in the message.
-                If InStr(LCase(StatusMessage), "does not exist in the list") > 0 Then  '11.7.2.1 
+                If InStr(LCase(StatusMsg), "does not exist in the list") > 0 Then  '11.7.2.1 
                     If pAddCustomer Then
                         ItemToAdd = True
                     End If
                 End If
-            ElseIf InStr(LCase(StatusMessage), "invalid reference to " + LCase(AccntAp) + " item") > 0 Then  '11.7.8
+            ElseIf InStr(LCase(StatusMsg), "invalid reference to " + LCase(AccntAp) + " item") > 0 Then  '11.7.8
                 If pAddItem OrElse pItemNotFoundAsk Then
                     ItemToAdd = True
                 End If
             Else
-                Msg = StatusMessage & vbCrLf & "Rec#=" & InCnt
+                Msg = StatusMsg & vbCrLf & "Rec#=" & InCnt
                 If pReportErr Then
                     pOutReason = Msg
                     DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
@@ -59,7 +60,7 @@ Partial Public Class QBCommonCL
             ' the debug log.
             fnDebug(RequestMsgSet.ToXMLString, 5, False, True, True, False, False)
             fnDebug(ResponseMsgSet.ToXMLString, 5, False, True, True, False, False)
-            Msg = StatusMessage & vbCrLf & "Rec#=" & InCnt
+            Msg = StatusMsg & vbCrLf & "Rec#=" & InCnt
             If pReportErr Then
                 pOutReason = Msg
                 DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
