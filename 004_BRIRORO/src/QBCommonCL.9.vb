@@ -201,7 +201,7 @@ ers:
         End If
         Dim loc2 As String = "Sales Receipt Query Sub  Err=" & Ern & " " & Erd
         fnDebug(loc2)
-        Msg = "An internal error has prevented this order from being checked for a duplicate " & vbCrLf & vbCrLf & Msg
+        Msg = "An internal error has prevented this order from being checked for a duplicate " & vbCrLf & vbCrLf & loc2
         pOutReason = Msg
 
         pOutReason = Msg
