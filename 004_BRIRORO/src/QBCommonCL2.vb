@@ -92,7 +92,6 @@ Partial Public Class QBCommonCL
             End If
         End If
 
-        Doing = "L"
         LocStr = ""
         SlwConnect = True
         Call QBOpen(LocStr, SlwConnect, False, "", False, True, "XML", "")
@@ -128,8 +127,8 @@ Partial Public Class QBCommonCL
         pShipDate,
         pShipMethod,
         Nothing,
-        "",
-        "",
+        LPrintStatus,
+        LEmailStatus,
         Nothing,
         LocItemID,
         "",
@@ -155,7 +154,7 @@ Partial Public Class QBCommonCL
         pTemplate,
         pTemplateListid,
         pPending,
-        FormMainchkRefNoBlankOKChecked,
+        pAllowBlankRefNO,
         pPONum,
         pRep,
         True,
@@ -188,6 +187,7 @@ Partial Public Class QBCommonCL
 
         ' The result is whatever the shared add returned.
         CreditMemoAddSubX = RetCMAdd
+        If RetCMAdd Then Doing = "L"
         TrnsAddObj = CreditMemoAdd
 
         Exit Function
@@ -300,8 +300,8 @@ L0:     Ern = Err().Number
                 End If
             End If
 
-            ' Unlike the credit memo path, this call passes addresses, payment, deposit and the
-            ' computed print and email status. pIsTaxIncluded is sent as the text "True" or
+            ' Unlike the credit memo path, this call passes addresses, payment and deposit.
+            ' pIsTaxIncluded is sent as the text "True" or
             ' "False".
             OrderAddSub = QBAPIV3Cl.QBAPICommonSalesAddSub(
             LObjType,
@@ -316,8 +316,8 @@ L0:     Ern = Err().Number
             pCustomerMsg,
             pBAddrAR,
             pSAddrAR,
-            Nothing,
-            Nothing,
+            pClass,
+            pClassListID,
             pPaymentMethod,
             pOutInPaymentMethodId,
             pDueDate,
@@ -336,7 +336,7 @@ L0:     Ern = Err().Number
             pDepartment,
             pDepartmentId,
             True,
-            Nothing,
+            pTerms,
             Nothing,
             pTaxCode,
             pTaxCodeId,
