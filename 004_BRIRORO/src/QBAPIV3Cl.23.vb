@@ -139,9 +139,9 @@ Partial Public Class QBAPIV3Cl
                     pAccountNo = sAR2(0)
                 End If
                 If pFullName.Contains(":") Then
-                    sAR = Split(pName, ":", , vbTextCompare)
+                    sAR = Split(pFullName, ":", , vbTextCompare)
                     pName = pFullName
-                    sStr = "SELECT * FROM Account" & QBOQueryStr & "FullyQualifiedName = '" & EscapeQBOFld(sAR.Length - 1) & "' " ' Use Name because its filtered
+                    sStr = "SELECT * FROM Account" & QBOQueryStr & "FullyQualifiedName = '" & EscapeQBOFld(pFullName) & "' " ' Use Name because its filtered
                     QBOQueryStr = " AND "
                 Else
                     sStr = "SELECT * FROM Account" & QBOQueryStr & "FullyQualifiedName = '" & EscapeQBOFld(pFullName) & "' " ' Use Name because its filtered
@@ -270,7 +270,7 @@ Partial Public Class QBAPIV3Cl
                                 sNm = curCustomer.FullyQualifiedName.ToUpper
                                 If sNm = UCase(pName) Then
                                     AccountsListOfConst.Add(curCustomer)
-                                    If langIter < 0 Then
+                                    If langIter <= 0 Then
                                         If Not AccountCollection.Contains(curCustomer.FullyQualifiedName) Then
                                             AccountsListOf.Add(curCustomer)
                                             AccountCollection.Add(curCustomer, curCustomer.FullyQualifiedName)
@@ -385,13 +385,13 @@ TheEnd:
                 Return AccountTypeEnum.NonPosting
             Case "OA", "OtherAsset".ToUpper, "OtherAsset".ToUpper
                 Return AccountTypeEnum.OtherAsset
-            Case "OCASSET"
+            Case "OCASSET", "OtherCurrentAsset".ToUpper
                 Return AccountTypeEnum.OtherCurrentAsset
             Case "OCLIAB", "OtherCurrentLiability".ToUpper, "OCL"
                 Return AccountTypeEnum.OtherCurrentLiability
             Case "OE", "EXEXP", "OtherExpense".ToUpper
                 Return AccountTypeEnum.OtherExpense
-            Case "OI", "EXINC", "OtherCurrentIncome".ToUpper, "OCI"
+            Case "OI", "EXINC", "OtherCurrentIncome".ToUpper, "OCI", "OtherIncome".ToUpper
                 Return AccountTypeEnum.OtherIncome
             ' The first matching Case wins, so "OA" already returned above. Only "OASSET" reaches
             ' this one.
