@@ -37,6 +37,7 @@ Partial Public Class QBAPIV3Cl
         Dim aDFrom As Date
         Dim aDTo As Date
         Dim aWhereConnector As String = " WHERE "
+        Dim aVendorName As String = ""
         ' Cleared on entry so an empty reason means no error was recorded.
         pOutReason = ""
         Dim aRetBill2 As List(Of Bill) = New List(Of Bill)
@@ -60,7 +61,8 @@ Partial Public Class QBAPIV3Cl
 
             ' Branches are tried in this order and only the first that matches adds a filter: Id,
             ' then the ID list, document number, transaction dates, created dates, modified dates,
-            ' and finally no filter. Any other arguments passed are ignored.
+            ' and finally no filter, where a name alone keeps that vendor's bills. Any other
+            ' arguments passed are ignored.
             If (pId <> "") Then
                 aSQL = "SELECT * FROM Bill WHERE Id = '" & EscapeQBOFld(pId) & "' MaxResults 2"
 
@@ -68,18 +70,15 @@ Partial Public Class QBAPIV3Cl
             ElseIf pIDAR IsNot Nothing Then
                 ' Return a query for all of thelist passed.
                 If aMaxResults = "" Then aMaxResults = QBOGetLimit
+                aSQL = "SELECT * FROM Bill WHERE Id IN ("
+                aWhereConnector = ""
                 For Each aThisSingleID In pIDAR
-                    If aSQL = "" Then
-                        aSQL = "SELECT * FROM Bill WHERE "
-                    End If
                     If aThisSingleID <> "" Then
-                        aSQL = aSQL & aWhereConnector & " Id= '" & EscapeQBOFld(pId) & "',"
-                        aWhereConnector = " OR "
-                    End If
-                    If aSQL.EndsWith(Command()) Then
-                        aSQL = Left(aSQL, aSQL.Length() - 1)
+                        aSQL = aSQL & aWhereConnector & "'" & EscapeQBOFld(aThisSingleID) & "'"
+                        aWhereConnector = ","
                     End If
                 Next
+                aSQL = aSQL & ") "
 
             ElseIf pDocNum <> "" Then
 
@@ -135,7 +134,7 @@ Partial Public Class QBAPIV3Cl
                         ' becomes "2020-01-05".
                         aDFrom = Trim(pCreateDateFrom & " " & pCreateTimeFrom)
                     End If
-                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime >='" & Replace(Format(aDFrom, "yyyy-MM-dd"), " ", "T") & "' "
+                    aSQL = aSQL & aWhereConnector & " MetaData.CreateTime >='" & Replace(Format(aDFrom, If(pCreateTimeFrom <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                     aWhereConnector = " AND "
                 End If
                 If pCreateDateTo <> "" Then
@@ -145,7 +144,7 @@ Partial Public Class QBAPIV3Cl
                     Else
                         aDTo = Trim(pCreateDateTo & " " & pCreateTimeTo)
                     End If
-                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime <='" & Replace(Format(aDTo, "yyyy-MM-dd"), " ", "T") & "' "
+                    aSQL = aSQL & aWhereConnector & " MetaData.CreateTime <='" & Replace(Format(aDTo, If(pCreateTimeTo <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                     aWhereConnector = " AND "
                 End If
 
@@ -161,9 +160,9 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Date From is not a proper date " & pModDateFrom
                         GoTo ProgExit
                     Else
-                        aDFrom = pModDateFrom
+                        aDFrom = Trim(pModDateFrom & " " & pModTimeFrom)
                     End If
-                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime >='" & Replace(Format(aDFrom, "yyyy-MM-dd"), " ", "T") & "' "
+                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime >='" & Replace(Format(aDFrom, If(pModTimeFrom <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                     aWhereConnector = " AND "
                 End If
                 If pModDateTo <> "" Then
@@ -171,24 +170,31 @@ Partial Public Class QBAPIV3Cl
                         pOutReason = "Date To is not a proper date " & pModDateTo
                         GoTo ProgExit
                     Else
-                        aDTo = pModDateTo
+                        aDTo = Trim(pModDateTo & " " & pModTimeTo)
                     End If
-                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime <='" & Replace(Format(aDTo, "yyyy-MM-dd"), " ", "T") & "' "
+                    aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime <='" & Replace(Format(aDTo, If(pModTimeTo <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
                     aWhereConnector = " AND "
                 End If
 
-            ElseIf aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
+            ElseIf aIsNil(pId) AndAlso aIsNil(pDocNum) Then
 
-                aSQL = "SELECT * FROM Bill  MaxResults 1000 "
+                aSQL = "SELECT * FROM Bill "
+                ' A name alone is the vendor's: every page is read and only that vendor's bills are
+                ' kept below.
+                If Not aIsNil(pName) Then
+                    aVendorName = pName
+                    If aMaxResults = "" Then aMaxResults = QBOGetLimit
+                End If
 
                 If pPaidStatus <> enPaidStatus.psAll Then
                     If pPaidStatus = enPaidStatus.psPaidOnly Then
-                        aSQL = aSQL & " AND Balance = 0 "
+                        aSQL = aSQL & aWhereConnector & " Balance = 0 "
                     ElseIf pPaidStatus = enPaidStatus.psNotPaidOnly Then
-                        aSQL = aSQL & " AND Balance <> 0 "
+                        aSQL = aSQL & aWhereConnector & " Balance <> 0 "
                     End If
 
                 End If
+                If aMaxResults = "" Then aSQL = aSQL & " MaxResults 1000 "
             End If
         Catch ex As Exception
             ' On an exception the result is Nothing, which callers can tell apart from an empty
@@ -203,8 +209,8 @@ Partial Public Class QBAPIV3Cl
         Try
             If aMaxResults <> "" Then
                 If aIDOverRiding Then
-                    ' The placeholder is replaced on each pass with the pass number times the page
-                    ' size. With "1000" the passes send 0, 1000, 2000 and so on.
+                    ' The placeholder is replaced on each pass with one more than the pass number
+                    ' times the page size. With "1000" the passes send 1, 1001, 2001 and so on.
                     aSQL &= " STARTPOSITION %start% "
                 End If
                 ' The Id branch carries its own MaxResults and leaves aMaxResults empty unless the
@@ -229,10 +235,12 @@ Partial Public Class QBAPIV3Cl
                 ' The out values are overwritten per item, so they end up holding the last bill of
                 ' the last page. If nothing is found, they keep the caller's values.
                 For Each aItem In aDataSvcResults
-                    aRetBill2.Add(aItem)
-                    pOutRetObj = aItem
-                    pOutID = aItem.Id
-                    pOutSyncToken = aItem.SyncToken
+                    If aVendorName = "" OrElse (aItem.VendorRef IsNot Nothing AndAlso aItem.VendorRef.name = aVendorName) Then
+                        aRetBill2.Add(aItem)
+                        pOutRetObj = aItem
+                        pOutID = aItem.Id
+                        pOutSyncToken = aItem.SyncToken
+                    End If
                 Next
                 ' Without the placeholder the same query would return the same rows on every pass,
                 ' so it runs only once.
@@ -301,22 +309,48 @@ ProgExit:
                 ' Return a query for all of thelist passed.
                 If Not aIsNothingOrEmpty(pIDAR, "") Then
                     ' Every ID is escaped before being joined into a single IN list.
-                    aSQL = aSQL & aWhereConnector & " Id IN ('" & Join(Array.ConvertAll(Of String, String)(pIDAR, Function(s) EscapeQBOFld(s)), ",") & "') "
+                    aSQL = aSQL & aWhereConnector & " Id IN ('" & Join(Array.ConvertAll(Of String, String)(pIDAR, Function(s) EscapeQBOFld(s)), "','") & "') "
                     aWhereConnector = " AND "
 
                 ElseIf pDocNum <> "" Then
-                    aInList = ""
-                    For Each aThisSingleID In pIDAR
-                        If aThisSingleID <> "" Then
-                            aInList = aInList & "'" & EscapeQBOFld(aThisSingleID) & "',"
-                        End If
-                    Next
-                    aThisSingleID = Trim(aThisSingleID)
-                    If aThisSingleID.EndsWith(",") Then
-                        aThisSingleID = Left(aThisSingleID, Len(aThisSingleID) - 1)
-                    End If
-                    aSQL = aSQL & " IN (" & aThisSingleID & " ) "
+                    aSQL = aSQL & aWhereConnector & " DocNumber = '" & EscapeQBOFld(pDocNum) & "' "
                     aWhereConnector = " AND "
+
+                ElseIf Not String.IsNullOrEmpty(pTxnDateFrom) OrElse Not String.IsNullOrEmpty(pTxnDateTo) Then
+                    If pTxnDateFrom <> "" Then
+                        If Not IsDate(pTxnDateFrom) Then
+                            pOutReason = "Date From is not a proper date " & pTxnDateFrom
+                            GoTo ProgExit
+                        End If
+                        aSQL = aSQL & aWhereConnector & " TxnDate >='" & Format(CDate(pTxnDateFrom), "yyyy-MM-dd") & "' "
+                        aWhereConnector = " AND "
+                    End If
+                    If pTxnDateTo <> "" Then
+                        If Not IsDate(pTxnDateTo) Then
+                            pOutReason = "Date To is not a proper date " & pTxnDateTo
+                            GoTo ProgExit
+                        End If
+                        aSQL = aSQL & aWhereConnector & " TxnDate <='" & Format(CDate(pTxnDateTo), "yyyy-MM-dd") & "' "
+                        aWhereConnector = " AND "
+                    End If
+
+                ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) Then
+                    If pModDateFrom <> "" Then
+                        If Not IsDate(pModDateFrom) Then
+                            pOutReason = "Date From is not a proper date " & pModDateFrom
+                            GoTo ProgExit
+                        End If
+                        aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime >='" & Replace(Format(CDate(Trim(pModDateFrom & " " & pModTimeFrom)), If(pModTimeFrom <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
+                        aWhereConnector = " AND "
+                    End If
+                    If pModDateTo <> "" Then
+                        If Not IsDate(pModDateTo) Then
+                            pOutReason = "Date To is not a proper date " & pModDateTo
+                            GoTo ProgExit
+                        End If
+                        aSQL = aSQL & aWhereConnector & " MetaData.LastUpdatedTime <='" & Replace(Format(CDate(Trim(pModDateTo & " " & pModTimeTo)), If(pModTimeTo <> "", "yyyy-MM-dd HH:mm:ss", "yyyy-MM-dd")), " ", "T") & "' "
+                        aWhereConnector = " AND "
+                    End If
 
 
                 ElseIf String.IsNullOrEmpty(pTxnDateFrom) AndAlso
