@@ -172,4 +172,22 @@ Public Class TxnTests
     Assert.Empty(lines)
   End Sub
 
+  <Fact>
+  Public Sub BillQuerySub_ByIdListAndByVendorName_ReturnsThoseBills()
+    Dim sReason As String = ""
+    Dim vend As Vendor = Nothing, other As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Roofer " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Glazier " & Tag, pOutVendor:=other, pOutReason:=sReason), sReason)
+    Dim b1 = QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    Dim b2 = QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = other.Id}})
+
+    Dim list As List(Of Bill) = Nothing
+    Assert.True(aQBCom.BillQuerySub(pTxnIDAR:={b1.Id, b2.Id}, pOutBillRetList:=list, pOutReason:=sReason), sReason)
+    Assert.Equal({b1.Id, b2.Id}, list.Select(Function(b) b.Id).OrderBy(Function(i) CInt(i)).ToArray())
+
+    Assert.True(aQBCom.BillQuerySub("Roofer " & Tag, pOutBillRetList:=list, pOutReason:=sReason), sReason)
+    Assert.Equal({b1.Id, b2.Id}, list.Select(Function(b) b.Id).OrderBy(Function(i) CInt(i)).ToArray())
+  End Sub
+
 End Class
