@@ -190,4 +190,16 @@ Public Class TxnTests
     Assert.Equal({b1.Id, b2.Id}, list.Select(Function(b) b.Id).OrderBy(Function(i) CInt(i)).ToArray())
   End Sub
 
+  <Fact>
+  Public Sub AccountQuerySub_SubAccountByFullName_FindsIt()
+    Dim sReason As String = "", sListId As String = ""
+    Dim parentId = AddAccount("Utilities " & Tag, AccountTypeEnum.Expense)
+    ' Seeded straight through the SDK, so only the query can find it.
+    Dim subAcct = QBAPIV3Cl.TheDataService.Add(New Account With {.Name = "Water " & Tag, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True,
+                                                                 .ParentRef = New ReferenceType With {.Value = parentId}})
+
+    Assert.True(aQBCom.AccountQuerySub(New Collection, "Utilities " & Tag & ":Water " & Tag, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
+    Assert.Equal(subAcct.Id, sListId)
+  End Sub
+
 End Class
