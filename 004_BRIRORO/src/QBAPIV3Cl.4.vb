@@ -391,9 +391,8 @@ Partial Public Class QBAPIV3Cl
                 End If
 
                 ' Types are tried in the order Customer, Vendor, Employee, and any type starting
-                ' with C, V or E is accepted. The full-word test ignores case under Option Compare
-                ' Text, but StartsWith does not, so "Cust" matches and "cust" does not.
-                If pNameTypeStr = "Customer" OrElse pNameTypeStr.StartsWith("C") Then
+                ' with C, V or E in either case is accepted.
+                If pNameTypeStr = "Customer" OrElse pNameTypeStr.ToUpper.StartsWith("C") Then
 
                     If String.IsNullOrEmpty(NameId) Then
 
@@ -420,7 +419,7 @@ Partial Public Class QBAPIV3Cl
 
                     End If
 
-                ElseIf pNameTypeStr = "Vendor" OrElse pNameTypeStr.StartsWith("V") Then
+                ElseIf pNameTypeStr = "Vendor" OrElse pNameTypeStr.ToUpper.StartsWith("V") Then
 
                     If String.IsNullOrEmpty(NameId) Then
 
@@ -439,7 +438,7 @@ Partial Public Class QBAPIV3Cl
                         End If
                     End If
 
-                ElseIf pNameTypeStr = "Employee" OrElse pNameTypeStr.StartsWith("E") Then
+                ElseIf pNameTypeStr = "Employee" OrElse pNameTypeStr.ToUpper.StartsWith("E") Then
 
                     If String.IsNullOrEmpty(NameId) Then
 
