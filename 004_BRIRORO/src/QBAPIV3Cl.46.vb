@@ -90,9 +90,8 @@ Partial Public Class QBAPIV3Cl
             ' tables and drop entries past i2. Example: ItemXndx 200, pIncrVal 100 and no pVal
             ' give an upper bound of 300; with pForceReDim it stays 200.
             If pForceReDim OrElse i2 > lNdx Then lNdx = i2
-            ' A forced resize also lowers AccountNdx to pVal when pVal is smaller, including
-            ' the default -33 when no pVal is passed.
-            If pForceReDim AndAlso pVal < AccountNdx Then AccountNdx = pVal
+            ' A forced resize also lowers AccountNdx to a positive pVal when pVal is smaller.
+            If pForceReDim AndAlso pVal > 0 AndAlso pVal < AccountNdx Then AccountNdx = pVal
 
             ReDim Preserve ItemXNameAR(lNdx)
             ReDim Preserve ItemXFNAR(lNdx)
