@@ -145,4 +145,17 @@ Public Class ListTests
     Assert.Equal(dept.Id, found(0).Id)
   End Sub
 
+  <Fact>
+  Public Sub GetTermNdx_ByIdNotInTheCache_QueriesAndReturnsIt()
+    Dim sReason As String = ""
+    Dim term = QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 45 " & Guid.NewGuid().ToString("N").Substring(0, 6)})
+    Dim sId As String = term.Id, ret As Term = Nothing
+
+    ' As the bill and estimate adds look up the terms id they were given.
+    Dim ndx = QBAPIV3Cl.GetTermNdx("", sId, False, True, ret, sReason)
+
+    Assert.True(ndx > -1, sReason)
+    Assert.Equal(sId, QBAPIV3Cl.TermIDAR(ndx))
+  End Sub
+
 End Class
