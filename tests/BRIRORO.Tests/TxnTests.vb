@@ -200,6 +200,16 @@ Public Class TxnTests
 
     Assert.True(aQBCom.AccountQuerySub(New Collection, "Utilities " & Tag & ":Water " & Tag, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
     Assert.Equal(subAcct.Id, sListId)
+  Public Sub SalesLine_TaxInclusiveAmountWithThousands_KeepsTheWholeAmount()
+    Dim sReason As String = ""
+    Dim sIncome = "Meter Sales " & Tag
+    AddAccount(sIncome, AccountTypeEnum.Income)
+    AddServiceItem("Meter " & Tag, sIncome)
+
+    Dim lines As New List(Of Line), sItemId As String = ""
+    Assert.True(QBAPIV3Cl.QBAPIAddSalesLine(Nothing, lines, "Meter " & Tag, sItemId, "Meter", "", "1", "1,234.50", pAmtIncludesTax:=True, pOutReason:=sReason), sReason)
+
+    Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
   End Sub
 
 End Class
