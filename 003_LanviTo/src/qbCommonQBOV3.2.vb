@@ -1008,7 +1008,7 @@ L1:
             CompanyState = pCompanyRet.CompanyAddr.CountrySubDivisionCode
             On Error GoTo L1
             If pCompanyRet.CompanyAddr.PostalCode IsNot Nothing Then CompanyPostalCode = (pCompanyRet.CompanyAddr.PostalCode)
-            If pCompanyRet.CompanyAddr.CountryCode IsNot Nothing Then CompanyCountry = (pCompanyRet.CompanyAddr.Country)
+            If pCompanyRet.CompanyAddr.Country IsNot Nothing Then CompanyCountry = (pCompanyRet.CompanyAddr.Country)
         End If
 
         WhereAT = "PCR, Legal Line "
