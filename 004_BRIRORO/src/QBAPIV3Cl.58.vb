@@ -95,7 +95,7 @@ JustLeave:
             pObj = pDat
             Return True
         Catch ex As Exception
-            pOutReason = "QB Set VAL Err=" & ex.Message & " data=" & CStr(pDat)
+            pOutReason = "QB Set VAL Err=" & ex.Message & " data=" & Convert.ToString(pDat)
             fnDebug(pOutReason, 5, False, True, True, False, False)
             Return False
         End Try
