@@ -152,7 +152,7 @@ Partial Module qbCommon
             End If
 
             If (pFromModDate <> "") Or (pToModDate <> "") Then
-                If pFromModTime <> "" Then
+                If pFromModDate <> "" AndAlso pFromModTime <> "" Then
                     ' When a time is given, the date and time are joined as year-month-day
                     ' hour:minute:second, each zero padded. For example, month 3 becomes "03" and
                     ' minute 4 becomes "04".
@@ -164,7 +164,7 @@ Partial Module qbCommon
                     If pFromModDate <> "" Then ItemQuery.ORListQuery.ListFilter.FromModifiedDate.SetValue(pFromModDate, True)
                 End If
 
-                If pToModTime <> "" Then
+                If pToModDate <> "" AndAlso pToModTime <> "" Then
                     SrchDate = Year(pToModDate) & "-" & VB6.Format(Month(pToModDate), "00") & "-" &
                                VB6.Format(DateAndTime.Day(pToModDate), "00") & " " & VB6.Format(Hour(pToModTime), "00") & ":" &
                                VB6.Format(Minute(pToModTime), "00") & ":" & VB6.Format(Second(pToModTime), "00")
