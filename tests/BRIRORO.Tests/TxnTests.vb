@@ -50,6 +50,15 @@ Public Class TxnTests
     Assert.Contains("TAX" & Tag, taxCol.Cast(Of TaxCode).Select(Function(t) t.Name))
   End Sub
 
+  <Fact>
+  Public Sub AccountQuerySub_ByName_ReturnsTheIdAndSyncToken()
+    Dim sReason As String = "", sListId As String = "", sEditSeq As String = ""
+    Dim sId = AddAccount("Deposits " & Tag, AccountTypeEnum.Income)
+    Assert.True(aQBCom.AccountQuerySub(New Collection, "", "Deposits " & Tag, "", "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID", True, True, "", False, sListId, sEditSeq, "true", sReason), sReason)
+    Assert.Equal(sId, sListId)
+    Assert.NotEqual("", sEditSeq)
+  End Sub
+
   Private Function AddServiceItem(pName As String, pIncome As String) As String
     Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub(pName, pName, "2.50", pIncome, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
