@@ -59,6 +59,14 @@ Public Class TxnTests
     Assert.NotEqual("", sEditSeq)
   End Sub
 
+  <Fact>
+  Public Sub EstimateAddSub_SetToPrint_MarksItNeedToPrint()
+    Dim sReason As String = "", cust As Customer = Nothing, est As Estimate = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Quoted " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Assert.True(aQBCom.EstimateAddSub("Quoted " & Tag, "2026-12-01", pSetToPrint:=True, pOutAddObj:=est, pOutReason:=sReason), sReason)
+    Assert.Equal(PrintStatusEnum.NeedToPrint, est.PrintStatus)
+  End Sub
+
   Private Function AddServiceItem(pName As String, pIncome As String) As String
     Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub(pName, pName, "2.50", pIncome, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
