@@ -137,22 +137,22 @@ Partial Public Class QBAPIV3Cl
                 ' ============ Modify Date Filter ========================
                 mMaxResults = QBOGetLimit
                 If mSelStr = "" Then mSelStr = cSelAll
-                If pTxnDateFrom <> "" Then
-                    If Not IsDate(pTxnDateFrom) Then
-                        pOutReason = "Date From is not a proper date " & pTxnDateFrom
+                If pModDateFrom <> "" AndAlso pModTimeFrom <> "" Then
+                    If Not IsDate(pModDateFrom & " " & pModTimeFrom) Then
+                        pOutReason = "Mod Date From not a date " & pModDateFrom & " " & pModTimeFrom
                         GoTo SubExit
                     End If
-                    strTD1 = CDate(pTxnDateFrom)
-                    mSelStr = mSelStr & mWhereStr & " MetaData.LastUpdatedTime >='" & Replace(Format(strTD1, "yyyy-MM-dd"), " ", "T") & "' "
+                    strTD1 = CDate(pModDateFrom & " " & pModTimeFrom)
+                    mSelStr = mSelStr & mWhereStr & " MetaData.LastUpdatedTime >='" & Replace(Format(strTD1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                     mWhereStr = " AND "
                 End If
-                If pTxnDateTo <> "" Then
-                    If Not IsDate(pTxnDateTo) Then
-                        pOutReason = "Date To is not a proper date " & pTxnDateTo
+                If pModDateTo <> "" AndAlso pModTimeTo <> "" Then
+                    If Not IsDate(pModDateTo & " " & pModTimeTo) Then
+                        pOutReason = "Mod Date To not a date " & pModDateTo & " " & pModTimeTo
                         GoTo SubExit
                     End If
-                    strTD2 = CDate(pTxnDateTo)
-                    mSelStr = mSelStr & mWhereStr & " MetaData.LastUpdatedTime <='" & Replace(Format(strTD2, "yyyy-MM-dd"), " ", "T") & "' "
+                    strTD2 = CDate(pModDateTo & " " & pModTimeTo)
+                    mSelStr = mSelStr & mWhereStr & " MetaData.LastUpdatedTime <='" & Replace(Format(strTD2, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                     mWhereStr = " AND "
                 End If
                 If pModDateFrom <> "" Then
@@ -182,22 +182,22 @@ Partial Public Class QBAPIV3Cl
             ElseIf pCreatedDateFrom <> "" Or pCreatedDateTo <> "" Or pCreatedTimeFrom <> "" Or pCreatedTimeTo <> "" Then
                 mMaxResults = QBOGetLimit
                 If mSelStr = "" Then mSelStr = cSelAll
-                If pTxnDateFrom <> "" Then
-                    If Not IsDate(pTxnDateFrom) Then
-                        pOutReason = "Date From is not a proper date " & pTxnDateFrom
+                If pCreatedDateFrom <> "" AndAlso pCreatedTimeFrom <> "" Then
+                    If Not IsDate(pCreatedDateFrom & " " & pCreatedTimeFrom) Then
+                        pOutReason = "Create Date From not a date " & pCreatedDateFrom & " " & pCreatedTimeFrom
                         GoTo SubExit
                     End If
-                    strTD1 = CDate(pTxnDateFrom)
-                    mSelStr = mSelStr & mWhereStr & " MetaData.CreateTime >='" & Replace(Format(strTD1, "yyyy-MM-dd"), " ", "T") & "' "
+                    strTD1 = CDate(pCreatedDateFrom & " " & pCreatedTimeFrom)
+                    mSelStr = mSelStr & mWhereStr & " MetaData.CreateTime >='" & Replace(Format(strTD1, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                     mWhereStr = " AND "
                 End If
-                If pTxnDateTo <> "" Then
-                    If Not IsDate(pTxnDateTo) Then
-                        pOutReason = "Date To is not a proper date " & pTxnDateTo
+                If pCreatedDateTo <> "" AndAlso pCreatedTimeTo <> "" Then
+                    If Not IsDate(pCreatedDateTo & " " & pCreatedTimeTo) Then
+                        pOutReason = "Create Date To not a date " & pCreatedDateTo & " " & pCreatedTimeTo
                         GoTo SubExit
                     End If
-                    strTD2 = CDate(pTxnDateTo)
-                    mSelStr = mSelStr & mWhereStr & " MetaData.CreateTime <='" & Replace(Format(strTD2, "yyyy-MM-dd"), " ", "T") & "' "
+                    strTD2 = CDate(pCreatedDateTo & " " & pCreatedTimeTo)
+                    mSelStr = mSelStr & mWhereStr & " MetaData.CreateTime <='" & Replace(Format(strTD2, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                     mWhereStr = " AND "
                 End If
                 If pCreatedDateFrom <> "" Then
@@ -274,7 +274,7 @@ Partial Public Class QBAPIV3Cl
             End If
         Next i
 
-        If pId <> "" Then
+        If pId <> "" AndAlso mOutRetList.Count = 0 Then
             Dim voca1 As SalesReceipt = ippe.ExecuteIdsQuery(mSelStr).FirstOrDefault
             If Not voca1 Is Nothing Then
                 mOutRetList.Add(voca1)
@@ -394,7 +394,7 @@ L1:
             If pId <> "" Then
                 strSQL = Convert.ToString("SELECT * FROM Company WHERE Id = '") & EscapeQBOFld(pId) & "' MaxResults 2"
             ElseIf pName <> "" Then
-                strSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & EscapeQBOFld(pName) & "'  MaxResults 1000 "
+                strSQL = Convert.ToString("SELECT * FROM Company WHERE Name = '") & EscapeQBOFld(pName) & "'"
                 strSQL = strSQL & " MaxResults 2"
             ElseIf pName = "" And pId = "" Then
                 ' Listing all companies returns straight to SubExit, so the single-row query below
