@@ -90,8 +90,8 @@ Partial Public Class QBAPIV3Cl
             ' tables and drop entries past i2. Example: ItemXndx 200, pIncrVal 100 and no pVal
             ' give an upper bound of 300; with pForceReDim it stays 200.
             If pForceReDim OrElse i2 > lNdx Then lNdx = i2
-            ' A forced resize also lowers AccountNdx to a positive pVal when pVal is smaller.
-            If pForceReDim AndAlso pVal > 0 AndAlso pVal < AccountNdx Then AccountNdx = pVal
+            ' A forced resize also lowers ItemXndx to pVal when a pVal is given and smaller.
+            If pForceReDim AndAlso pVal > -1 AndAlso pVal < ItemXndx Then ItemXndx = pVal
 
             ReDim Preserve ItemXNameAR(lNdx)
             ReDim Preserve ItemXFNAR(lNdx)
