@@ -227,6 +227,31 @@ Public Class TxnTests
     Assert.True(QBAPIV3Cl.QBAPIAddSalesLine(Nothing, lines, "Meter " & Tag, sItemId, "Meter", "", "1", "1,234.50", pAmtIncludesTax:=True, pOutReason:=sReason), sReason)
 
     Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
+  Private Function AddSalesReceipt(pTxnDate As Date) As SalesReceipt
+    Dim cust As Customer = Nothing, sReason As String = ""
+    Assert.True(aQBCom.CustomerAddSub("Cash Buyer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Return QBAPIV3Cl.TheDataService.Add(New SalesReceipt With {.DocNumber = "SR-" & Tag, .TxnDate = pTxnDate, .TxnDateSpecified = True,
+      .CustomerRef = New ReferenceType With {.Value = cust.Id, .name = cust.DisplayName}})
+  End Function
+
+  <Fact>
+  Public Sub SalesReceiptQuery_ById_ReturnsTheReceiptOnce()
+    Dim sReason As String = ""
+    Dim sr = AddSalesReceipt(#12/1/2026#)
+    Dim found = QBAPIV3Cl.QBAPISalesReceiptQuerySub(pId:=sr.Id, pOutReason:=sReason)
+    Assert.True(found IsNot Nothing, sReason)
+    Assert.Equal(1, found.Count)
+  End Sub
+
+  <Fact>
+  Public Sub SalesReceiptQuery_TxnDateWithModDate_KeepsTheReceipt()
+    Dim sReason As String = ""
+    ' Dated after today: the transaction date must not be used as a last-updated bound.
+    Dim sr = AddSalesReceipt(Today.AddYears(1))
+    Dim found = QBAPIV3Cl.QBAPISalesReceiptQuerySub(pDocNum:="SR-" & Tag, pTxnDateFrom:=Format(Today.AddYears(1), "yyyy-MM-dd"),
+      pModDateFrom:=Format(Today.AddDays(-1), "yyyy-MM-dd"), pOutReason:=sReason)
+    Assert.True(found IsNot Nothing, sReason)
+    Assert.Equal(sr.Id, Assert.Single(found).Id)
   End Sub
 
 End Class
