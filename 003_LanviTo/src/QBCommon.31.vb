@@ -229,11 +229,11 @@ ERH:
 ERH:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "JEAS Err=" & Erd & " " & Erd
+        Msg = "JEAS Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
         If Err.Number = qbErrNotInVer Then Resume Next
 
-        Msg = "Unable to process JE row#=& row"
+        Msg = "Unable to process JE row#=& row " & Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg,
                        "Click YES to continue, NO to terminate",
                        vbYesNo,
@@ -290,11 +290,11 @@ ERH:
 ERH:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "JEAS Err=" & Erd & " " & Erd
+        Msg = "JEAS Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
         If Err.Number = qbErrNotInVer Then Resume Next
 
-        Msg = "Unable to process JE Line row#=& row"
+        Msg = "Unable to process JE Line row#=& row " & Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg,
                        "Click YES to continue, NO to terminate",
                        vbYesNo,
