@@ -92,7 +92,6 @@ Partial Public Class QBCommonCL
          End If
       End If
 
-      Doing = "L"
       QBOpen("", True, False, "", False, True, "XML", "")
       ' The handler is set again after QBOpen so that failures in the queries and in the add below
       ' also jump to L1.
@@ -172,6 +171,8 @@ Partial Public Class QBCommonCL
                                        Nothing, "", False,
                                        pOutReason)
 
+      ' Doing is set only when the header add succeeds, so the next line retries a failed header.
+      If rValue Then Doing = "L"
       Return rValue
 
 L1:
@@ -276,7 +277,6 @@ L1:
 
          ' Same sequence as the refund receipt: open the connection, then check the input, then
          ' check for a duplicate reference number, then resolve the customer.
-         Doing = "L"
          QBOpen("", True, False, "", False, True, "XML", "")
          pOutReason = ""
 
@@ -407,6 +407,8 @@ L1:
 D0:
       Dim s As String = "Credit Memo Add Sub Exit " & rValue & " " & pOutReason
       fnDebug(s, 5, False, True, True, False, False)
+      ' Doing is set only when the header add succeeds, so the next line retries a failed header.
+      If rValue Then Doing = "L"
       Return rValue
    End Function
 
