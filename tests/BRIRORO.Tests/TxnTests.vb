@@ -157,6 +157,18 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub Check_AmountWithThousandsSeparator_KeepsItsValue()
+    Dim sReason As String = ""
+    AddAccount("Savings " & Tag, AccountTypeEnum.Bank)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Roofer " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim chk As Purchase = Nothing
+    Assert.True(aQBCom.CheckAddSub("Roofer " & Tag, "2026-12-01", "", "Vendor", "102", Nothing, "Roof", "", "", "Savings " & Tag, pAmt:="1,250.00", pOutCheckAdd:=chk, pOutReason:=sReason), sReason)
+    Assert.Equal(1250D, chk.TotalAmt)
+  End Sub
+
+  <Fact>
   Public Sub Deletes_RemoveTheInvoiceAndMakeTheCustomerInactive()
     Dim sReason As String = ""
     Dim sIncome = "Gas Sales " & Tag
