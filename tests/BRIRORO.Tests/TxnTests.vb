@@ -169,6 +169,17 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub PurchaseLine_ByItemIdOnly_IsAdded()
+    Dim sReason As String = ""
+    AddAccount("Labour Sales " & Tag, AccountTypeEnum.Income)
+    Dim sItemId = AddServiceItem("Labour " & Tag, "Labour Sales " & Tag)
+
+    Dim lines As New List(Of Line)
+    Assert.True(aQBCom.PurchaseLineAddSub(lines, "Fitter " & Tag, "2026-12-01", "", sItemId, "2", "2.50", "5.00", "Labour", pOutReason:=sReason), sReason)
+    Assert.Equal(sItemId, CType(Assert.Single(lines).AnyIntuitObject, ItemBasedExpenseLineDetail).ItemRef.Value)
+  End Sub
+
+  <Fact>
   Public Sub Deletes_RemoveTheInvoiceAndMakeTheCustomerInactive()
     Dim sReason As String = ""
     Dim sIncome = "Gas Sales " & Tag
