@@ -260,9 +260,13 @@ Partial Public Class QBAPIV3Cl
 
         sSQL = "Select * From Item StartPosition 1 MaxResults 1"
         sSQL = "Select * From Item Where Name='Test'  MaxResults 1"
-        ' An item named Test must exist. FirstOrDefault gives Nothing otherwise, and reading its
-        ' Name below is outside any Try, so the exception reaches the caller.
+        ' An item named Test must exist; without it the test line is not built and False is
+        ' returned.
         Dim qbItemOut As Intuit.Ipp.Data.Item = qbQueryItem.ExecuteIdsQuery(sSQL).FirstOrDefault
+        If qbItemOut Is Nothing Then
+            pOutReason = "Test item not found"
+            GoTo LocSub
+        End If
 
         Dim tmpLines As New List(Of Intuit.Ipp.Data.Line)
         Dim tmpLine As New Intuit.Ipp.Data.Line
