@@ -304,6 +304,10 @@ Partial Public Class QBAPIV3Cl
         qstr = "Select * From Item Where Name='" & "Test" & "'  MaxResults 1"
         ' An item named Test must exist, because its Name and Id fill the line's ItemRef below.
         lItem = qSalesItem3.ExecuteIdsQuery(qstr).FirstOrDefault
+        If lItem Is Nothing Then
+            pOutReason = "Test item not found"
+            GoTo jump
+        End If
         lines = New List(Of Line)()
         lLine = New Line()
         sir = New SalesItemLineDetail()
