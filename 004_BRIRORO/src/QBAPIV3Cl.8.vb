@@ -270,14 +270,14 @@ Partial Public Class QBAPIV3Cl
 
         Dim tmpLines As New List(Of Intuit.Ipp.Data.Line)
         Dim tmpLine As New Intuit.Ipp.Data.Line
-        Dim tmpLineItem As New Intuit.Ipp.Data.SalesItemLineDetail
+        Dim tmpLineItem As New Intuit.Ipp.Data.ItemBasedExpenseLineDetail
         Dim tmpLineCnt As Integer = 0 'Initialize var 
 
         ' The amount matches quantity times unit price: 4 × 25 = 100.
         tmpLine.Amount = 100
         tmpLine.AmountSpecified = True
         tmpLine.Description = "line 1"
-        tmpLine.DetailType = LineDetailTypeEnum.SalesItemLineDetail
+        tmpLine.DetailType = LineDetailTypeEnum.ItemBasedExpenseLineDetail
         tmpLine.DetailTypeSpecified = True
 
         tmpLineItem.Qty = 4
