@@ -301,7 +301,7 @@ Partial Public Class QBAPIV3Cl
             If pAllowDupDocNum OrElse pIncludeQueryParam IsNot Nothing Then
                 If pIncludeQueryParam Is Nothing Then
                     If pAllowDupDocNum AndAlso pIncludeQueryParam Is Nothing Then
-                        If Not theContext.Include.Contains("allowduplicatedocnum") Then
+                        If theContext.Include Is Nothing OrElse Not theContext.Include.Contains("allowduplicatedocnum") Then
                             ''Add it
                             pIncludeQueryParam = New System.Collections.Generic.List(Of String)
                             pIncludeQueryParam.Add("allowduplicatedocnum")
