@@ -114,7 +114,7 @@ Partial Public Class QBAPIV3Cl
         '================
         If pAccntAccPay <> "" OrElse pAccntAccPayId <> "" Then
             ' A name lookup runs only when no Id is passed, and it takes the first account found.
-            ' The reference is set only on this path.
+            ' A given Id is used as it is.
             If pAccntAccPayId = "" Then
                 Dim tmpAccntAccPayAR As List(Of Intuit.Ipp.Data.Account) = QBAPIAccountQuerySub("", pAccntAccPay, Nothing, Nothing, Nothing, Nothing, Nothing, "", "", False, True, Nothing, "true", pOutReason)
                 If aIsNothingOrEmpty(tmpAccntAccPayAR, "") Then
@@ -126,6 +126,9 @@ Partial Public Class QBAPIV3Cl
                     pVendorCredit.APAccountRef.Value = pAccntAccPayId
                     QBSetVal(pVendorCredit.APAccountRef.name, pAccntAccPay, False, False, False, True, False, -4, "")
                 End If
+            End If
+            If pVendorCredit.APAccountRef Is Nothing Then
+                pVendorCredit.APAccountRef = New ReferenceType With {.Value = pAccntAccPayId}
             End If
         End If
         '================
