@@ -275,6 +275,15 @@ Public Class TxnTests
       pModDateFrom:=Format(Today.AddDays(-1), "yyyy-MM-dd"), pOutReason:=sReason)
     Assert.True(found IsNot Nothing, sReason)
     Assert.Equal(sr.Id, Assert.Single(found).Id)
+  Public Sub BillAdd_WithAPAccountIdOnly_UsesThatAccount()
+    Dim sReason As String = ""
+    Dim sAPId = AddAccount("Payables " & Tag, AccountTypeEnum.AccountsPayable)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Pump Co " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim bill As Bill = Nothing
+    Assert.True(aQBCom.BillAddSub(bill, "Pump Co " & Tag, "", "2026-12-01", "P-" & Tag, "Pump", pAccntPayableListId:=sAPId, pOutReason:=sReason), sReason)
+    Assert.Equal(sAPId, bill.APAccountRef?.Value)
   End Sub
 
 End Class
