@@ -286,4 +286,13 @@ Public Class TxnTests
     Assert.Equal(sAPId, bill.APAccountRef?.Value)
   End Sub
 
+  <Fact>
+  Public Sub RefundReceiptAdd_RefNoOfAReceiptWithoutCustomer_IsADuplicate()
+    Dim sReason As String = ""
+    QBAPIV3Cl.TheDataService.Add(New RefundReceipt With {.DocNumber = "R-" & Tag})
+
+    Assert.False(aQBCom.RefundReceiptAddSub("Tenant " & Tag, "2026-12-01", pRefNo:="R-" & Tag, pOutReason:=sReason))
+    Assert.Contains("Duplicate", sReason)
+  End Sub
+
 End Class
