@@ -119,7 +119,7 @@ Partial Public Class QBAPIV3Cl
                             GoTo ExitTry
                         End If
                         ldDate = lFrom
-                        lSQL &= lPref & " MetaData.LastUpdatedTime >='" & Replace(Format(ldDate, "yyyy-MM-dd"), " ", "T") & "' "
+                        lSQL &= lPref & " MetaData.CreateTime >='" & Replace(Format(ldDate, "yyyy-MM-dd"), " ", "T") & "' "
                         lPref = " AND "
                     End If
                     If lTo <> "" Then
@@ -129,7 +129,7 @@ Partial Public Class QBAPIV3Cl
                         End If
                         Dim lSince As DateTime
                         lSince = lTo
-                        lSQL &= lPref & " MetaData.LastUpdatedTime <='" & Replace(Format(lSince, "yyyy-MM-dd"), " ", "T") & "' "
+                        lSQL &= lPref & " MetaData.CreateTime <='" & Replace(Format(lSince, "yyyy-MM-dd"), " ", "T") & "' "
                         lPref = " AND "
                     End If
 
@@ -148,7 +148,7 @@ Partial Public Class QBAPIV3Cl
                             GoTo ExitTry
                         End If
                         ldDate = lFrom
-                        lSQL &= lPref & " MetaData.LastUpdatedTime >='" & Replace(Format(ldDate, "yyyy-MM-dd"), " ", "T") & "' "
+                        lSQL &= lPref & " MetaData.LastUpdatedTime >='" & Replace(Format(ldDate, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                         lPref = " AND "
                     End If
                     If lTo <> "" Then
@@ -158,20 +158,21 @@ Partial Public Class QBAPIV3Cl
                         End If
                         Dim lSince As DateTime
                         lSince = lTo
-                        lSQL &= lPref & " MetaData.LastUpdatedTime <='" & Replace(Format(lSince, "yyyy-MM-dd"), " ", "T") & "' "
+                        If String.IsNullOrEmpty(pModTimeTo) Then lSince = lSince.Date.AddDays(1).AddSeconds(-1)
+                        lSQL &= lPref & " MetaData.LastUpdatedTime <='" & Replace(Format(lSince, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                         lPref = " AND "
                     End If
                 ElseIf aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
                     lSQL = "SELECT * FROM VendorCredit "
-                    If pPaidStatus <> enPaidStatus.psAll Then
-                        If pPaidStatus = enPaidStatus.psPaidOnly Then
-                            lSQL = lSQL & lPref & " Balance = 0 "
-                        ElseIf pPaidStatus = enPaidStatus.psNotPaidOnly Then
-                            lSQL = lSQL & lPref & " Balance <> 0 "
-                        Else
-                        End If
-                    End If
                 Else
+                End If
+                If pPaidStatus <> enPaidStatus.psAll Then
+                    If pPaidStatus = enPaidStatus.psPaidOnly Then
+                        lSQL = lSQL & lPref & " Balance = 0 "
+                    ElseIf pPaidStatus = enPaidStatus.psNotPaidOnly Then
+                        lSQL = lSQL & lPref & " Balance <> 0 "
+                    Else
+                    End If
                 End If
             End If
         Catch ex As Exception
@@ -195,7 +196,7 @@ Partial Public Class QBAPIV3Cl
             Dim lLimitNum As Integer = Val(lLimit)
             Dim lCreditMemo As VendorCredit = Nothing
             For lCnt As Integer = 0 To 99999
-                ' Page n starts at n times the page size, so with a limit of 1000 the third pass
+                ' Page n starts one past n times the page size, so with a limit of 1000 the third pass
                 ' (lCnt = 2) sends STARTPOSITION 2001. When lLimit is empty, Val gives 0, but then
                 ' the query has no placeholder and only one pass runs.
                 lSQL2 = lSQL.Replace("%start%", Format(lCnt * lLimitNum + 1, "0"))
@@ -273,7 +274,7 @@ ExitTry:
         pOutID = ""
         pOutSyncToken = ""
         pOutRetObj = Nothing
-        lLimit = " "
+        lLimit = ""
 
         Try
             fnDebug("AB API Credit Memo Query Sub Entered name=" & pName & " Doc=" & pDocNum & " id=" & pId & " txndatefrom=" & pTxnDateFrom & " txdateto=" & pTxnDateTo & " moddatefrom" & pModDateFrom & " ModTimeFrom=" & pModTimeFrom & " ModDateTo=" & pModDateTo & " ModTimeTo=" & pModTimeTo, 5, False, True, True, False, False)
@@ -322,7 +323,35 @@ ExitTry:
 
                 ElseIf Not String.IsNullOrEmpty(pModDateFrom) OrElse Not String.IsNullOrEmpty(pModDateTo) OrElse Not String.IsNullOrEmpty(pModTimeFrom) OrElse Not String.IsNullOrEmpty(pModTimeTo) Then
 
-                ElseIf pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                    lLimit = QBOGetLimit
+                    If lSQL = "" Then
+                        lSQL = "SELECT * FROM CreditMemo "
+                    End If
+
+                    Dim lFrom As String = Trim(pModDateFrom & " " & pModTimeFrom)
+                    Dim lTo As String = Trim(pModDateTo & " " & pModTimeTo)
+                    If lFrom <> "" Then
+                        If Not IsDate(lFrom) Then
+                            pOutReason = "Date From is not a proper date " & lFrom
+                            Exit Try
+                        End If
+                        ldDate = lFrom
+                        lSQL &= lPref & " MetaData.LastUpdatedTime >='" & Replace(Format(ldDate, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+                        lPref = " AND "
+                    End If
+                    If lTo <> "" Then
+                        If Not IsDate(lTo) Then
+                            pOutReason = "Date To is not a proper date " & lTo
+                            Exit Try
+                        End If
+                        Dim lSince As DateTime
+                        lSince = lTo
+                        If String.IsNullOrEmpty(pModTimeTo) Then lSince = lSince.Date.AddDays(1).AddSeconds(-1)
+                        lSQL &= lPref & " MetaData.LastUpdatedTime <='" & Replace(Format(lSince, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
+                        lPref = " AND "
+                    End If
+
+                ElseIf pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso pIDAR Is Nothing Then
                     If Not ThisIsAWebApp Then
                         lSQL = "SELECT * FROM CreditMemo "
                         lLimit = QBOGetLimit
@@ -332,7 +361,7 @@ ExitTry:
                     ' The elements are joined as given, so each one must already be quoted by the
                     ' caller.
                     lMyList = Join(pIDAR, ",")         '("'123','123'")
-                    lSQL = lSQL & " WHERE ID IN (" & lMyList & ")"
+                    lSQL = "SELECT * FROM CreditMemo WHERE ID IN (" & lMyList & ")"
                 Else
                 End If
             End If
