@@ -136,13 +136,15 @@ Partial Public Class QBAPIV3Cl
                             pOutReason = "Mod Date From not a date " & pModDateFrom
                             GoTo Catch1
                         End If
-                        ' The modification date goes into the query as passed, without
-                        ' reformatting. It is only added when no time part is given for that
-                        ' bound.
+                        ' Without a time part, the modification date goes into the query as
+                        ' passed, without reformatting. With one, the date and time for that
+                        ' bound are combined into one timestamp.
                         If pModTimeFrom = "" Then
                             sSQL = sSQL & sWhere & "MetaData.LastUpdatedTime >= '" & pModDateFrom & "' "
-                            sWhere = " AND "
+                        Else
+                            sSQL = sSQL & sWhere & "MetaData.LastUpdatedTime >= '" & Replace(Format(CDate(pModDateFrom & " " & pModTimeFrom), "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                         End If
+                        sWhere = " AND "
                     End If
                     If pModDateTo <> "" Then
                         If Not IsDate(pModDateTo) Then
@@ -151,8 +153,10 @@ Partial Public Class QBAPIV3Cl
                         End If
                         If pModTimeTo = "" Then
                             sSQL = sSQL & sWhere & "MetaData.LastUpdatedTime <= '" & pModDateTo & "' "
-                            sWhere = " AND "
+                        Else
+                            sSQL = sSQL & sWhere & "MetaData.LastUpdatedTime <= '" & Replace(Format(CDate(pModDateTo & " " & pModTimeTo), "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                         End If
+                        sWhere = " AND "
                     End If
                 ElseIf pName <> "" OrElse pId <> "" OrElse pDocNum <> "" Then
                     ' The ids are joined without quotes. This list only applies when no date
@@ -211,8 +215,8 @@ Partial Public Class QBAPIV3Cl
             End If
             Dim rec As TimeActivity = Nothing
             ' Pages are fetched until one comes back empty. The "%start%" placeholder is rewritten
-            ' as page index times the page size: with the 1000 limit, the offsets are 1, 1001,
-            ' 2001 and so on. 99999 caps the number of pages.
+            ' as page index times the page size plus one: with the 1000 limit, the 1-based
+            ' positions are 1, 1001, 2001 and so on. 99999 caps the number of pages.
             For startPos = 0 To 99999
                 sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
                 trc = "AB API TimeActivity Query Sub SQL=" & sSQL2
@@ -355,7 +359,7 @@ Catch1:
                     End If
                 End If
                 If String.IsNullOrEmpty(pModDateFrom) AndAlso String.IsNullOrEmpty(pModDateTo) AndAlso
-                    String.IsNullOrEmpty(pModTimeFrom) AndAlso String.IsNullOrEmpty(pModTimeTo) AndAlso pName = "" AndAlso pId = "" AndAlso pDocNum = "" Then
+                    String.IsNullOrEmpty(pModTimeFrom) AndAlso String.IsNullOrEmpty(pModTimeTo) AndAlso pName = "" AndAlso pId = "" AndAlso pDocNum = "" AndAlso sWhere = " WHERE " Then
                     sSQL = "SELECT * FROM Payment  "
                 End If
                 If pPaidStatus = enPaidStatus.psNotPaidOnly Then
