@@ -169,7 +169,7 @@ Partial Public Class QBAPIV3Cl
 			Dim bigCt As Integer
 			bigCt = 0
 			Do
-				' Batch n starts at n * page size. For example, bigCt 2 with page size 1000 gives
+				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
 				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
 
@@ -336,12 +336,14 @@ fini:
 							pOutReason = "Mod Date From not a date " & pModDateFrom
 							GoTo fini
 						End If
-						' A modified-date bound is added only when its matching time is empty. The
-						' date text is sent as given, without reformatting.
+						' Without a time part, the date text is sent as given, without reformatting.
+						' With one, the date and time for that bound are combined into one timestamp.
 						If pModTimeFrom = "" Then
 							sql1 = sql1 & WhereIs & "MetaData.LastUpdatedTime >= '" & pModDateFrom & "' "
-							WhereIs = " AND "
+						Else
+							sql1 = sql1 & WhereIs & "MetaData.LastUpdatedTime >= '" & Replace(Format(CDate(pModDateFrom & " " & pModTimeFrom), "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
 						End If
+						WhereIs = " AND "
 					End If
 					If (pModDateTo <> "") Then
 						If Not IsDate(pModDateTo) Then
@@ -350,8 +352,10 @@ fini:
 						End If
 						If pModTimeTo = "" Then
 							sql1 = sql1 & WhereIs & "MetaData.LastUpdatedTime <= '" & pModDateTo & "' "
-							WhereIs = " AND "
+						Else
+							sql1 = sql1 & WhereIs & "MetaData.LastUpdatedTime <= '" & Replace(Format(CDate(pModDateTo & " " & pModTimeTo), "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
 						End If
+						WhereIs = " AND "
 					End If
 				ElseIf pName <> "" Or pId <> "" Or pDocNum <> "" Then
 					' The Ids are joined without quotes, so each entry must already be in a form
@@ -416,7 +420,7 @@ fini:
 			Dim bigCt As Integer
 			bigCt = 0
 			Do
-				' Batch n starts at n * page size. For example, bigCt 2 with page size 1000 gives
+				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
 				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
 
