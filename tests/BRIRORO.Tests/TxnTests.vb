@@ -293,6 +293,18 @@ Public Class TxnTests
 
     Assert.False(aQBCom.RefundReceiptAddSub("Tenant " & Tag, "2026-12-01", pRefNo:="R-" & Tag, pOutReason:=sReason))
     Assert.Contains("Duplicate", sReason)
+  Public Sub PaymentQuery_TxnDateRange_ReturnsOnlyPaymentsInRange()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Payer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim inMarch = QBAPIV3Cl.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TxnDate = #3/5/2031#, .TxnDateSpecified = True})
+    Dim inJune = QBAPIV3Cl.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TxnDate = #6/5/2031#, .TxnDateSpecified = True})
+
+    Dim ret = QBAPIV3Cl.QBAPIPaymentQuerySub(pTxnDateFrom:="2031-03-01", pTxnDateTo:="2031-03-31", pOutReason:=sReason)
+
+    Assert.True(ret IsNot Nothing, sReason)
+    Assert.Contains(inMarch.Id, ret.Select(Function(p) p.Id))
+    Assert.DoesNotContain(inJune.Id, ret.Select(Function(p) p.Id))
   End Sub
 
 End Class
