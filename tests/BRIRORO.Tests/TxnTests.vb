@@ -307,4 +307,21 @@ Public Class TxnTests
     Assert.DoesNotContain(inJune.Id, ret.Select(Function(p) p.Id))
   End Sub
 
+  <Fact>
+  Public Sub TransferAndDepositQueries_LastUpdatedRange_FindTodaysRecords()
+    Dim sReason As String = ""
+    Dim sFrom = AddAccount("Savings " & Tag, AccountTypeEnum.Bank)
+    Dim sTo = AddAccount("Operating " & Tag, AccountTypeEnum.Bank)
+    Dim xfer = QBAPIV3Cl.TheDataService.Add(New Transfer With {.FromAccountRef = New ReferenceType With {.Value = sFrom}, .ToAccountRef = New ReferenceType With {.Value = sTo}, .Amount = 5D, .AmountSpecified = True})
+    Dim dep = QBAPIV3Cl.TheDataService.Add(New Deposit With {.DepositToAccountRef = New ReferenceType With {.Value = sTo}})
+    Dim sToday = DateTime.Now.ToString("yyyy-MM-dd")
+
+    Dim xfers = QBAPIV3Cl.QBAPITransferQuerySub(pDateTimeLastUpdatedFromStr:=sToday, pDateTimeLastUpdatedToStr:=sToday, pOutReason:=sReason)
+    Assert.True(xfers IsNot Nothing, sReason)
+    Assert.Contains(xfer.Id, xfers.Select(Function(t) t.Id))
+    Dim deps = QBAPIV3Cl.QBAPIDepositQuerySub(pDateTimeLastUpdatedFromStr:=sToday, pDateTimeLastUpdatedToStr:=sToday, pOutReason:=sReason)
+    Assert.True(deps IsNot Nothing, sReason)
+    Assert.Contains(dep.Id, deps.Select(Function(d) d.Id))
+  End Sub
+
 End Class
