@@ -324,4 +324,17 @@ Public Class TxnTests
     Assert.Contains(dep.Id, deps.Select(Function(d) d.Id))
   End Sub
 
+  <Fact>
+  Public Sub CreditMemoQuery_ModDateRange_FindsTodaysMemo()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Credited " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim memo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    Dim sToday = DateTime.Now.ToString("yyyy-MM-dd")
+
+    Dim ret = QBAPIV3Cl.QBAPICreditMemoQuerySub(pModDateFrom:=sToday, pModDateTo:=sToday, pOutReason:=sReason)
+
+    Assert.Contains(memo.Id, ret.Select(Function(m) m.Id))
+  End Sub
+
 End Class
