@@ -122,7 +122,7 @@ Partial Public Class QBAPIV3Cl
 					End If
 				ElseIf (pModDateFrom <> "" Or pModDateTo <> "" Or pModTimeFrom <> "" Or pModTimeTo <> "") Then
 					myNdx = myNdx           ' can't do % sign on mod dates.....just get them all and then filter later
-				ElseIf pName <> "" Or pId <> "" Or pDocNum <> "" Then
+				ElseIf pName <> "" Or pId <> "" Or pDocNum <> "" Or Not pIDAR Is Nothing Then
 					If Not pIDAR Is Nothing Then
 						myListStr = Join(pIDAR, ",")
 						sql1 = sql1 & " " & sWhereIs & " ID IN (" & myListStr & ")"
@@ -357,7 +357,7 @@ fini:
 						End If
 						WhereIs = " AND "
 					End If
-				ElseIf pName <> "" Or pId <> "" Or pDocNum <> "" Then
+				ElseIf pName <> "" Or pId <> "" Or pDocNum <> "" Or Not pIDAR Is Nothing Then
 					' The Ids are joined without quotes, so each entry must already be in a form
 					' the query accepts.
 					If Not pIDAR Is Nothing Then
