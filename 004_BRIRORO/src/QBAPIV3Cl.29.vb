@@ -158,9 +158,9 @@ Partial Public Class QBAPIV3Cl
                         End If
                         sWhere = " AND "
                     End If
-                ElseIf pName <> "" OrElse pId <> "" OrElse pDocNum <> "" Then
+                ElseIf pName <> "" OrElse pId <> "" OrElse pDocNum <> "" OrElse pIDAR IsNot Nothing Then
                     ' The ids are joined without quotes. This list only applies when no date
-                    ' filter is set and a name or document number is given.
+                    ' filter is set.
                     If Not pIDAR Is Nothing Then
                         sCriteria = Join(pIDAR, ",")
                         sSQL = sSQL & " " & sWhere & " ID IN (" & sCriteria & ")"
