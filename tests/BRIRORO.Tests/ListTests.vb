@@ -156,6 +156,9 @@ Public Class ListTests
 
     Assert.True(ndx > -1, sReason)
     Assert.Equal(sId, QBAPIV3Cl.TermIDAR(ndx))
+  End Sub
+
+  <Fact>
   Public Sub GetTaxCodeNdx_UnknownId_IsNotFound()
     Dim sReason As String = ""
     QBAPIV3Cl.TheDataService.Add(New TaxCode With {.Name = "GST" & Guid.NewGuid().ToString("N").Substring(0, 6), .Active = True, .ActiveSpecified = True})

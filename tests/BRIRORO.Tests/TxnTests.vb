@@ -240,6 +240,9 @@ Public Class TxnTests
 
     Assert.True(aQBCom.AccountQuerySub(New Collection, "Utilities " & Tag & ":Water " & Tag, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
     Assert.Equal(subAcct.Id, sListId)
+  End Sub
+
+  <Fact>
   Public Sub SalesLine_TaxInclusiveAmountWithThousands_KeepsTheWholeAmount()
     Dim sReason As String = ""
     Dim sIncome = "Meter Sales " & Tag
@@ -250,6 +253,8 @@ Public Class TxnTests
     Assert.True(QBAPIV3Cl.QBAPIAddSalesLine(Nothing, lines, "Meter " & Tag, sItemId, "Meter", "", "1", "1,234.50", pAmtIncludesTax:=True, pOutReason:=sReason), sReason)
 
     Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
+  End Sub
+
   Private Function AddSalesReceipt(pTxnDate As Date) As SalesReceipt
     Dim cust As Customer = Nothing, sReason As String = ""
     Assert.True(aQBCom.CustomerAddSub("Cash Buyer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
@@ -275,6 +280,9 @@ Public Class TxnTests
       pModDateFrom:=Format(Today.AddDays(-1), "yyyy-MM-dd"), pOutReason:=sReason)
     Assert.True(found IsNot Nothing, sReason)
     Assert.Equal(sr.Id, Assert.Single(found).Id)
+  End Sub
+
+  <Fact>
   Public Sub BillAdd_WithAPAccountIdOnly_UsesThatAccount()
     Dim sReason As String = ""
     Dim sAPId = AddAccount("Payables " & Tag, AccountTypeEnum.AccountsPayable)
@@ -293,6 +301,9 @@ Public Class TxnTests
 
     Assert.False(aQBCom.RefundReceiptAddSub("Tenant " & Tag, "2026-12-01", pRefNo:="R-" & Tag, pOutReason:=sReason))
     Assert.Contains("Duplicate", sReason)
+  End Sub
+
+  <Fact>
   Public Sub PaymentQuery_TxnDateRange_ReturnsOnlyPaymentsInRange()
     Dim sReason As String = ""
     Dim cust As Customer = Nothing
