@@ -114,7 +114,7 @@ Partial Public Class QBAPIV3Cl
         '================
         If pAccntAccPay <> "" OrElse pAccntAccPayId <> "" Then
             ' A name lookup runs only when no Id is passed, and it takes the first account found.
-            ' The reference is set only on this path.
+            ' A given Id is used as it is.
             If pAccntAccPayId = "" Then
                 Dim tmpAccntAccPayAR As List(Of Intuit.Ipp.Data.Account) = QBAPIAccountQuerySub("", pAccntAccPay, Nothing, Nothing, Nothing, Nothing, Nothing, "", "", False, True, Nothing, "true", pOutReason)
                 If aIsNothingOrEmpty(tmpAccntAccPayAR, "") Then
@@ -126,6 +126,9 @@ Partial Public Class QBAPIV3Cl
                     pVendorCredit.APAccountRef.Value = pAccntAccPayId
                     QBSetVal(pVendorCredit.APAccountRef.name, pAccntAccPay, False, False, False, True, False, -4, "")
                 End If
+            End If
+            If pVendorCredit.APAccountRef Is Nothing Then
+                pVendorCredit.APAccountRef = New ReferenceType With {.Value = pAccntAccPayId}
             End If
         End If
         '================
@@ -260,20 +263,24 @@ Partial Public Class QBAPIV3Cl
 
         sSQL = "Select * From Item StartPosition 1 MaxResults 1"
         sSQL = "Select * From Item Where Name='Test'  MaxResults 1"
-        ' An item named Test must exist. FirstOrDefault gives Nothing otherwise, and reading its
-        ' Name below is outside any Try, so the exception reaches the caller.
+        ' An item named Test must exist; without it the test line is not built and False is
+        ' returned.
         Dim qbItemOut As Intuit.Ipp.Data.Item = qbQueryItem.ExecuteIdsQuery(sSQL).FirstOrDefault
+        If qbItemOut Is Nothing Then
+            pOutReason = "Test item not found"
+            GoTo LocSub
+        End If
 
         Dim tmpLines As New List(Of Intuit.Ipp.Data.Line)
         Dim tmpLine As New Intuit.Ipp.Data.Line
-        Dim tmpLineItem As New Intuit.Ipp.Data.SalesItemLineDetail
+        Dim tmpLineItem As New Intuit.Ipp.Data.ItemBasedExpenseLineDetail
         Dim tmpLineCnt As Integer = 0 'Initialize var 
 
         ' The amount matches quantity times unit price: 4 × 25 = 100.
         tmpLine.Amount = 100
         tmpLine.AmountSpecified = True
         tmpLine.Description = "line 1"
-        tmpLine.DetailType = LineDetailTypeEnum.SalesItemLineDetail
+        tmpLine.DetailType = LineDetailTypeEnum.ItemBasedExpenseLineDetail
         tmpLine.DetailTypeSpecified = True
 
         tmpLineItem.Qty = 4

@@ -50,6 +50,23 @@ Public Class TxnTests
     Assert.Contains("TAX" & Tag, taxCol.Cast(Of TaxCode).Select(Function(t) t.Name))
   End Sub
 
+  <Fact>
+  Public Sub AccountQuerySub_ByName_ReturnsTheIdAndSyncToken()
+    Dim sReason As String = "", sListId As String = "", sEditSeq As String = ""
+    Dim sId = AddAccount("Deposits " & Tag, AccountTypeEnum.Income)
+    Assert.True(aQBCom.AccountQuerySub(New Collection, "", "Deposits " & Tag, "", "FullyQualifiedName,Name,Desc,AccountType,IsActive,ParentRef,ListID", True, True, "", False, sListId, sEditSeq, "true", sReason), sReason)
+    Assert.Equal(sId, sListId)
+    Assert.NotEqual("", sEditSeq)
+  End Sub
+
+  <Fact>
+  Public Sub EstimateAddSub_SetToPrint_MarksItNeedToPrint()
+    Dim sReason As String = "", cust As Customer = Nothing, est As Estimate = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Quoted " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Assert.True(aQBCom.EstimateAddSub("Quoted " & Tag, "2026-12-01", pSetToPrint:=True, pOutAddObj:=est, pOutReason:=sReason), sReason)
+    Assert.Equal(PrintStatusEnum.NeedToPrint, est.PrintStatus)
+  End Sub
+
   Private Function AddServiceItem(pName As String, pIncome As String) As String
     Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub(pName, pName, "2.50", pIncome, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
@@ -140,6 +157,29 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub Check_AmountWithThousandsSeparator_KeepsItsValue()
+    Dim sReason As String = ""
+    AddAccount("Savings " & Tag, AccountTypeEnum.Bank)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Roofer " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim chk As Purchase = Nothing
+    Assert.True(aQBCom.CheckAddSub("Roofer " & Tag, "2026-12-01", "", "Vendor", "102", Nothing, "Roof", "", "", "Savings " & Tag, pAmt:="1,250.00", pOutCheckAdd:=chk, pOutReason:=sReason), sReason)
+    Assert.Equal(1250D, chk.TotalAmt)
+  End Sub
+
+  <Fact>
+  Public Sub PurchaseLine_ByItemIdOnly_IsAdded()
+    Dim sReason As String = ""
+    AddAccount("Labour Sales " & Tag, AccountTypeEnum.Income)
+    Dim sItemId = AddServiceItem("Labour " & Tag, "Labour Sales " & Tag)
+
+    Dim lines As New List(Of Line)
+    Assert.True(aQBCom.PurchaseLineAddSub(lines, "Fitter " & Tag, "2026-12-01", "", sItemId, "2", "2.50", "5.00", "Labour", pOutReason:=sReason), sReason)
+    Assert.Equal(sItemId, CType(Assert.Single(lines).AnyIntuitObject, ItemBasedExpenseLineDetail).ItemRef.Value)
+  End Sub
+
+  <Fact>
   Public Sub Deletes_RemoveTheInvoiceAndMakeTheCustomerInactive()
     Dim sReason As String = ""
     Dim sIncome = "Gas Sales " & Tag
@@ -170,6 +210,142 @@ Public Class TxnTests
     Assert.False(QBAPIV3Cl.QBAPIAddItemBasedExpenseLine(lines, "Toner " & Tag, "", "Toner", "", "", "", pOutReason:=sReason))
     Assert.Contains("No Amount, Price or Qty", sReason)
     Assert.Empty(lines)
+  End Sub
+
+  <Fact>
+  Public Sub BillQuerySub_ByIdListAndByVendorName_ReturnsThoseBills()
+    Dim sReason As String = ""
+    Dim vend As Vendor = Nothing, other As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Roofer " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Glazier " & Tag, pOutVendor:=other, pOutReason:=sReason), sReason)
+    Dim b1 = QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    Dim b2 = QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    QBAPIV3Cl.TheDataService.Add(New Bill With {.VendorRef = New ReferenceType With {.Value = other.Id}})
+
+    Dim list As List(Of Bill) = Nothing
+    Assert.True(aQBCom.BillQuerySub(pTxnIDAR:={b1.Id, b2.Id}, pOutBillRetList:=list, pOutReason:=sReason), sReason)
+    Assert.Equal({b1.Id, b2.Id}, list.Select(Function(b) b.Id).OrderBy(Function(i) CInt(i)).ToArray())
+
+    Assert.True(aQBCom.BillQuerySub("Roofer " & Tag, pOutBillRetList:=list, pOutReason:=sReason), sReason)
+    Assert.Equal({b1.Id, b2.Id}, list.Select(Function(b) b.Id).OrderBy(Function(i) CInt(i)).ToArray())
+  End Sub
+
+  <Fact>
+  Public Sub AccountQuerySub_SubAccountByFullName_FindsIt()
+    Dim sReason As String = "", sListId As String = ""
+    Dim parentId = AddAccount("Utilities " & Tag, AccountTypeEnum.Expense)
+    ' Seeded straight through the SDK, so only the query can find it.
+    Dim subAcct = QBAPIV3Cl.TheDataService.Add(New Account With {.Name = "Water " & Tag, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True,
+                                                                 .ParentRef = New ReferenceType With {.Value = parentId}})
+
+    Assert.True(aQBCom.AccountQuerySub(New Collection, "Utilities " & Tag & ":Water " & Tag, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
+    Assert.Equal(subAcct.Id, sListId)
+  End Sub
+
+  <Fact>
+  Public Sub SalesLine_TaxInclusiveAmountWithThousands_KeepsTheWholeAmount()
+    Dim sReason As String = ""
+    Dim sIncome = "Meter Sales " & Tag
+    AddAccount(sIncome, AccountTypeEnum.Income)
+    AddServiceItem("Meter " & Tag, sIncome)
+
+    Dim lines As New List(Of Line), sItemId As String = ""
+    Assert.True(QBAPIV3Cl.QBAPIAddSalesLine(Nothing, lines, "Meter " & Tag, sItemId, "Meter", "", "1", "1,234.50", pAmtIncludesTax:=True, pOutReason:=sReason), sReason)
+
+    Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
+  End Sub
+
+  Private Function AddSalesReceipt(pTxnDate As Date) As SalesReceipt
+    Dim cust As Customer = Nothing, sReason As String = ""
+    Assert.True(aQBCom.CustomerAddSub("Cash Buyer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Return QBAPIV3Cl.TheDataService.Add(New SalesReceipt With {.DocNumber = "SR-" & Tag, .TxnDate = pTxnDate, .TxnDateSpecified = True,
+      .CustomerRef = New ReferenceType With {.Value = cust.Id, .name = cust.DisplayName}})
+  End Function
+
+  <Fact>
+  Public Sub SalesReceiptQuery_ById_ReturnsTheReceiptOnce()
+    Dim sReason As String = ""
+    Dim sr = AddSalesReceipt(#12/1/2026#)
+    Dim found = QBAPIV3Cl.QBAPISalesReceiptQuerySub(pId:=sr.Id, pOutReason:=sReason)
+    Assert.True(found IsNot Nothing, sReason)
+    Assert.Equal(1, found.Count)
+  End Sub
+
+  <Fact>
+  Public Sub SalesReceiptQuery_TxnDateWithModDate_KeepsTheReceipt()
+    Dim sReason As String = ""
+    ' Dated after today: the transaction date must not be used as a last-updated bound.
+    Dim sr = AddSalesReceipt(Today.AddYears(1))
+    Dim found = QBAPIV3Cl.QBAPISalesReceiptQuerySub(pDocNum:="SR-" & Tag, pTxnDateFrom:=Format(Today.AddYears(1), "yyyy-MM-dd"),
+      pModDateFrom:=Format(Today.AddDays(-1), "yyyy-MM-dd"), pOutReason:=sReason)
+    Assert.True(found IsNot Nothing, sReason)
+    Assert.Equal(sr.Id, Assert.Single(found).Id)
+  End Sub
+
+  <Fact>
+  Public Sub BillAdd_WithAPAccountIdOnly_UsesThatAccount()
+    Dim sReason As String = ""
+    Dim sAPId = AddAccount("Payables " & Tag, AccountTypeEnum.AccountsPayable)
+    Dim vend As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Pump Co " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Dim bill As Bill = Nothing
+    Assert.True(aQBCom.BillAddSub(bill, "Pump Co " & Tag, "", "2026-12-01", "P-" & Tag, "Pump", pAccntPayableListId:=sAPId, pOutReason:=sReason), sReason)
+    Assert.Equal(sAPId, bill.APAccountRef?.Value)
+  End Sub
+
+  <Fact>
+  Public Sub RefundReceiptAdd_RefNoOfAReceiptWithoutCustomer_IsADuplicate()
+    Dim sReason As String = ""
+    QBAPIV3Cl.TheDataService.Add(New RefundReceipt With {.DocNumber = "R-" & Tag})
+
+    Assert.False(aQBCom.RefundReceiptAddSub("Tenant " & Tag, "2026-12-01", pRefNo:="R-" & Tag, pOutReason:=sReason))
+    Assert.Contains("Duplicate", sReason)
+  End Sub
+
+  <Fact>
+  Public Sub PaymentQuery_TxnDateRange_ReturnsOnlyPaymentsInRange()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Payer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim inMarch = QBAPIV3Cl.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TxnDate = #3/5/2031#, .TxnDateSpecified = True})
+    Dim inJune = QBAPIV3Cl.TheDataService.Add(New Payment With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TxnDate = #6/5/2031#, .TxnDateSpecified = True})
+
+    Dim ret = QBAPIV3Cl.QBAPIPaymentQuerySub(pTxnDateFrom:="2031-03-01", pTxnDateTo:="2031-03-31", pOutReason:=sReason)
+
+    Assert.True(ret IsNot Nothing, sReason)
+    Assert.Contains(inMarch.Id, ret.Select(Function(p) p.Id))
+    Assert.DoesNotContain(inJune.Id, ret.Select(Function(p) p.Id))
+  End Sub
+
+  <Fact>
+  Public Sub TransferAndDepositQueries_LastUpdatedRange_FindTodaysRecords()
+    Dim sReason As String = ""
+    Dim sFrom = AddAccount("Savings " & Tag, AccountTypeEnum.Bank)
+    Dim sTo = AddAccount("Operating " & Tag, AccountTypeEnum.Bank)
+    Dim xfer = QBAPIV3Cl.TheDataService.Add(New Transfer With {.FromAccountRef = New ReferenceType With {.Value = sFrom}, .ToAccountRef = New ReferenceType With {.Value = sTo}, .Amount = 5D, .AmountSpecified = True})
+    Dim dep = QBAPIV3Cl.TheDataService.Add(New Deposit With {.DepositToAccountRef = New ReferenceType With {.Value = sTo}})
+    Dim sToday = DateTime.Now.ToString("yyyy-MM-dd")
+
+    Dim xfers = QBAPIV3Cl.QBAPITransferQuerySub(pDateTimeLastUpdatedFromStr:=sToday, pDateTimeLastUpdatedToStr:=sToday, pOutReason:=sReason)
+    Assert.True(xfers IsNot Nothing, sReason)
+    Assert.Contains(xfer.Id, xfers.Select(Function(t) t.Id))
+    Dim deps = QBAPIV3Cl.QBAPIDepositQuerySub(pDateTimeLastUpdatedFromStr:=sToday, pDateTimeLastUpdatedToStr:=sToday, pOutReason:=sReason)
+    Assert.True(deps IsNot Nothing, sReason)
+    Assert.Contains(dep.Id, deps.Select(Function(d) d.Id))
+  End Sub
+
+  <Fact>
+  Public Sub CreditMemoQuery_ModDateRange_FindsTodaysMemo()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Credited " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim memo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    Dim sToday = DateTime.Now.ToString("yyyy-MM-dd")
+
+    Dim ret = QBAPIV3Cl.QBAPICreditMemoQuerySub(pModDateFrom:=sToday, pModDateTo:=sToday, pOutReason:=sReason)
+
+    Assert.Contains(memo.Id, ret.Select(Function(m) m.Id))
   End Sub
 
 End Class
