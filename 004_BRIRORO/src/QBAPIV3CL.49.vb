@@ -340,7 +340,7 @@ GotItem:
 
                 Dim FromItem As List(Of Intuit.Ipp.Data.Item) = Nothing
                 Dim OutItem As Boolean
-                If ThisItemNdx <> -9992999 Then
+                If ThisItemNdx <> thisItemNdxAlreadyDoneCon Then
                     FromItem = QBAPIItemQuerySub _
                   (ThisItemN, pListID, "", False, -1, "" _
                   , ItemSubNamesCollection _
@@ -363,7 +363,7 @@ GotItem:
                     Msg &= "Item " & ThisItemCnt & " Not found GetThisItemXNdx for " & pOutItemName & vbCrLf
                     ' This marks the failed query. ItemNdx still holds FoundNdx, so a cached index
                     ' found before the query is still returned.
-                    ThisItemNdx = -9992999
+                    ThisItemNdx = thisItemNdxAlreadyDoneCon
                 Else
                     If ThisMatchCriterion >= 0 AndAlso MatchCnt > 1 Then
                         fnDebug("Get This Item Ndx more than 1 found. Cnt=" & ItemSubNamesCollection.Count, 5, False, True, True, False, False)

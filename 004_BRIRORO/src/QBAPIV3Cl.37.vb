@@ -182,7 +182,7 @@ DoQuery:
             Else
                 ' The result is -9992999 when nothing is found and also when pAddToARandCol is
                 ' False. In that case pOutRet may still hold the queried customer.
-                iOut = -9992999
+                iOut = ListLookedUpAndFailedCon
             End If
         ElseIf pDoQueryAlways = True AndAlso iOut > -1 Then
             Dim MyReturnedCustomers As List(Of Intuit.Ipp.Data.Customer)
@@ -445,7 +445,7 @@ GetOut:
             If pDoQueryAlways = True Then
                 MyVendorL = QBAPIVendorQuerySub(pName, pId, "", "", "", "", "", "", Nothing, pOutReason)
                 If aIsNothingOrEmpty(MyVendorL, "") = True Then
-                    GetVendorNdx = -9992999
+                    GetVendorNdx = ListLookedUpAndFailedCon
                     pOutReason = "Not Found "
                     GoTo GetOut
                 End If
@@ -457,7 +457,7 @@ GetOut:
                     ' This query uses the name only and passes no id.
                     MyVendorL = QBAPIVendorQuerySub(pName, Nothing, "", "", "", "", "", "", Nothing, pOutReason)
                     If aIsNothingOrEmpty(MyVendorL, "") = True Then
-                        GetVendorNdx = -9992999
+                        GetVendorNdx = ListLookedUpAndFailedCon
                         GoTo GetOut
                     End If
                     pOutVendorIfQueried = MyVendorL(0)

@@ -311,7 +311,7 @@ ExitSub:
       If pDoQueryAlways Then
         QueryList = QBAPITaxAgencyQuerySub(pName, pId, "", "", "", "", pOutReason)
         If CommonStubNew.aIsNothingOrEmpty(QueryList, "") Then
-          GetTaxAgencyNdx = -9992999
+          GetTaxAgencyNdx = ListLookedUpAndFailedCon
           pOutReason = "Not Found "
           GoTo ExitSub
         End If
@@ -324,7 +324,7 @@ ExitSub:
         If pDoQueryIfNotInNdx Then
           QueryList = QBAPITaxAgencyQuerySub(pName, Nothing, "", "", "", "", pOutReason)
           If CommonStubNew.aIsNothingOrEmpty(QueryList, "") Then
-            GetTaxAgencyNdx = -9992999
+            GetTaxAgencyNdx = ListLookedUpAndFailedCon
           ElseIf Not AddTaxAgencyToArray(QueryList(0), True, True, GetTaxAgencyNdx, pOutReason) Then
             pOutReason = "Could not add TaxAgency to array " & pName & " " & pOutReason
           Else
