@@ -187,7 +187,7 @@ Partial Public Class QBAPIV3Cl
                 QBSetVal(NewVal, pName)
                 .DisplayName = NewVal
 
-                .FamilyName = QBTrunc(pLName, 25)
+                .FamilyName = QBTrunc(pLName, QBOFldMaxLen.FamilyName)
                 .GivenName = pFName
                 .MiddleName = pMName
                 .Title = pTitle
@@ -233,13 +233,13 @@ Partial Public Class QBAPIV3Cl
                 ' even when no value is passed. Values longer than 21 characters are cut to 21.
                 Dim pphone_ As New TelephoneNumber
                 .PrimaryPhone = New TelephoneNumber
-                .PrimaryPhone.FreeFormNumber = Left(pPhone, 21)
+                .PrimaryPhone.FreeFormNumber = Left(pPhone, QBOFldMaxLen.Phone)
                 .AlternatePhone = New TelephoneNumber
-                .AlternatePhone.FreeFormNumber = Left(pPhoneAlt, 21)
+                .AlternatePhone.FreeFormNumber = Left(pPhoneAlt, QBOFldMaxLen.Phone)
                 .Mobile = New TelephoneNumber
-                .Mobile.FreeFormNumber = Left(pPhoneMobile, 21)
+                .Mobile.FreeFormNumber = Left(pPhoneMobile, QBOFldMaxLen.Phone)
                 .Fax = New TelephoneNumber
-                .Fax.FreeFormNumber = Left(pFax, 21)
+                .Fax.FreeFormNumber = Left(pFax, QBOFldMaxLen.Phone)
 
                 NewVal = .SSN
                 QBSetVal(NewVal, pSSn)

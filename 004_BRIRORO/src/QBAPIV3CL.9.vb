@@ -104,7 +104,7 @@ Partial Public Class QBAPIV3Cl
             .Value = lMyVendId
         }
 
-        If pDocNum <> "" Then pOutPurchaseOrder.DocNumber = QBTrunc(pDocNum, 21, False, "")
+        If pDocNum <> "" Then pOutPurchaseOrder.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")
 
         '>>ref account FOR PO....
 

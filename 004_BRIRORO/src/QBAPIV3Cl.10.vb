@@ -70,7 +70,7 @@ Partial Public Class QBAPIV3Cl
         pOutSalesReceipt.CustomerRef = New ReferenceType()
         pOutSalesReceipt.CustomerRef.Value = pCustId
 
-        If pDocNum IsNot Nothing Then pOutSalesReceipt.DocNumber = QBTrunc(pDocNum, 21, False, "")
+        If pDocNum IsNot Nothing Then pOutSalesReceipt.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")
 
         ' Parsing uses Date.TryParse with the current culture. A bad value returns False before
         ' anything is sent.
@@ -191,7 +191,7 @@ Partial Public Class QBAPIV3Cl
         WhereAt = "Do pOutSalesReceipt Ship addr"
         If pShipAddrAR IsNot Nothing Then pOutSalesReceipt.ShipAddr = DoCommonAddr(pShipAddrAR)
 
-        QBSetVal(pOutSalesReceipt.TrackingNum, QBTrunc(pTrackingNum, 30, False, ""), False, False, False, True, False, -4, "")
+        QBSetVal(pOutSalesReceipt.TrackingNum, QBTrunc(pTrackingNum, QBOFldMaxLen.TrackingNum, False, ""), False, False, False, True, False, -4, "")
 
         Dim lDept As String = Nothing
 

@@ -207,7 +207,7 @@ Partial Public Class QBAPIV3Cl
                     QBSetVal(pOutInCommonSalesAddObj.PaymentRefNum, pPaymentRefNo) '3.3.0b
                     ' The document number is cut to at most 21 characters, the same limit applied
                     ' again below.
-                    QBSetVal(pOutInCommonSalesAddObj.DocNumber, QBTrunc(pDocNum, 21), False) '3.4.0.9vi
+                    QBSetVal(pOutInCommonSalesAddObj.DocNumber, QBTrunc(pDocNum, QBOFldMaxLen.DocNo), False) '3.4.0.9vi
                 Case "I"
                     Ndx = Ndx
             End Select
@@ -273,7 +273,7 @@ Partial Public Class QBAPIV3Cl
             End If
             ' An empty string still sets DocNumber. Only Nothing leaves it alone.
             If pDocNum IsNot Nothing Then
-                pOutInCommonSalesAddObj.DocNumber = QBTrunc(pDocNum, 21) '3.4.0.9vi
+                pOutInCommonSalesAddObj.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo) '3.4.0.9vi
             End If
 
             If pTxnDate <> "" Then
@@ -534,7 +534,7 @@ Partial Public Class QBAPIV3Cl
             End If
 
             ' The tracking number is cut to at most 30 characters.
-            QBSetVal(pOutInCommonSalesAddObj.TrackingNum, QBTrunc(pTrackingNum, 30)) '3.6.2f
+            QBSetVal(pOutInCommonSalesAddObj.TrackingNum, QBTrunc(pTrackingNum, QBOFldMaxLen.TrackingNum)) '3.6.2f
             QBSetVal(pOutInCommonSalesAddObj.PONumber, pPONum) '3.9.1 '
 
             If pDepositStr <> "" Then

@@ -62,7 +62,7 @@ Partial Public Class QBAPIV3Cl
 
         '************* Transactional data
         If Not pDocNum Is Nothing Then
-            pOutEstimate.DocNumber = QBTrunc(pDocNum, 21, False, "")
+            pOutEstimate.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")
 
         End If
 

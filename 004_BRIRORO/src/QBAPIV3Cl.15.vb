@@ -114,7 +114,7 @@ Partial Public Class QBAPIV3Cl
         creditMemo.CustomerRef.name = pName
         creditMemo.CustomerRef.Value = pCustId
 
-        If pDocNum IsNot Nothing Then creditMemo.DocNumber = QBTrunc(pDocNum, 21)
+        If pDocNum IsNot Nothing Then creditMemo.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo)
 
         If aIsNotNil(pTxnDate) Then
             ' A date that does not parse returns False at once. The second message overwrites the

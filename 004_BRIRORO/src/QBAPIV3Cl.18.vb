@@ -135,11 +135,11 @@ Partial Public Class QBAPIV3Cl
 
             pVendor.Title = pTitle
             ' Given, middle and family names are each cut to 25 characters.
-            pVendor.FamilyName = QBTrunc(pLName, 25, False, "")
+            pVendor.FamilyName = QBTrunc(pLName, QBOFldMaxLen.FamilyName, False, "")
 
-            pVendor.GivenName = QBTrunc(pFName, 25, False, "")
+            pVendor.GivenName = QBTrunc(pFName, QBOFldMaxLen.GivenName, False, "")
 
-            pVendor.MiddleName = QBTrunc(pMName, 25, False, "")
+            pVendor.MiddleName = QBTrunc(pMName, QBOFldMaxLen.MiddleName, False, "")
             pVendor.Suffix = pSuffix
             pVendor.PrintOnCheckName = pPrintOnName
 
@@ -160,15 +160,15 @@ Partial Public Class QBAPIV3Cl
 
             pVendor.PrimaryPhone = New TelephoneNumber
             ' All four phone objects are always created, each number cut to 21 characters.
-            pVendor.PrimaryPhone.FreeFormNumber = Left(pPhone, 21)
+            pVendor.PrimaryPhone.FreeFormNumber = Left(pPhone, QBOFldMaxLen.Phone)
             pVendor.AlternatePhone = New TelephoneNumber
-            pVendor.AlternatePhone.FreeFormNumber = Left(pPhoneAlt, 21)
+            pVendor.AlternatePhone.FreeFormNumber = Left(pPhoneAlt, QBOFldMaxLen.Phone)
 
             pVendor.Mobile = New TelephoneNumber
-            pVendor.Mobile.FreeFormNumber = Left(pPhoneMobile, 21)
+            pVendor.Mobile.FreeFormNumber = Left(pPhoneMobile, QBOFldMaxLen.Phone)
 
             pVendor.Fax = New TelephoneNumber
-            pVendor.Fax.FreeFormNumber = Left(pFax, 21)
+            pVendor.Fax.FreeFormNumber = Left(pFax, QBOFldMaxLen.Phone)
 
             ' Stored placeholder tokens in the notes are turned back into line breaks and tabs
             ' before saving.

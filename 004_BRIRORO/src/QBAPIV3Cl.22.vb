@@ -178,7 +178,7 @@ Partial Public Class QBAPIV3Cl
         If pAccountSubType <> "" Then newObj.AccountSubType = pAccountSubType
         newObj.Name = subName
         QBSetVal(newObj.AcctNum, pAccntNum, False, False, False, True, False, -4, "")
-        QBSetVal(newObj.Description, pDesc, False, False, False, True, False, 100, "")
+        QBSetVal(newObj.Description, pDesc, False, False, False, True, False, QBOFldMaxLen.AccountDesc, "")
         QBSetVal(newObj.BankNum, pBankNum, False, False, False, True, False, -4, "")
         If pParent <> "" Then
             newObj.ParentRef = New ReferenceType()

@@ -171,7 +171,7 @@ Partial Public Class QBAPIV3Cl
         End If
 
         ' SKU is cut to 100 characters.
-        QBSetVal(pItem.Sku, Left(pSKU, 100), False, False, False, True, False, -4, "")
+        QBSetVal(pItem.Sku, Left(pSKU, QBOFldMaxLen.SKU), False, False, False, True, False, -4, "")
 
         If pAccntIncome <> "" OrElse pAccntIncomeId <> "" Then
             Ndx = GetAccountNdx(pAccntIncome, False, pAccntIncomeId, True, "", -3, False, 0, True, "", "", Nothing, "true", False, False, False, False, False, "")

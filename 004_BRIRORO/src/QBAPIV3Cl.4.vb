@@ -177,7 +177,7 @@ Partial Public Class QBAPIV3Cl
 
             If pDocNum <> "" Then
                 ' Document numbers longer than 21 characters are cut to 21.
-                pJournalEntry.DocNumber = qbTrunc(pDocNum, 21, False)
+                pJournalEntry.DocNumber = qbTrunc(pDocNum, QBOFldMaxLen.DocNo, False)
             End If
 
             If aIsNotNil(pTxnDate) Then
@@ -480,7 +480,7 @@ Partial Public Class QBAPIV3Cl
 
             If pDocNum <> "" Then
                 ' Document numbers longer than 21 characters are cut to 21.
-                pOutPurchase.DocNumber = qbTrunc(pDocNum, 21, False)
+                pOutPurchase.DocNumber = qbTrunc(pDocNum, QBOFldMaxLen.DocNo, False)
             End If
 
             If aIsNotNil(pTxnDate) Then

@@ -245,7 +245,7 @@ Err_Renamed:
         End If
 
         ' The document number is passed through QBTrunc with a length of 21.
-        pOutTransfer.DocNumber = QBTrunc(pDocNo, 21, False, "")
+        pOutTransfer.DocNumber = QBTrunc(pDocNo, QBOFldMaxLen.DocNo, False, "")
         pOutTransfer.TxnSource = pTxnSource
 
 

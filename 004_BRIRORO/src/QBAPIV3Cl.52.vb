@@ -105,7 +105,7 @@ Partial Public Class QBAPIV3Cl
             pOutRefundReceipt = New Intuit.Ipp.Data.RefundReceipt()
             pOutRefundReceipt.CustomerRef = New Intuit.Ipp.Data.ReferenceType
             pOutRefundReceipt.CustomerRef.Value = pCustId
-            QBSetVal(pOutRefundReceipt.DocNumber, QBTrunc(pDocNum, 21))
+            QBSetVal(pOutRefundReceipt.DocNumber, QBTrunc(pDocNum, QBOFldMaxLen.DocNo))
             ' An invalid transaction date returns at once, before the exit debug log.
             If aIsNotNil(pTxnDate) Then
                 If Not DateTime.TryParse(pTxnDate, vDate) Then

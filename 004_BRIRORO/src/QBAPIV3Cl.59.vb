@@ -354,21 +354,21 @@ JustLeave:
                 QBSetVal(.DisplayName, sTmp, False, False, False, True, False, QBOFldMaxLen.Names, "")
                 QBSetVal(.FullyQualifiedName, pName, False, False, False, True, False, -4, "")
                 If aIsNotNil(pTitle) Then .Title = QBTrunc(pTitle, 15)
-                If aIsNotNil(pFName) Then .GivenName = QBTrunc(pFName, 25)
-                If aIsNotNil(pMName) Then .MiddleName = QBTrunc(pMName, 25)
-                If aIsNotNil(pLName) Then .FamilyName = QBTrunc(pLName, 25)
-                If aIsNotNil(pSuffix) Then .Suffix = QBTrunc(pSuffix, 10)
+                If aIsNotNil(pFName) Then .GivenName = QBTrunc(pFName, QBOFldMaxLen.GivenName)
+                If aIsNotNil(pMName) Then .MiddleName = QBTrunc(pMName, QBOFldMaxLen.MiddleName)
+                If aIsNotNil(pLName) Then .FamilyName = QBTrunc(pLName, QBOFldMaxLen.FamilyName)
+                If aIsNotNil(pSuffix) Then .Suffix = QBTrunc(pSuffix, QBOFldMaxLen.Suffix)
                 If aIsNotNil(pCompany) Then .CompanyName = QBTrunc(pCompany, 100)
                 If aIsNotNil(pPrintOnName) Then
-                    .PrintOnCheckName = QBTrunc(pPrintOnName, 110)
+                    .PrintOnCheckName = QBTrunc(pPrintOnName, QBOFldMaxLen.PrintOnCheckName)
                 ElseIf pUseDisplayNameOnChecks Then
                     .PrintOnCheckName = .DisplayName
                 End If
                 If pSetPhones Then
-                    If aIsNotNil(pPhone) Then .PrimaryPhone = New TelephoneNumber With {.FreeFormNumber = Left(pPhone, 21)}
-                    If aIsNotNil(pPhoneAlt) Then .AlternatePhone = New TelephoneNumber With {.FreeFormNumber = Left(pPhoneAlt, 21)}
-                    If aIsNotNil(pPhoneMobile) Then .Mobile = New TelephoneNumber With {.FreeFormNumber = Left(pPhoneMobile, 21)}
-                    If aIsNotNil(pFax) Then .Fax = New TelephoneNumber With {.FreeFormNumber = Left(pFax, 21)}
+                    If aIsNotNil(pPhone) Then .PrimaryPhone = New TelephoneNumber With {.FreeFormNumber = Left(pPhone, QBOFldMaxLen.Phone)}
+                    If aIsNotNil(pPhoneAlt) Then .AlternatePhone = New TelephoneNumber With {.FreeFormNumber = Left(pPhoneAlt, QBOFldMaxLen.Phone)}
+                    If aIsNotNil(pPhoneMobile) Then .Mobile = New TelephoneNumber With {.FreeFormNumber = Left(pPhoneMobile, QBOFldMaxLen.Phone)}
+                    If aIsNotNil(pFax) Then .Fax = New TelephoneNumber With {.FreeFormNumber = Left(pFax, QBOFldMaxLen.Phone)}
                 End If
                 If pDoAddr Then
                     If pBAddrAR IsNot Nothing Then .BillAddr = DoCommonAddr(pBAddrAR)

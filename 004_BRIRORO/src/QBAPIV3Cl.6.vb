@@ -96,7 +96,7 @@ Partial Public Class QBAPIV3Cl
                     pOutDeposit.DepartmentRef = New ReferenceType With {.name = pDepartment, .Value = pOutInDepartmentID}
                 End If
             End If
-            QBSetVal(pOutDeposit.DocNumber, pDocNo, False, False, False, True, False, 21, "")
+            QBSetVal(pOutDeposit.DocNumber, pDocNo, False, False, False, True, False, QBOFldMaxLen.DocNo, "")
             QBSetVal(pOutDeposit.PrivateNote, pPrivateNote, False, False, False, True, False, -4, "")
 
             ' An empty amount leaves TotalAmt unspecified. Parsing uses the current culture, so

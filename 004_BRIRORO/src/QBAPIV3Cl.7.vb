@@ -167,7 +167,7 @@ Partial Public Class QBAPIV3Cl
         pBill.VendorRef = New ReferenceType With {.name = pVendor, .Value = vVendorId}
 
         If pDocNum <> "" Then
-            pBill.DocNumber = QBTrunc(pDocNum, 21, False, "")
+            pBill.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")
         End If
 
 

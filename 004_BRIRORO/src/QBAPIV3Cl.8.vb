@@ -167,7 +167,7 @@ Partial Public Class QBAPIV3Cl
         pVendorCredit.VendorRef = New ReferenceType()
         pVendorCredit.VendorRef.Value = InVendorId
         '================
-        If pDocNum <> "" Then pVendorCredit.DocNumber = QBTrunc(pDocNum, 21, False, "")  'QB TXN_NUM 21 char 
+        If pDocNum <> "" Then pVendorCredit.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")  'QB TXN_NUM 21 char 
         '================
         If pTxnDate <> "" Then
             ' IsDate is checked first so that Date.Parse, which uses the current culture, is not
