@@ -21,7 +21,7 @@ Partial Public Class QBAPIV3Cl
                                              Optional pDoAddColBol As Boolean = True,
                                              Optional pDoCol As Boolean = True,
                                              Optional pClearBaseCols As Boolean = False,
-                                             Optional pMatchCriteria As ENMatchCriterion = CType(-4, ENMatchCriterion),
+                                             Optional pMatchCriteria As ENMatchCriterion = ENMatchCriterion.enDefault,
                                              Optional pNameStartsWith As String = "",
                                              Optional pNameEndsWith As String = "",
                                              Optional pSubnameMatch As Boolean = False,
