@@ -261,7 +261,7 @@ Partial Public Class QBAPIV3Cl
                         frmMain_lblMsg_Text = pOutReason
                         GoTo ErrExit
                     Else
-                        Customer1 = CType(CustomerQueryRetAR.Item(0), Customer)
+                        Customer1 = CustomerQueryRetAR.Item(0)
                         pOutInCustId = Customer1.Id
                     End If
                 End If

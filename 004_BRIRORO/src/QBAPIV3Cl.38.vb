@@ -377,7 +377,7 @@ ExitFunction:
         ElseIf pForceReDim Then
             Dim tVal As Integer = ThisVal
             If tVal <= 0 Then
-                tVal = CInt(AccountIDAR.Length) - 1 'get the current highest index
+                tVal = AccountIDAR.Length - 1 'get the current highest index
             Else
                 ReDim Preserve AccountFNAR(tVal)
                 ReDim Preserve AccountNameAR(tVal)

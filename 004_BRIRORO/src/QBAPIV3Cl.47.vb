@@ -88,7 +88,7 @@ Partial Public Class QBAPIV3Cl
         pName = ""
         pFullyQualifiedName = ""
         QBGetVal(pOrItemRet.PrefVendorRef, pPrefVendor, False, False, False)
-        pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+        pItemRet = pOrItemRet
         QBGetVal(pItemRet.Name, pName, False, False, False)
         pItemName = pName
         QBGetVal(pItemRet.FullyQualifiedName, pFullyQualifiedName, False, False, False)
@@ -135,19 +135,19 @@ Partial Public Class QBAPIV3Cl
                 If pOrType = CType(10, Intuit.Ipp.Data.ItemTypeEnum) Then
                     WhereAt = "GIRFOT,  Disc"
                 ElseIf pOrType = CType(3, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(12, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(11, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(7, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(6, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(9, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 ElseIf pOrType = CType(2, Intuit.Ipp.Data.ItemTypeEnum) Then
-                    pItemRet = CType(pOrItemRet, Intuit.Ipp.Data.Item)
+                    pItemRet = pOrItemRet
                 End If
                 If pItemRet IsNot Nothing Then
                     QBGetVal(pItemRet.Name, pItemName, False, False, False)
