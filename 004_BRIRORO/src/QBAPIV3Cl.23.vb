@@ -351,8 +351,7 @@ TheEnd:
 
         ' sNm is reused for the count text in the exit log.
         sNm = DeliverMethodNoneCon : If AccountsListOfConst IsNot Nothing Then sNm = " cnt=" & AccountsListOfConst.Count
-        Dim sExtra As String = "AB API Account Query Sub Exit " & sNm & " " & pOutReason & " Id=" & pId & " Name=" & pName & " FN=" & pFullName & " Num=" & pAccountNo & " SQL=" & sStr
-        fnDebug(sExtra, 5, False, True, True, False, False)
+        fnDebug("AB API Account Query Sub Exit " & sNm & " " & pOutReason & " Id=" & pId & " Name=" & pName & " FN=" & pFullName & " Num=" & pAccountNo & " SQL=" & sStr, 5, False, True, True, False, False)
         Return AccountsListOfConst
 
     End Function

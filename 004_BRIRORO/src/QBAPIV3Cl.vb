@@ -777,8 +777,7 @@ Partial Public Class QBAPIV3Cl
             OkNow = True
         End If
         ' Concatenating the Boolean puts "True" or "False" into the text.
-        Dim TCNM As String = "Country House Keeper Exit " & OkNow & " " & pOutReason & " country=" & QBCountry
-        CommonStubNew.fnDebug(TCNM, 5, False, True, True, False, False)
+        CommonStubNew.fnDebug("Country House Keeper Exit " & OkNow & " " & pOutReason & " country=" & QBCountry, 5, False, True, True, False, False)
         ' This always returns True, whether or not the tax codes loaded. Callers can learn the
         ' outcome only from pOutReason and the debug line above.
         Return True

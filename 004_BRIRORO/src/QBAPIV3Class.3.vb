@@ -264,8 +264,7 @@ Partial Public Class QBAPIV3Cl
 
         End Try
 
-        Dim lmsg As String = "aqb Entity Query Sub Exit " & aqbEntityQuerySub & " " & pOutReason & " name=" & pName & " Type=" & pOutTypeStr
-        fnDebug(lmsg)
+        fnDebug("aqb Entity Query Sub Exit " & aqbEntityQuerySub & " " & pOutReason & " name=" & pName & " Type=" & pOutTypeStr)
 
     End Function
 
