@@ -264,7 +264,7 @@ Partial Public Class QBAPIV3Cl
     ''' <summary>
     ''' TimeActivity Add_Sub
     ''' </summary>
-    Public Shared Function QBAPIdTimeActivityAddSub(ByVal pDate As Date,
+    Public Shared Function QBAPITimeActivityAddSub(ByVal pDate As Date,
                                           ByVal pStartTime As Date,
                                           ByVal pEndTime As Date,
                                           ByVal pHours As Integer,

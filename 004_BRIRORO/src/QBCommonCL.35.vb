@@ -256,7 +256,7 @@ L2:
 L0:
 		' pDurationAR must hold at least two elements. Index 0 and index 1 are passed in that
 		' order.
-		TimeTrackingAddSub = QBAPIV3Cl.QBAPIdTimeActivityAddSub(lTxnDate, pStartTime, pEndTime, pDurationAR(0), pDurationAR(1), 0, 0, pRate, pEntity, "", "", "", pCust, "", pDepartment, pOutInDepartment, pClass, pClassId, pItem, "", pItemPayroll, "", pBillableStatus, pNotes, False, pOutRetObj, "", "", Nothing, pOutReason)
+		TimeTrackingAddSub = QBAPIV3Cl.QBAPITimeActivityAddSub(lTxnDate, pStartTime, pEndTime, pDurationAR(0), pDurationAR(1), 0, 0, pRate, pEntity, "", "", "", pCust, "", pDepartment, pOutInDepartment, pClass, pClassId, pItem, "", pItemPayroll, "", pBillableStatus, pNotes, False, pOutRetObj, "", "", Nothing, pOutReason)
 
 ' Success falls through here so the exit log records the result.
 L2:
