@@ -56,7 +56,7 @@ Partial Public Class QBAPIV3Cl
     Optional ByRef pOutReason As String = ""
 ) As Boolean
         Dim result As Boolean
-        Dim jill As DateTime
+        Dim lDate As DateTime
         Dim qstr As String = ""
         Dim rc As Boolean = False
         Dim myds As DataService = Nothing
@@ -119,14 +119,14 @@ Partial Public Class QBAPIV3Cl
         If aIsNotNil(pTxnDate) Then
             ' A date that does not parse returns False at once. The second message overwrites the
             ' first, so callers see "Invalid date".
-            If DateTime.TryParse(pTxnDate, jill) = False Then
+            If DateTime.TryParse(pTxnDate, lDate) = False Then
                 pOutReason = "Invalid TxnDate " & pTxnDate
                 pOutReason = "Invalid date " & pTxnDate
                 Return rc
             End If
             If pTxnDate = "" Then
             Else
-                creditMemo.TxnDate = jill
+                creditMemo.TxnDate = lDate
                 creditMemo.TxnDateSpecified = True
             End If
         End If
@@ -206,13 +206,13 @@ Partial Public Class QBAPIV3Cl
         End If
 
         If aIsNotNil(pShipDate) Then
-            If DateTime.TryParse(pShipDate, jill) = False Then
+            If DateTime.TryParse(pShipDate, lDate) = False Then
                 pOutReason = "Invalid Ship Date " & pShipDate
                 pOutReason = "Invalid ShipDate " & pShipDate
                 ' An invalid ship date ends the call with False, leaving creditMemo partly filled.
                 GoTo jump
             End If
-            creditMemo.ShipDate = jill
+            creditMemo.ShipDate = lDate
             creditMemo.ShipDateSpecified = True
         End If
 

@@ -244,13 +244,13 @@ Partial Public Class QBAPIV3Cl
 
         ' The page size comes from the limit, and page i starts at i times that size. With a limit
         ' of 1000, pages start at 1, 1001, 2001 and so on. A non-numeric limit gives 0.
-        Dim avail As Integer = Val(mMaxResults)
-        Dim voca As SalesReceipt = Nothing
+        Dim mPageSize As Integer = Val(mMaxResults)
+        Dim mReceipt As SalesReceipt = Nothing
 
         ' The loop ends on the first empty page. It also ends after one page when the query has no
         ' placeholder, because every request would then be identical.
         For i = 0 To 99999
-            tFeed = mSelStr.Replace("%start%", Format(i * avail + 1, "0"))
+            tFeed = mSelStr.Replace("%start%", Format(i * mPageSize + 1, "0"))
             fnDebug("AB API Sales Receipt Query Sub SQL=" & tFeed, 5, False, True, True, False, False)
             srCol = ippe.ExecuteIdsQuery(tFeed)
 
@@ -260,12 +260,12 @@ Partial Public Class QBAPIV3Cl
                 End If
                 ' Every receipt goes into both the list and the collection. The single-object
                 ' outputs end up holding the last receipt returned.
-                For Each voca In srCol
-                    mOutRetList.Add(voca)
-                    pOutCollection.add(voca)
-                    pOutRetObj = voca
-                    pOutID = voca.Id
-                    pOutSyncToken = voca.SyncToken
+                For Each mReceipt In srCol
+                    mOutRetList.Add(mReceipt)
+                    pOutCollection.add(mReceipt)
+                    pOutRetObj = mReceipt
+                    pOutID = mReceipt.Id
+                    pOutSyncToken = mReceipt.SyncToken
                 Next
                 ' Without a placeholder, repeating the query would only add the same rows again.
                 If Not mSelStr.Contains("%start%") Then Exit For
@@ -275,9 +275,9 @@ Partial Public Class QBAPIV3Cl
         Next i
 
         If pId <> "" AndAlso mOutRetList.Count = 0 Then
-            Dim voca1 As SalesReceipt = ippe.ExecuteIdsQuery(mSelStr).FirstOrDefault
-            If Not voca1 Is Nothing Then
-                mOutRetList.Add(voca1)
+            Dim mIdReceipt As SalesReceipt = ippe.ExecuteIdsQuery(mSelStr).FirstOrDefault
+            If Not mIdReceipt Is Nothing Then
+                mOutRetList.Add(mIdReceipt)
             End If
         End If
 SubExit:
