@@ -158,8 +158,8 @@ Partial Public Class QBAPIV3Cl
 		End Try
 
 		Dim sRet As String = ""
-		Dim batchNum As Integer
-		batchNum = Val(myCountSt)
+		Dim batchSize As Integer
+		batchSize = Val(myCountSt)
 		Try
 			' pOutCollection was cleared on entry, so every call fills a fresh collection.
 			If pOutCollection Is Nothing Then
@@ -171,7 +171,7 @@ Partial Public Class QBAPIV3Cl
 			Do
 				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
+				sRet = sql1.Replace("%start%", Format(bigCt * batchSize + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Estimate Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)
@@ -410,8 +410,8 @@ fini:
 		End Try
 
 		Dim sRet As String = ""
-		Dim batchNum As Integer
-		batchNum = Val(myCountSt)
+		Dim batchSize As Integer
+		batchSize = Val(myCountSt)
 		Try
 			If pOutCollection Is Nothing Then
 				pOutCollection = New Collection
@@ -422,7 +422,7 @@ fini:
 			Do
 				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
+				sRet = sql1.Replace("%start%", Format(bigCt * batchSize + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Invoice Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)

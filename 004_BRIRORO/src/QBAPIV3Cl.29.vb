@@ -217,8 +217,8 @@ Partial Public Class QBAPIV3Cl
             ' Pages are fetched until one comes back empty. The "%start%" placeholder is rewritten
             ' as page index times the page size plus one: with the 1000 limit, the 1-based
             ' positions are 1, 1001, 2001 and so on. 99999 caps the number of pages.
-            For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
+            For pageNdx = 0 To 99999
+                sSQL2 = sSQL.Replace("%start%", Format(pageNdx * resultsCount + 1, "0"))
                 trc = "AB API TimeActivity Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)
@@ -406,8 +406,8 @@ Catch1:
                 pOutCollection = New Collection
             End If
             Dim rec As Intuit.Ipp.Data.Payment = Nothing
-            For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
+            For pageNdx = 0 To 99999
+                sSQL2 = sSQL.Replace("%start%", Format(pageNdx * resultsCount + 1, "0"))
                 trc = "AB API Payment Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)
