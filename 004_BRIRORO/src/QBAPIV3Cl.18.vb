@@ -71,11 +71,11 @@ Partial Public Class QBAPIV3Cl
         Dim CTaxIdentifier As String = pTaxNumber
         Dim CAccntNo As String = pAccntNo
         Dim C1099str As String = p1099str
-        Dim CIsOrginizationStr As String = ""
+        Dim CIsOrganizationStr As String = ""
         Dim CBilRateStr As String = ""
         ' The common sub's own reason is not passed back here. A False result only sets this
         ' fixed text, and the add below still runs with whatever fields were filled.
-        If Not QBAPIVendorAddModCommonSub(tCustomer, CName, CLName, CFName, CMName, Ctitle, CSuffix, CDisplayName, CUseDisplayNameOnChecks, CPrintOnName, Nothing, Nothing, Nothing, CPhone, CPhoneAlt, CPhonePager, CPhoneMobile, CFax, CBAddrAR, CEmail, CWeb, CActive, CContact, CContactAlt, Nothing, Nothing, CTaxcode, CNotes, CIstaxable, Nothing, Nothing, CTerms, CTermsId, Nothing, CTaxIdentifier, CAccntNo, C1099str, CIsOrginizationStr, CBilRateStr, False, "") Then
+        If Not QBAPIVendorAddModCommonSub(tCustomer, CName, CLName, CFName, CMName, Ctitle, CSuffix, CDisplayName, CUseDisplayNameOnChecks, CPrintOnName, Nothing, Nothing, Nothing, CPhone, CPhoneAlt, CPhonePager, CPhoneMobile, CFax, CBAddrAR, CEmail, CWeb, CActive, CContact, CContactAlt, Nothing, Nothing, CTaxcode, CNotes, CIstaxable, Nothing, Nothing, CTerms, CTermsId, Nothing, CTaxIdentifier, CAccntNo, C1099str, CIsOrganizationStr, CBilRateStr, False, "") Then
             pOutReason = " Add/Mod failed"
         End If
 
@@ -108,7 +108,7 @@ Partial Public Class QBAPIV3Cl
     ''' Active value, on unknown terms, or on any exception. Fields already set before an early
     ''' exit stay on pVendor.
     ''' </summary>
-    Public Shared Function QBAPIVendorAddModCommonSub(ByRef pVendor As Vendor, ByVal pName As String, Optional ByVal pLName As String = Nothing, Optional ByVal pFName As String = Nothing, Optional ByVal pMName As String = Nothing, Optional ByVal pTitle As String = "", Optional ByVal pSuffix As String = "", Optional ByVal pDisplayName As String = "", Optional ByVal pUseDisplayNameOnChecks As Boolean = False, Optional ByVal pPrintOnName As String = "", Optional ByVal pCompany As String = Nothing, Optional ByVal pParent As String = Nothing, Optional ByVal pParentId As String = Nothing, Optional ByVal pPhone As String = Nothing, Optional ByVal pPhoneAlt As String = Nothing, Optional ByVal pPhonePager As String = Nothing, Optional ByVal pPhoneMobile As String = Nothing, Optional ByVal pFax As String = Nothing, Optional ByVal pBAddrAR() As String = Nothing, Optional ByVal pEmail As String = Nothing, Optional ByVal pWeb As String = Nothing, Optional ByVal pActive As String = Nothing, Optional ByVal pContact As String = Nothing, Optional ByVal pContactAlt As String = Nothing, Optional ByVal pTaxCode As String = Nothing, Optional ByVal pTaxCodeId As String = Nothing, Optional ByVal pIsTaxableStr As String = "", Optional ByVal pNotes As String = Nothing, Optional ByVal pIsJob As Boolean = False, Optional ByVal pPaymentMethod As String = Nothing, Optional ByVal pPaymentMethodId As String = Nothing, Optional ByVal pTerms As String = Nothing, Optional ByVal pTermsId As String = Nothing, Optional ByVal pDeliveryMethod As String = Nothing, Optional ByVal pTaxNumber As String = Nothing, Optional ByVal pAccntNo As String = Nothing, Optional ByVal p1099Str As String = "", Optional ByVal pIsOrginizationStr As String = "", Optional ByVal pBillRateStr As String = "", Optional ByVal pSparse As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPIVendorAddModCommonSub(ByRef pVendor As Vendor, ByVal pName As String, Optional ByVal pLName As String = Nothing, Optional ByVal pFName As String = Nothing, Optional ByVal pMName As String = Nothing, Optional ByVal pTitle As String = "", Optional ByVal pSuffix As String = "", Optional ByVal pDisplayName As String = "", Optional ByVal pUseDisplayNameOnChecks As Boolean = False, Optional ByVal pPrintOnName As String = "", Optional ByVal pCompany As String = Nothing, Optional ByVal pParent As String = Nothing, Optional ByVal pParentId As String = Nothing, Optional ByVal pPhone As String = Nothing, Optional ByVal pPhoneAlt As String = Nothing, Optional ByVal pPhonePager As String = Nothing, Optional ByVal pPhoneMobile As String = Nothing, Optional ByVal pFax As String = Nothing, Optional ByVal pBAddrAR() As String = Nothing, Optional ByVal pEmail As String = Nothing, Optional ByVal pWeb As String = Nothing, Optional ByVal pActive As String = Nothing, Optional ByVal pContact As String = Nothing, Optional ByVal pContactAlt As String = Nothing, Optional ByVal pTaxCode As String = Nothing, Optional ByVal pTaxCodeId As String = Nothing, Optional ByVal pIsTaxableStr As String = "", Optional ByVal pNotes As String = Nothing, Optional ByVal pIsJob As Boolean = False, Optional ByVal pPaymentMethod As String = Nothing, Optional ByVal pPaymentMethodId As String = Nothing, Optional ByVal pTerms As String = Nothing, Optional ByVal pTermsId As String = Nothing, Optional ByVal pDeliveryMethod As String = Nothing, Optional ByVal pTaxNumber As String = Nothing, Optional ByVal pAccntNo As String = Nothing, Optional ByVal p1099Str As String = "", Optional ByVal pIsOrganizationStr As String = "", Optional ByVal pBillRateStr As String = "", Optional ByVal pSparse As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
         Dim myName As String = Nothing
 
         Dim Success As Boolean = False
@@ -151,8 +151,8 @@ Partial Public Class QBAPIV3Cl
                 pCompany = myName
             End If
             pVendor.CompanyName = pCompany
-            If aIsNotNil(pIsOrginizationStr) Then
-                pVendor.Organization = aIsTrue(pIsOrginizationStr)
+            If aIsNotNil(pIsOrganizationStr) Then
+                pVendor.Organization = aIsTrue(pIsOrganizationStr)
                 pVendor.OrganizationSpecified = True
             End If
 

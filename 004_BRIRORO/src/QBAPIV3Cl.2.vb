@@ -192,7 +192,7 @@ ErrorHandler:
     ''' Updates an existing term by Id. pOutInSyncToken must hold the current token on entry and is
     ''' replaced by the token returned on success, so the caller can chain another update.
     ''' </summary>
-    Public Shared Function QBAPITermsModSub(ByVal pId As String, ByRef pOutInSyncToken As String, Optional ByVal pName As String = "", Optional ByVal pType As String = "STANDARD", Optional ByVal pTypeEn As Intuit.Ipp.Data.SalesTermTypeEnum = Intuit.Ipp.Data.SalesTermTypeEnum.STANDARD, Optional ByVal pDueDays As String = "", Optional ByVal pDiscDays As String = "", Optional ByVal pDiscPct As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Term = Nothing, Optional ByRef pOutListID As String = "", Optional ByVal pActiveStr As String = "", Optional ByVal pDayOfMonthDue As String = "", Optional ByVal pDiscDayOfMonth As String = "", Optional ByVal pDateMinDays As String = "", Optional ByVal pTermType As String = "", Optional ByVal pStatus As String = "", Optional ByVal pSparce As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
+    Public Shared Function QBAPITermsModSub(ByVal pId As String, ByRef pOutInSyncToken As String, Optional ByVal pName As String = "", Optional ByVal pType As String = "STANDARD", Optional ByVal pTypeEn As Intuit.Ipp.Data.SalesTermTypeEnum = Intuit.Ipp.Data.SalesTermTypeEnum.STANDARD, Optional ByVal pDueDays As String = "", Optional ByVal pDiscDays As String = "", Optional ByVal pDiscPct As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Term = Nothing, Optional ByRef pOutListID As String = "", Optional ByVal pActiveStr As String = "", Optional ByVal pDayOfMonthDue As String = "", Optional ByVal pDiscDayOfMonth As String = "", Optional ByVal pDateMinDays As String = "", Optional ByVal pTermType As String = "", Optional ByVal pStatus As String = "", Optional ByVal pSparse As Boolean = True, Optional ByRef pOutReason As String = "") As Boolean
         ' documentation on this at https://developer.intuit.com/docs/0025_quickbooksapi/0050_data_services/0060_entities/term
         ' May also have to account for additional fields such as Status and TermType - unclear
         Dim vOk As Boolean
@@ -278,9 +278,9 @@ ErrorHandler:
                 TheTermRet.ItemsElementName = itemselementname.ToArray
             End If
         End If
-        ' pSparce decides the final sparse flag, overriding the True set earlier. With sparse on,
+        ' pSparse decides the final sparse flag, overriding the True set earlier. With sparse on,
         ' fields left unspecified keep their stored values.
-        TheTermRet.sparse = pSparce
+        TheTermRet.sparse = pSparse
         TheTermRet.sparseSpecified = True
 
         pOutRetObj = TheDataService.Update(Of Intuit.Ipp.Data.Term)(TheTermRet)

@@ -18,7 +18,7 @@ Partial Public Class QBAPIV3Cl
 	Public Shared Function QBAPIEstimateQuerySub(Optional ByVal pName As String = Nothing,
 		Optional ByVal pId As String = "",
 		Optional ByVal pNameId As String = "",
-		Optional ByVal pFullyQualifiedpName As String = "",
+		Optional ByVal pFullyQualifiedName As String = "",
 		Optional ByVal pDocNum As String = "",
 		Optional ByVal pTxnDateFrom As String = "", Optional ByVal pTxnDateTo As String = "",
 		Optional ByVal pModDateFrom As String = "", Optional ByVal pModTimeFrom As String = "",
@@ -73,7 +73,7 @@ Partial Public Class QBAPIV3Cl
 					' For a qualified name, only the last colon-separated part is looked up, e.g.
 					' "A:B:C" becomes "C".
 					If pName.Contains(":") Then
-						pFullyQualifiedpName = pName
+						pFullyQualifiedName = pName
 						Dim splits() As String = Split(pName, ":")
 						pName = splits(splits.Length - 1)
 					End If
@@ -221,7 +221,7 @@ fini:
 	Public Shared Function QBAPIInvoiceQuerySub(Optional ByVal pName As String = Nothing,
 		Optional ByVal pId As String = "",
 		Optional ByVal pNameId As String = "",
-		Optional ByVal pFullyQualifiedpName As String = "",
+		Optional ByVal pFullyQualifiedName As String = "",
 		Optional ByVal pDocNum As String = "",
 		Optional ByVal pDocNumFrom As String = "",
 		Optional ByVal pDocNumTo As String = "",
@@ -274,7 +274,7 @@ fini:
 					WhereIs = " AND "
 				ElseIf pName <> "" Then
 					If pName.Contains(":") Then
-						pFullyQualifiedpName = pName
+						pFullyQualifiedName = pName
 						Dim splits() As String = Split(pName, ":")
 						pName = splits(splits.Length - 1)
 					End If

@@ -227,8 +227,8 @@ Partial Public Class QBAPIV3Cl
             ' keeps only the first match.
             If String.IsNullOrEmpty(tmpDepartmentID) Then
                 'Dept not found by Id, try by name
-                Dim tmpDeparmentAr As List(Of Department) = QBAPIDepartmentQuerySub(pDepartment, Nothing, "", "", Nothing, "")
-                If tmpDeparmentAr Is Nothing OrElse tmpDeparmentAr.Count < 1 Then
+                Dim tmpDepartmentAr As List(Of Department) = QBAPIDepartmentQuerySub(pDepartment, Nothing, "", "", Nothing, "")
+                If tmpDepartmentAr Is Nothing OrElse tmpDepartmentAr.Count < 1 Then
                     pOutReason = "Department/Location not found " & pDepartment
                     Return False
                 Else

@@ -49,7 +49,7 @@ Partial Public Class QBAPIV3Cl
     ''' <summary>
     ''' These account subtype names are held per instance, unlike the Shared data around them.
     ''' </summary>
-    Public AcccountNoSubTypesAR() As String = {"UndepositedFunds", "OpeningBalanceEquity", "RetainedEarnings", _
+    Public AccountNoSubTypesAR() As String = {"UndepositedFunds", "OpeningBalanceEquity", "RetainedEarnings", _
                                                "CashReceiptIncome", "CashExpenditureExpense", "ExchangeGainOrLoss"}
     Public Const Unauthorized401Con As String = "Unauthorized-401"
     Public Shared QBOSubscriptionStatus As String = ""
