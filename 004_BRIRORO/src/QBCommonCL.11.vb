@@ -53,7 +53,7 @@ Partial Public Class QBCommonCL
         ' A pending stop request sets RetB to 2 and exits before any service call is made.
         If bStop = True Then
             bStopIgnore = False
-            RetB = 2
+            RetB = vbCancel
             GoTo ExitIt
         End If
 
@@ -159,7 +159,7 @@ Err_Renamed:
 
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (AAQ38)"
         End If
 
@@ -249,7 +249,7 @@ Err_Renamed:
         Msg = "Unable to complete SalesCommon add " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (AAQ38)"
         End If
 

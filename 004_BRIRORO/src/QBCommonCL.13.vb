@@ -174,7 +174,7 @@ BailTight:
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' RetB is read after the error dialog. A value of 2 only sets the status text, and the
         ' function still returns False through BailNow.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
 
         End If
@@ -320,7 +320,7 @@ BailTight:
         pOutReason = Msg
 
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
 
         End If

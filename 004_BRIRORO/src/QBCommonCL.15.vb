@@ -170,7 +170,7 @@ ErrorHandler:
         ' After the prompt the function ends without setting a value, so it returns False.
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If CommonStubNew.RetB = 2 Then
+        If CommonStubNew.RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
     End Function

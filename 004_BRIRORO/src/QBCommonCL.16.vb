@@ -155,7 +155,7 @@ NxtTime:
                     ' otherwise the remaining matches are still processed.
                     If pAddToARandCollection Then
                         'Bug 8052
-                        If Not AddCustomerToARFromRet(CustomerRet, CustomerNdx, True, Nothing, True, "", False, -5, pOutReason) Then If RetB = 2 Then GoTo BailOutOfNo
+                        If Not AddCustomerToARFromRet(CustomerRet, CustomerNdx, True, Nothing, True, "", False, -5, pOutReason) Then If RetB = vbCancel Then GoTo BailOutOfNo
                     End If
                 Next
                 Exit Do
@@ -201,7 +201,7 @@ CustomerQuerySubErr:
         Msg = "Unable to complete Customer Query " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (CUQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (CUQ38)"
         Resume BailOutOfNo
 
     End Function

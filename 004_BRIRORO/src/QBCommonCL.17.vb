@@ -70,7 +70,7 @@ Partial Public Class QBCommonCL
 
             DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
             ' A RetB of 2 only sets a status message. The function still returns False.
-            If RetB = 2 Then
+            If RetB = vbCancel Then
                 formMainlblMsgText = "Operation aborted (CMD38)"
             End If
 
@@ -161,7 +161,7 @@ Jmd6:
         Msg = "Unable to complete Customer Add  " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (CAAA38)"
         End If
 
@@ -203,7 +203,7 @@ Jmd5:
         Msg = "Unable to complete TrnsSales Line Add " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (TST38)"
         End If
         Exit Function

@@ -174,7 +174,7 @@ CatchErr:
 		pOutReason = Msg
 		DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
 		' A dialog result of 2 sets the main form message to report the operation as aborted.
-		If RetB = 2 Then formMainlblMsgText = "Operation aborted (CMD38)"
+		If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (CMD38)"
 		' Resume clears the error state, so the exit logging below runs as it would after a normal
 		' return.
 		Resume Exitpt

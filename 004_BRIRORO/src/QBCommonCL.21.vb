@@ -123,7 +123,7 @@ L2:
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' A prompt result of 2 is shown on the main form as an abort. Either way the function
         ' still leaves through L1.
-        If (RetB = 2) Then
+        If (RetB = vbCancel) Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
 
@@ -311,7 +311,7 @@ L2:
         pOutReason = Msg
 
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If (RetB = 2) Then
+        If (RetB = vbCancel) Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
 

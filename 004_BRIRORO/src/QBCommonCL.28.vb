@@ -166,7 +166,7 @@ Partial Public Class QBCommonCL
                 If Not AddItemToARandCollection(itm.FullyQualifiedName, itm, FilterCriterion, itm, -9999, True, pCol, pOutReason) Then
                     ' When RetB is 2 the loop stops and the remaining records are not added to
                     ' pCol.
-                    If RetB = 2 Then Exit For
+                    If RetB = vbCancel Then Exit For
                 End If
             Next
             ' Returning here skips ExitProc, so the exit line is only logged when the result is

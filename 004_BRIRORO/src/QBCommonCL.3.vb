@@ -618,7 +618,7 @@ gotGoodType:
                             ' add ends the whole query.
                             ThisItemNdx = -12388
                             If AddItemToAR(sItemFN, ItemObj, , ItemObj.Type, , , , pOutReason) = False Then
-                                If RetB = 2 Then
+                                If RetB = vbCancel Then
                                     GoTo doExit
                                 End If
                             End If

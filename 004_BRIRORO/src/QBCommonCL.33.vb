@@ -238,7 +238,7 @@ vbErrHandler:
         DoErrorsNoReturnCancelStop(Msg, "ERROR",
                                    "Hit YES to continue, NO to terminate, Cancel to STOP process",
                                    3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
+        If RetB = vbCancel Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
         Resume vbExit
 
     End Function
@@ -315,7 +315,7 @@ vbErrHandler:
         DoErrorsNoReturnCancelStop(Msg, "ERROR",
                                    "Hit YES to continue, NO to terminate, Cancel to STOP process",
                                    3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
+        If RetB = vbCancel Then formMainlblMsgText = "Canceled (CAS008421) " & Msg
         Resume vbExit
 
     End Function

@@ -108,7 +108,7 @@ errHand:
 
         ' The button the user picks comes back in RetB.
         DoErrorsNoReturnCancelStop(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Canceled (CAS008421) " & Msg
 
         End If

@@ -88,7 +88,7 @@ L2:
 			L = 0
 			Stop
 			If L = 0 Then Resume
-			RetB = 2 : Exit Function
+			RetB = vbCancel : Exit Function
 			Resume
 		End If
 		Msg = pOutReason

@@ -88,7 +88,7 @@ Partial Public Class QBCommonCL
 			' run was stopped.
 			If bStop Then
 				bStopIgnore = False
-				CommonStubNew.RetB = 2
+				CommonStubNew.RetB = vbCancel
 				GoTo AddItemToARandCollectionExit
 			End If
 
@@ -108,7 +108,7 @@ Partial Public Class QBCommonCL
 				pOutReason = Msg
 				pOutReason = Msg
 				DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing) 'HERE 9
-				If (CommonStubNew.RetB = 2) Then
+				If (CommonStubNew.RetB = vbCancel) Then
 					frmMain_lblMsg_Text = "Operation canceled (AITC 120)"
 					GoTo AddItemToARandCollectionExit
 				Else

@@ -124,7 +124,7 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
 
                     ' RetB = 2 is the Cancel answer. ItemExists is still False here, so the run
                     ' stops with a failed result.
-                    If RetB = 2 Then
+                    If RetB = vbCancel Then
                         frmMain_lblMsg_Text = "Canceled (ATI007334) " & Msg
                         GoTo ExitNow
                     End If
@@ -159,21 +159,21 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
             pOutOrItemType = ItemTypeEnum.Service
             ItemExists = ItemServiceAddSub(ParentJustItem, Desc, Price, pAI, "", pAE, "", "", "", Parent, "", "", TaxCd, Cost, "", pOutObj,
                                                               "", pTaxIncludedStr, "", "", pOutId, pOutSyncToken, pSKU, False, "", "", pOutReason)
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
 
         ElseIf UCase(Microsoft.VisualBasic.Strings.Left(pItemTypeStr, 1)) = "I" Then '-3 inventory
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.Inventory
             ItemExists = ItemInventoryAddSub(ParentJustItem, Parent, Desc, "", Price, pAI, "", pAC, "", pAA, "", TaxCd, pTaxIncludedStr,
                                              Cost, QtyOnHandStr, pInventoryDateStr, pOutObj, pOutId, pOutSyncToken, pSKU, "", False, pOutReason)
 
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
         ElseIf UCase(Microsoft.VisualBasic.Strings.Left(pItemTypeStr, 1)) = "A" Then '-2 assembly
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.Assembly
 
             ItemExists = ItemInventoryAssemblyAddSub(ParentJustItem, Parent, Desc, Price, pAI,
              pAC, pAA, TaxCd, Cost, QtyOnHandStr, False, pOutReason)
 
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
 
         ElseIf UCase(Microsoft.VisualBasic.Strings.Left(pItemTypeStr, 1)) = "N" Then '-4 non inventory
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.NonInventory
@@ -182,11 +182,11 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
 
             ItemExists = ItemNonInventoryAddSub(ParentJustItem, Parent, Desc, "", Price, pAI, "", pAE, "", TaxCd, pTaxIncludedStr, Cost, pOutObj, pOutId, pOutSyncToken, pSKU, "", False, pOutReason)
 
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
         ElseIf UCase(Microsoft.VisualBasic.Strings.Left(pItemTypeStr, 1)) = "G" Then '-5 group
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.Group
             ItemExists = ItemGroupAddSub(ParentJustItem, Desc, Price, pAI, pAE, Parent, TaxCd, Cost, pOutReason)
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
             ' The group add sub returns no object through a parameter, so it is read from
             ' ItemGroupRet.
             pOutObj = ItemGroupRet
@@ -194,12 +194,12 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
             pOutOrItemType = Intuit.Ipp.Data.ItemTypeEnum.Discount
             ' Discounts are sent as a positive amount, so "-10" becomes 10.
             ItemExists = ItemDiscountAddSub(ParentJustItem, Desc, Math.Abs(Val(Price)), pAI, pAE, Parent, TaxCd, Cost, pOutReason)
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
         Else
             Msg = "Unknown Item Type in Add The Item=" & pItemTypeStr & ". Map may be incorrect"
             pOutReason = Msg
             DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-            If RetB = 2 Then frmMain_lblMsg_Text = "Operation Canceled (DTIA5332)"
+            If RetB = vbCancel Then frmMain_lblMsg_Text = "Operation Canceled (DTIA5332)"
             ItemExists = False
         End If
 
@@ -207,7 +207,7 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
         If Not ItemExists Then
             ' A cancel exits without the generic failure message, keeping the cancel text already
             ' shown.
-            If Not ItemExists AndAlso RetB = 2 Then GoTo ExitNow
+            If Not ItemExists AndAlso RetB = vbCancel Then GoTo ExitNow
 
             Msg = "Add Item failed " & pItem & vbCrLf & pOutReason
 
@@ -215,7 +215,7 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
 
             DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & pItem & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
 
-            If RetB = 2 Then frmMain_lblMsg_Text = "Operation Stopped (DTIA5341)"
+            If RetB = vbCancel Then frmMain_lblMsg_Text = "Operation Stopped (DTIA5341)"
         Else
             ItemID = ""
             If pOutObj Is Nothing Then
@@ -256,7 +256,7 @@ L2:
         End If
         pOutReason = Msg
         DoErrorsNoReturnStdCancel(Msg, ErrorToString, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then lblMsg_Text = "Operation Stopped(5359)"
+        If RetB = vbCancel Then lblMsg_Text = "Operation Stopped(5359)"
         ' AddTheItem is never assigned in this function, so this returns False.
         Return AddTheItem
     End Function

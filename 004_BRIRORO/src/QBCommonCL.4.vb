@@ -333,7 +333,7 @@ L1:
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' A RetB of 2 sets bStop so the running process halts.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If
@@ -356,7 +356,7 @@ L4: 'Signal Errors
         Msg = Msg & " Data=" & pDat
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If

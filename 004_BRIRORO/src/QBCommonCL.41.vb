@@ -40,7 +40,7 @@ G:
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process",
                                3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation Canceled (STAS1231)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation Canceled (STAS1231)"
         If QBAPIV3Cl.MyTesting Then Stop : Resume
         Resume F
 
@@ -120,7 +120,7 @@ G:
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process",
                                3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation Canceled (STAS1231)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation Canceled (STAS1231)"
         If QBAPIV3Cl.MyTesting Then Stop : Resume
         Resume F
 

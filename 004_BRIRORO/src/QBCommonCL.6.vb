@@ -72,7 +72,7 @@ Partial Public Class QBCommonCL
         ' A stop request is honoured before anything is sent. RetB 2 marks the cancel.
         If bStop = True Then
             bStopIgnore = False
-            RetB = 2
+            RetB = vbCancel
             formMainlblMsgText = "User Cancelled (QDR003038)"
             GoTo qbDoRequestExit
         End If
@@ -126,7 +126,7 @@ WhatRetry:
         i = i + 1
         If bStop = True Then
             bStopIgnore = False
-            RetB = 2
+            RetB = vbCancel
             GoTo qbDoRequestExit
         End If
 
@@ -250,9 +250,9 @@ GotResponseMsgSet:
                                     Msg = "Looks like the transactions is held by another user or process. Retry?" & vbCrLf & vbCrLf & Msg
                                     pOutReason = Msg
                                     DoErrorsNoReturn(Msg, "WARNING" & vbTab & Msg & vbTab & InCntWorkingOn & vbTab & vbTab & Msg, "Hit Yes to Retry, No to Skip or Cancel to terminate", 3, 99, False, False, True, 1, True, Nothing)
-                                    If RetB = 6 Then
+                                    If RetB = vbYes Then
                                         GoTo WhatRetry
-                                    ElseIf RetB = 2 Then
+                                    ElseIf RetB = vbCancel Then
                                         formMainlblMsgText = "Cancelled " & Msg
                                         GoTo qbDoRequestExit
                                     End If
@@ -342,7 +342,7 @@ ErrorHandler:
             Msg = "Clipboard not functioning - being disabled"
             pOutReason = Msg
             DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-            If RetB = 2 Then
+            If RetB = vbCancel Then
                 formMainlblMsgText = "Operation Canceled (QDR0521)"
                 GoTo qbDoRequestExit
             End If
@@ -363,7 +363,7 @@ ErrorHandler:
                 Msg = "Clipboard not functioning - being disabled"
                 pOutReason = Msg
                 DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-                If RetB = 2 Then
+                If RetB = vbCancel Then
                     formMainlblMsgText = "Operation Canceled (QDR0521)"
                     GoTo qbDoRequestExit
                 End If

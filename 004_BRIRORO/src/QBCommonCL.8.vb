@@ -92,7 +92,7 @@ CommonHandler:
         pOutReason = Msg
         DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Hit YES to continue, NO to terminate, Cancel to STOP process")
         ' A return of 2 means the user chose Cancel.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation Canceled (IMS2829)"
         End If
         ' Jumps to the exit label so the exit log is always written, and clears the error.

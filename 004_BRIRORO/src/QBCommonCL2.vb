@@ -213,7 +213,7 @@ L0:     Ern = Err().Number
         Msg = "Unable to complete CreditMemo add " & vbCrLf & Msg
         pOutReason = Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (AAQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (AAQ38)"
     End Function
 
     Public Function OrderAddSub(
@@ -407,7 +407,7 @@ L1:     Ern = Err().Number
         Msg = "Unable to complete Order add " & vbCrLf & Msg
         pOutReason = Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (AAQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (AAQ38)"
         ' Resume L0 clears the error state and leaves through Exit Function. The result keeps
         ' whatever was assigned before the error, which is False if nothing was.
         Resume L0
