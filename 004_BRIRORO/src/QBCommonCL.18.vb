@@ -214,11 +214,11 @@ Exitpt:
 		QBSetVal(pAddrObj.Addr2, pAddrAR(1), pBlanksOK, False, False, True, False, "")
 		QBSetVal(pAddrObj.Addr3, pAddrAR(2), pBlanksOK, False, False, True, False, "")
 		QBSetVal(pAddrObj.Addr4, pAddrAR(3), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.Note, pAddrAR(11), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.Country, pAddrAR(16), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.City, pAddrAR(13), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.CountrySubDivisionCode, pAddrAR(14), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.PostalCode, pAddrAR(15), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.Note, pAddrAR(AddrNoteEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.Country, pAddrAR(AddrCountryEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.City, pAddrAR(AddrCityEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.CountrySubDivisionCode, pAddrAR(AddrCountrySubDivisionEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.PostalCode, pAddrAR(AddrZipEn), pBlanksOK, False, False, True, False, "")
 		Return True
 
 CatchErr:

@@ -200,7 +200,7 @@ ParseCompanyRetError:
         Try
             fnDebug("Item Category Query Sub Entered " & pName, 5, False, True, True, False, False)
             ' pOutReason goes in ByRef and may already carry a message from the query.
-            pOutItemLO = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, CType(1, Intuit.Ipp.Data.ItemTypeEnum), "Category", Nothing, True, True, False, CType(-4, QBAPIV3Cl.ENMatchCriterion), "", "", False, "", False, Nothing, 0, -33, CType(-3, Intuit.Ipp.Data.ItemTypeEnum), Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
+            pOutItemLO = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, CType(1, Intuit.Ipp.Data.ItemTypeEnum), "Category", Nothing, True, True, False, QBAPIV3Cl.ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, CType(-3, Intuit.Ipp.Data.ItemTypeEnum), Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
             ' AndAlso keeps Count from being read when the list is Nothing.
             ItemCategoryQuerySub = (Not pOutItemLO Is Nothing AndAlso pOutItemLO.Count > 0)
             If ItemCategoryQuerySub AndAlso pName = "" Then

@@ -224,7 +224,7 @@ Optional pFrmMainUseNameIfDescBlank As Boolean = False, Optional ByRef pOutId As
                 ItemID = pOutObj.Id
             End If
             ' This counts added items and is raised before the collection add below.
-            TheCountsAR(5) += 1 'AddedItem=true
+            TheCountsAR(ItemsAddedEn) += 1 'AddedItem=true
             p2SendMsgObj = pOutObj
             ' ItemID is reused here to hold the object type name.
             If pOutObj IsNot Nothing Then ItemID = pOutObj.GetType().Name

@@ -113,7 +113,7 @@ Partial Public Class QBCommonCL
 
             If QBOpened Then ' Already opened 
                 fnDebug("QuickBooks Open Entered (Already marked Open) ", 5, False, True, True, False, False)
-                If TheCountsAR Is Nothing Then ReDim TheCountsAR(33)
+                If TheCountsAR Is Nothing Then ReDim TheCountsAR(TCCntMaxEn)
                 If TheAmtsAR Is Nothing Then ReDim TheAmtsAR(33)
 
                 ' These fields are Shared by QBAPIV3Cl, so another caller may have replaced them.
