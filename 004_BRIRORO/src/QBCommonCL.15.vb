@@ -114,7 +114,7 @@ Partial Public Class QBCommonCL
             ' Percentage amounts are not set.
             If Len(pAmt) > 0 Then
                 If Right(pAmt, 1) <> "%" Then
-                    tmpStr = CStr(Format(Val(pAmt), CurrencyPurchaseFormat))
+                    tmpStr = Format(Val(pAmt), CurrencyPurchaseFormat)
                     With SalesCommonLineAdd
                         QBSetVal(.Amount, CDec(Val(pAmt)), False, False, False, True, False, "")
                     End With
@@ -151,7 +151,7 @@ Partial Public Class QBCommonCL
 ErrorHandler:
         Ern = Err.Number
         Erd = Err.Description
-        Msg = "SalesCommon Add Line Sub Err=" & CStr(Ern) & " " & CStr(Erd)
+        Msg = "SalesCommon Add Line Sub Err=" & CStr(Ern) & " " & Erd
         If Ern = qbErrNotInVer Or Ern = 438 Then
             If QBAPIV3Cl.MyTesting = True Then System.Diagnostics.Debugger.Break()
             Resume Next

@@ -101,7 +101,7 @@ NxtTime:
                     ' Joins the date part of pFromModDate with the time of day of pFromModTime;
                     ' for example "5/11/2010" and "12:01 AM" give 2010-05-11 00:01:00. With no
                     ' from time, FromModDateTime keeps its default Date value.
-                    FromModDateTime = CDate(CStr(dto.ToString("yyyy-MM-dd")) & " " & CStr(CDate(pFromModTime).ToString("HH:mm:ss")))
+                    FromModDateTime = CDate(dto.ToString("yyyy-MM-dd") & " " & CDate(pFromModTime).ToString("HH:mm:ss"))
                 End If
             End If
 

@@ -79,7 +79,7 @@ Partial Public Class QBCommonCL
      Optional ByRef pPending As String = "", Optional ByRef pDate As String = "", _
      Optional ByRef pShipDate As String = "", Optional ByRef pRep As String = "", Optional ByRef pClass As String = "", _
      Optional ByRef pClassListID As String = "", Optional ByRef pMemo As String = "", Optional ByRef pFOB As String = "", _
-     Optional ByRef pPO As String = "", Optional ByRef pOther As String = "", Optional ByVal pBlanksOK As Boolean = CBool(False), Optional ByRef pOutReason As String = "") As Boolean
+     Optional ByRef pPO As String = "", Optional ByRef pOther As String = "", Optional ByVal pBlanksOK As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
         ' Errors 1030, qbErrNotInVer and 438 resume at the next statement, so one field that
         ' cannot be set does not stop the update.
         On Error GoTo L1
@@ -156,7 +156,7 @@ L1:
      Optional ByRef pShipDate As String = "", Optional ByRef pRep As String = "", Optional ByRef pClass As String = "", _
      Optional ByRef pClassListID As String = "", Optional ByRef pMemo As String = "", Optional ByRef pFOB As String = "", _
      Optional ByRef pPO As String = "", Optional ByRef pOther As String = "", Optional ByVal pBlanksOK As Boolean = False, _
-     Optional ByVal pDoNow As Boolean = True, Optional ByVal pSetCredit As Boolean = CBool(False), Optional ByVal pCreditAmt As Double = 0, Optional ByVal pCreditTxnID As String = "", Optional ByRef pOutReason As String = "") As Boolean
+     Optional ByVal pDoNow As Boolean = True, Optional ByVal pSetCredit As Boolean = False, Optional ByVal pCreditAmt As Double = 0, Optional ByVal pCreditTxnID As String = "", Optional ByRef pOutReason As String = "") As Boolean
         On Error GoTo L1
         pOutReason = ""
         fnDebug("Invoice Mod sub entered " & pTxnID & "/" & pEditSeq & " DoNow=" & pDoNow, 5)

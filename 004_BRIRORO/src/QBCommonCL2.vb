@@ -76,7 +76,7 @@ Partial Public Class QBCommonCL
             LPrintStatus = pPrintStatus
         Else
             If pSetToPrint = True Then
-                LPrintStatus = "NeedToPrint".ToString()
+                LPrintStatus = "NeedToPrint"
             End If
         End If
 
@@ -88,7 +88,7 @@ Partial Public Class QBCommonCL
             LEmailStatus = pEmailStatus
         Else
             If pSetToEmail = True Then
-                LEmailStatus = "NeedToSend".ToString()
+                LEmailStatus = "NeedToSend"
             End If
         End If
 
@@ -288,7 +288,7 @@ L0:     Ern = Err().Number
                 LPrintStatus = pPrintStatus
             Else
                 If pSetToPrint = True Then
-                    LPrintStatus = "NeedToPrint".ToString()
+                    LPrintStatus = "NeedToPrint"
                 End If
             End If
 
@@ -296,7 +296,7 @@ L0:     Ern = Err().Number
                 LEmailStatus = pEmailStatus
             Else
                 If pSetToEmail = True Then
-                    LEmailStatus = "NeedToSend".ToString()
+                    LEmailStatus = "NeedToSend"
                 End If
             End If
 
