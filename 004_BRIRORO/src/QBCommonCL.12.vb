@@ -259,8 +259,7 @@ L1:
 
       Try
 
-         Dim st As String = "CreditMemo Add Sub " & pName
-         fnDebug(st, 5, False, True, True, False, False)
+         fnDebug("CreditMemo Add Sub " & pName, 5, False, True, True, False, False)
 
          pOutReason = ""
          pOutTxnId = ""
@@ -405,8 +404,7 @@ L1:
 ' Single exit point. It logs the result and reason for the success path, the early-exit paths and
 ' the caught-error path alike.
 D0:
-      Dim s As String = "Credit Memo Add Sub Exit " & rValue & " " & pOutReason
-      fnDebug(s, 5, False, True, True, False, False)
+      fnDebug("Credit Memo Add Sub Exit " & rValue & " " & pOutReason, 5, False, True, True, False, False)
       ' Doing is set only when the header add succeeds, so the next line retries a failed header.
       If rValue Then Doing = "L"
       Return rValue

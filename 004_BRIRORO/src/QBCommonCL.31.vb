@@ -46,14 +46,11 @@ Partial Public Class QBCommonCL
                                          Optional pObj As Object = Nothing,
                                          Optional pBillable As String = "",
                                          Optional ByRef pOutReason As String = "") As Boolean
-        Dim D8 As String
-        Dim D09 As String
         Dim D11Sr As Intuit.Ipp.Data.Account
         pOutReason = ""
 
         Try
-            D8 = "Purchase Line Add Sub Entered " & pName & " Item=" & pItem & " Accnt=" & pAccnt
-            Call fnDebug(D8, 5, False, True, True, False, False)
+            Call fnDebug("Purchase Line Add Sub Entered " & pName & " Item=" & pItem & " Accnt=" & pAccnt, 5, False, True, True, False, False)
 
 
             ' With nothing to post against, the line is refused and the function returns False;
@@ -107,8 +104,7 @@ Partial Public Class QBCommonCL
 CloseNow:
         ' PurchaseLineAddSub still holds False here when the check above failed or an exception
         ' came before a branch set it.
-        D09 = "Purchase Line Add Sub Exit " & PurchaseLineAddSub & " " & pOutReason
-        Call fnDebug(D09, 5, False, True, True, False, False)
+        Call fnDebug("Purchase Line Add Sub Exit " & PurchaseLineAddSub & " " & pOutReason, 5, False, True, True, False, False)
 
         Return PurchaseLineAddSub
 
@@ -140,7 +136,6 @@ CloseNow:
                                          Optional ByRef pOutReason As String = "") As Boolean
 
         Dim D07Bool As Boolean
-        Dim D08 As String
         pOutReason = ""
 
         Try
@@ -156,8 +151,7 @@ CloseNow:
                              "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         End Try
 
-        D08 = "Item Line Add Sub Exit " & D07Bool & " " & pOutReason
-        Call fnDebug(D08, 5, False, True, True, False, False)
+        Call fnDebug("Item Line Add Sub Exit " & D07Bool & " " & pOutReason, 5, False, True, True, False, False)
         ' Returns the result of the item line add; pOutReason and the log give the reason for a
         ' failure.
         Return D07Bool
@@ -209,9 +203,7 @@ CloseNow:
 
 
 CloseNow:
-        Dim DCO As String
-        DCO = "Journal Entry Add Sub Exit " & JournalEntryAddSub & " " & pOutReason
-        Call fnDebug(DCO, 5, False, True, True, False, False)
+        Call fnDebug("Journal Entry Add Sub Exit " & JournalEntryAddSub & " " & pOutReason, 5, False, True, True, False, False)
 
         Return JournalEntryAddSub
 
@@ -268,8 +260,7 @@ JEASErr:
         On Error GoTo JEASErr
         pOutReason = ""
 
-        D08 = "Journal Entry line Add Sub Enetred " & pAccnt & " " & pAmt & " " & pDate & " Tax Code=" & pTaxCode & " Tax CodeId=" & pTaxCodeId & " TaxOn=" & pTaxOnStr & " Class=" & pClass & " ClassID=" & pClassID
-        Call fnDebug(D08, 5, False, True, True, False, False)
+        Call fnDebug("Journal Entry line Add Sub Enetred " & pAccnt & " " & pAmt & " " & pDate & " Tax Code=" & pTaxCode & " Tax CodeId=" & pTaxCodeId & " TaxOn=" & pTaxOnStr & " Class=" & pClass & " ClassID=" & pClassID, 5, False, True, True, False, False)
         If pLineAR Is Nothing Then pLineAR = New List(Of Intuit.Ipp.Data.Line)
         ' Starting a new entry through JournalEntryAddSub replaces pLineAR with an empty list, so
         ' lines already collected are dropped whenever pJournalEntryAdd is Nothing or Doing is not

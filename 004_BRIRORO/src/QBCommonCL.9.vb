@@ -54,8 +54,7 @@ Partial Public Class QBCommonCL
         pOutInvoiceReadOnlyColObj = Nothing
 
 Start:
-        Dim loc1 As String = "Invoice Query Sub " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & QBAPIV3Cl.MyTesting
-        fnDebug(loc1)
+        fnDebug("Invoice Query Sub " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & QBAPIV3Cl.MyTesting)
         WhereAt = "IQS,  Entry "
         Dim loc As String = ""
 
@@ -103,8 +102,7 @@ Start:
 ex:
 
 Ret:
-        Dim loc98 As String = "Invoice Query Sub Exit " & InvoiceQuerySub & " " & pOutReason
-        fnDebug(loc98)
+        fnDebug("Invoice Query Sub Exit " & InvoiceQuerySub & " " & pOutReason)
         Exit Function
 ' Any error in the function lands here, including one from QBOpen or the query call.
 ers:
@@ -120,18 +118,14 @@ ers:
 
         ' These are late-bound Objects, so ToXMLString is resolved at run time.
         If RequestMsgSetQ IsNot Nothing Then
-            Dim loc99 As String = "Invoice Query Sub Request " & RequestMsgSetQ.ToXMLString
-            fnDebug(loc99)
+            fnDebug("Invoice Query Sub Request " & RequestMsgSetQ.ToXMLString)
         Else
-            Dim loc99 As String = "Invoice Query Sub Request Nothing"
-            fnDebug(loc99)
+            fnDebug("Invoice Query Sub Request Nothing")
         End If
         If ResponseMsgSetQ IsNot Nothing Then
-            Dim loc99 As String = "Invoice Query Sub Resposne " & ResponseMsgSetQ.ToXMLString
-            fnDebug(loc99)
+            fnDebug("Invoice Query Sub Resposne " & ResponseMsgSetQ.ToXMLString)
         Else
-            Dim loc99 As String = "Invoice Query Sub Resposne Nothing"
-            fnDebug(loc99)
+            fnDebug("Invoice Query Sub Resposne Nothing")
         End If
         pOutReason = Msg
         pOutReason = Msg
@@ -153,8 +147,7 @@ ers:
         Dim rs As Object
         On Error GoTo ers
 
-        Dim loc1 As String = "SalesReceipt Query Sub Entered " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & QBAPIV3Cl.MyTesting
-        fnDebug(loc1)
+        fnDebug("SalesReceipt Query Sub Entered " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & QBAPIV3Cl.MyTesting)
 
         ' All outputs are reset first. pOutCollection is always a new collection, so records from
         ' earlier calls never carry over.
@@ -188,8 +181,7 @@ Something:
         End If
 
 ret:
-        Dim loc3 As String = "SalesReceipt Query Sub Exit " & SalesReceiptQuerySub & " " & pOutReason
-        fnDebug(loc3)
+        fnDebug("SalesReceipt Query Sub Exit " & SalesReceiptQuerySub & " " & pOutReason)
         Exit Function
 
 ers:
