@@ -213,7 +213,7 @@ Module CommonStubNew
     Public Const TrnsAddedEn As Short = 12 'Upd WIP121
     Public Const TrnsInvoiceAddedEn As Short = 13 'Upd WIP121
     Public Const SalesReceiptAddedEn As Short = 14 'Upd WIP121
-    Public Const SalesOrderAddedEm As Short = 15 'Upd WIP121
+    Public Const SalesOrderAddedEn As Short = 15 'Upd WIP121
     Public Const EstimatesAddedEn As Short = 16 'Upd WIP121
     Public Const TrnsReceivePaymentAddedEn As Short = 17 'Upd WIP121
     Public Const VendorsAddedEn As Short = 18 'Upd WIP121
@@ -228,7 +228,7 @@ Module CommonStubNew
     Public Const TCItemsQtyUpdatedEn As Short = 25
     Public Const UpLoadFailsEn As Short = 26 'Upd162
     Public Const TCItemsUploadAddedEn As Short = 27
-    Public Const TCUtemsUpLoadFailsEn As Short = 28
+    Public Const TCItemsUpLoadFailsEn As Short = 28
     Public Const TCCustUploadAddedEn As Short = 29
     Public Const TCCUSTUpLoadFailsEn As Short = 30
     Public Const TCTransUploadAddedEn As Short = 31

@@ -204,7 +204,7 @@ Err_:
         Public Function ItemNonInventoryAddSub(Optional ByRef pName As String = "",
                             Optional ByRef pParent As String = "",
                             Optional ByRef pDesc As String = "",
-                            Optional ByRef pDescOurchase As String = "",
+                            Optional ByRef pDescPurchase As String = "",
                             Optional ByRef pPrice As String = "",
                             Optional ByRef pAccnt As String = "",
                             Optional ByVal pAccntId As String = "",
@@ -242,12 +242,12 @@ Err_:
             If pUseNewSubItems Then
                 RetB = QBAPIItemAddSubWithSubs(pOutItemRet,
                      pName, ItemTypeEnum.NonInventory,
-                     pName, , pAccnt, pAccntId, pAccntExpenses, pAccntExpensesId, , , pDesc, pDescOurchase, pPrice, pCost, pTaxCode, , , ,
+                     pName, , pAccnt, pAccntId, pAccntExpenses, pAccntExpensesId, , , pDesc, pDescPurchase, pPrice, pCost, pTaxCode, , , ,
                      pTaxIncludedStr, CStr(tstPT), , , , , , , , , , , , , , pOutId, pOutSyncToken, pSKU, "", "", pOutReason)
             Else
                 RetB = QBAPIItemAddSub(pOutItemRet,
                pName, ItemTypeEnum.NonInventory,
-               pAccnt, pAccntId, pAccntExpenses, pAccntExpensesId, , , pDesc, pDescOurchase, pPrice, pCost, pTaxCode, , , , pTaxIncludedStr, CStr(tstPT), , , , , , , , , , , , , , pOutId, pOutSyncToken, pSKU, "", "", pOutReason)
+               pAccnt, pAccntId, pAccntExpenses, pAccntExpensesId, , , pDesc, pDescPurchase, pPrice, pCost, pTaxCode, , , , pTaxIncludedStr, CStr(tstPT), , , , , , , , , , , , , , pOutId, pOutSyncToken, pSKU, "", "", pOutReason)
             End If
 
 Exit_:

@@ -47,7 +47,7 @@ Partial Public Class QBCommonCL
         , Optional ByVal pCurrencyCode As String = "", Optional ByVal pExchangeRate As String = "" _
          , Optional ByVal pAsOfDate As Date = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         On Error GoTo ErrorHandler
-        Dim TrnsAsISustomer As Customer
+        Dim TrnsAsICustomer As Customer
         ' The caller's pOutAddObj is replaced with a new receipt on entry, so whatever object the
         ' caller passed in is never used.
         pOutReason = "" : pOutAddObj = New Intuit.Ipp.Data.SalesReceipt
@@ -93,7 +93,7 @@ Partial Public Class QBCommonCL
                 , Nothing, False, pPONum, "", True, Nothing, "", "", "", "", "" _
                 , pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, True, True, True, True, Nothing _
                 , pPaymentRefNo, pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "" _
-                , TrnsAsISustomer, "", False, pOutReason)
+                , TrnsAsICustomer, "", False, pOutReason)
         ' Doing is set only when the header add succeeds, so a failed header is tried again by the
         ' next line instead of lines being added to it.
         If SalesReceiptAddSub Then Doing = "L"
