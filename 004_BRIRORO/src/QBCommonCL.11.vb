@@ -42,8 +42,8 @@ Partial Public Class QBCommonCL
         Dim pCallingMeth As String = ""
         Dim pHoldOpen As Boolean = False
         Dim pAppName As String = ""
-        Dim pTxnStatusName As String
-        Dim pPaymentStatus As String
+        Dim LPrintStatus As String
+        Dim LEmailStatus As String
         Dim pRefType As String
 
         Dim CustomerRetList As List(Of Intuit.Ipp.Data.Customer)
@@ -63,13 +63,13 @@ Partial Public Class QBCommonCL
             LineAR = New List(Of Intuit.Ipp.Data.Line)
         End If
 
-        pTxnStatusName = ""
+        LPrintStatus = ""
         ' An explicit status always wins over the flag. For example, pPrintStatus "" with
         ' pSetToPrint True gives "NeedToPrint", while "Printed" with True gives "Printed".
-        If pPrintStatus <> "" Then pTxnStatusName = pPrintStatus Else If pSetToPrint Then pTxnStatusName = "NeedToPrint"
+        If pPrintStatus <> "" Then LPrintStatus = pPrintStatus Else If pSetToPrint Then LPrintStatus = "NeedToPrint"
 
-        pPaymentStatus = ""
-        If pEmailStatus <> "" Then pPaymentStatus = pEmailStatus Else If pSetToEmail Then pPaymentStatus = "NeedToSend"
+        LEmailStatus = ""
+        If pEmailStatus <> "" Then LEmailStatus = pEmailStatus Else If pSetToEmail Then LEmailStatus = "NeedToSend"
 
         pCallingMeth = ""
         pNeedToOpen = True
@@ -128,7 +128,7 @@ Partial Public Class QBCommonCL
 
         ' This is the only place pReturn is assigned, so it is False on every path that skips this
         ' call.
-        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pRefType, pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, False, Nothing, "", "", "", "", "", pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, pAllowACHPayment, pAllowOnlinePayment, pAllowCreditCardPayment, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, pDepositStr, "", "", Nothing, "", False, pOutReason)
+        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pRefType, pOutAddObj, pOutInListID, pName, pDate, pRefNo, "", False, pMemo, pCustomerMsg, pBAddrAR, pSAddrAR, pClass, pClassListID, Nothing, Nothing, pDueDate, pShipDate, pShipMethod, Nothing, LPrintStatus, LEmailStatus, pAccntRec, pOutInAccntRecId, "", "", False, pEmailAddr, True, pDepartment, pDepartmentId, True, pTerms, Nothing, pTaxCode, pTaxCodeId, pTaxAmt, pTaxLetQBODo, pTaxIncludedStr, False, pDoTax, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, False, Nothing, "", "", "", "", "", pTrackingNum, pAllowDupDocNum, pIncludeQueryParam, pAllowIPNPayment, pAllowACHPayment, pAllowOnlinePayment, pAllowCreditCardPayment, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, pDepositStr, "", "", Nothing, "", False, pOutReason)
         ' Doing is set only when the header add succeeds, so the next line retries a failed header.
         If pReturn Then Doing = "L"
 
@@ -171,8 +171,8 @@ Err_Renamed:
     ''' </summary>
     Public Function SalesCommonAddSub(ByVal pType As String, Optional ByVal pName As String = "", Optional ByVal pDate As String = "", Optional ByRef pMemo As String = "", Optional ByVal pPending As String = "", Optional ByRef pOutInListId As String = "", Optional ByVal pTemplate As String = "", Optional ByRef pTemplateListid As String = "", Optional ByVal pShipMethod As String = "", Optional ByVal pRep As String = "", Optional ByVal pClass As String = "", Optional ByRef pClassListID As String = "", Optional ByVal pPONum As String = "", Optional ByRef pTerms As String = "", Optional ByVal pRefNo As String = "", Optional ByVal pAllowBlankRefNO As Boolean = False, Optional ByVal pSetToPrint As Boolean = False, Optional ByVal pSetToEmail As Boolean = False, Optional ByVal pPrintStatus As String = "", Optional ByVal pEmailStatus As String = "", Optional ByVal pCFAR() As String = Nothing, Optional pCurrencyCode As String = "", Optional ByVal pExchangeRate As String = "", Optional ByVal pAsOfDate As DateTime = Nothing, Optional ByVal pTaxCode As String = "", Optional ByRef pOutReason As String = "") As Boolean
         Dim pWork As String = ""
-        Dim pTxnStatusName As String
-        Dim pPaymentStatus As String
+        Dim LPrintStatus As String
+        Dim LEmailStatus As String
         Dim pReturn As Boolean
 
         On Error GoTo Err_Renamed
@@ -181,19 +181,19 @@ Err_Renamed:
         fnDebug(pWork, 5)
 
         If pPrintStatus <> "" Then
-            pTxnStatusName = pPrintStatus
+            LPrintStatus = pPrintStatus
         ElseIf pSetToPrint Then
-            pTxnStatusName = "NeedToPrint"
+            LPrintStatus = "NeedToPrint"
         Else
-            pTxnStatusName = ""
+            LPrintStatus = ""
         End If
 
         If pEmailStatus <> "" Then
-            pPaymentStatus = pEmailStatus
+            LEmailStatus = pEmailStatus
         ElseIf pSetToEmail Then
-            pPaymentStatus = "NeedToSend"
+            LEmailStatus = "NeedToSend"
         Else
-            pPaymentStatus = ""
+            LEmailStatus = ""
         End If
 
         pWork = ""
@@ -215,10 +215,10 @@ Err_Renamed:
             SalesCommonAdd.CustomerRef.Value = pOutInListId
         End If
 
-        If pPrintStatus <> "" Then pTxnStatusName = pPrintStatus
-        If pEmailStatus <> "" Then pPaymentStatus = pEmailStatus
+        If pPrintStatus <> "" Then LPrintStatus = pPrintStatus
+        If pEmailStatus <> "" Then LEmailStatus = pEmailStatus
 
-        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pType, SalesCommonAdd, pOutInListId, pName, pDate, pRefNo, "", False, pMemo, Nothing, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, Nothing, pShipMethod, Nothing, pTxnStatusName, pPaymentStatus, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, Nothing, 0, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, True, Nothing, "", "", "", "", "", "", False, Nothing, True, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "", Nothing, "", False, pOutReason)
+        pReturn = QBAPIV3Cl.QBAPICommonSalesAddSub(pType, SalesCommonAdd, pOutInListId, pName, pDate, pRefNo, "", False, pMemo, Nothing, Nothing, Nothing, pClass, pClassListID, Nothing, Nothing, Nothing, Nothing, pShipMethod, Nothing, LPrintStatus, LEmailStatus, Nothing, Nothing, "", "", False, Nothing, True, Nothing, Nothing, True, pTerms, Nothing, pTaxCode, Nothing, 0, False, "", False, True, Nothing, Nothing, Nothing, pTemplate, pTemplateListid, pPending, pAllowBlankRefNO, pPONum, pRep, True, Nothing, "", "", "", "", "", "", False, Nothing, True, True, True, True, pCFAR, "", pCurrencyCode, pExchangeRate, pAsOfDate, "", "", "", Nothing, "", False, pOutReason)
 
         If pReturn Then Doing = "L"
         ' TrnsAddObj is set even when the add returned False.

@@ -90,7 +90,7 @@ Jmd2:
         ' Purpose:   Add line to sales receipt on remote server 
         '------------------------------------------------------------------------------
         Dim XX As Boolean
-        Dim nCust As Integer = 0
+        Dim TaxNdx As Integer = 0
         Dim Erm As String
         Dim res As Integer
         Dim RetI As Integer
@@ -114,12 +114,12 @@ Jmd2:
             If pTaxableStr.ToUpper.StartsWith("Y") OrElse
                 pTaxableStr.ToUpper.StartsWith("T") OrElse
                 pTaxableStr.ToUpper.StartsWith("1") Then
-                nCust = QBAPIV3Cl.GetTaxCodeNdx("", False, pOutInTaxCodeId, "")
-                If nCust < 0 Then
+                TaxNdx = QBAPIV3Cl.GetTaxCodeNdx("", False, pOutInTaxCodeId, "")
+                If TaxNdx < 0 Then
                     pOutReason = "Tax Code Id not found " & pOutInTaxCodeId & " " & pName
                     GoTo Jmd5
                 End If
-                pTaxCode = QBAPIV3Cl.TaxCodeAR(nCust)
+                pTaxCode = QBAPIV3Cl.TaxCodeAR(TaxNdx)
             End If
         End If
         ' When Doing is "L", the receipt header step is skipped and only the line is built.

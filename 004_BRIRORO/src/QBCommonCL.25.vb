@@ -82,7 +82,7 @@ trap:
         ' True when either tax argument is TAX in any letter case, or when the company country is
         ' anything other than US; it is worked out before On Error, so a failure here is not
         ' caught by Trap1.
-        Dim IsUS As Boolean = (UCase(pTaxCode) = "TAX" OrElse UCase(pTax) = "TAX" OrElse QBAPIV3Cl.QBCountry <> "US")
+        Dim IsTaxable As Boolean = (UCase(pTaxCode) = "TAX" OrElse UCase(pTax) = "TAX" OrElse QBAPIV3Cl.QBCountry <> "US")
 
         On Error GoTo Trap1
         ' The argument list is positional. pOutItemRet fills both of the first two slots, and True
@@ -103,7 +103,7 @@ trap:
                                                 , pTaxCode _
                                                 , Nothing, Nothing, Nothing _
                                                 , "" _
-                                                , IsUS _
+                                                , IsTaxable _
                                                 , Nothing, Nothing, Nothing, Nothing, Nothing, Nothing _
                                                 , pQty _
                                                 , Nothing _

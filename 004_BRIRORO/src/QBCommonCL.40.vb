@@ -163,8 +163,8 @@ Partial Public Class QBCommonCL
         End Try
         ' This counts the whole collection, so it includes older items when pColClear was False;
         ' "none" means no collection was given.
-        Dim Limit As String = "none" : If pCol IsNot Nothing Then Limit = pCol.Count
-        Msg = "Purchase Query Sub Exit " & PurchaseQuerySub & " " & pOutReason & " count=" & Limit
+        Dim ColCnt As String = "none" : If pCol IsNot Nothing Then ColCnt = pCol.Count
+        Msg = "Purchase Query Sub Exit " & PurchaseQuerySub & " " & pOutReason & " count=" & ColCnt
         fnDebug(Msg, 5, False, True, True, False, False)
         Exit Function
     End Function

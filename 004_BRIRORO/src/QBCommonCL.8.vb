@@ -122,7 +122,7 @@ CommonHandler:
                             Optional ByVal pOpenedStr As String = "",
                             Optional ByRef pOutReason As String = "") As Boolean
 
-        On Error GoTo ItemQueryError
+        On Error GoTo CreditMemoQueryError
         pOutReason = ""
         pOutTxnID = ""
         pOutEditSequence = ""
@@ -145,8 +145,8 @@ CommonHandler:
 
             If pDoCollection = True Then
                 pCol = New Collection
-                For Each ReceivePaymentObj As Intuit.Ipp.Data.CreditMemo In CreditMemoRetList
-                    pCol.Add(ReceivePaymentObj)
+                For Each CreditMemoObj As Intuit.Ipp.Data.CreditMemo In CreditMemoRetList
+                    pCol.Add(CreditMemoObj)
                 Next
             End If
 
@@ -157,7 +157,7 @@ CreditMemoQuerySubExit:
         fnDebug("CreditMemo Query Sub Exit " & CreditMemoQuerySub & " " & pOutReason, 5)
         Exit Function
 
-ItemQueryError:
+CreditMemoQueryError:
         Ern = Err.Number
         Erd = Err.Description
 
