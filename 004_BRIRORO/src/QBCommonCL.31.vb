@@ -46,7 +46,7 @@ Partial Public Class QBCommonCL
                                          Optional pObj As Object = Nothing,
                                          Optional pBillable As String = "",
                                          Optional ByRef pOutReason As String = "") As Boolean
-        Dim D11Sr As Intuit.Ipp.Data.Account
+        Dim AccountObj As Intuit.Ipp.Data.Account
         pOutReason = ""
 
         Try
@@ -82,7 +82,7 @@ Partial Public Class QBCommonCL
                                                          pClear, pBillable, False, pOutReason)
             ElseIf pAccnt <> "" Then
                 PurchaseLineAddSub = QBAPIAccountBasedExpenseLineAdd(pLineAR, pAmt, pAccnt, pOutInAccntId, pDesc, pTaxCode, Nothing,
-                                                              pClass, pOutInClassListId, pCust, pOutInCustListId, "", "", D11Sr, "", pClear, pBillable, False, pOutReason)
+                                                              pClass, pOutInClassListId, pCust, pOutInCustListId, "", "", AccountObj, "", pClear, pBillable, False, pOutReason)
 
             ElseIf pItem = "" And pListID = "" Then
                 pOutReason = "Item and Account, etc. are missing "
@@ -135,11 +135,11 @@ CloseNow:
                                          Optional ByRef pObj As Object = Nothing,
                                          Optional ByRef pOutReason As String = "") As Boolean
 
-        Dim D07Bool As Boolean
+        Dim RetBool As Boolean
         pOutReason = ""
 
         Try
-            D07Bool = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing,
+            RetBool = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing,
                                                      pTaxCode, Nothing, pClass, pOutInClassListID, Nothing, Nothing, Nothing, Nothing, "", "", pCLear, "", False, pOutReason)
         Catch ex As Exception
             Ern = Err.Number
@@ -151,10 +151,10 @@ CloseNow:
                              "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         End Try
 
-        Call fnDebug("Item Line Add Sub Exit " & D07Bool & " " & pOutReason, 5, False, True, True, False, False)
+        Call fnDebug("Item Line Add Sub Exit " & RetBool & " " & pOutReason, 5, False, True, True, False, False)
         ' Returns the result of the item line add; pOutReason and the log give the reason for a
         ' failure.
-        Return D07Bool
+        Return RetBool
 
     End Function
     ''' <summary>
@@ -256,7 +256,7 @@ JEASErr:
                                             Optional pTaxOnStr As String = "",
                                             Optional ByRef pOutReason As String = "") As Boolean
         Dim D07 As String = ""
-        Dim D08 As String
+        Dim CreditAmtStr As String
         On Error GoTo JEASErr
         pOutReason = ""
 
@@ -293,8 +293,8 @@ JEASErr:
         ElseIf (Val(pAmt) < 0) Or (pDC = "C") Then
             ' The credit line takes the absolute amount: "-250" gives 250, and "100" with pDC "C"
             ' gives 100.
-            D08 = Math.Abs(CDbl(pAmt))
-            JournalEntryLineAddSub = JournalEntryCreditLineAddSub(D08, pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID,
+            CreditAmtStr = Math.Abs(CDbl(pAmt))
+            JournalEntryLineAddSub = JournalEntryCreditLineAddSub(CreditAmtStr, pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID,
                                                         pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, pTaxCode, pTaxCodeId, Nothing, False, pTaxOnStr, pOutReason)
         Else
             JournalEntryLineAddSub = JournalEntryDebitLineAddSub(pAmt, pLineAR, pAccnt, pOutInAccntID, pDate, pMemo, pName, pNameID,
