@@ -47,52 +47,16 @@ Partial Public Class QBCommonCL
         Dim I As Integer = Len(pItem)
 
 
-        Dim pItemIuest As String = pItem
-
-
-
-        Dim pListIDIuest As String = pListID
-
-
-        Dim pListIDAR2 As String = ""
-        Dim pReportErrIuest As Boolean = False
-
-
-        Dim pIterationMaxIuest As Integer = -1
-        Dim pItemTypeIuest As String = ""
-
-        Dim pPKs As Collection = Nothing
-        Dim pReportOnlyActIuest As Boolean = True
-        Dim pUseIterationIuest As Boolean = True
-        Dim pUseSearchIuuest As Boolean = False
-        Dim pMatchCriterion As Integer = -4
-        Dim pFromModDatelIuest As String = ""
-        Dim pToModDateIuest As String = ""
-        Dim pPOSIuest As Boolean = False
-        Dim pStrExtraIuest As String = ""
-        Dim pBoolExtraIuest As Boolean = False
-        Dim pOutRetCodeIuest As Integer = 0
-        Dim pOutRetErrorCodelIuest As Integer = -33
-        Dim pOutRetCItemTypeIuest As Intuit.Ipp.Data.ItemTypeEnum = CType(-3, Intuit.Ipp.Data.ItemTypeEnum)
-        Dim pOutRetObjIuest As Intuit.Ipp.Data.Item = Nothing
-        Dim pOutRetObj2Iuest As Intuit.Ipp.Data.Item = Nothing
-        Dim pGetExtra As Boolean = False
-
-        Dim QBEditSequence As String = ""
-        Dim pListIDIuouest As String = ""
-        Dim pListIDVIuest As String = ""
-        Dim pBufIuest As String = ""
-
-        QBAPIV3Cl.ItemServiceRetList = QBAPIV3Cl.QBAPIItemQuerySub(pItemIuest, pListIDIuest, pListIDAR2,
-                                               pReportErrIuest, pIterationMaxIuest, pItemTypeIuest,
-                                                pPKs,
-                                                pReportOnlyActIuest, pUseIterationIuest, pUseSearchIuuest,
-                                                pMatchCriterion, pFromModDatelIuest, pToModDateIuest, pPOSIuest,
-                                               pStrExtraIuest, pBoolExtraIuest, Nothing,
-                                                pOutRetCodeIuest,
-                                               pOutRetErrorCodelIuest, pOutRetCItemTypeIuest, pOutRetObjIuest,
-                                                pOutRetObj2Iuest, pGetExtra,
-                                               QBEditSequence, pListIDIuouest, pListIDVIuest, pBufIuest, "", "", "", "", "", "", False, "", pOutReason)
+        QBAPIV3Cl.ItemServiceRetList = QBAPIV3Cl.QBAPIItemQuerySub(pItem, pListID, "",
+                                               False, -1, "",
+                                                Nothing,
+                                                True, True, False,
+                                                -4, "", "", False,
+                                               "", False, Nothing,
+                                                0,
+                                               -33, -3, Nothing,
+                                                Nothing, False,
+                                               "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
 
         Response = ResponseMsgSetD.ResponseList(0)
 
