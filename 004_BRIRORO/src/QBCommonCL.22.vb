@@ -51,12 +51,11 @@ Partial Public Class QBCommonCL
         ' The caller's pOutAddObj is replaced with a new receipt on entry, so whatever object the
         ' caller passed in is never used.
         pOutReason = "" : pOutAddObj = New Intuit.Ipp.Data.SalesReceipt
-        Dim str, StrToDisplayActivity, ParamDesc As String
+        Dim str, StrToDisplayActivity As String
         str = "Sales Receipt Add Sub Entered " & pName & " TaxCode=" & pTaxCode & " TaxCodeId=" & pTaxCodeId : CommonStubNew.fnDebug(str, 5, False, True, True, False, False)
-        Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean
-        Dim PrintInvFlagStr, EmailInvFlagStr As String : str = "" : ParamDesc = "XML" : Dim TheError As String = "", GoAhead As Boolean = True
+        Dim PrintInvFlagStr, EmailInvFlagStr As String : str = ""
 
-        QBOpen(str, GoAhead, LogError, ShowMsg, CancelAddTrns, True, ParamDesc, TheError)
+        QBOpen(str, True, False, "", False, True, "XML", "")
 
 
         PrintInvFlagStr = "" : EmailInvFlagStr = ""
@@ -132,10 +131,8 @@ ErrorHandler:
         Dim str As String
         str = "Payment Method Query sub entered " : CommonStubNew.fnDebug(str, 5, False, True, True, False, False)
 
-        Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean = False
-        Dim TheError As String = "", GoAhead As Boolean = True, ParamDesc As String = "XML"
         str = ""
-        QBOpen(str, GoAhead, LogError, ShowMsg, CancelAddTrns, True, ParamDesc, TheError)
+        QBOpen(str, True, False, "", False, True, "XML", "")
         ' Keeps the normal path out of the handler.
         Exit Function
 
@@ -217,10 +214,8 @@ ErrorHandler:
         Dim Str As String : Str = "Department Query Sub Entered " & pName & "/" & pListID : CommonStubNew.fnDebug(Str, 5, False, True, True, False, False)
 
         Str = "" : Dim Lid As String
-        Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean = False
-        Dim GoAhead As Boolean = True, Qcol As Collection, MultipleListIDsReturned As Boolean = False
-        Dim TheError As String = ""
-        QBOpen(Str, GoAhead, LogError, ShowMsg, CancelAddTrns, True, "XML", TheError)
+        Dim Qcol As Collection, MultipleListIDsReturned As Boolean = False
+        QBOpen(Str, True, False, "", False, True, "XML", "")
 
         If pName = "" AndAlso pListID = "" Then CommonStubNew.CollectionClear(pCol)
 
@@ -274,10 +269,8 @@ ErrorHandler:
 
             Dim Str As String : Str = "Class Query Sub Entered " & pName & "/" & pListID : CommonStubNew.fnDebug(Str, 5, False, True, True, False, False)
             Str = "" : Dim Lid As String
-            Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean = False
-            Dim GoAhead As Boolean = True, Qcol As Collection
-            Dim TheError As String = ""
-            QBOpen(Str, GoAhead, LogError, ShowMsg, CancelAddTrns, True, "XML", TheError)
+            Dim Qcol As Collection
+            QBOpen(Str, True, False, "", False, True, "XML", "")
 
             If pName = "" AndAlso pListID = "" Then CommonStubNew.CollectionClear(pCol)
 
@@ -302,13 +295,11 @@ ErrorHandler:
             ' The full stack trace is appended to pOutReason, so the text returned to the caller
             ' can be long.
             Dim LastDir As String = Right(ex.StackTrace, 20) : pOutReason = pOutReason & " " & ex.StackTrace.ToString
-            Dim ShowError As Boolean = True, LogError As Boolean = False, ShowMsg As String = "", CancelAddTrns As Boolean = False
-            Dim TheError As String = "", GoAhead As Boolean = True, Str As String
+            Dim TheError As String = "", Str As String
             ' The error record is tab-separated: severity, InCntWorkingOn, TheName, then the
             ' reason.
             TheError = "CRITICAL" & vbTab & CommonStubNew.InCntWorkingOn & vbTab & CommonStubNew.TheName & vbTab & pOutReason : Str = "Hit YES to continue, NO to terminate"
-            Dim icnt As Short = 4, pTitle As Short = 7
-            CommonStubNew.DoErrorsNoReturn(pOutReason, TheError, Str, icnt, pTitle, CancelAddTrns, LogError, ShowError, 1, True, Nothing)
+            CommonStubNew.DoErrorsNoReturn(pOutReason, TheError, Str, 4, 7, False, False, True, 1, True, Nothing)
         End Try
         ' A col cnt of -3 in the log means pCol was Nothing.
         C = -3 : If Not pCol Is Nothing Then C = pCol.Count

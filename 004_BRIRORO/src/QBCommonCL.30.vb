@@ -39,20 +39,11 @@ Partial Public Class QBCommonCL 'VERSION32
 
         Doing = "L"
 
-        Dim lTest As String = ""
-        Dim lClear As Boolean = True
-        Dim lRecur As Boolean = False
-        Dim lM As String = ""
-        Dim lL As Boolean = False
-        Dim lLogIt As Boolean = True ' Log what we are doing or not
-        Dim lLogFile As String = "XML" ' Name of log file lLogFile & _now().Month & "_" & _now().Year & ".XML"
-        Dim lType As String = ""
-
         Try
             ' QBOpen runs before the vendor check, so it also runs for calls that are then
             ' rejected.
-            QBOpen(lTest, lClear, lRecur, lM, lL, lLogIt, lLogFile,
-                        lType)
+            QBOpen("", True, False, "", False, True, "XML",
+                        "")
 
             ' Either a vendor name or a list id is enough. Only when both are empty is the
             ' call rejected, leaving the return value at False.
@@ -119,17 +110,9 @@ Partial Public Class QBCommonCL 'VERSION32
         End If
 
         Doing = "L"
-        Dim lTest As String = ""
-        Dim lClear As Boolean = True
-        Dim lRecur As Boolean = False
-        Dim lM As String = ""
-        Dim lL As Boolean = False
-        Dim lLogIt As Boolean = True ' Log what we are doing or not
-        Dim lLogFile As String = "XML" ' Name of log file lLogFile & _now().Month & "_" & _now().Year & ".XML"
-        Dim lType As String = ""
 
-        QBOpen(lTest, lClear, lRecur, lM, lL, lLogIt, lLogFile,
-                    lType)
+        QBOpen("", True, False, "", False, True, "XML",
+                    "")
 
 
         If pName = "" And pListID = "" Then

@@ -16,9 +16,7 @@ Partial Public Class QBCommonCL
         pOutReason = ""
         pOutRetObj = Nothing
         pOutListID = ""
-        Dim lTmp As String = "", lbUse64 As Boolean = True, lbDoDat As Boolean = False, lTxnIDIn As String = "", lbAppendAtt As Boolean = False,
-            lbUseCDATA = True, lGetReason As String = "XML", lFilter As String = ""
-        QBOpen(lTmp, lbUse64, lbDoDat, lTxnIDIn, lbAppendAtt, lbUseCDATA, lGetReason, lFilter)
+        QBOpen("", True, False, "", False, True, "XML", "")
 
         If pDiscDays = "" Then pDiscDays = "0"
         If pDueDays = "" Then pDueDays = "0"
@@ -27,8 +25,7 @@ Partial Public Class QBCommonCL
             pDiscDays, pDiscPct, pOutRetObj, pOutListID, pOutEditSequence, "", "", "", False, "", "", "", True, pOutReason)
 
 F:
-        lFilter = "Stand Terms Add Sub Exit " & StandardTermsAddSub3 & " " & pOutReason
-        fnDebug(lFilter, 5, False, True, True, False, False)
+        fnDebug("Stand Terms Add Sub Exit " & StandardTermsAddSub3 & " " & pOutReason, 5, False, True, True, False, False)
         Exit Function
 
 G:
@@ -99,16 +96,13 @@ G:
         pOutReason = ""
         pOutRetObj = Nothing
         pOutListID = ""
-        Dim lTmp As String = "", lbUse64 As Boolean = True, lbDoDat As Boolean = False, lTxnIDIn As String = "", lbAppendAtt As Boolean = False,
-            lbUseCDATA = True, lGetReason As String = "XML", lFilter As String = ""
-        QBOpen(lTmp, lbUse64, lbDoDat, lTxnIDIn, lbAppendAtt, lbUseCDATA, lGetReason, lFilter)
+        QBOpen("", True, False, "", False, True, "XML", "")
 
         StandardTermsAddSub2 = QBAPIV3Cl.QBAPITermsAddSub(pName, "STANDARD", 1, pDueDays,
             pDiscDays, pDiscPct, pOutRetObj, pOutListID, pOutEditSequence, "", "", "", False, "", "", "", True, pOutReason)
 
 F:
-        lFilter = "Stand Terms Add Sub Exit " & StandardTermsAddSub2 & " " & pOutReason
-        fnDebug(lFilter, 5, False, True, True, False, False)
+        fnDebug("Stand Terms Add Sub Exit " & StandardTermsAddSub2 & " " & pOutReason, 5, False, True, True, False, False)
         Exit Function
 
 G:
@@ -143,9 +137,7 @@ G:
             Exit Function
         End If
 
-        Dim lTmp As String = "", lbUse64 As Boolean = True, lbDoDat As Boolean = False, lTxnIDIn As String = "", lbAppendAtt As Boolean = False,
-         lbUseCDATA = True, lGetReason As String = "XML", lFilter As String = ""
-        QBOpen(lTmp, lbUse64, lbDoDat, lTxnIDIn, lbAppendAtt, lbUseCDATA, lGetReason, lFilter)
+        QBOpen("", True, False, "", False, True, "XML", "")
 
         If pName.ToUpper.StartsWith("NET") AndAlso Len(pName) > 4 AndAlso pDueDays = "" Then
             tc = Val(Mid(pName, 4))
