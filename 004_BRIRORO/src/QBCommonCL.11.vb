@@ -37,11 +37,6 @@ Partial Public Class QBCommonCL
 
         pOutReason = ""
 
-        Dim pNeedToOpen As Boolean
-        Dim pNeedToClose As Boolean
-        Dim pCallingMeth As String = ""
-        Dim pHoldOpen As Boolean = False
-        Dim pAppName As String = ""
         Dim LPrintStatus As String
         Dim LEmailStatus As String
         Dim pRefType As String
@@ -71,13 +66,7 @@ Partial Public Class QBCommonCL
         LEmailStatus = ""
         If pEmailStatus <> "" Then LEmailStatus = pEmailStatus Else If pSetToEmail Then LEmailStatus = "NeedToSend"
 
-        pCallingMeth = ""
-        pNeedToOpen = True
-        pNeedToClose = False
-        pAppName = ""
-        pHoldOpen = False
-
-        QBOpen(pCallingMeth, pNeedToOpen, pNeedToClose, pAppName, pHoldOpen, True, "XML", "")
+        QBOpen("", True, False, "", False, True, "XML", "")
 
         On Error GoTo Err_Renamed
 

@@ -40,8 +40,7 @@ Partial Public Class QBCommonCL
                 Exit Try
             End If
 
-            Dim Tst1 As String = ""
-            QBOpen(Tst1, True, False, "", False, True, "XML", "")
+            QBOpen("", True, False, "", False, True, "XML", "")
             QBAPIV3Cl.CustomerMod = New Intuit.Ipp.Data.Customer
             QBAPIV3Cl.CustomerMod.Id = pListID
             QBAPIV3Cl.CustomerMod.SyncToken = pEditSequence

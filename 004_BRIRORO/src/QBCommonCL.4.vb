@@ -55,13 +55,9 @@ Partial Public Class QBCommonCL
 
         vDebugStr = ""
 
-        Dim vMode As Boolean = True
-        Dim vSql As Boolean = False
-        Dim vBuff As String = ""
-        Dim vReset As Boolean = False
         'Cant do this for this one - only a single item - get it by name - get will be explicit
 
-        If QBOpen(vDebugStr, vMode, vSql, vBuff, vReset, True, "XML", pOutReason) Then    'Nothing is read if QB did not open
+        If QBOpen(vDebugStr, True, False, "", False, True, "XML", pOutReason) Then    'Nothing is read if QB did not open
 
             Dim Retry As Integer = 1
             ' The body runs at most once: every path leaves by Return, GoTo or Exit Do.

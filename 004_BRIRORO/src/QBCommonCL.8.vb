@@ -37,10 +37,7 @@ Partial Public Class QBCommonCL
 
         fnDebug("ReceivePayment Mod sub entered " & pTxnID & "/" & pEditSeq, 5)
 
-        Dim openedStr As String = ""
-        Dim closedStr As String = ""
-
-        QBOpen(openedStr, True, False, closedStr, False)
+        QBOpen("", True, False, "", False)
 
         ' Clears any earlier requests so that only this modification is sent.
         RequestMsgSet.ClearRequests()
@@ -129,14 +126,11 @@ CommonHandler:
         pOutRetObj = Nothing
         ' pCol stays Nothing unless pDoCollection is set and at least one memo is found.
         pCol = Nothing
-        Dim openedStr As String = ""
-        Dim closedStr As String = ""
-
         fnDebug("CreditMemo Query Sub " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & MyTesting, 5)
         WhereAt = "IQS,  Entry "
 
 
-        QBOpen(openedStr, True, False, closedStr, False)
+        QBOpen("", True, False, "", False)
         CreditMemoRetList = QBAPICreditMemoQuerySub(pName, pTxnID, pRefNo, pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime, pToModDate, pToModTime, , , , pTxnIDAR, pOutTxnID, pOutEditSequence, , pOpenedStr, pOutReason)
 
         ' True only when the query returns at least one credit memo.

@@ -65,8 +65,6 @@ Partial Public Class QBCommonCL
 
         Call fnDebug("CreditMemo Add Sub " & pName, 5, False, True, True, False, False)
 
-        Dim LocStr As String
-        Dim SlwConnect As Boolean
         Dim LocItemID As String
         CreditMemoLinesAR = New List(Of Intuit.Ipp.Data.Line)
 
@@ -92,9 +90,7 @@ Partial Public Class QBCommonCL
             End If
         End If
 
-        LocStr = ""
-        SlwConnect = True
-        Call QBOpen(LocStr, SlwConnect, False, "", False, True, "XML", "")
+        Call QBOpen("", True, False, "", False, True, "XML", "")
 
         On Error GoTo L0
         pOutReason = ""
