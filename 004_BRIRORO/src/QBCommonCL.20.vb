@@ -22,7 +22,7 @@ Optional ByRef pOutItemRet As Intuit.Ipp.Data.Item = Nothing, Optional pTaxCode 
 
         Dim dlgErr As Exception
 
-        Dim Excld As Boolean
+        Dim IsTaxable As Boolean
         Dim xND As Integer
 
 
@@ -40,21 +40,21 @@ Optional ByRef pOutItemRet As Intuit.Ipp.Data.Item = Nothing, Optional pTaxCode 
             ' if both are empty, both stay empty.
             If pTax = "" Then pTax = pTaxCode
             If pTaxCode = "" Then pTaxCode = pTax
-            ' Items are marked excluded when either tax field reads "TAX" in any case, or whenever
+            ' Items are marked taxable when either tax field reads "TAX" in any case, or whenever
             ' QBCountry is not "US", whatever the tax code.
-            Excld = UCase(pTaxCode) = "TAX" OrElse UCase(pTax) = "TAX" OrElse QBCountry <> "US"
+            IsTaxable = UCase(pTaxCode) = "TAX" OrElse UCase(pTax) = "TAX" OrElse QBCountry <> "US"
 
             ' pUseNewSubItems picks the call that also takes the item name as a separate argument;
             ' both calls otherwise receive the same values.
             If pUseNewSubItems Then
                 hr = QBAPIItemAddSubWithSubs(pOutItemRet, pName, ItemTypeEnum.Service, pName, zz, pAccnt, pAccntId, pAccntExpense, pAccntExpenseId, pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost,
-            pTaxCode, , , , pTaxIncludedStr, Excld, , , , , pParent, pParentId, pQty,
+            pTaxCode, , , , pTaxIncludedStr, IsTaxable, , , , , pParent, pParentId, pQty,
             , False, True, "", Nothing, gg, pOutId, pOutSyncToken,
             pSKU, pClass, pClassID, pOutReason)
             Else
 
                 hr = QBAPIItemAddSub(pOutItemRet, pName, ItemTypeEnum.Service, pAccnt, pAccntId, pAccntExpense, pAccntExpenseId, pAccntAsset, pAccntAssetId, pDesc, pDescPurchase, pPrice, pCost,
-            pTaxCode, , , , pTaxIncludedStr, Excld, , , , , pParent, pParentId, pQty,
+            pTaxCode, , , , pTaxIncludedStr, IsTaxable, , , , , pParent, pParentId, pQty,
             , False, True, "", Nothing, gg, pOutId, pOutSyncToken,
             pSKU, pClass, pClassID, pOutReason)
 
