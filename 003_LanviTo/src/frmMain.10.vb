@@ -463,7 +463,7 @@ Partial Public Class frmMain
                     WhereAT = "Get Prices - Renewal get pc failed "
                     ' A failed proration stops the lookup only when retB is 2. Otherwise the
                     ' prices are returned as they stand and the result is True.
-                    If retB = 2 Then Exit Try
+                    If retB = vbCancel Then Exit Try
                 Else
                     WhereAT = "Get Prices - Renewal get pc returned "
                 End If

@@ -224,17 +224,16 @@ L2:
                 If DBParseConnectionString(txtBaseURL.Text, "", "", TheFFN, "", pOutReason) Then
                     CommonM.Msg = "Back the database up by copying it to backup file?"
                     DoErrorsNoReturn(CommonM.Msg, "INFO" & vbTab & vbTab & vbTab & CommonM.Msg, "", MsgBoxStyle.YesNo, -4, False, False, True, False)
-                    ' 6 is the Yes answer of the message box.
-                    If retB = 6 Then
+                    If retB = vbYes Then
                         If Not DBBackupFile(TheFFN, pOutReason) Then
                             ' This check runs before the warning, so a retB of 2 already present
                             ' after the backup attempt skips the import.
-                            If retB = 2 Then GoTo L1
+                            If retB = vbCancel Then GoTo L1
                             pOutReason = "Failed to backup the database. Continue?" & vbCrLf & vbCrLf & pOutReason
                             DoErrorsNoReturn(pOutReason, "WARNING" & vbTab & vbTab & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
                             ' Only Cancel (2) abandons the import here. Any other answer goes on
                             ' to process the file without a backup.
-                            If retB = 2 Then GoTo L1
+                            If retB = vbCancel Then GoTo L1
                         Else
                             lblMsg.Text = "Dabaes backed up to " & DBBUFFn
                             lblMsg.Refresh()
@@ -260,7 +259,7 @@ L2:
                 retB = MsgBox(CommonM.Msg, CType(MsgBoxStyle.YesNo, MsgBoxStyle))
                 ' No (7) re-enables the controls and returns without importing. Yes imports the
                 ' file again.
-                If retB = 7 Then
+                If retB = vbNo Then
                     CommonM.SetCtls(True)
                     GoTo L1
                 End If

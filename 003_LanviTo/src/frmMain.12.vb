@@ -45,7 +45,7 @@ Partial Public Class frmMain
         ' started.
         If bStop Then
             bStopIgnore = False
-            retB = 2
+            retB = vbCancel
             GoTo L_3732_5
         End If
 
@@ -123,7 +123,7 @@ Partial Public Class frmMain
 
         If bStop Then
             bStopIgnore = False
-            retB = 2
+            retB = vbCancel
             DoTheFileOpen = False
             GoTo L_3732_5
         End If

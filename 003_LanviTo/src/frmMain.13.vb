@@ -119,7 +119,7 @@ Partial Public Class frmMain
                 DoEvents()
                 If bStop = True Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = vbCancel
                     GoTo PTFRExit
                 End If
                 If aLanviToM.FormInternal.chkReadXLS.Checked OrElse DoingXLS OrElse (FExt <> "" AndAlso FExt.StartsWith("xls")) OrElse (FExt = "csv" AndAlso aLanviToM.FormSettingsBase.chkUseExcelForCSV.Checked) OrElse DoingXLS Then
@@ -384,7 +384,7 @@ Partial Public Class frmMain
                                 bStopIgnore = False
                                 GoTo PTFRExit
                             End If
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 GoTo PTFRExit
                             End If
                             If TmpStr = "NextRow" Then GoTo NxtRow
@@ -400,7 +400,7 @@ Partial Public Class frmMain
 
                             pOutReason = "Invalid Go To " & TmpStr & " " & pOutReason
                             bStop = True
-                            retB = 2
+                            retB = vbCancel
                             fnDebug(pOutReason, 5, False, True, True, False)
                             GoTo PTFRExit
 
@@ -588,7 +588,7 @@ NoDBrec:
                                         ' The user can skip the row or stop. retB = 2 means
                                         ' stop.
                                         DoErrorsNoReturnCancelStop(pOutReason, WarMsg, "Click YES to skip and Continue, No to Terminate, Cancel to STOP", vbYesNo, 7, False, False, True, False)
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
 
 
                                         GoTo NxtRow
@@ -706,10 +706,10 @@ NoDBrec:
 
                                     ' A cancel from an earlier dialog is honoured before
                                     ' another one is shown.
-                                    If retB = 2 Then GoTo PTFRExit
+                                    If retB = vbCancel Then GoTo PTFRExit
                                     WarMsg = "WARNING" & vbTab & CommonM.InCntWorkingOn & vbTab & MyQBNameOrPPFromGetCustomer & vbTab & pOutReason
                                     DoErrorsNoReturnCancel(pOutReason, WarMsg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNo, 7, False, False, True)
-                                    If retB = 2 Then GoTo PTFRExit
+                                    If retB = vbCancel Then GoTo PTFRExit
 
                                 End If
                             End If
@@ -742,12 +742,12 @@ NxtRow1:
                                     ' An unknown pool name only warns. The row is still kept
                                     ' unless the user cancels.
                                     If PoolDoesNameExists(ThePoolName, ThisPoolNdx, pOutReason) = False Then
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
                                         pOutReason = "Pool Name (" & ThePoolName & ") not found in Pool table  Cust=" & MyQBNameOrPPFromGetCustomer & " Billing File Record#=" & InCntWorkingOn & vbCrLf & pOutReason
 
                                         WarMsg = "WARNING" & vbTab & CommonM.InCntWorkingOn & vbTab & MyQBNameOrPPFromGetCustomer & vbTab & pOutReason
                                         DoErrorsNoReturnCancel(pOutReason, WarMsg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNo, 7, False, False, True)
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
 
                                     End If
 

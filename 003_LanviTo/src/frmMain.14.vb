@@ -105,7 +105,7 @@ Partial Public Class frmMain
                  AndAlso qbCommonQBOV3.IPPLineAR Is Nothing Then
 
                     If Not PoolGetUsages(SortPtr, RecsAR, MyNdx, pOutReason) Then
-                        If retB = 2 Then GoTo GetOut
+                        If retB = vbCancel Then GoTo GetOut
                     End If
                 End If
                 WhereAT = "DTT -  Sort cnt=" & cboSort.Items.Count & " ptr=" & SortPtr
@@ -200,7 +200,7 @@ Partial Public Class frmMain
                 End If
                 If doingMergeFiles Then
                     If Not DoMergeRecords(pOutReason) Then
-                        If retB = 2 Then GoTo GetOut
+                        If retB = vbCancel Then GoTo GetOut
                     End If
                 End If
 
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                     tQBName = MyQBNameOrPPFromGetCustomer
                     nQBName = GetCustomer("", "", nxtFlds, "", "", 0, "", MySN, False, pOutReason)
                     If nQBName = "" Then
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             GoTo GetOut
                         End If
                     End If
@@ -321,7 +321,7 @@ Partial Public Class frmMain
                     CommonM.DoEvents()
                     If bStop Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = vbCancel
                         lblMsg.Text = "User Cancelled (PTF001286)"
                         GoTo GetOut
                     End If
@@ -338,13 +338,13 @@ Partial Public Class frmMain
                         If optDBNone.Checked Then
                         Else
                             NxtCustomerQBName = GetCustomer("", MySN, nxtFlds, "", "", 0, "", TheErrMsg, False, MySN)
-                            If retB = 2 Then GoTo GetOut
+                            If retB = vbCancel Then GoTo GetOut
                             If NxtCustomerQBName = "" Then
                                 NxtCustomerQBName = NxtCustomer
                             End If
                             pOutReason &= Trim(" " & MySN)
                             MyQBNameOrPPFromGetCustomer = GetCustomer("", ExtractedSerNo, Nothing, "", "", 0, "", DBClassCustomer, False, pOutReason)
-                            If MyQBNameOrPPFromGetCustomer = "" AndAlso retB = 2 Then
+                            If MyQBNameOrPPFromGetCustomer = "" AndAlso retB = vbCancel Then
                                 GoTo GetOut
                             End If
                             If MyQBNameOrPPFromGetCustomer = "" AndAlso TheName <> "" Then
@@ -358,7 +358,7 @@ Partial Public Class frmMain
                                 Msg = "Database record not found for " & CustomerNm & vbCrLf & "Serial no=" & ExtractedSerNo & vbCrLf & "Record#=" & ExcelStuffM.Row
                                 If Not ThisCustomerNameExcluded Then
                                     DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         pOutReason = "User Cancelled (PTF001784)"
                                         lblMsg.Text = pOutReason
                                         GoTo GetOut
@@ -378,7 +378,7 @@ Partial Public Class frmMain
                                 Msg = "Could not find the database information for " & CustomerNm & vbCrLf & "Serial no=" & ExtractedSerNo & vbCrLf & "Record#=" & ExcelStuffM.Row
                                 pOutReason = Msg
                                 DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                                If retB = 2 Then
+                                If retB = vbCancel Then
                                     pOutReason = "User Cancelled (PTF001784A)"
                                     lblMsg.Text = pOutReason
                                     GoTo GetOut
@@ -570,7 +570,7 @@ Partial Public Class frmMain
                         CommonM.DoEvents()
                         If bStop Then
                             bStopIgnore = False
-                            retB = 2
+                            retB = vbCancel
                             GoTo GetOut
                         End If
 
@@ -587,7 +587,7 @@ NxtRec01:
                         ' goes on unless the user cancelled.
                         If Not ProcessTheRecord((pDOPayablesOnly), "") Then
                             lblMsg.Text = "Doing Import Failed on sorted row=" & SortPtr & " original row=" & (ExcelStuffM.Row + ExcelStuffM.RowStart) & " " & CustomerNm
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 GoTo GetOut
                             End If
 

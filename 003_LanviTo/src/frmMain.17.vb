@@ -59,7 +59,7 @@ Partial Public Class frmMain
         fnDebug("Do Quit Entered ", 5, False, True, True, False)
         ' 7 is the No result of a Yes/No message box, so answering No leaves the workbook open and
         ' the application running.
-        If retB = 7 Then
+        If retB = vbNo Then
             Exit Sub
         End If
         If pvTrial Then MsgBox(iTrialDaysLeft & " days left in trial")
@@ -92,7 +92,7 @@ Partial Public Class frmMain
 
         retB = MsgBox("Are you sure your want to save settings and close?", MsgBoxStyle.YesNo)
         ' The prompt comes before SaveSettings, so answering No leaves the settings unsaved.
-        If retB = 7 Then Exit Sub
+        If retB = vbNo Then Exit Sub
 
         fnDebug("doCloseSaveSettings Entered ", 5, False, True, True, False)
 

@@ -126,7 +126,7 @@ Partial Public Class frmMain
             End If
             ' A pending stop is cleared and retB = 2 is set before anything is sent, so no vendor
             ' is added.
-            If bStop = True Then bStop = False : retB = 2 : Exit Function
+            If bStop = True Then bStop = False : retB = vbCancel : Exit Function
             If qbCommon.VendorAddSub(sName, Nothing, BAddrAR, Terms, VendPhone, VendFax, "",
                                           VendEmail, VendAcctNum, VendCreditLim, VendAltPhone, VendContact, VendFN, VendMiddleNm, VendType,
                                           OutAddOrMod, UseCustTaxCode, UseCustTaxItem, VendCompany, Nothing, "", VendLN, VendSuffix,
@@ -150,7 +150,7 @@ Partial Public Class frmMain
                                         ' When retB is 2 the run stops here, even though the
                                         ' vendor was already added. Any other failure moves on to
                                         ' the next field.
-                                        If retB = 2 Then Exit Function
+                                        If retB = vbCancel Then Exit Function
                                     End If
                                 End If
                             End If

@@ -91,7 +91,7 @@ Partial Public Class frmMain
             ' Whichever button is clicked, the function returns False here. The caller reads retB
             ' to tell a cancel (2) from a continue.
             Call ErrorMsgProcessing.DoErrorsNoReturnCancel(CommonM.Msg, "ERROR" & vbTab & CommonM.Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            If CommonM.retB = 2 Then Exit Function
+            If CommonM.retB = vbCancel Then Exit Function
             Exit Function
         End If
 		
@@ -169,7 +169,7 @@ Partial Public Class frmMain
 		If CommonM.bStop Then
 			 CommonM.bStop = False
 			 lblMsg.Text = "Cancelled (AMTC13305) "
-			 CommonM.retB = 2
+			 CommonM.retB = vbCancel
 			 Exit Function
 		End If
 		
@@ -450,7 +450,7 @@ Partial Public Class frmMain
                                     ' the function with False. Any other answer moves on to the
                                     ' next field.
                                     If Not qbCommon.DataExtAddListSub(sCFNm, tVal, QBCommonBoth.ListID, Interop.QBFC16.ENListDataExtType.ldetCustomer, "0", False) Then
-                                        If CommonM.retB = 2 Then Exit Function
+                                        If CommonM.retB = vbCancel Then Exit Function
                                     End If
                                 End If
                             End If

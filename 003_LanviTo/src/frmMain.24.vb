@@ -287,7 +287,7 @@ ErrorHandler:
             rc1 = ItemInventoryAddSub(thisdata, "", Desc, pPrice, pAI, pAC, pAA, TaxCode, pCost, ThisMfgNo)
             ' retB 2 means the user cancelled, so the function returns False at once without
             ' further reports.
-            If rc1 = False And retB = 2 Then Exit Function
+            If rc1 = False And retB = vbCancel Then Exit Function
             ' Response.Detail holds the record returned by the add call just made.
             ItemInventoryRet = Response.Detail
             pOutObj = ItemInventoryRet
@@ -296,7 +296,7 @@ ErrorHandler:
                 pOutOrItemType = ENORItemRet.orirItemInventoryAssemblyRet
                 rc1 = ItemInventoryAssemblyAddSub(thisdata, oListId, Desc, pPrice, pAI, pAC, pAA, TaxCode,
                                            pCost, True, True, False)
-                If rc1 = False And retB = 2 Then Exit Function
+                If rc1 = False And retB = vbCancel Then Exit Function
                 ItemInventoryAssemblyRet = Response.Detail
                 pOutObj = ItemInventoryAssemblyRet
             Else
@@ -304,14 +304,14 @@ ErrorHandler:
                     pOutOrItemType = ENORItemRet.orirItemNonInventoryRet
                     ' Non-inventory and service items take pAE as their expense account.
                     rc1 = ItemNonInventoryAddSub(thisdata, oListId, Desc, pPrice, pAI, pAE, TaxCode, pCost, ThisMfgNo)
-                    If rc1 = False And retB = 2 Then Exit Function
+                    If rc1 = False And retB = vbCancel Then Exit Function
                     ItemNonInventoryRet = Response.Detail
                     pOutObj = ItemNonInventoryRet
                 Else
                     If UCase(Strings.Left(pItemType, 1)) = "S" Then
                         pOutOrItemType = ENORItemRet.orirItemServiceRet
                         rc1 = ItemServiceAddSub(thisdata, Desc, pPrice, pAI, pAE, oListId, TaxCode, pCost)
-                        If rc1 = False And retB = 2 Then Exit Function
+                        If rc1 = False And retB = vbCancel Then Exit Function
                         ItemServiceRet = Response.Detail
                         pOutObj = ItemServiceRet
                     Else
@@ -319,7 +319,7 @@ ErrorHandler:
                         DoErrorsNoReturnStdCancel(Msg, ErrorToString(),
                      "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False,
                       False, True, 1, True)
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             lblMsg.Text = "Operation Canceled (DTIA5332)"
                         End If
                         rc1 = False
@@ -330,12 +330,12 @@ ErrorHandler:
         ' The report carries the record number and the status code and message from the service.
         If rc1 = False Then
 
-            If rc1 = False And retB = 2 Then Exit Function
+            If rc1 = False And retB = vbCancel Then Exit Function
             Msg = "Add Item failed rec#=" & InCntWorkingOn & " " & pItem & vbCrLf & StatusCode & " " & StatusMessage
             DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & pItem & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False,
                              True,
                              False)
-            If retB = 2 Then
+            If retB = vbCancel Then
                 lblMsg.Text = "Operation Stopped (DTIA5341)"
                 Exit Function
             End If
@@ -381,7 +381,7 @@ ErrorHandler:
             "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False,
              False, True, 1, True)
         ' retB 2 means Cancel was chosen; in every case the function returns False.
-        If retB = 2 Then
+        If retB = vbCancel Then
             lblMsg.Text = "Operation Stopped(5359)"
         End If
     End Function

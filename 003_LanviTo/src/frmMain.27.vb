@@ -246,8 +246,7 @@ ERH:
             Call fnDebug(Msg, 5, False, True, True, False)
         Else
             Call DoErrorsNoReturnCancel(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            ' A retB of 2 matches MsgBoxResult.Cancel.
-            If retB = 2 Then
+            If retB = vbCancel Then
                 lblMsg.Text = "Canceled (UOMQ004693) " & Msg
             End If
         End If

@@ -99,7 +99,7 @@ ErrPaneHandler:
         DoErrorsNoReturnCancel(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
         ' retB is read after the dialog. A value of 2 leaves a Canceled note with the message in
         ' the status label.
-        If retB = 2 Then lblMsg.Text = "Canceled (UXXXOMQ004693) " & Msg
+        If retB = vbCancel Then lblMsg.Text = "Canceled (UXXXOMQ004693) " & Msg
 
     End Function
     ''' <summary>
@@ -153,7 +153,7 @@ ErrPaneHandler:
         End If
 
         DoErrorsNoReturnCancel(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-        If retB = 2 Then lblMsg.Text = "Canceled (XMQ004693) " & Msg
+        If retB = vbCancel Then lblMsg.Text = "Canceled (XMQ004693) " & Msg
 
     End Function
 #End Region 'import
@@ -190,7 +190,7 @@ ErrPaneHandler:
         End If
 
         DoErrorsNoReturnCancel(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-        If retB = 2 Then lblMsg.Text = "Canceled (UOMQ004693) " & Msg
+        If retB = vbCancel Then lblMsg.Text = "Canceled (UOMQ004693) " & Msg
 
     End Function
 

@@ -72,7 +72,7 @@ Partial Public Class frmMain
                         ErrorMsgProcessing.DoErrorsNoReturnCancel(CommonM.Msg, "INFO", "Click YES to continue, NO to terminate, Cancel To Not use the profile", MsgBoxStyle.YesNo, 7, False, False, True)
                         ' A retB of 2 is the Cancel answer. It drops the profile for this run but
                         ' does not stop loading.
-                        If CommonM.retB = 2 Then
+                        If CommonM.retB = vbCancel Then
                             CommonM.ProfileName = "" 'GLOBALG
                         Else
                             If ary(1) <> "" Then 'GLOBALG
@@ -583,7 +583,7 @@ ERH:
         ' A blank start row is taken as row 1.
         If txtRowStart.Text = "" Then txtRowStart.Text = "1"
         If Not DoTheFile("") Then
-            If CommonM.retB = 2 Then
+            If CommonM.retB = vbCancel Then
                 'not OK is that this is to terminate
                 GoTo EXITH
             End If

@@ -40,7 +40,7 @@ Partial Public Class frmMain
         ' Any failure to read the header data ends the call with False, whether or not retB
         ' signals a cancel.
         If Not GetHdrData(pInOutName, pShipMethod, "Sales", "", pOutNxtName, "") Then
-            If retB = 2 Then GoTo aTHS_Exit
+            If retB = vbCancel Then GoTo aTHS_Exit
             GoTo aTHS_Exit
         End If
 
@@ -74,11 +74,11 @@ Partial Public Class frmMain
                 GetListID = DoingName.ListID.GetValue
                 GetEditSequence = DoingName.EditSequence.GetValue
                 If Not AddModTheCustomer(True, GetListID, GetEditSequence, CustomerNm, CustModMsg) Then
-                    If retB = 2 Then GoTo aTHS_Exit
+                    If retB = vbCancel Then GoTo aTHS_Exit
                     Msg = "Unable to modifify customer " & TheName & ", Row=" & Row
                     Call DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
                     ' retB holds the message box reply: 2 is Cancel, 6 is Yes, 7 is No.
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Operation Canceled (ATHS00342)"
                         GoTo aTHS_Exit
                     End If
@@ -188,18 +188,18 @@ Partial Public Class frmMain
                         ErrSeverity = "INFO"
                     End If
                     Call DoErrorsNoReturnStd(Msg, ErrSeverity, "Click YES to continue, NO to terminate, Cancel to Stop Import", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Import Stopped (PIT3350)"
                         GoTo aTHS_Exit
                     End If
                     ' This reads as (ERROR and the reply is not Yes) Or do-not-create. For
                     ' example, ERROR with a No reply (7) skips the order, while a Yes reply (6)
                     ' lets it continue unless chkDupsDoNotCreate is checked.
-                    If ErrSeverity = "ERROR" And retB <> 6 Or chkDupsDoNotCreate.Checked = True Then
+                    If ErrSeverity = "ERROR" And retB <> vbYes Or chkDupsDoNotCreate.Checked = True Then
                         bSkipOrder = True
                         GoTo aTHS_Exit
                     End If
-                ElseIf retB = 2 Then
+                ElseIf retB = vbCancel Then
                     GoTo aTHS_Exit
                 End If
             End If
@@ -349,7 +349,7 @@ Partial Public Class frmMain
             SSTab1.SelectedIndex = 1
             optInvoice.Focus()
             ' Setting retB = 2 makes the caller treat this as a cancel.
-            retB = 2
+            retB = vbCancel
             GoTo aTHS_Exit
         End If
 

@@ -159,7 +159,7 @@ Partial Public Class frmMain
             DoEvents()
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 FunctionReturnValue = False
                 lblMsg.Text = "User Canceled (DTF000584)"
                 Exit Try
@@ -245,7 +245,7 @@ Partial Public Class frmMain
         ErrorMsgProcessing.OpenErrLog("APPEND", True, True, "")
         If bStop Then
             bStopIgnore = False
-            retB = 2
+            retB = vbCancel
             lblMsg.Text = "User Stopped"
         Else
 

@@ -230,7 +230,7 @@ Partial Public Class frmMain
                     ' carries on without it.
                     If Not DoShipToInAddObj(Flds, pOutReason) Then
 
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             GoTo processtheBLErr
                         End If
 
@@ -328,7 +328,7 @@ Partial Public Class frmMain
                             If lstOptSettingsInvoice.GetItemChecked(5) Then
                                 If Not DoAddLine("IGNORE", "", "", "", "", "", "",
                           "", "", "", 0, "", "", "", " ", "", "", False, pOutReason) Then
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         GoTo processtheBLErr
                                     End If
                                 End If
@@ -355,7 +355,7 @@ Partial Public Class frmMain
                             If lstOptSettingsInvoice.GetItemChecked(5) Then
                                 If Not DoAddLine("IGNORE", "", "", "", "", "", "",
                                       "", "", "", 0, "", "", "", " ", "", "", False, pOutReason) Then
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         GoTo processtheBLErr
                                     End If
                                 End If
@@ -407,7 +407,7 @@ Partial Public Class frmMain
                     ' Only retB = 2 ends the record as a user cancel. Other purchase failures are
                     ' passed over.
                     If Not PurchaseLineAddSub(MyBillAdd, MyAccntBank, MyPayDateStr, Item, "", "", MyPurchaseAmtStr, Desc, MyName, ClassPurchaseLine, "", ThisAccntExpense, pBillableStr, False, False, pOutReason) Then
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             pOutReason = "User Canceled "
                             GoTo processtheBLErr
                         End If
@@ -435,7 +435,7 @@ Partial Public Class frmMain
                                                 MsgBoxStyle.YesNo, 7, False, False, True, False)
                     ' Whatever the answer, the record ends here with False and adds no
                     ' other-charge line.
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo processtheBLErr
                     Else
                         GoTo processtheBLErr
@@ -463,7 +463,7 @@ Partial Public Class frmMain
                 ' An empty out-reason is passed here, so a failure message from this purchase line
                 ' is not returned to the caller.
                 If Not PurchaseLineAddSub(MyBillAdd, MyAccntBank, MyPayDateStr, Item, "", "", MyPurchaseAmtStr, Desc, CustomerNm, ClassPurchaseLine, "", ThisAccntExpense, pBillableStr, False, False, "") Then
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         pOutReason = "User Canceled "
                         GoTo processtheBLErr
                     End If

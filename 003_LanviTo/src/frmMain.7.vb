@@ -96,7 +96,7 @@ Partial Public Class frmMain
                 DoEvents()
                 If bStop Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     lblMsg.Text = "User Cancelled (PTR00781)"
                     GoTo ExitPart
                 End If
@@ -481,7 +481,7 @@ Partial Public Class frmMain
 
                             If bStop Then
                                 bStopIgnore = False
-                                retB = 2
+                                retB = MsgBoxResult.Cancel
                                 GoTo ExitPart
                             End If
                             If lstOptSettingsInvoice.GetItemChecked(5) = True Then ' blank line?
@@ -559,7 +559,7 @@ Partial Public Class frmMain
                                                   Desc, y, ClassPurchaseLine, "", ThisAccntExpense, pBillableStr, False, False, pOutReason) Then
                             ' A failed purchase line is ignored unless retB is 2, the user stop
                             ' value.
-                            If retB = 2 Then
+                            If retB = MsgBoxResult.Cancel Then
                                 GoTo ExitPart
                             End If
                         End If ' not reterr
@@ -569,7 +569,7 @@ Partial Public Class frmMain
                         If lstOptSettingsPayable.GetItemChecked(1) = True Then ' print now
                             If Not PurchaseLineAddSub(rPtr, "", Nothing, "", "", "", "", "", "", "", "", "",
                                                       pBillableStr, True, False, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If ' not reterr
@@ -601,14 +601,14 @@ Partial Public Class frmMain
                         i = txtExtraSpaceLines(3).Text
                         For j = 1 To i
                             If Not DoAddLine("SubTotal Before", "", "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If
                         Next
                     End If
                     If Not DoAddLine("SubTotal", cboItemSubtotal.Text, "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             GoTo ExitPart
                         End If
                     End If
@@ -617,7 +617,7 @@ Partial Public Class frmMain
                         i = txtExtraSpaceLines(2).Text
                         For j = 1 To i
                             If Not DoAddLine("SubTotal After", "", "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If

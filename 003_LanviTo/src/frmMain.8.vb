@@ -69,7 +69,7 @@ Partial Public Class frmMain
             DoEvents()
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 ProcessTheRecord = False
                 lblMsg.Text = "User Canceled (DTF000584)"
                 GoTo lMethodEnd
@@ -169,7 +169,7 @@ Partial Public Class frmMain
                 If Not AddTrnsHdrSales(TheFlds, ShipMethod, "", Accnt3) Then
                     ' A header failure other than a cancel only marks bSkipOrder and the record
                     ' goes on.
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Operation terminated (33)"
                         SetCtls(True)
                         GoTo lMethodEnd
@@ -266,7 +266,7 @@ Partial Public Class frmMain
             DoEvents()
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 GoTo lMethodEnd
             End If
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain
             ' record goes on to the line steps below.
             If Not GetPrices(CustomerNm, TheDeviceModel, FilePricesDblAR, CustPricesDblAR, TheSerialNo, cdPeriodBeginSt, cdPeriodEndSt, 0, i4, "", "", FileFrequencyReadingsAR, pOutReason) Then
                 p = p
-                If retB = 2 Then
+                If retB = vbCancel Then
                     GoTo lMethodEnd
                 End If
                 lblMsg.Text = pOutReason
@@ -307,7 +307,7 @@ Partial Public Class frmMain
                 lblMsg.Text = Msg
                 'Returns Cancel=2, No = 7, Yes =6
                 DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & CustomerNm & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                If retB = 2 Then
+                If retB = vbCancel Then
                     GoTo lMethodEnd
                 End If
             End If
@@ -366,10 +366,10 @@ Partial Public Class frmMain
                                     DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & Msg, TheInvNo, MsgBoxStyle.YesNo, -3)
                                     ' YES keeps email sending, NO (7) turns it off for this
                                     ' record, and 2 stops the import.
-                                    If retB = 2 Then ' Stop now
+                                    If retB = vbCancel Then ' Stop now
                                         pOutReason = Msg
                                         GoTo lMethodEnd
-                                    ElseIf retB = 7 Then ' turn off send email
+                                    ElseIf retB = vbNo Then ' turn off send email
                                         SendEmailStr = ""
                                     End If
                                 End If
@@ -382,7 +382,7 @@ Partial Public Class frmMain
 
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 GoTo lMethodEnd
             End If
 
@@ -413,7 +413,7 @@ Partial Public Class frmMain
                 ' On failure, unless retB = 2, the services and the invoice-break check are
                 ' skipped for this record.
                 If Not ProcessTheBaseAndLease(TheLineNo, UseMemoStr, TheTrnsDate, TheBillTo, TemplateSalesNm, UseTPriceStr, SendEmailStr, BillableStr, BankAcct, TodayStr, MyMemo, UsePartNumber, MyNPrice, MyTPrice, pOutReason) Then
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                     GoTo lNoPoll3
@@ -422,13 +422,13 @@ Partial Public Class frmMain
                 ' After the prompt, continuing keeps the lines already added for this record.
                 If Not ProcessTheServiceRecs(TheLineNo, ChargeType.SVC, MonoBegNdx, TheServAmt, TheServQty, TheServCost, FreqOption.Billing, BillableStr, BankAcct, TodayStr, MyMemo, UsePartNumber, TemplateSalesNm, MyNPrice, MyTPrice, pOutReason) Then
                     L = L ' line for a bp then leave it in for debugging
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                     lblMsg.Text = "Failed to add lines " & pOutReason
                     DoErrorsNoReturnCancel(lblMsg.Text, "ERROR" & vbTab & InCntWorkingOn & vbTab & CustomerNm & vbTab & lblMsg.Text, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
 
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                 End If
@@ -439,7 +439,7 @@ Partial Public Class frmMain
                 DoEvents()
                 If bStop Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = vbCancel
                     ProcessTheRecord = False
                     lblMsg.Text = "Cancelled (PTR001018)"
                     GoTo lMethodEnd
@@ -533,7 +533,7 @@ NextRecord:
                     If Not qbDoRequest(QBTag, False, Nothing, Nothing, True, True, Nothing,
                                      False, TheInvDate, TheInvNo, PTRHdrLine, False, oRequestMsgSet, pOutReason) Then
                         p = p
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             GoTo lMethodEnd
                         End If
                         ' On a failed post that is not a cancel, the "Done2" external record is
@@ -581,7 +581,7 @@ NextRecord:
 
                         If Not DoInvoiceCustomFieldsAfter(CFDataAR, InvoiceRet, pOutReason) Then
                             p = p
-                            If retB = 2 Then GoTo lMethodEnd
+                            If retB = vbCancel Then GoTo lMethodEnd
                         End If
 
                         If ThisCustomerRet Is Nothing AndAlso chkExternalFileWrite.Checked Then
@@ -601,7 +601,7 @@ NextRecord:
                         Not (UpdateLastServices(FileFrequencyReadingsAR, TheSerialNo, "LastBilledReading", pOutReason)) Then
                             pOutReason = "Failed to update Frequency Billing usages for serial no=" & TheSerialNo & " Name=" & CustomerNm & vbCrLf & pOutReason & vbCrLf & vbCrLf & "Readings will be incorrect for next cycle"
                             DoErrorsNoReturnCancelStop(pOutReason, "WARNING" & vbTab & InCntWorkingOn & vbTab & TheSerialNo & vbTab & Replace(pOutReason, vbCrLf, " "), "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7)
-                            If retB = 2 Then GoTo lMethodEnd
+                            If retB = vbCancel Then GoTo lMethodEnd
                         Else
                             p = p
                         End If

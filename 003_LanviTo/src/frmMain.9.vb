@@ -189,10 +189,10 @@ debugPrint:
                         If Not CustomerInactiveBol AndAlso Not CustomerDeviceInactiveBol Then
                             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & Row & vbTab & pSerialNo & vbTab & Msg & vbTab & Row, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
                             ' retB = 2 is the Cancel reply; the line is not added.
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 pOutReason &= " Reply cancel " & retB
                                 GoTo fun0
-                            ElseIf retB = 2 Then
+                            ElseIf retB = vbCancel Then
                                 GoTo fun0
                             End If
 
@@ -257,7 +257,7 @@ debugPrint:
                     ' callers see a cancel.
                     If bStop Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = vbCancel
                         GoTo fun0
                     End If
                     Desc = DescReplace(pDesc)
@@ -328,12 +328,12 @@ debugPrint:
                             If Not ExternalPopulateSub(pFromWhere, qbCommon.InvoiceAdd, CType(qbCommon.ThisCustomerRet, Interop.QBFC16.ICustomerRet), qbCommon.InvoiceLineAdd, Nothing, False, False, False, False, False, False, False, pOutReason) Then
                                 ' retB = 2 means the external write was cancelled. The invoice
                                 ' line is already added, but the function leaves early.
-                                If retB = 2 Then
+                                If retB = vbCancel Then
                                     GoTo fun0
                                 Else
                                     pOutReason = "Write to Extern file failed " & pOutReason
                                     DoErrorsNoReturnCancelStop(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         ' Cancel only changes the return value to False; the
                                         ' line added above stays on the invoice.
                                         QBOLIBol = False

@@ -41,7 +41,7 @@ Friend Class frmQBConnectDist
 		' below.
 		If Not Logical_Form_Load(False, False, False, False, "", WorkReason) Then
 			lblMsg.Text = "Failed  in frm QB Connect Dist " & WorkReason
-			If retB = 2 Then Close() : GoTo Out
+			If retB = vbCancel Then Close() : GoTo Out
 			' following in case of can't connect
 			Timer1.Enabled = False : cmdContinue.Enabled = False
 		Else
