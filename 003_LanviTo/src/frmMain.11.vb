@@ -256,7 +256,7 @@ L2:
                 CommonM.Msg = "Do Billing import for file" & vbCrLf & InputFFn & "?"
                 CommonM.Msg &= vbCrLf & vbCrLf & "File name was previously imported on " & pdDateProcess.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & pdStatus _
                     & pdMsg & vbCrLf & "Company=" & pdCompany
-                retB = MsgBox(CommonM.Msg, CType(MsgBoxStyle.YesNo, MsgBoxStyle))
+                retB = MsgBox(CommonM.Msg, MsgBoxStyle.YesNo)
                 ' No (7) re-enables the controls and returns without importing. Yes imports the
                 ' file again.
                 If retB = vbNo Then

@@ -121,14 +121,14 @@ Partial Public Class frmMain
 		
 		' Set to empty strings so the add and modify calls receive "" rather than Nothing when
 		' card columns are not read.
-		sCardNum = CStr("")
-		sCardNum = CStr("")
-        sExpDate = CStr("")
-        sCardName = CStr("")
-        sCVV2 = CStr("")
-        sIAddr1 = CStr("")
-        sICity = CStr("")
-        sIState = CStr("")
+		sCardNum = ""
+		sCardNum = ""
+        sExpDate = ""
+        sCardName = ""
+        sCVV2 = ""
+        sIAddr1 = ""
+        sICity = ""
+        sIState = ""
         ' Card columns are read only when card handling is available and option 0 is checked. The
         ' rest of the card and billing address columns are read only when a card number is
         ' present, so the card fields are all filled or all empty.

@@ -38,24 +38,24 @@ Partial Public Class frmMain
 
                 'See if we have PageConnect, TonerCenter or XPPS
 
-                If DirectCast(a2, Object(,))(4, 2) = "XPPS" Then
+                If a2(4, 2) = "XPPS" Then
                     FileIsNotXPPSLike = False
                     DoingFileTypeAR(0) = True
-                ElseIf DirectCast(a2, Object(,))(4, 2) = "PageConnect" Then
+                ElseIf a2(4, 2) = "PageConnect" Then
                     FileIsNotXPPSLike = False
                     DoingFileTypeAR(1) = True
 
-                ElseIf DirectCast(a2, Object(,))(3, 1) IsNot Nothing AndAlso DirectCast(a2, Object(,))(3, 1).ToString.StartsWith("Consolidated CPI Billing") Then
+                ElseIf a2(3, 1) IsNot Nothing AndAlso a2(3, 1).ToString.StartsWith("Consolidated CPI Billing") Then
                     FileIsNotXPPSLike = True
                     DoingFileTypeAR(3) = True
-                ElseIf (DirectCast(a2, Object(,))(3, 1) IsNot Nothing AndAlso StrComp(LCase(DirectCast(a2, Object(,))(3, 1).ToString), "serialnumber") = 0) OrElse
-                       (DirectCast(a2, Object(,))(4, 1) IsNot Nothing AndAlso StrComp(LCase(DirectCast(a2, Object(,))(4, 1).ToString), "serialnumber") = 0) Then
+                ElseIf (a2(3, 1) IsNot Nothing AndAlso StrComp(LCase(a2(3, 1).ToString), "serialnumber") = 0) OrElse
+                       (a2(4, 1) IsNot Nothing AndAlso StrComp(LCase(a2(4, 1).ToString), "serialnumber") = 0) Then
                     FileIsNotXPPSLike = True
                     DoingFileTypeAR(6) = True
 
                     ' Row 3 is the heading row when A3 holds the heading, otherwise row 4. Column
                     ' 7 is G on that row.
-                    If DirectCast(a2, Object(,))(3, 1) IsNot Nothing AndAlso StrComp(LCase(DirectCast(a2, Object(,))(3, 1).ToString), "serialnumber") = 0 Then
+                    If a2(3, 1) IsNot Nothing AndAlso StrComp(LCase(a2(3, 1).ToString), "serialnumber") = 0 Then
                         RowStart = 3
                     Else
                         RowStart = 4
@@ -63,7 +63,7 @@ Partial Public Class frmMain
                     ' A "METER START DATE" column shifts mono readings one further right. With
                     ' pgmFContractID=5 this gives begin 8, end 10, usage 11, overage 12; otherwise
                     ' 7, 9, 10, 11.
-                    If StrComp(UCase(Convert.ToString(DirectCast(a2, Object(,))(RowStart, 7))), "METER START DATE") = 0 Then
+                    If StrComp(UCase(Convert.ToString(a2(RowStart, 7))), "METER START DATE") = 0 Then
                         pgmFMonoBeg = pgmFContractID + 3
                         pgmFMonoEnd = pgmFMonoBeg + 2
                         pgmFMonoUsage = pgmFMonoEnd + 1

@@ -132,7 +132,7 @@ debugPrint:
 
     End Function
     Private Function DoAddLine(ByVal pFromWhere As String, ByVal pItem As String, ByVal pServNm As String, ByVal pDevice As String, ByVal pSerialNo As String, ByVal pBegStr As String, ByVal pEndStr As String, ByVal pQtyStr As String, ByVal pPriceStr As String, ByVal pAmtStr As String, ByVal pServicePtr As Short, ByVal pTemplateSales As String, ByVal pPendingStr As String, ByVal pClass As String, ByVal pDesc As String, ByVal pToPrintStr As String, ByVal pToEmailStr As String, Optional ByVal pForceDo As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
-        Dim pClassCombo As System.Windows.Forms.ComboBox = CType(Nothing, System.Windows.Forms.ComboBox)
+        Dim pClassCombo As System.Windows.Forms.ComboBox = Nothing
         Dim L As Integer
         Dim O As Integer
         Dim I As Integer
