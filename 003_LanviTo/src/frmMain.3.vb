@@ -69,9 +69,9 @@ Partial Class frmMain
     ''' element must be a TextBox, or the For Each cast throws. A Nothing collection also throws,
     ''' and an empty one attaches nothing.
     ''' </summary>
-    Public Sub AddHanders()
+    Public Sub AddHandlers()
         For Each ctl As TextBox In txtExtraSpaceLines
-            ' AddHandler does not check for an earlier hook. If AddHanders runs twice,
+            ' AddHandler does not check for an earlier hook. If AddHandlers runs twice,
             ' txtExtraSpaceLines_Validating fires twice for each Validating event on each box.
             AddHandler ctl.Validating, AddressOf Me.txtExtraSpaceLines_Validating
         Next
@@ -84,10 +84,10 @@ Partial Class frmMain
 
         CommonM.MakeCtlArray(_txtExtraSpaceLines_0, txtExtraSpaceLines, 10, Me)
 
-        ' This call has to stay after the MakeCtlArray call above. AddHanders loops over
+        ' This call has to stay after the MakeCtlArray call above. AddHandlers loops over
         ' txtExtraSpaceLines, so running it first would wire whatever the collection held at that
         ' moment, or throw if it were still Nothing.
-        AddHanders()
+        AddHandlers()
 
     End Sub
 
