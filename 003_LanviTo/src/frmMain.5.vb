@@ -8,7 +8,7 @@ Partial Public Class frmMain
     Private Function DoTheFile(Optional ByRef pOutReason As String = "") As Boolean
         Dim FunctionReturnValue As Boolean = Nothing
         Dim SelCnt As Integer = Nothing
-        Dim TransDateFirst As Date = Nothing
+        Dim pdDateProcess As Date = Nothing
         Dim F As Integer = 0
         Dim i As Integer = 0
         Dim n As Integer = 0
@@ -33,9 +33,9 @@ Partial Public Class frmMain
         'Activities:   Do the file.
         Dim fCnt As Integer
         Dim sPrompt As String
-        Dim problem As String
-        Dim bVis As String
-        Dim Doi As String
+        Dim pdCompany As String
+        Dim pdMsg As String
+        Dim pdStatus As String
 
         Try
 
@@ -115,11 +115,11 @@ Partial Public Class frmMain
                 ' The previously-imported warning applies only when thisPV is 7 or higher, testing
                 ' is off and no command is set.
                 If ((((thisPV >= 7))) And (MyTesting = False)) And (MyCommand = "") Then
-                    Doi = ""
-                    bVis = ""
-                    problem = ""
-                    If DoneControl.FileNameIsItDone(InputFFn, TransDateFirst, Doi, bVis, problem, -3, "") Then
-                        lblMsg.Text &= vbCrLf & vbCrLf & "File name was previously imported on " & TransDateFirst.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & Doi & bVis & vbCrLf & "Company=" & problem
+                    pdStatus = ""
+                    pdMsg = ""
+                    pdCompany = ""
+                    If DoneControl.FileNameIsItDone(InputFFn, pdDateProcess, pdStatus, pdMsg, pdCompany, -3, "") Then
+                        lblMsg.Text &= vbCrLf & vbCrLf & "File name was previously imported on " & pdDateProcess.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & pdStatus & pdMsg & vbCrLf & "Company=" & pdCompany
                     End If
                 End If
                 If SelCnt = 1 Then
