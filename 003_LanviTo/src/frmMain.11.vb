@@ -43,8 +43,8 @@ Partial Public Class frmMain
 
         On Error GoTo L2
         'get first day of period start & last day
-        Dim myFirstDayOfMo As Date
-        Dim myLastDayOfMo As Date
+        Dim myDateEffective As Date
+        Dim myDateEnd As Date
         i = i
         Dim daycount As Short, frac As Double, iim As Integer
         Dim sSql As String, rc As Integer
@@ -102,11 +102,11 @@ Partial Public Class frmMain
                 If NoMore Then
                     Exit Do
                 End If
-                myLastDayOfMo = ODBCm.ODBCRSCustomerItems.Fields("DateEnd").Value
-                myFirstDayOfMo = ODBCm.ODBCRSCustomerItems.Fields("DateEffective").Value
+                myDateEnd = ODBCm.ODBCRSCustomerItems.Fields("DateEnd").Value
+                myDateEffective = ODBCm.ODBCRSCustomerItems.Fields("DateEffective").Value
 
-                WhereAT = "CPCinMO have one" & myFirstDayOfMo & "/" & myLastDayOfMo
-                If pPeriodEnd >= myFirstDayOfMo AndAlso pPeriodEnd <= myLastDayOfMo Then
+                WhereAT = "CPCinMO have one" & myDateEffective & "/" & myDateEnd
+                If pPeriodEnd >= myDateEffective AndAlso pPeriodEnd <= myDateEnd Then
                     Dim v As Object
 
                     v = Nothing
@@ -127,11 +127,11 @@ Partial Public Class frmMain
                 End If
                 CIRow = ODBCm.drCustomerItemsAR(x1 - 1)
                 'get dates
-                myLastDayOfMo = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEnd", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
-                myFirstDayOfMo = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEffective", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
+                myDateEnd = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEnd", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
+                myDateEffective = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEffective", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
 
-                WhereAT = "CPCinMO(dt) have one" & myFirstDayOfMo & "/" & myLastDayOfMo
-                If pPeriodEnd >= myFirstDayOfMo AndAlso pPeriodEnd <= myLastDayOfMo Then
+                WhereAT = "CPCinMO(dt) have one" & myDateEffective & "/" & myDateEnd
+                If pPeriodEnd >= myDateEffective AndAlso pPeriodEnd <= myDateEnd Then
                     dRenewalBase = Val(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "BaseAmt", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
                     dRenewalLease = Val(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "LeaseAmt", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
                 End If
@@ -147,7 +147,7 @@ Partial Public Class frmMain
             'iif frac is full month then nothing should change
             'apply frac to renewal amts
 
-            WhereAT = "CPCinMO have 222 " & myFirstDayOfMo & "/" & myLastDayOfMo
+            WhereAT = "CPCinMO have 222 " & myDateEffective & "/" & myDateEnd
             ' Scaling happens on every pass of the loop, not only for the row whose dates cover
             ' pPeriodEnd, so the row-count checks above bound how many times the factor is
             ' applied.
@@ -169,7 +169,7 @@ Partial Public Class frmMain
                 ' ends instead when x1 passes the array length.
                 ODBCm.ODBCRSCustomerItems.MoveNext()
             End If
-            WhereAT = "CPCinMO Moved Next " & myFirstDayOfMo & "/" & myLastDayOfMo
+            WhereAT = "CPCinMO Moved Next " & myDateEffective & "/" & myDateEnd
             ' The result becomes True only after a full pass, so an empty recordset or array
             ' returns False.
             CalculatePCinMonth = True
