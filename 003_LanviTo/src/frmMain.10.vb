@@ -450,15 +450,15 @@ Partial Public Class frmMain
                 CommonHeadingsM.GetFldIfThere(ThePeriodEndStr, pgmFInvoicePeriodEnd, False, 0, Nothing, False) 'Invoice Ending
                 If ThePeriodBeginStr = "" Then ThePeriodBeginStr = ThePeriodBeginSavedStr
                 If ThePeriodEndStr = "" Then ThePeriodEndStr = ThePeriodEndSavedStr
-                Dim CurrenBillingEndDate As Date
+                Dim CurrentBillingEndDate As Date
 
                 ' CDate throws on a non-date period string. The Catch below then reports it and
                 ' the result is False.
-                CurrenBillingEndDate = CDate(ThePeriodEndStr)
+                CurrentBillingEndDate = CDate(ThePeriodEndStr)
 
                 WhereAT = "Get Prices - Renewal get pc "
                 ' CalculatePCinMonth may change the price slots in place.
-                If Not CalculatePCinMonth(CurrenBillingEndDate, CDate(ThePeriodBeginStr), CDate(ThePeriodEndStr),
+                If Not CalculatePCinMonth(CurrentBillingEndDate, CDate(ThePeriodBeginStr), CDate(ThePeriodEndStr),
                                            TheContractDateEffective, TheContractDateEnd, pOutPriceDblAR, pOutReason) Then
                     WhereAT = "Get Prices - Renewal get pc failed "
                     ' A failed proration stops the lookup only when retB is 2. Otherwise the
