@@ -34,8 +34,8 @@ Partial Public Class frmMain
         Dim bQBRequestDone As Boolean = False
         Dim i As Integer = 0
         Dim p As Integer = 0
-        Dim imatch As Integer = 0
-        Dim xxx As Integer = 0
+        Dim DotPos As Integer = 0
+        Dim AtPos As Integer = 0
         Dim TheFlds As String = "" ' first fields usually date, type, ref no to next blank field
         Dim JunkEmail As String = ""
         Dim TheInvNo As String = ""
@@ -355,9 +355,9 @@ Partial Public Class frmMain
 
                                 ' Only checks that both "@" and "." appear somewhere. An empty
                                 ' address fails and prompts; "x.y@z" passes.
-                                xxx = InStr(JunkEmail, "@")
-                                imatch = InStr(JunkEmail, ".")
-                                If xxx = 0 OrElse imatch = 0 Then
+                                AtPos = InStr(JunkEmail, "@")
+                                DotPos = InStr(JunkEmail, ".")
+                                If AtPos = 0 OrElse DotPos = 0 Then
 
                                     Msg = "Email address (" & JunkEmail & ") is invalid for cust=" & CustomerNm & vbCrLf &
                                     "Will you fix in QB first then Continue or NO to NOT set to email "
