@@ -27,7 +27,7 @@ Partial Public Class frmMain
         Dim RetStr As String = ""
 
         Dim Str As String
-        Dim SerNo As String = ""
+        Dim ModelStr As String = ""
 
         Dim CustomerStr As String = ""
         Dim CustomerStr1 As String = ""
@@ -349,20 +349,20 @@ Partial Public Class frmMain
                     Else
                         WhereAT = "DTT -  opt DB None " & Row
                         MySerNo = ""
-                        Call GetFldIfThere(SerNo, pgmFModel, False, 0, Nothing, False)
+                        Call GetFldIfThere(ModelStr, pgmFModel, False, 0, Nothing, False)
                         ' Rows whose model is in the ignore list are dropped. An exact match
                         ' is tried first, then a trimmed, case-insensitive pass. The loop
                         ' reuses s, so its earlier value is lost.
                         If thisPV >= PVersion.Professional AndAlso IgnoreModelsAR IsNot Nothing AndAlso IgnoreModelsNdx > 0 Then
 
-                            If SerNo <> "" Then
-                                If IgnoreModelsAR.Contains(SerNo) Then
+                            If ModelStr <> "" Then
+                                If IgnoreModelsAR.Contains(ModelStr) Then
                                     GoTo NxtRow
                                 Else
                                     For Each s In IgnoreModelsAR
                                         s = Trim(s)
                                         If s <> "" Then
-                                            If s.ToUpper = SerNo.ToUpper Then
+                                            If s.ToUpper = ModelStr.ToUpper Then
                                                 ' This name is in the list of names to ignore
                                                 GoTo NxtRow
 
