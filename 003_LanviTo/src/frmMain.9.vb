@@ -118,8 +118,8 @@ Partial Public Class frmMain
             ' reason starts with "xxx".
             pOutReason = "xxx Err=" & Err.Number & " " & ex.Message
             If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
-            Dim foo As String
-            foo = Strings.Right(ex.StackTrace, 10)
+            Dim StackTail As String
+            StackTail = Strings.Right(ex.StackTrace, 10)
             If MyTesting Then Stop
             DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
 
@@ -358,9 +358,9 @@ debugPrint:
             ' to the reason.
             If Ern > 70 AndAlso Ern < 80 Then pOutReason &= " FFn=" & TheFFN
             If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
-            Dim foo As String
+            Dim StackTail As String
 
-            foo = Strings.Right(ex.StackTrace, 20)
+            StackTail = Strings.Right(ex.StackTrace, 20)
             If MyTesting Then Stop
             DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
 
