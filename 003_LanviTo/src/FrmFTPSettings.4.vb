@@ -192,18 +192,18 @@ Get_Files_In_Folder_List_Err:
         End If
     End Sub
 
-    Private ba As Boolean
+    Private SavingSettings As Boolean
     Private Sub cmdSaveSettings_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdSaveSettings.Click
-        ' The ba flag and the disabled button keep a second click from starting another save
+        ' SavingSettings and the disabled button keep a second click from starting another save
         ' before this one finishes.
-        If ba = True Then Exit Sub
-        ba = True
+        If SavingSettings = True Then Exit Sub
+        SavingSettings = True
         cmdSaveSettings.Enabled = False
         iniChanged = True
         SaveSettings(Nothing, False, "")
         lblMsg.Text = "Settings Saved"
         cmdSaveSettings.Enabled = True
-        ba = False
+        SavingSettings = False
     End Sub
 
     Private Sub cmdClose_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdClose.Click

@@ -17,20 +17,20 @@ Imports Newtonsoft
 Partial Public Class frmMain
 	Inherits System.Windows.Forms.Form
 
-    Private bf As Boolean
+    Private SavingSettings As Boolean
 
     '---------------------------------------------------------------------------------------------------
     Private Sub cmdSaveSettings_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSaveSettings.Click
-        ' bf stops a second click from starting another save while one is still running.
-        If bf Then Exit Sub
-        bf = True
+        ' SavingSettings stops a second click from starting another save while one is still running.
+        If SavingSettings Then Exit Sub
+        SavingSettings = True
         cmdSaveSettings.Enabled = False
         iniChanged = True
         'save settings  
         SaveSettings(Nothing, False, "")
         lblMsg.Text = "Settings Saved"
         cmdSaveSettings.Enabled = True
-        bf = False
+        SavingSettings = False
     End Sub
 
     '-------------------------------------------------------------------------------------------------- 
