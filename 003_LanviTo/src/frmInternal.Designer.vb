@@ -9,9 +9,9 @@ Partial Friend Class frmInternal
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()> Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
         If Disposing Then
-            If Not bd Then
+            If Not TerminateDone Then
                 Form_Terminate_Renamed()
-                bd = True
+                TerminateDone = True
             End If
             If Not components Is Nothing Then
                 components.Dispose()

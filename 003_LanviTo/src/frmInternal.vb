@@ -11,5 +11,5 @@ Partial Friend Class frmInternal
     ''' </summary>
     Dim iniRead As Boolean
     ''' <summary>Set once Form_Terminate_Renamed has run from Dispose.</summary>
-    Private bd As Boolean
+    Private TerminateDone As Boolean
 End Class

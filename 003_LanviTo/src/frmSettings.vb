@@ -37,6 +37,6 @@ Partial Friend Class frmSettings
 	''' </summary>
 	Private iniRead As Boolean
 	''' <summary>Set once Form_Terminate_Renamed has run from Dispose.</summary>
-	Private bj As Boolean
+	Private TerminateDone As Boolean
 
 End Class
