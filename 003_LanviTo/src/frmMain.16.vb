@@ -16,10 +16,10 @@ Partial Public Class frmMain
         Dim s As String
         Dim FirstRowCol As String
         Dim FirstRowRec As String
-        Dim PrevFile As String
-        Dim ef As String
-        Dim NbrOfCusts As String
-        Dim FirstListNbrItmRec As String = ""
+        Dim NameMsg As String
+        Dim MyQBNameOrPP As String
+        Dim myPPName As String
+        Dim MySerNo As String = ""
         Dim ar1 As String() = Nothing
         Dim ar2 As String() = Nothing
         Dim v2 As String
@@ -33,7 +33,7 @@ Partial Public Class frmMain
         Dim LMsg As String
         Dim DTS As String = Nothing
         Dim bol As Boolean
-        Dim TheQtys() As Double
+        Dim DtPreDblAR() As Double
         Dim DeviceTotalAmtAR() As Double
         Dim DeviceTotal1StAmtAR() As Double
         Dim PrevRowNumber As Integer
@@ -85,12 +85,12 @@ Partial Public Class frmMain
         SkipSPLs = False
 
         FirstRowCol = ""
-        PrevFile = ""
+        NameMsg = ""
         FirstRowRec = ""
-        ef = ""
-        NbrOfCusts = ""
+        MyQBNameOrPP = ""
+        myPPName = ""
 
-        ReDim TheQtys(lUsedRows)
+        ReDim DtPreDblAR(lUsedRows)
         ReDim ar1(lUsedRows)
         ReDim ar2(lUsedRows)
 
@@ -121,7 +121,7 @@ Partial Public Class frmMain
 
             ' Capacity grows by the current file's row count so rows from several files fit. ReDim
             ' x(n) gives n+1 slots, so a length of 101 plus a file with 50 used rows becomes 152.
-            ReDim Preserve TheQtys(lUsedRows + TheQtys.Length)
+            ReDim Preserve DtPreDblAR(lUsedRows + DtPreDblAR.Length)
             ReDim Preserve ar1(lUsedRows + ar1.Length)
             ReDim Preserve ar2(lUsedRows + ar2.Length)
 
@@ -146,7 +146,7 @@ Partial Public Class frmMain
                 End If
             End If
 
-            If Not ProcessTheFileRowsPass1(bol, TheQtys, myndx, ndxx, NbrOfCusts, ef, FirstListNbrItmRec, ar1, PrevFile, pOutReason) Then
+            If Not ProcessTheFileRowsPass1(bol, DtPreDblAR, myndx, ndxx, myPPName, MyQBNameOrPP, MySerNo, ar1, NameMsg, pOutReason) Then
                 Ndx = Ndx
                 If retB = vbCancel Then
                     GoTo GetOut
@@ -206,8 +206,8 @@ Partial Public Class frmMain
         ReDim Preserve ar1(ndxx - 1)
         ReDim Preserve ar2(ndxx - 1)
         WhereAT = "DTT - After Recs AR  " & Row
-        If PrevFile <> "" Then
-            CommonM.Msg = "The Following names were not found in " & AccntAP & vbCrLf & "Input Name, QB Name, Ser#" & vbCrLf & PrevFile & vbCrLf & vbCrLf
+        If NameMsg <> "" Then
+            CommonM.Msg = "The Following names were not found in " & AccntAP & vbCrLf & "Input Name, QB Name, Ser#" & vbCrLf & NameMsg & vbCrLf & vbCrLf
             v2 = CommonM.Msg
             ' The dialog shows at most 600 characters, while the log line gets the full list.
             If Len(v2) > 600 Then
@@ -281,7 +281,7 @@ Partial Public Class frmMain
                 CommonM.retB = vbCancel
             Else
 
-                If Not ProcessTheFilePass2Sorted(PrevRowNumber, ndxx, DoPayablesOnly, DeviceTotalAmtAR, DeviceTotal1StAmtAR, Pass2Num1, Pass2Str1, Pass2Str2, Pass2Num2, ar1, ef, FirstListNbrItmRec, pOutReason) Then
+                If Not ProcessTheFilePass2Sorted(PrevRowNumber, ndxx, DoPayablesOnly, DeviceTotalAmtAR, DeviceTotal1StAmtAR, Pass2Num1, Pass2Str1, Pass2Str2, Pass2Num2, ar1, MyQBNameOrPP, MySerNo, pOutReason) Then
                     GoTo GetOut
                 End If
 
@@ -298,17 +298,17 @@ Partial Public Class frmMain
                     Next
                     Ndx = Ndx
                     D5 = 0
-                    For x As Integer = 0 To UBound(TheQtys) - 1
-                        D5 = D5 + TheQtys(x)
+                    For x As Integer = 0 To UBound(DtPreDblAR) - 1
+                        D5 = D5 + DtPreDblAR(x)
                     Next
                     Ndx = Ndx
-                    For x As Integer = 0 To UBound(TheQtys) - 1
+                    For x As Integer = 0 To UBound(DtPreDblAR) - 1
                         For y As Integer = 0 To UBound(DeviceTotalAmtAR) - 1
-                            If TheQtys(x) = DeviceTotalAmtAR(y) Then
+                            If DtPreDblAR(x) = DeviceTotalAmtAR(y) Then
                                 GoTo GotCust
                             End If
                         Next
-                        If TheQtys(x) <> 0 Then
+                        If DtPreDblAR(x) <> 0 Then
                             Ndx = Ndx
                         End If
 GotCust:
