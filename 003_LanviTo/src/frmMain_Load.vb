@@ -201,8 +201,8 @@ Partial Public Class frmMain
 		On Error GoTo derr
 
         Dim TextLine As String = ""
-        ' eicl records whether the log was open, so that it can be reopened afterwards.
-        Dim eicl As Boolean = ErrLogOpened 'close and open log file if necessary
+        ' ErrLogWasOpen records whether the log was open, so that it can be reopened afterwards.
+        Dim ErrLogWasOpen As Boolean = ErrLogOpened 'close and open log file if necessary
         Dim TheErrFFNSave As String = TheErrFFN
         Dim sCRLF As String
         Dim sFFNdest As String
@@ -246,7 +246,7 @@ Partial Public Class frmMain
                     Sleep(1000)
 
 
-                    If eicl Then
+                    If ErrLogWasOpen Then
                         OpenErrLog("APPEND", True, True, "")
                     End If
                 Else
