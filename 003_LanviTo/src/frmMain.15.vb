@@ -32,20 +32,20 @@ Partial Public Class frmMain
         ' which goes to L1 with the dates in WhereAT.
         If CDate(Sn1) > CDate(Sn2) Then Date1Greater = True
         For Idx As Integer = 0 To 4
-            Dim Refr As Integer = Idx * pgmFNoInFileSetCon
-            iFld = pgmFMonoBeg + Refr
+            Dim FldOffset As Integer = Idx * pgmFNoInFileSetCon
+            iFld = pgmFMonoBeg + FldOffset
             GetFldIfThere(Sn1, iFld, , , nxtFlds)
             GetFldIfThere(Sn2, iFld)
             ' Keep the earlier beginning reading; the current line's value is written back only
             ' when the next line ends later.
             If Date1Greater Then Sn1 = Sn2
             PutFldIfThere(Sn1, iFld)
-            iFld = pgmFMonoEnd + Refr
+            iFld = pgmFMonoEnd + FldOffset
             GetFldIfThere(Sn1, iFld, , , nxtFlds)
             GetFldIfThere(Sn2, iFld)
             If Date1Greater Then Sn2 = Sn1
             PutFldIfThere(Sn2, iFld)
-            iFld = pgmFMonoOverage + Refr
+            iFld = pgmFMonoOverage + FldOffset
             GetFldIfThere(Sn1, iFld)
             GetFldIfThere(Sn2, iFld, , , nxtFlds)
             ' Val gives 0 for blank text, so "12.5" plus "" is stored as "12.50".
@@ -54,7 +54,7 @@ Partial Public Class frmMain
             D1 = D1 + D2
             PutFldIfThere(Format(D1, "0.00"), iFld)
             '
-            iFld = pgmFMonoUsage + Refr
+            iFld = pgmFMonoUsage + FldOffset
             GetFldIfThere(Sn1, iFld)
             GetFldIfThere(Sn2, iFld, , , nxtFlds)
             D1 = Val(Sn1)
