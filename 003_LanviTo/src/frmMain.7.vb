@@ -13,7 +13,7 @@ Partial Public Class frmMain
     ''' overwritten as working values. pOutReason carries the failure text.
     ''' </summary>
     Private Function ProcessTheServiceRecs(ByRef pServicePtr As Int32, ByRef pCBONOinSet As Int16, ByRef pNdxPgm As Int32,
-                                           ByRef pMyCBOOFfset As Int32, ByRef pCBOPtr As Int32, ByRef pMyFldOffsset As Int32,
+                                           ByRef pMyCBOOFfset As Int32, ByRef pCBOPtr As Int32, ByRef pMyFldOffset As Int32,
                                            ByRef pCBOUsageEn As Integer, ByRef pBillableStr As String, ByRef pMyAccntBank As String,
                                            ByRef pMyPayDateStr As String, ByRef pmyPendingStr As String, ByRef pMyPurchaseAmtStr As String,
                                            ByRef pMyTemplateSales As String, ByVal pMyToEmailStr As String, ByVal pMyToPrintStr As String,
@@ -53,9 +53,9 @@ Partial Public Class frmMain
                 ' Control and field offsets are per service set. For example, with 4 controls per
                 ' set, service 2 starts at control 8.
                 pMyCBOOFfset = pServicePtr * pCBONOinSet
-                pMyFldOffsset = pServicePtr * pgmFNoInFileSetCon
-                GetFldIfThere(strBeg, pgmFMonoBeg + pMyFldOffsset, False, 0, Nothing, False)
-                GetFldIfThere(strEnd, pgmFMonoEnd + pMyFldOffsset, False, 0, Nothing, False)
+                pMyFldOffset = pServicePtr * pgmFNoInFileSetCon
+                GetFldIfThere(strBeg, pgmFMonoBeg + pMyFldOffset, False, 0, Nothing, False)
+                GetFldIfThere(strEnd, pgmFMonoEnd + pMyFldOffset, False, 0, Nothing, False)
                 reterr = strBeg <> "" AndAlso strEnd <> "" _
                         AndAlso strBeg.Contains(".") = False AndAlso strEnd.Contains(".") = False _
                         AndAlso (Val(strBeg) <> 0 OrElse Val(strEnd) <> 0)
@@ -108,7 +108,7 @@ Partial Public Class frmMain
                 ClassSalesLine = ""
                 TheOverQtyDbl = 0
                 pMyCBOOFfset = pServicePtr * pCBONOinSet
-                pMyFldOffsset = pServicePtr * pgmFNoInFileSetCon
+                pMyFldOffset = pServicePtr * pgmFNoInFileSetCon
                 pCBOPtr = pMyCBOOFfset + pCBOUsageEn
                 If optFileTypeAxess.Checked Then ' Charter AXESS
                     GetFldIfThere(strBeg, pgmfServiceType, True, 0, Nothing, reterr)
@@ -125,7 +125,7 @@ Partial Public Class frmMain
                     If strBeg.EndsWith("COLOR") Then
                         pServicePtr = pServicePtr + 1
                         pMyCBOOFfset = pServicePtr * pCBONOinSet
-                        pMyFldOffsset = 0
+                        pMyFldOffset = 0
                         pCBOPtr = pMyCBOOFfset + pCBOUsageEn
                         Item = cboItemsListOf.Item(pCBOPtr).Text
                     End If
@@ -135,21 +135,21 @@ Partial Public Class frmMain
                 ThePriceDbl = CustPricesDblAR(pServicePtr)
 
                 ' usage "IN" the file
-                pNdxPgm = pgmFMonoBeg + pMyFldOffsset
+                pNdxPgm = pgmFMonoBeg + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 ' Val returns 0 for blank or non-numeric text and stops at the first non-numeric
                 ' character, so "12abc" gives 12.
                 TheBeg = Val(strBeg)
                 TheBegStr = strBeg
-                pNdxPgm = pgmFMonoEnd + pMyFldOffsset
+                pNdxPgm = pgmFMonoEnd + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheEnd = Val(strBeg)
                 TheEndStr = strBeg
-                pNdxPgm = pgmFMonoInclude + pMyFldOffsset
+                pNdxPgm = pgmFMonoInclude + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheIncl = Val(strBeg)
                 TheInclStr = strBeg
-                pNdxPgm = pgmFMonoUsage + pMyFldOffsset
+                pNdxPgm = pgmFMonoUsage + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheUsageLng = Val(strBeg)
                 TheUsageTrueLng = TheUsageLng
@@ -218,16 +218,16 @@ Partial Public Class frmMain
                 Else
 
                     ' Get the overage info from the Excel file
-                    pNdxPgm = pgmFMonoOverage + pMyFldOffsset
+                    pNdxPgm = pgmFMonoOverage + pMyFldOffset
                     GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                     TheOverQtyDbl = Val(strBeg)
-                    pNdxPgm = pgmFMonoAdj + pMyFldOffsset
+                    pNdxPgm = pgmFMonoAdj + pMyFldOffset
                     GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                     MyAdj = Val(strBeg)
 
-                    GetFldIfThere(rawData, pgmFMonoBeg + pMyFldOffsset, False, 0, Nothing, False)
+                    GetFldIfThere(rawData, pgmFMonoBeg + pMyFldOffset, False, 0, Nothing, False)
                     ' and we calculate out end with Beg above + the usage (it should be the beg + what is in the file)
-                    GetFldIfThere(rawEnd, pgmFMonoEnd + pMyFldOffsset, False, 0, Nothing, False)
+                    GetFldIfThere(rawEnd, pgmFMonoEnd + pMyFldOffset, False, 0, Nothing, False)
                     fnDebug("Process The Service Recs Beg=" & rawData & " end=" & rawEnd & " service ptr=" & pServicePtr, 5, False, True, True, False)
                     ' Frequency BEGEND
                     If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
@@ -545,7 +545,7 @@ Partial Public Class frmMain
                             ClassPurchaseLine = ClassSalesLine
                         End If
                         ' usage "IN" the file
-                        GetFldIfThere(strBeg, pgmFMonoOverage + pMyFldOffsset, False, 0, Nothing, False)
+                        GetFldIfThere(strBeg, pgmFMonoOverage + pMyFldOffset, False, 0, Nothing, False)
                         i = Val(strBeg) + MyAdj ' Adjust the overage by the adjustment 12/26/22
                         If MyAdj <> 0 Then strBeg = CStr(i)
 
