@@ -32,14 +32,14 @@ Partial Friend Class frmImportResults
           ByVal pDate As String, ByVal pType As String, ByVal pMsg As String) As Boolean
     Try
       Logical_Form_Load()
-      Dim LI As New ListViewItem(CStr(pCode & ""))
-      LI.SubItems.Add(CStr(pName & ""))
-      LI.SubItems.Add(CStr(pRefNo & ""))
-      LI.SubItems.Add(CStr(pAmt & ""))
-      LI.SubItems.Add(CStr(pDate & ""))
-      LI.SubItems.Add(CStr(pType & ""))
+      Dim LI As New ListViewItem(pCode & "")
+      LI.SubItems.Add(pName & "")
+      LI.SubItems.Add(pRefNo & "")
+      LI.SubItems.Add(pAmt & "")
+      LI.SubItems.Add(pDate & "")
+      LI.SubItems.Add(pType & "")
       ' The callers put the message after a run of tabs; the list shows it without them.
-      LI.SubItems.Add(CStr(pMsg & "").TrimStart(CChar(vbTab)))
+      LI.SubItems.Add((pMsg & "").TrimStart(CChar(vbTab)))
       pLVW.Items.Add(LI)
       Return True
     Catch ex As Exception
