@@ -31,9 +31,9 @@ Friend Class frmBox
         End If
     End Sub
 
-    Function CapLen(ByRef Str_Renamed As Object) As Object
+    Function CapLen(ByRef pCaption As Object) As Object
         Dim ln As Object
-        ln = Len(Str_Renamed)
+        ln = Len(pCaption)
         CapLen = ln * 100
     End Function
 
