@@ -271,7 +271,7 @@ Get_Files_In_Folder_List_Err:
         Dim CurrentNoOfFilesFoundInFolder As Integer = Nothing
 
         ' Stays 0 for any weekday that no Case below handles.
-        Dim RuleNoOfventoriesRequired As Short = 0
+        Dim RuleNoOfFilesRequired As Short = 0
         Dim CurrentDayOfWeek As Short = pLastFileDate.DayOfWeek 'day of filedate - 0=sunday
 
 
@@ -280,27 +280,27 @@ Get_Files_In_Folder_List_Err:
         If pIsDayBefore Then
             Select Case CurrentDayOfWeek
                 Case DayOfWeek.Sunday 'Su=Mon,Tue,We files Wed-1, Tue-2, Mon-3,  - 1ary,2ndary,3rd 
-                    RuleNoOfventoriesRequired = 3 '1st,2nd,3rd
+                    RuleNoOfFilesRequired = 3 '1st,2nd,3rd
                 Case DayOfWeek.Tuesday ' M-Mon - 1ary,2ndary,, 
-                    RuleNoOfventoriesRequired = 2
+                    RuleNoOfFilesRequired = 2
                 Case DayOfWeek.Thursday ' W-Wed 1ary,2ndary,... Tue+1day=Wed
-                    RuleNoOfventoriesRequired = 2
+                    RuleNoOfFilesRequired = 2
                 Case Else
                     CurrentFileNo = CurrentFileNo
             End Select
         Else 'is day of
             Select Case CurrentDayOfWeek
                 Case DayOfWeek.Monday ' M-Mon 1ary,2ndary, Mon, Sun after/above
-                    RuleNoOfventoriesRequired = 3 'Tue-3rd,Wed-2nd,Thur-1st
+                    RuleNoOfFilesRequired = 3 'Tue-3rd,Wed-2nd,Thur-1st
                 Case DayOfWeek.Wednesday ' W-Wed 1ary,2ndary,... Wed, Fri+1day=Sat
-                    RuleNoOfventoriesRequired = 2
+                    RuleNoOfFilesRequired = 2
                 Case DayOfWeek.Friday 'Su=Mon,Tue,Wed files Wed,Thur,Fri 
-                    RuleNoOfventoriesRequired = 2  ' but at this time Thursday if not weekend.
+                    RuleNoOfFilesRequired = 2  ' but at this time Thursday if not weekend.
                 Case Else
                     CurrentFileNo = CurrentFileNo
             End Select
         End If
-        Return RuleNoOfventoriesRequired
+        Return RuleNoOfFilesRequired
 
     End Function
 
