@@ -47,7 +47,7 @@ Module QBCache
     Public ThisCacheItemNdx As Integer
     Public ThisCacheCustomerNdx As Integer
     Public ThisCacheVendorNdx As Integer
-    Public WasBypasssedItems As Boolean
+    Public WasBypassedItems As Boolean
     Public WasCacheEnabled As Boolean
     Public WasBypassedCustomers As Boolean
     Public WasBypassedVendors As Boolean

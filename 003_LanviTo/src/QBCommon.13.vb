@@ -95,7 +95,7 @@ Partial Module qbCommon
                 Dim TestItem As Boolean
                 Dim X1Col As Collection
                 Dim Exact As Boolean
-                Dim AddIfNotFondFlag As Boolean
+                Dim AddIfNotFoundFlag As Boolean
                 Dim DoMaxVers As Boolean = True
                 Dim NextIndex As String = ""
                 Dim qXName As String = ""
@@ -119,7 +119,7 @@ Partial Module qbCommon
                                                     TestItem,
                                                     X1Col,
                                                     Exact,
-                                                    AddIfNotFondFlag,
+                                                    AddIfNotFoundFlag,
                                                     DoMaxVers,
                                                     NextIndex,
                                                     -9,

@@ -21,7 +21,7 @@ Partial Module qbCommon
         Dim pResponse As Short
         Dim AccountType As Short
 
-        Dim AccnountRetList As IAccountRetList
+        Dim AccountRetList As IAccountRetList
         Dim lAccntName As String
         Dim lFullName As String
         AccountQuerySub = False
@@ -144,9 +144,9 @@ CollectionErr1:
                         AccountType = Response.Type.GetValue
 
                         If (AccountType = ENResponseType.rtAccountQueryRs) Then
-                            AccnountRetList = Response.Detail
-                            For pResponse = 0 To (AccnountRetList.Count - 1)
-                                AccountRet = AccnountRetList.GetAt(pResponse)
+                            AccountRetList = Response.Detail
+                            For pResponse = 0 To (AccountRetList.Count - 1)
+                                AccountRet = AccountRetList.GetAt(pResponse)
                                 lAccntName = AccountRet.Name.GetValue
                                 lFullName = AccountRet.FullName.GetValue
                                 ' A missing or unreadable account type is logged, and the account

@@ -145,7 +145,7 @@ Module qbCommonQBOV3
     Public CurrencyDecPlacesIntAR() As Short
     Public CurrencySymbolAR() As String
     Public CurrencyThousandSepAR() As String
-    Public CurrencySysmbolPosAR() As Short
+    Public CurrencySymbolPosAR() As Short
     Public CurrencyXRateAR() As Double
     Public CurrencyDecSepAR() As String
     Public ThisCurrencyNdx As Short
