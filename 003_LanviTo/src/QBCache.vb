@@ -98,7 +98,7 @@ CacheHouse2:
 
         Dim i As Integer
         Dim BuildUsingS As String
-        Dim FldCntdownx5 As Short
+        Dim ProgressCnt As Short
         Dim CacheFilN As String
         Dim FileNum As Short
         Dim tAR() As String
@@ -159,11 +159,11 @@ CacheHouse2:
             recRow = recRow + 1
             ' Progress is shown every 1000 records. The Short counter is reset each time so it
             ' never overflows.
-            FldCntdownx5 = FldCntdownx5 + 1
-            If FldCntdownx5 >= 1000 Then
+            ProgressCnt = ProgressCnt + 1
+            If ProgressCnt >= 1000 Then
                 lblMsgCurr.Text = "Build Lists From Cache Rec# " & VB6.Format(recRow, "#,###,##0")
                 lblMsgCurr.Refresh()
-                FldCntdownx5 = 0
+                ProgressCnt = 0
             End If
 
             Flds = Split(CacheFilN, vbTab)
@@ -750,7 +750,7 @@ GetIIFInvTypeFromOrir_Error:
 
         'pOutIndAR receives a status per delta record: "N" new, "C n" changed at index n, "I" identical
 
-        Dim Qvar As String
+        Dim DeltaStat As String
         Dim qxsFNam As String
         Dim qxsLID As String
         Dim qxsName As String
@@ -825,7 +825,7 @@ GetIIFInvTypeFromOrir_Error:
 
                 For Each CustomerDeltaRet In CustomerDeltaCollection
 
-                    Qvar = ""
+                    DeltaStat = ""
                     ip1 = 0
 
                     ThisCacheCustomerNdx = -99 'just a defined negative for not sure yet
@@ -874,14 +874,14 @@ GetIIFInvTypeFromOrir_Error:
                             End If
 
                             ThisCacheCustomerNdx = ip2
-                            Qvar = "C " & ip2
+                            DeltaStat = "C " & ip2
 
                             CollectionReplace(CustomerCollection, ThisCacheCustomerNdx + 1, CustomerDeltaRet, "Cust Delta")
 
                             qxsName = CustomerDeltaRet.FullName.GetValue
                             ' "I" is set only when the stored full name equals the new one
                             ' exactly, including case, although matching ignores case.
-                            If CustomerFNAR(ip2) = qxsName Then Qvar = "I" 'identical on the input replace
+                            If CustomerFNAR(ip2) = qxsName Then DeltaStat = "I" 'identical on the input replace
 
                             CustomerFNAR(ip2) = Trim(qxsName)
 
@@ -906,12 +906,12 @@ GetIIFInvTypeFromOrir_Error:
 
                         ThisCacheCustomerNdx = CustNdx
                         CustNdx = CustNdx + 1
-                        Qvar = "N"
+                        DeltaStat = "N"
                     End If
 
-                    If Qvar = "N" Then CustomerCollection.Add(CustomerDeltaRet)
+                    If DeltaStat = "N" Then CustomerCollection.Add(CustomerDeltaRet)
 
-                    If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = Qvar
+                    If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = DeltaStat
 
                     iOutRows = iOutRows + 1 'increment outrow
                 Next
@@ -946,7 +946,7 @@ Add_Delta_Cust_Error:
 
         'pOutIndAR receives a status per delta record: "N" new, "C n" changed at index n, "I" identical
 
-        Dim Qvar As String
+        Dim DeltaStat As String
         Dim qxsFNam As String
         Dim qxsLID As String
         Dim qxsName As String
@@ -1010,7 +1010,7 @@ Add_Delta_Cust_Error:
 
                 For Each VendorDeltaRet In VendorDeltaCollection
 
-                    Qvar = ""
+                    DeltaStat = ""
                     ip1 = 0
 
                     ThisCacheVendorNdx = -99 'just a defined negative for not sure yet
@@ -1058,12 +1058,12 @@ Add_Delta_Cust_Error:
                             End If
 
                             ThisCacheVendorNdx = ip2
-                            Qvar = "C " & ip2
+                            DeltaStat = "C " & ip2
 
                             CollectionReplace(VendorCollection, ThisCacheVendorNdx + 1, VendorDeltaRet, "Vend Delta")
                             qxsName = VendorDeltaRet.Name.GetValue
                             On Error GoTo Add_Delta_Vendor_Error
-                            If VendorNameAR(ip2) = qxsName Then Qvar = "I" 'identical on the input replace
+                            If VendorNameAR(ip2) = qxsName Then DeltaStat = "I" 'identical on the input replace
 
                             VendorNameAR(ip2) = qxsName
                             qxsName = VendorDeltaRet.Name.GetValue
@@ -1087,12 +1087,12 @@ Add_Delta_Cust_Error:
                         ThisCacheVendorNdx = VendorNdx
                         VendorNdx = VendorNdx + 1
 
-                        Qvar = "N"
+                        DeltaStat = "N"
                     End If
 
-                    If Qvar = "N" Then VendorCollection.Add(VendorDeltaRet)
+                    If DeltaStat = "N" Then VendorCollection.Add(VendorDeltaRet)
 
-                    If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = Qvar
+                    If IsNothing(pOutIndAR) = False Then pOutIndAR(iOutRows) = DeltaStat
 
                     iOutRows = iOutRows + 1 'increment outrow
                 Next
@@ -1168,7 +1168,7 @@ Add_Delta_Error:
         'pOutIndAR receives a status per delta record: "N" new, "C n" changed at index n, "I" identical
 
         Dim now As Date
-        Dim Qvar As String
+        Dim DeltaStat As String
         Dim qxsFNam As String
         Dim qxsLID As String
         Dim qxsName As String
@@ -1266,7 +1266,7 @@ Add_Delta_Error:
 
             For Each ORItemDeltaRet In ItemDeltaCollection
 
-                Qvar = ""
+                DeltaStat = ""
                 ip1 = 0
                 ThisCacheItemNdx = -99 'just a defined negative for not sure yet
 
@@ -1331,7 +1331,7 @@ Add_Delta_Error:
                             End If
 
                             ThisCacheItemNdx = ip2
-                            Qvar = "C " & ip2  'flags it is in the master list
+                            DeltaStat = "C " & ip2  'flags it is in the master list
 
                             ' Replacement is 1-based, so array index ip2 is collection position
                             ' ip2 + 1.
@@ -1339,7 +1339,7 @@ Add_Delta_Error:
 
                             QBGetValFN(ItemDeltaRet, TStamp, False, False)
                             If ItemXFNAR(ip2) = TStamp Then
-                                Qvar = "I" 'identical on the input replace
+                                DeltaStat = "I" 'identical on the input replace
                             Else
                                 iOfDelta = iOfDelta
                             End If
@@ -1378,13 +1378,13 @@ Add_Delta_Error:
                 ThisCacheItemNdx = ItemXndx
                 ItemXndx = ItemXndx + 1
 
-                Qvar = "N"
+                DeltaStat = "N"
 
 Cache_ItemX_Entry_Exists:
 
                 If ItemCollection.Count <= ThisCacheItemNdx Then ItemCollection.Add(ORItemDeltaRet)
 
-                If Not IsNothing(pOutIndAR) Then pOutIndAR(iOutRows) = Qvar
+                If Not IsNothing(pOutIndAR) Then pOutIndAR(iOutRows) = DeltaStat
                 iOutRows = iOutRows + 1 'increment outrow
             Next
             CollectionClear(ItemDeltaCollection)         'in case user cycles delta queries without an ini update

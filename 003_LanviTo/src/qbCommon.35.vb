@@ -144,7 +144,7 @@ PCDRQR_Error:
         Dim orReportDataList As Interop.QBFC16.IORReportData
         Dim rowType As Interop.QBFC16.ENrowType
         Dim pName1 As String
-        Dim pTxnNo1 As Short
+        Dim NextColID As Short
         Dim nameCol As Short
         Dim dateCol As Short
         Dim typeCol As Short
@@ -171,7 +171,7 @@ PCDRQR_Error:
 
         'Read basic report data: the report title, subtitle, report basis,
         'number of rows and columns, and number of column title rows.
-        pTxnNo1 = 0
+        NextColID = 0
         ReportTitle = ReportRet.ReportTitle.GetValue
         ReportSubtitle = ReportRet.ReportSubtitle.GetValue
         If Not ReportRet.ReportBasis Is Nothing Then ReportBasis = ReportRet.ReportBasis.GetValue
@@ -223,15 +223,15 @@ PCDRQR_Error:
                             End If
                     End Select
 
-                    If colID > pTxnNo1 Then
-                        pTxnNo1 = colID
+                    If colID > NextColID Then
+                        NextColID = colID
                     End If
                 End If
             Next
 
         Next
-        ' pTxnNo1 ends as the highest titled column ID plus one; for IDs 1 to 8 it becomes 9.
-        pTxnNo1 = pTxnNo1 + 1
+        ' NextColID ends as the highest titled column ID plus one; for IDs 1 to 8 it becomes 9.
+        NextColID = NextColID + 1
         'Read report data
         If Not ReportRet.ReportData Is Nothing Then
             ' data first holds the row count for sizing and the log message; it is reused later as

@@ -10,7 +10,7 @@ Imports TypeCode = LanviTo.General.TypeCode
 Partial Module qbCommon
 
 	Public Function BuildCustomDetailReportQuerySub(Optional ByRef pName As Object = "", Optional ByRef pTxnNo As Object = "", Optional ByRef pFromModDate As Object = "", Optional ByRef pToModDate As Object = "", Optional ByRef pFromRepDate As Object = "", Optional ByRef pToRepDate As Object = "", Optional ByRef pJob As Object = "", Optional ByRef pMaxNum As Object = "", Optional ByRef pGetLineItems As Object = "", Optional ByRef pGetLinkedTxns As Object = "", Optional ByRef pTypeBefore As Object = "", Optional ByRef pTypeAfter As Object = "", Optional ByRef pDoTypeAfter As Object = True, Optional ByRef pDetailLevel As Object = 0, Optional ByRef pDisplay As Object = Nothing, Optional ByRef pColumnsAR As Object = "", Optional ByRef pSummarize As Object = 23, Optional ByRef pPostingStatus As Object = "") As Boolean
-		Dim zz As String
+		Dim TypeBeforeStr As String
 		Dim i As Integer
 
 		Dim s As Object = False
@@ -94,8 +94,8 @@ Partial Module qbCommon
 						.ReportTxnTypeFilter.TxnTypeFilterList.Add(ENTxnTypeFilter.ttCheck)
 					Else
 						B = False
-						zz = pTypeBefore
-						If IsNumeric(zz) Then B = True
+						TypeBeforeStr = pTypeBefore
+						If IsNumeric(TypeBeforeStr) Then B = True
 						QBAddVal(.ReportTxnTypeFilter.TxnTypeFilterList, pTypeBefore, True)
 					End If
 				Else
@@ -104,8 +104,8 @@ Partial Module qbCommon
 						If pTypeBefore(i) > -1 Then
 
 							B = False
-							zz = pTypeBefore(i)
-							If IsNumeric(zz) Then B = True
+							TypeBeforeStr = pTypeBefore(i)
+							If IsNumeric(TypeBeforeStr) Then B = True
 
 							QBAddVal(.ReportTxnTypeFilter.TxnTypeFilterList, pTypeBefore(i), True)
 						End If

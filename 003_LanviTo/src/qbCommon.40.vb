@@ -57,8 +57,8 @@ Partial Module qbCommon
                     Exit Function
                 End If
                 fnDebug("DE Add Sub Doing Line Data Ext ", 5, False, True, True)
-                Dim my555 As Int16 = UBound(pCFAR)
-                For i = 0 To my555
+                Dim CFARUBnd As Int16 = UBound(pCFAR)
+                For i = 0 To CFARUBnd
                     Dim sName1 As String = ""
                     Dim sValue1 As String = ""
                     Dim sOwner1 As String = ""
@@ -70,14 +70,14 @@ Partial Module qbCommon
                         ' owner. For example "Zone" Tab "A12" Tab "x" Tab "0" adds Zone=A12 with
                         ' owner 0.
                         sAR = Split(sValue, vbTab)
-                        Dim MyCount22 As Int16 = UBound(sAR)
+                        Dim sARUBnd As Int16 = UBound(sAR)
                         sName1 = sAR(0)
                         ' An entry with no tab has no second field, so this raises an error and
                         ' goes to the error handler.
                         sValue1 = sAR(1)
                         ' The owner is read only when there are at least four fields. Otherwise it
                         ' defaults to "0" below.
-                        If MyCount22 > 2 Then
+                        If sARUBnd > 2 Then
                             sOwner1 = sAR(3)
                         End If
                         WhereAT = "DEADS,  22222 loop " & i

@@ -69,14 +69,14 @@ L2:
 		WhereAT = "QuickBOoks Start Qb Set Val FN "
 		' Nothing is written and False is returned.
 		If pDat = "" And pBlanksOK = False Then Exit Function
-		Dim foo As String
-		Dim pTrungLeft As Boolean
+		Dim sValue As String
+		Dim bTruncLeft As Boolean
 		' Only "TRUE" in any case turns on left-cut. Any other non-empty text turns it off, and an
 		' empty string defers to the settings checkbox.
 		If pTruncLeft <> "" Then
-			pTrungLeft = UCase(pTruncLeft) = "TRUE"
+			bTruncLeft = UCase(pTruncLeft) = "TRUE"
 		Else
-			pTrungLeft = frmSettingsBase.chkTruncLeft.Checked
+			bTruncLeft = frmSettingsBase.chkTruncLeft.Checked
 		End If
 
 		Dim pEdition As Object = ENQuickBooksEdition.qbeUS
@@ -109,7 +109,7 @@ L2:
 		' 31 characters and right-cut keeps the first 31. A length of 0 means no limit was found,
 		' so nothing is cut.
 		If Len(pDat) > Val(pL) And Val(pL) > 0 Then ' gotta truncate
-			If pTrungLeft Then
+			If bTruncLeft Then
 				pDat = Microsoft.VisualBasic.Right(pDat, pL)
 			Else
 				pDat = Microsoft.VisualBasic.Left(pDat, pL)
@@ -122,11 +122,11 @@ L2:
 			' at the start, and when blanks are allowed the write is skipped but the function
 			' still returns True.
 			If Len(pDat) > 0 Or Not pBlanksOK Then
-				foo = pDat
+				sValue = pDat
 				' Amounts are written with two decimals, so "12.5" becomes "12.50". Text that Val
 				' cannot read as a number becomes "0.00".
-				If pAmtFormat Then foo = Format(Val(pDat), "0.00")
-				pObj.setValue(foo)
+				If pAmtFormat Then sValue = Format(Val(pDat), "0.00")
+				pObj.setValue(sValue)
 			End If
 		End If
 		QBSetVal = True
@@ -139,7 +139,7 @@ L1: 'data problem
 		' Any error makes QBSetVal return False. In testing it stops before the row warning is
 		' shown.
 		If MyTesting Then Stop : Exit Function : Resume
-		Msg = "There was a problem with the data on row#= " & Row & ", data=" & foo & vbCrLf & "It will be ignored " & vbCrLf & Msg
+		Msg = "There was a problem with the data on row#= " & Row & ", data=" & sValue & vbCrLf & "It will be ignored " & vbCrLf & Msg
 		DoErrorsNoReturn(Msg, "WARNING" & vbTab & Row & vbTab & TheName & vbTab & Msg)
 	End Function
 

@@ -22,7 +22,7 @@ Partial Module qbCommon
         Dim LoadedDataExtType As ENDataExtType
         Dim DataExtValueStr As String
         Dim LinkedTxn As ILinkedTxn
-        Dim Count11 As Short
+        Dim LinkedTxnNdx As Short
         Dim MainFrm As frmMain = FormMain
         On Error GoTo ErrRtn
         fnDebug("Estimate Query Sub " & pCust & ", " & pEstimateNumber & ", " & pFromDate & "-" & pToDate _
@@ -145,13 +145,13 @@ L3:
                 On Error GoTo ErrRtn
                 fnDebug("After on error stopit", 5, False, True, True, False)
                 If Not EstimateRet.LinkedTxnList Is Nothing Then
-                    For Count11 = 0 To EstimateRet.LinkedTxnList.Count - 1
-                        LinkedTxn = EstimateRet.LinkedTxnList.GetAt(Count11)
+                    For LinkedTxnNdx = 0 To EstimateRet.LinkedTxnList.Count - 1
+                        LinkedTxn = EstimateRet.LinkedTxnList.GetAt(LinkedTxnNdx)
                         'errors with no InvoiceRef so look for it
                         If LinkedTxn.TxnType.GetValue = ENTxnType.ttInvoice Then
                         End If
 
-                    Next Count11
+                    Next LinkedTxnNdx
                 End If
                 'end estimate retrieval
                 '+++++++++++++Estimate Line ret
