@@ -66,8 +66,8 @@ Module QBCache
     Public Function CacheHouseKeeper() As Boolean
 
         WasCacheEnabled = False
-        If frmSettingsBase.chkCacheEnabled.CheckState = 1 Then WasCacheEnabled = True
-        If frmSettingsBase.chkCacheEnabled.CheckState <> 1 Then GoTo CacheHouse2
+        If frmSettingsBase.chkCacheEnabled.CheckState = CheckState.Checked Then WasCacheEnabled = True
+        If frmSettingsBase.chkCacheEnabled.CheckState <> CheckState.Checked Then GoTo CacheHouse2
 
         QBCacheFn = frmSettingsBase.txtCacheFN.Text
         QBCachePth = ProdPath & "Cache\"   'the filename is spec in settings and the path is from ProdPath /cache/

@@ -714,7 +714,7 @@ GetMe:
                             Else
                                 Msg = S1 & " was not found in " & OSCommon.AaaTeXEXEPath & ". Do you want to download it from our web site?"
                                 DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, 7, True, False, True, False)
-                                retB = ShellExecute(0, Nothing, "https://www.LorveTor.com/downloads/" & S5, Nothing, OSCommon.AaaTeXEXEPath, 1) '1 = SW_SHOWNORMAL
+                                retB = ShellExecute(0, Nothing, "https://www.LorveTor.com/downloads/" & S5, Nothing, OSCommon.AaaTeXEXEPath, SW_SHOWNORMAL)
                             End If
                             ' Waits 30 seconds so the installer can get going before the user is
                             ' asked to confirm.
@@ -753,7 +753,7 @@ GetMe:
                             Else
                                 Msg = S1 & " was not found in " & OSCommon.AaaTeXEXEPath & ". Do you want to download it from our web site?"
                                 DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, 7, True, False, True, False)
-                                retB = ShellExecute(0, Nothing, "https://www.LorveTor.com/downloads/" & S5, Nothing, OSCommon.AaaTeXEXEPath, 1) '1 = SW_SHOWNORMAL
+                                retB = ShellExecute(0, Nothing, "https://www.LorveTor.com/downloads/" & S5, Nothing, OSCommon.AaaTeXEXEPath, SW_SHOWNORMAL)
                             End If
                             Sleep(30000)
                             retB = MsgBox("Hit Yes AFTER qbFC has been installed or No to terminate. You may have to restart this program.", vbYesNo, "LanviTo")
