@@ -251,7 +251,7 @@ Partial Module qbCommon
                                                                   "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                   MsgBoxStyle.YesNo, 7, False, False, True, False)
 
-                    If retB = 2 Then GoTo fini
+                    If retB = MsgBoxResult.Cancel Then GoTo fini
                 End If
             End If
 
@@ -309,7 +309,7 @@ Partial Module qbCommon
                                                                       "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                       MsgBoxStyle.YesNo, 7, False, False, True, False)
 
-                        If retB = 2 Then GoTo fini
+                        If retB = MsgBoxResult.Cancel Then GoTo fini
                     End If
                 End If
 

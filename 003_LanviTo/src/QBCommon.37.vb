@@ -82,7 +82,7 @@ On Error GoTo EXIT_SUB
                 ErrorMsgProcessing.DoErrorsNoReturnStdCancel(ErrMsg, ErrorToString, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
                 ' A retB of 2 stops here. Any other answer logs the request and response XML and
                 ' returns False.
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     aLanviToM.FormMain.lblMsg.Text = "Operation Aborted (IIAAS6057)"
                     Exit Function
                 End If
@@ -110,7 +110,7 @@ EXIT_SUB:
         ' This error code skips the failing statement without a prompt and carries on.
         If Err.Number = qbErrNotInVer Then Resume Next
         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(ErrMsg, ErrorToString, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
             aLanviToM.FormMain.lblMsg.Text = "Operation Aborted (IIAAS11765)"
         End If
         sub1 = Nothing

@@ -173,8 +173,7 @@ Partial Module qbCommon
             With FormMain
                 Msg = pName & vbTab & Msg
                 DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, False)
-                ' 2 is the value of vbCancel.
-                If retB = 2 Then
+                If retB = vbCancel Then
                     FormMain.lblMsg.Text = "Operation aborted (DD33)"
                     cd = 0
                     GoTo ExitFunc
@@ -216,7 +215,7 @@ ItemSErr:
         ' The handler never reaches ExitFunc, so cd is not decremented on this path. The function
         ' returns False.
         DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-        If retB = 2 Then
+        If retB = vbCancel Then
             FormMain.lblMsg.Text = "Operation aborted (NIA38)"
         End If
         End With
@@ -306,7 +305,7 @@ ItemSErr:
 
             DoErrorsNoReturnStd(TmpW, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
             ' Cancel returns before the request and response XML are logged.
-            If retB = 2 Then
+            If retB = vbCancel Then
                 FormMain.lblMsg.Text = "Operation canceld (ISAS6061)"
                 Exit Function
             End If
@@ -342,7 +341,7 @@ itemSvcAddErr:
         TmpW = "Unable to complete Item Service Add " & vbCrLf & TmpW
 
         DoErrorsNoReturnStd(TmpW, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-        If retB = 2 Then
+        If retB = vbCancel Then
             FormMain.lblMsg.Text = "Operation aborted (ISAS38)"
         End If
         End With

@@ -49,7 +49,7 @@ Partial Module qbCommon
             Msg = "Order Query for refno = nil is not allowed"
             DoErrorsNoReturnStd(Msg, "INFO", _
                                 "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Terminated (OOS1293)"
             End If
             Exit Function

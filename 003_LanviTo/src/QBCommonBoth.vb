@@ -104,7 +104,7 @@ DoAgain:
             fnDebug(msg)
             fnDebug("ResponseXML " & ResponseMsgSetC.ToXMLString)
             fnDebug("RequestXML " & RequestMsgSetC.ToXMLString)
-            retB = 6
+            retB = MsgBoxResult.Yes
             ' Code 3100 with "already in" in the message means the name is taken.
             If StatusCode = 3100 And InStr(UCase(StatusMessage), "ALREADY IN") > 0 Then
                 mName = CustomerAdd.Name.GetValue()

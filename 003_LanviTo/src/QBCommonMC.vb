@@ -43,7 +43,7 @@ Partial Module qbCommon
                 ' True.
                 If Not myQBCom.TermsQuerySub(TermsCollection, myError, myName, myListID, [myClass], s, myMsg, pOutReason) Then
                     RowCnt = RowCnt
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         GoTo Label0
                     End If
                 End If
@@ -110,7 +110,7 @@ Partial Module qbCommon
                                     MsgBoxStyle.YesNo,
                                     7, False, False, True, False)
                     ' A retB of 7 (No) ends the application.
-                    If retB = 7 Then
+                    If retB = MsgBoxResult.No Then
                         CloseEnd()
                     End If
 
@@ -419,7 +419,7 @@ UnitOfMeasureQuerySub_Error:
                                 "Click YES to continue, NO to terminate, Cancel to cancel operation",
                                 MsgBoxStyle.YesNo,
                                 7, False, False, True)
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Canceled (UOMQ004693) " & pOutReason
                 Exit Function
             End If

@@ -71,7 +71,7 @@ DoIt:
         If Not qbDoRequest("Data Ext Add", False, RequestMsgSetDE, ResponseMsgSetD, False, retryMod, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
             ' retB of 2 is MsgBoxResult.Cancel, so a cancelled request returns False without
             ' trying the Mod fallback.
-            If retB = 2 Then Exit Function
+            If retB = MsgBoxResult.Cancel Then Exit Function
             If pDoModIfFails Then
                 ' The Mod fallback runs with its defaults, so it clears RequestMsgSetDE and sends
                 ' at once.
@@ -151,11 +151,11 @@ LineErr:
 DoIt:
         If Not qbDoRequest("Data Ext Mod", False, RequestMsgSetDE, ResponseMsgSetDE, False, False, Nothing, False, Nothing, Nothing, Nothing, False, Nothing, "") Then
 
-            If retB = 2 Then Exit Function
+            If retB = MsgBoxResult.Cancel Then Exit Function
             If pDoAddIfFails Then 'try again with add
                 ' Add is called with pDoModIfFails False, so a failed Add cannot call Mod again
                 ' and the two functions cannot recurse without end.
-                If DataExtAddTxnSub(pField, pData, pTxnID, pLineTxnID, pTxnType, pOwner, False, pDoNow, pClear, pDoOnly) Then DataExtModTxnSub = True Else If retB = 2 Then Exit Function Else DataExtModTxnSub = False
+                If DataExtAddTxnSub(pField, pData, pTxnID, pLineTxnID, pTxnType, pOwner, False, pDoNow, pClear, pDoOnly) Then DataExtModTxnSub = True Else If retB = MsgBoxResult.Cancel Then Exit Function Else DataExtModTxnSub = False
             End If
         Else
             DataExtModTxnSub = True

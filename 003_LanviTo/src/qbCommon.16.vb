@@ -126,7 +126,7 @@ ERand:
         If MyTesting Then Stop : Resume
         If RequestMsgSet IsNot Nothing Then CommonM.fnDebug(RequestMsgSet.ToXMLString, 5, False, True, True, False)
         ErrorMsgProcessing.DoErrorsNoReturn(Msg, "CRITICAL" & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
-        retB = 2
+        retB = MsgBoxResult.Cancel
         Return Nothing
     End Function
 

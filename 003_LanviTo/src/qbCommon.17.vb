@@ -157,7 +157,7 @@ Err_Details:
             SM = AccntAP & " was unable to process the add request. Probably some required account was missing " & vbCrLf & SM
         End If
         DoErrorsNoReturnCancel(SM, "ERROR", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
             'do this if they hit cancel
             FormMain.lblMsg.Text = "Canceled (IIAS04773)"
         End If

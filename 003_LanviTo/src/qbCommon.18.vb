@@ -177,7 +177,7 @@ Partial Module qbCommon
                             ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, CommonM.LogLevels.ForceLog, False, False, True, False)
                             ' Cancel returns False with the line already appended to the estimate.
                             ' Yes or No carry on with this markup.
-                            If CommonM.retB = 2 Then
+                            If CommonM.retB = MsgBoxResult.Cancel Then
                                 FormMain.lblMsg.Text = "Canceled (ELAS05776)"
                                 Exit Function  'different exit test!
                             End If

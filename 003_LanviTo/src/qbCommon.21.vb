@@ -151,7 +151,7 @@ Partial Module qbCommon
             ' still written back.
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = MsgBoxResult.Cancel
                 FormMain.lblMsg.Text = "User Cancelled (CQS 007302) " & pOutReason
                 GoTo JustReturn
             End If
@@ -188,7 +188,7 @@ Partial Module qbCommon
                 For Ix = 0 To CustomerRetList.Count - 1
                     If bStop Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = MsgBoxResult.Cancel
                         FormMain.lblMsg.Text = "User Cancelled (CQS 007302a) " & pOutReason
                         GoTo JustReturn
                     End If
@@ -325,7 +325,7 @@ ErrorHandler:
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ",
                             MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
             FormMain.lblMsg.Text = "Operation aborted (CUQ38)"
         End If
         Resume JustReturn
@@ -388,7 +388,7 @@ ErrorHandler:
 
             DoErrorsNoReturn(xx, "ERROR" & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, 7, False, False, True, False)
 
-            If retB = 7 Then CloseEnd()
+            If retB = MsgBoxResult.No Then CloseEnd()
 
         Else
         End If

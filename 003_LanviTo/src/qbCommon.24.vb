@@ -312,7 +312,7 @@ ConvCustomerMsgQueryE:
                     If ItemQuerySub(pItem, "", "", "", "", "", "", ItemInfo, Nothing, ItemRet, "", False, "", "", "", "", True, 100, Nothing, True, False, "") Then
                         If Not AddItemToAR(pItem, ItemRet, ItemInfo, -1, False, -99999) Then
                             ' Leaves with -8.
-                            If retB = 2 Then Exit Function
+                            If retB = MsgBoxResult.Cancel Then Exit Function
                         End If
                     End If
                 End If

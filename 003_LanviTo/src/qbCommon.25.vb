@@ -270,8 +270,7 @@ ExpH:
 
         DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
 
-        ' 2 is the Cancel button's result.
-        If CommonM.retB = 2 Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
+        If CommonM.retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
 
         Exit Function
 
@@ -374,7 +373,7 @@ ExpExit:
                     Msg = "CC Expiration year is invalid " & vbNewLine & MySTR & " for cust " & TheName & ", rec#" & CStr(InCnt)
 
                     DoErrorsNoReturn(Msg, "WARNING" & vbTab & CStr(InCntWorkingOn) & vbTab & TheName & vbTab & vbTab & TheRefNo & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         FormMain.lblMsg.Text = "Operations Stopped (22111)"
                         Exit Function
                     End If
@@ -433,8 +432,8 @@ ExpExit:
                 If Not IsNothing(pOutError) Then pOutError = MySTR
 
                 DoErrorsNoReturnStd(Msg, MySTR, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                ' 2 is the Cancel button's result. Controls are re-enabled before stopping.
-                If retB = 2 Then
+                ' Controls are re-enabled before stopping.
+                If retB = MsgBoxResult.Cancel Then
                     FormMain.lblMsg.Text = "Operation Aborted (A343)"
                     SetCtls(True)
                     Exit Function

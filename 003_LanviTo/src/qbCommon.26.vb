@@ -81,7 +81,7 @@ DoCustCreditCard_Error:
 330:    End If
 340:    Msg = "Unable to complete Customer Add/Upd " & vbCrLf & Msg
 350:    Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-360:    If retB = 2 Then FormMain.lblMsg.Text = "Operation aborted (CAU38)"
+360:    If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operation aborted (CAU38)"
     End Function
     ''' <summary>
     ''' Always returns an empty string.

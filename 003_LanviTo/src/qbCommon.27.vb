@@ -170,7 +170,7 @@ DidIt:
         End If
 
         ' 6 is the Yes dialog result and 2 is Cancel. Success leaves retB at 6.
-        retB = 6
+        retB = MsgBoxResult.Yes
         ' QBOE also treats status 530 as success. Only the first response in the list is
         ' examined.
         If Response.StatusCode = 0 Or (DoingQBOE And Response.StatusCode = 530) Then
@@ -206,7 +206,7 @@ DidIt:
                 DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & n & vbTab & Msg,
                     "Click YES to continue, NO to terminate, Cancel to STOP ",
                     MsgBoxStyle.YesNo, 7, False, False, True, False)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     FormMain.lblMsg.Text = "Operation Aborted (CAS5823)"
                 End If
                 Return False
@@ -216,14 +216,14 @@ DidIt:
                 "Click YES to continue, NO to terminate, Cancel to cancel operation",
                 MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
 
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (CAS123)"
                 Return False
             End If
 
             ' The first Yes resends the same request from DidIt. NoPromptOnDup blocks a second
             ' resend, so the request goes out at most twice.
-            If retB = 6 And Not NoPromptOnDup Then
+            If retB = MsgBoxResult.Yes And Not NoPromptOnDup Then
                 NoPromptOnDup = True
                 GoTo DidIt
             Else

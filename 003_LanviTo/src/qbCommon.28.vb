@@ -68,7 +68,7 @@ Partial Module qbCommon
             If CommonM.iFlds < 0 Then
                 Msg = "Cust record has Blank name " & InCnt
                 DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & InCnt & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     aLanviToM.FormMain.lblMsg.Text = "Importation Aborted (CASI2812)"
                 End If
             Else

@@ -614,7 +614,7 @@ GetMe:
             End If
             S1 = "A " & AccntAP & " company must be opened and user with the proper authority must be logged onto QuickBooks." & vbCrLf & vbCrLf & "If this is for QuickBooks Online Edition please click on Cancel the check the Online Edition checkbox"
             retB = MsgBox(S1 & vbCrLf & vbCrLf & vControl & vbCrLf & "Hit YES to retry, NO to terminate, Cancel to return" & vbCrLf & vbCrLf & vbCrLf & "err=" & Ern & " " & Erd, vbYesNoCancel, "LanviTo")
-            If retB = 7 Then CloseEnd()
+            If retB = vbNo Then CloseEnd()
             If retB = vbCancel Then
                 Exit Function
             End If
@@ -704,7 +704,7 @@ GetMe:
                         fnDebug("QB Open Install Connector ", 5, False, True, True, False)
                         Msg = "Error " & Erd & vbCrLf & "It looks like the QBOE Connector was not installed." & vbCrLf & "Install it now?"
                         retB = MsgBox(Msg, vbYesNo, "LanviTo")
-                        If retB = 6 Then
+                        If retB = vbYes Then
                             Dim S5 As String
                             S5 = "QBOEConnectorInstaller.exe"
                             S1 = OSCommon.AaaTeXEXEPath & S5
@@ -720,7 +720,7 @@ GetMe:
                             ' asked to confirm.
                             Sleep(30000)
                             retB = MsgBox("Hit Yes AFTER QBOE Connector has installed or No to terminate. You may have to restart this program.", vbYesNo, "LanviTo")
-                            If retB = 7 Then CloseEnd()
+                            If retB = vbNo Then CloseEnd()
                             Resume TRYIM
                         End If
 
@@ -730,7 +730,7 @@ GetMe:
                     If Ern = qbErrCommErr Then
                         If Len(Msg) = 0 Then Msg = "QB Err=" & Ern & " " & Erd
                         retB = MsgBox(Msg & vbCrLf & "Retry?", vbYesNo, "LanviTo")
-                        If retB = 7 Then CloseEnd()
+                        If retB = vbNo Then CloseEnd()
                         QBClose()
                         Resume TRYIM
                     End If
@@ -743,7 +743,7 @@ GetMe:
                         fnDebug("QB Open Install QBFC ", 5, False, True, True, False)
                         Msg = "Error " & Erd & vbCrLf & "It looks like qbFC" & 13 & " was not installed." & vbCrLf & "Install it now?"
                         retB = MsgBox(Msg, vbYesNo, "LanviTo")
-                        If retB = 6 Then
+                        If retB = vbYes Then
                             Dim S5 As String
                             S5 = "qbFC" & 13 & "_" & 0 & "Installer.exe"
                             S1 = OSCommon.AaaTeXEXEPath & S5
@@ -757,7 +757,7 @@ GetMe:
                             End If
                             Sleep(30000)
                             retB = MsgBox("Hit Yes AFTER qbFC has been installed or No to terminate. You may have to restart this program.", vbYesNo, "LanviTo")
-                            If retB = 7 Then CloseEnd()
+                            If retB = vbNo Then CloseEnd()
                             Resume TRYIM
                         End If
                         Msg = "Error " & Erd & vbCrLf & "It looks like qbFC" & 13 & " was not installed and download/install was refused."
@@ -773,7 +773,7 @@ GetMe:
                         Msg = Err.Description
                         fnDebug(Msg, 5, False, True, True, False)
                         retB = MsgBox("There is a modal dialog open in " & AccntAP & " preventing the program from continuing.  Please close the dialog then hit YES, NO to TERMINATE", vbYesNo, "LanviTo")
-                        If retB = 7 Then CloseEnd()
+                        If retB = vbNo Then CloseEnd()
                         QBClose()
                         Resume TRYIM
                     End If
@@ -782,8 +782,8 @@ GetMe:
                 Else
                     If Ern = qbErrNotOpen Then
                         retB = MsgBox("A " & AccntAP & " company must be opened and user with the proper authority must be logged onto QuickBooks." & vbCrLf & "Hit YES to retry, NO to terminate." & vbCrLf & vbCrLf & "err=" & Ern & " " & Erd, vbYesNo, "LanviTo")
-                        If retB = 7 Then CloseEnd()
-                        If retB = 2 Then
+                        If retB = vbNo Then CloseEnd()
+                        If retB = vbCancel Then
                             Stop
                         End If
                         QBClose()
@@ -796,8 +796,8 @@ GetMe:
                 fnDebug("QB Open No QB fall thru " & Ern & " " & Erd, 5, False, True, True, False)
 
                 retB = MsgBox("QuickBooks must be running." & (vbCrLf & "Hit YES to retry, NO to terminate." & vbCrLf & vbCrLf & "err=") + CStr(Ern), vbYesNo, "LanviTo")
-                If retB = 7 Then End
-                If retB = 2 Then
+                If retB = vbNo Then End
+                If retB = vbCancel Then
                     Stop
                 End If
                 QBClose()

@@ -247,7 +247,7 @@ ErrHandler:
         DoErrorsNoReturnCancel(Msg, $"ERROR", $"Click YES to continue, NO to terminate, Cancel to cancel operation",
                                MsgBoxStyle.YesNo, 7, False, False, True)
         ' retB 2 is MsgBoxResult.Cancel; the cancel is shown on the main form's status label.
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
             aLanviToM.FormMain.lblMsg.Text = $"Canceled (CAS008421) {Msg}"
         End If
         Exit Function

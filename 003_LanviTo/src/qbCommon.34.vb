@@ -92,7 +92,7 @@ Partial Module qbCommon
                         RetB = MyMsgBox(Rpty, MsgBoxStyle.YesNo, "LanviTo")
                         ' 7 is the No answer and ends the program. Yes collapses the range to the
                         ' single From date, e.g. 10/05 to 10/01 becomes 10/05 to 10/05.
-                        If RetB = 7 Then
+                        If RetB = MsgBoxResult.No Then
                             Call CloseEnd()
                         End If
                         pToDate = pFromDate
@@ -279,7 +279,7 @@ ERH:    'Resume also
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", _
                     MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
         ' A Cancel answer (2) leaves with a False result.
-        If retB = 2 Then FormMain.lblMsg.Text = "Operation aborted (UUE38)" : Exit Function
+        If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operation aborted (UUE38)" : Exit Function
 
     End Function 'SalesOrderQuerySub(
 

@@ -34,7 +34,7 @@ Partial Module qbCommon
         If bStop Then
             ' A pending stop is consumed here: the flag is reset and retB is set to 2 so the run
             ' reads as stopped, and nothing is sent.
-            VendorAddSub = False : bStop = False : retB = 2 : Exit Function
+            VendorAddSub = False : bStop = False : retB = MsgBoxResult.Cancel : Exit Function
         End If
         Dim vendorB As Boolean
         Dim pAddObjC As Object = pAddObj
@@ -84,7 +84,7 @@ Partial Module qbCommon
         ' Checked again after the address copy so a stop requested meanwhile ends the add before
         ' the common fields are built.
         If bStop Then
-            VendorAddSub = False : bStop = False : retB = 2 : Exit Function
+            VendorAddSub = False : bStop = False : retB = MsgBoxResult.Cancel : Exit Function
         End If
         'VENDOR COMN ADD MOD
         'BIG MACRO CALL
@@ -203,6 +203,6 @@ Err_Renamed:
         Msg = "An internal error has prevented the update of the Vendor " & vbCrLf & Msg
         Call DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True) 'pauses pgm indefinitely & displays msg
         ' A retB of 2 after the dialog is shown on the main form as a cancel.
-        If retB = 2 Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
+        If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
     End Function
 End Module

@@ -124,7 +124,7 @@ Partial Module qbCommon
             QBCommonBoth.EditSequence = pVRet.EditSequence.GetValue()        ' do we care?
         End If
 
-        retB = 6
+        retB = MsgBoxResult.Yes
         QBCommonBoth.StatusCode = Response.StatusCode
         QBCommonBoth.StatusMessage = Response.StatusMessage
         QBCommonBoth.StatusSeverity = Response.StatusSeverity
@@ -149,14 +149,14 @@ Partial Module qbCommon
                     Msg = "Vendor Add failed, Vendor Already Defined " & lNOC & ", rec#=" & InCntWorkingOn & vbCrLf & Msg
                     Call fnDebug(Msg, 5, False, True, True, False)
                     Call DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & lNOC & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         aLanviToM.FormMain.lblMsg.Text = "Operation Aborted (CAS5823)"
                     End If
                     Exit Function
                 End If
                 lNOC = "Vendor " & lNOC & " in  transaction () not defined in " & AccntAP & ". Please correct and redo(CustAddComHdr)" & vbCrLf & "Continue? "
                 Call DoErrorsNoReturn(Msg & vbCrLf & lNOC, "ERROR" & vbTab & ExcelStuffM.Row & vbTab & vbTab, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (CAS123)"
                     Exit Function
                 End If

@@ -115,7 +115,7 @@ Partial Module qbCommon
             Msg = "Error Adding other name " & pName & vbCrLf & Msg
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
             ' retB of 2 marks the cancel choice. The function returns False either way.
-            If retB = 2 Then aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
+            If retB = MsgBoxResult.Cancel Then aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
             Return False
         End If
 
@@ -211,7 +211,7 @@ ErrorHandler:
         If qbcf.StatusCode > 1 And qbcf.StatusSeverity = "Error" Then
             Msg = "Error Adding Employee name " & pName & vbCrLf & Msg
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            If retB = 2 Then aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
+            If retB = MsgBoxResult.Cancel Then aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
             Return False
         End If
 
@@ -230,7 +230,7 @@ ErrorHandler:
         If MyTesting Then Stop : Resume
 
         DoErrorsNoReturnCancel(Msg, "ERROR" & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-        If retB = 2 Then aLanviToM.FormMain.lblMsg.Text = "Cancelled (EAS004193) " & Msg
+        If retB = MsgBoxResult.Cancel Then aLanviToM.FormMain.lblMsg.Text = "Cancelled (EAS004193) " & Msg
 
     End Function
 

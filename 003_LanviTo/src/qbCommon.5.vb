@@ -200,7 +200,7 @@ Partial Module qbCommon
                 ' stay in the lists, and returnVal may already be True.
                 If bStop = True Then
                     bStop = False
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     FormMain.lblMsg.Text = "Stopped "
                     GoTo deBug
                 End If
@@ -213,7 +213,7 @@ Partial Module qbCommon
                 DoEvents()
                 If bStop = True Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     FormMain.lblMsg.Text = "User Cancelled (IQS002245)"
                     GoTo deBug
                 End If
@@ -279,7 +279,7 @@ Partial Module qbCommon
                     DoEvents()
                     If bStop = True Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = MsgBoxResult.Cancel
                         FormMain.lblMsg.Text = "User Cancelled (IQS002319)"
                         GoTo deBug
                     End If
@@ -632,7 +632,7 @@ dse:
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & Row & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo,
                          7, False, False, True, False)
-        retB = 2
+        retB = MsgBoxResult.Cancel
         Resume deBug
 
     End Function

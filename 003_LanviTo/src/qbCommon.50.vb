@@ -83,7 +83,7 @@ Partial Module qbCommon
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & ExcelStuffM.Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
             ' Whether retB is 2 or not, the function returns False here. The label just tells the
             ' user the run was canceled.
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
                 Exit Function
             End If
@@ -179,7 +179,7 @@ ErrHandler:          ' ******************* here on after error with err number a
         If StatusCode > 1 Then
             Msg = "Error Adding other name " & pName & vbCrLf & Msg
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & ExcelStuffM.Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
             End If
         Else

@@ -251,7 +251,7 @@ L0:     Ern = Err.Number
             "Click YES to continue, NO to terminate, Cancel to STOP ",
              vbYesNoCancel, 7, False, False, True, 1, True)
         ' retB = 2 is the result that shows the abort message on the main form.
-        If retB = 2 Then FormMain.lblMsg.Text = "Operation aborted (EQ123)"
+        If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operation aborted (EQ123)"
 
     End Function
 

@@ -58,7 +58,7 @@ Partial Module qbCommon
 
         On Error GoTo ErrorHandler
         If bStop Then
-            retB = 2
+            retB = MsgBoxResult.Cancel
             pOutReason = "User Cancelled"
             GoTo qbDoRequestExit
         End If
@@ -93,7 +93,7 @@ WhatRetry:
                 If (StatusCode = 3175 Or StatusCode = 3176 Or StatusCode = 3180) AndAlso Tries < 16 Then
                     Msg = "Looks like the transactions is held by another user or process. Retry?" & vbCrLf & vbCrLf & Msg
                     DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & InCntWorkingOn & vbTab & vbTab & Msg, "Hit Yes to Retry, No to Skip or Cancel to terminate", MsgBoxStyle.YesNoCancel, 99)
-                    If retB = 6 Then GoTo WhatRetry
+                    If retB = MsgBoxResult.Yes Then GoTo WhatRetry
                     GoTo qbDoRequestExit
                 End If
                 DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7)

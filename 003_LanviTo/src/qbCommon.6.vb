@@ -224,7 +224,7 @@ L1:
 		Msg = "Check If Not In List err=" & Ern & " " & Erd
 		If MyTesting Then Stop : Resume
 		DoErrorsNoReturn(Msg, "CRITICAL" & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo)
-		retB = 2 'hard stop
+		retB = MsgBoxResult.Cancel 'hard stop
 		frmMain = Nothing
 	End Function
 

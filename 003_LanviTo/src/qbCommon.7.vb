@@ -156,7 +156,7 @@ GetItemData4NameErr:
         ResponseMsgSetX = QBSessionManager.DoRequests(RequestMsgSetX)
         Response = ResponseMsgSetX.ResponseList.GetAt(0)
         ' retB stays 6 unless a failing status replaces it with the status code.
-        retB = 6
+        retB = MsgBoxResult.Yes
 
         ' Status 530 is accepted the same as 0. Status 1 matches neither branch, so it also falls
         ' through to the success path.

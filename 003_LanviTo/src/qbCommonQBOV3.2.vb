@@ -900,7 +900,7 @@ L1:
         If QBOpened Then Return True
         ' retB = 2 is the cancel answer from the connect dialog, and the function then returns
         ' False.
-        If retB = 2 Then GoTo L2
+        If retB = MsgBoxResult.Cancel Then GoTo L2
 
 
         QBOpenV3 = QBOpenIt(False, False, False, False, pOutReason)
@@ -1432,7 +1432,7 @@ L21:
 
         DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
         ' retB = 2 is Cancel, and the reason is then also shown on the main form label.
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
 
             FormMain.lblMsg.Text = pOutReason
 
@@ -1588,7 +1588,7 @@ L0:
                             ' treat as a cancel.
                             If bStop Then
                                 bStopIgnore = False
-                                retB = 2
+                                retB = MsgBoxResult.Cancel
                                 GoTo L0
                             End If
                             ' With no company passed in, the user picks one from a modal form.
