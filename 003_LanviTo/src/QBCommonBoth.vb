@@ -171,7 +171,7 @@ Yes:
         End If
         On Error Resume Next
         CustomerCollection.Add(CustomerRet)
-        TheCountsAR(6) = TheCountsAR(6) + 1
+        TheCountsAR(CustomersAddedEn) = TheCountsAR(CustomersAddedEn) + 1
         On Error GoTo ErrorH
 AfterCustomerCollection:
         WhereAT = "After Customer Collection"
@@ -217,11 +217,11 @@ ErrorH:
         With frmSettings
             If .optAddIfErrNone.Checked Then
             ElseIf .optAddIfErrOther.Checked Then
-                AddTheName = OtherNameAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "", "", "", "", "") : If AddTheName Then TheCountsAR(13) = TheCountsAR(13) + 1
+                AddTheName = OtherNameAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "", "", "", "", "") : If AddTheName Then TheCountsAR(OtherNmAddedEn) = TheCountsAR(OtherNmAddedEn) + 1
             ElseIf .optAddIfErrVendor.Checked Then
-                AddTheName = VendorAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", Nothing, "", "", "", "", "", "") : If AddTheName Then TheCountsAR(11) = TheCountsAR(11) + 1
+                AddTheName = VendorAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", Nothing, "", "", "", "", "", "") : If AddTheName Then TheCountsAR(VendorsAddedEn) = TheCountsAR(VendorsAddedEn) + 1
             ElseIf .optAddIfErrEmployee.Checked Then
-                AddTheName = EmployeeAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "") : If AddTheName Then TheCountsAR(14) = TheCountsAR(14) + 1
+                AddTheName = EmployeeAddSub(pName, pAddObj, Nothing, "", "", "", "", "", "", "", "") : If AddTheName Then TheCountsAR(EmployeesAddedEn) = TheCountsAR(EmployeesAddedEn) + 1
             ElseIf .optAddIfErrCustomer.Checked Then 'Added 7/26/17 1.8.8 - Hanle if customer may be first time.
                 AddTheName = CustomerAddSub(pName, Nothing, Nothing, "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", "", Nothing, pAddObj, "", "", "", True)
             Else : fnDebug("Add The Name unknown type " & pName, 5, False, True, True, False)

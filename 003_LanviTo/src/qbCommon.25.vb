@@ -242,7 +242,7 @@ ExpH:
 
         If CustomerModSub = True Then
             ' Slot 7 counts customers changed in this run.
-            TheCountsAR(7) = TheCountsAR(7) + 1
+            TheCountsAR(CustomersModedEn) = TheCountsAR(CustomersModedEn) + 1
             Call WriteErr("INFO" & vbTab & "Customer " & TheName & " Changed", False)
             GoTo ExpExit
         End If ' retb  = false

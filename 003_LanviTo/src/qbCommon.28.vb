@@ -95,7 +95,7 @@ Partial Module qbCommon
                         WhereAT = "CAS, after CAMS, Ptr=" & iPart & " " & bAdded
                         If bAdded Then
                             WhereAT = "CAS, after CAMS, Add worked Ptr=" & iPart
-                            TheCountsAR(6) = TheCountsAR(6) + 1
+                            TheCountsAR(CustomersAddedEn) = TheCountsAR(CustomersAddedEn) + 1
                             ' Response is module state. This reads the reply left there after the
                             ' add succeeded.
                             CustRet = Response.Detail

@@ -96,7 +96,7 @@ Partial Module qbCommon
             Exit Function
         End If
         ' Slot 11 counts successful vendor adds; slot 12 counts changes.
-        TheCountsAR(11) = TheCountsAR(11) + 1
+        TheCountsAR(VendorsAddedEn) = TheCountsAR(VendorsAddedEn) + 1
         Return True
 
 Err_Renamed:
@@ -186,7 +186,7 @@ Err_Renamed:
 
             If VendorModSub Then
                 ' Counted and logged only when the common builder reports success.
-                TheCountsAR(12) = TheCountsAR(12) + 1 'Number modded   - VERY BROAD THIS CAN CONTROL
+                TheCountsAR(VendorsModedEn) = TheCountsAR(VendorsModedEn) + 1 'Number modded   - VERY BROAD THIS CAN CONTROL
                 Call WriteErr("INFO" & vbTab & "Vendor " & TheName & " Changed", False) 'Sends to Errors form
             End If
 

@@ -134,7 +134,7 @@ Partial Module qbCommon
         End If
 
         ' Slot 13 holds the run's count of names added.
-        TheCountsAR(13) += 1
+        TheCountsAR(OtherNmAddedEn) += 1
         OtherNameAddSub = True
         Exit Function
 

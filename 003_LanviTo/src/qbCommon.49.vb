@@ -120,7 +120,7 @@ Partial Module qbCommon
         End If
 
         ' Slot 14 counts employees added. EmployeeAddFromCheckSub adds to the same slot.
-        TheCountsAR(14) = TheCountsAR(14) + 1
+        TheCountsAR(EmployeesAddedEn) = TheCountsAR(EmployeesAddedEn) + 1
         Return True
 
 ' Errors fall through to here and the function returns its default, False.
@@ -215,7 +215,7 @@ ErrorHandler:
             Return False
         End If
 
-        TheCountsAR(14) = TheCountsAR(14) + 1
+        TheCountsAR(EmployeesAddedEn) = TheCountsAR(EmployeesAddedEn) + 1
 
         ' EmployeeRet is only set after a successful add, so it keeps its previous value when the
         ' add fails.

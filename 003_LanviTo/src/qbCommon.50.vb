@@ -89,7 +89,7 @@ Partial Module qbCommon
             End If
         Else
             ' Counts only successful other name adds. Slot 11 counts vendor adds.
-            TheCountsAR(13) += 1 'other name add
+            TheCountsAR(OtherNmAddedEn) += 1 'other name add
             ' The added record is kept in the shared field so callers can read it after a True
             ' return.
             OtherNameRet = Response.Detail
@@ -184,7 +184,7 @@ ErrHandler:          ' ******************* here on after error with err number a
             End If
         Else
             VendorRet = Response.Detail
-            TheCountsAR(11) += 1 'vendor ret
+            TheCountsAR(VendorsAddedEn) += 1 'vendor ret
             Ok = True
         End If
         CommonM.fnDebug("Vendor Add From Check Sub Exit " & Ok, 5, False, True, True, False)

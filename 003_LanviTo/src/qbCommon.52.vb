@@ -277,7 +277,7 @@ L0:     Ern = Err.Number
 
                 If AddThePayee Then
                     ' Only added other names are counted here.
-                    TheCountsAR(13) += 1
+                    TheCountsAR(OtherNmAddedEn) += 1
                     TheNameListID = OtherNameRet.ListID.GetValue
                     FormMain.DoWriteLog(pName, "", "", "", "OtherName", TheNameListID, OtherNameRet, "Added")
                 End If

@@ -179,7 +179,7 @@ GetItemData4NameErr:
         End If
 
         ' This counter is incremented for status 530 as well as for 0.
-        TheCountsAR(9) = TheCountsAR(9) + 1 '20100901
+        TheCountsAR(PaymentMethodAddedEn) = TheCountsAR(PaymentMethodAddedEn) + 1 '20100901
 
         PaymentMethodAddSub = True
         Exit Function
