@@ -13,9 +13,8 @@ Partial Module qbCommon
 		Dim TypeBeforeStr As String
 		Dim i As Integer
 
-		Dim s As Object = False
 		' The result stays False unless every step below completes.
-		BuildCustomDetailReportQuerySub = CBool(s)
+		BuildCustomDetailReportQuerySub = False
 
 		fnDebug("Build Custom DetailReportQueryRq entered", 5, False, True, True, False)
 		With FormMain
@@ -145,8 +144,7 @@ Partial Module qbCommon
 
 				fnDebug("Build General DetailReportQueryRq exit", 5, False, True, True, False)
 				' True is set only here, after all filters and columns were added.
-				s = True
-				BuildCustomDetailReportQuerySub = CBool(s)
+				BuildCustomDetailReportQuerySub = True
 				Exit Function
 			End With
 ' In testing mode, Stop breaks into the debugger and Resume retries the failing statement.
