@@ -7,7 +7,7 @@ Module Stub2Delete
     Public Const DownloadInd As String = "{Download}"
     Public bDownloadItemsOnly As Boolean
     Public CartProfile As String = ""
-    Public ProdcutCart As String = ""
+    Public ProductCart As String = ""
     ''' <summary>
     ''' Returns pDt in the chosen format. The format is taken from pForceFormat, then the stored
     ''' option, then pDefaultFormat; the first one that is not empty wins.
