@@ -203,7 +203,7 @@ Partial Module aLanviToM
     Public txtServiceNameListOf As List(Of TextBox)
     Public chkBypassItemQueryLogical As Boolean
     '
-    Public chkBypassCustomerQueryLogcal As Boolean
+    Public chkBypassCustomerQueryLogical As Boolean
     '
     Public chkBypassVendorQueryLogical As Boolean
 

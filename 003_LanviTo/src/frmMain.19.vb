@@ -230,7 +230,7 @@ Partial Public Class frmMain
 
             SetIE8KeyforWebBrowserControl("", FormSettingsBase.txtQBOIEVer.Text, "")
             chkBypassItemQueryLogical = FormSettingsBase.chkBypassItemQuery.Checked
-            chkBypassCustomerQueryLogcal = FormSettingsBase.chkBypassCustomerQuery.Checked
+            chkBypassCustomerQueryLogical = FormSettingsBase.chkBypassCustomerQuery.Checked
             chkBypassVendorQueryLogical = FormSettingsBase.chkBypassVendorQuery.Checked
 
             sWork = ""

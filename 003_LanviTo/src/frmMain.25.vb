@@ -124,9 +124,9 @@ ERH:
             If BuildListARsFromCache() = True Then
             End If
         Else
-            ' In this branch chkCacheEnabled is unchecked, so only chkBypassCustomerQueryLogcal
+            ' In this branch chkCacheEnabled is unchecked, so only chkBypassCustomerQueryLogical
             ' decides whether customers are queried.
-            If chkBypassCustomerQueryLogcal = False AndAlso (FormSettingsBase.chkCacheEnabled.Checked = False OrElse FormSettingsBase.chkCacheCustomers.Checked = False) Then
+            If chkBypassCustomerQueryLogical = False AndAlso (FormSettingsBase.chkCacheEnabled.Checked = False OrElse FormSettingsBase.chkCacheCustomers.Checked = False) Then
                 On Error Resume Next
                 FormSplash.lblMsg.Text = "Getting Customers from " & AccntAP & " " & QBCompanyName
                 FormSplash.lblMsg.Refresh()
