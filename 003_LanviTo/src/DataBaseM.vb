@@ -573,7 +573,7 @@ ErrorHandler:
         Resume NormalExit
     End Function
     '===================================================================================================
-    Public Function CovertExcel2DataTable(ByVal pFFn As String, ByVal pSheet As String, ByRef pOutRS As ADODB.Recordset, ByRef pOutDataTable As DataTable, Optional ByRef pOutInWB As Excel.Workbook = Nothing, Optional pOutADODBRecordSet As ADODB.Recordset = Nothing, Optional ByRef pOutReason As String = "") As Boolean
+    Public Function ConvertExcel2DataTable(ByVal pFFn As String, ByVal pSheet As String, ByRef pOutRS As ADODB.Recordset, ByRef pOutDataTable As DataTable, Optional ByRef pOutInWB As Excel.Workbook = Nothing, Optional pOutADODBRecordSet As ADODB.Recordset = Nothing, Optional ByRef pOutReason As String = "") As Boolean
         Dim i As Integer
         Dim ColNmUsed As String = ""
         Dim RangeFr As String = ""
@@ -673,7 +673,7 @@ ErrorHandler:
                 WhereAT = "CE2ORS, Data Table created cnt=" & pOutDataTable.Rows.Count
             End If
 
-            CovertExcel2DataTable = True
+            ConvertExcel2DataTable = True
 
         Catch ex As Exception
             pOutReason = ex.Message
@@ -686,7 +686,7 @@ ErrorHandler:
 NormalExit:
         sv = " none"
         If pOutDataTable IsNot Nothing Then sv = " DT Row Count=" & pOutDataTable.Rows.Count
-        fnDebug("Covert Excel 2 Data Table Set Exit " & CovertExcel2DataTable & " " & pOutReason & sv)
+        fnDebug("Covert Excel 2 Data Table Set Exit " & ConvertExcel2DataTable & " " & pOutReason & sv)
         Exit Function
     End Function
     '===================================================================================================

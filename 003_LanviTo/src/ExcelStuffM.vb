@@ -744,10 +744,10 @@ ExitPoint:
         Dim cnt As Integer
 
         fnDebug("Excel Open and Populate entered " & pFFn, 5, False, True, True, False)
-        If CovertExcel2DataTable(pFFn, "Customers", ODBCm.ODBCRSCustomer, ODBCm.dtCustomers, DataBaseWB, Nothing, pOutReason) = True Then
-            If CovertExcel2DataTable(pFFn, "CustomerItems", ODBCm.ODBCRSCustomerItems, ODBCm.dtCustomerItems, DataBaseWB, Nothing, pOutReason) = True Then
+        If ConvertExcel2DataTable(pFFn, "Customers", ODBCm.ODBCRSCustomer, ODBCm.dtCustomers, DataBaseWB, Nothing, pOutReason) = True Then
+            If ConvertExcel2DataTable(pFFn, "CustomerItems", ODBCm.ODBCRSCustomerItems, ODBCm.dtCustomerItems, DataBaseWB, Nothing, pOutReason) = True Then
                 lReturn = True
-                If DataBaseM.CovertExcel2DataTable(pFFn, "Pools", ODBCm.ODBCRsPools, ODBCm.dtPools, DataBaseWB, Nothing, pOutReason) = True Then
+                If DataBaseM.ConvertExcel2DataTable(pFFn, "Pools", ODBCm.ODBCRsPools, ODBCm.dtPools, DataBaseWB, Nothing, pOutReason) = True Then
                     cnt = cnt
                 Else
                     GoTo ExitPoint
