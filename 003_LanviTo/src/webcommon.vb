@@ -9,7 +9,7 @@ Imports LanviTo.CommonM
 Imports LanviTo.GenCommon
 
 Module WebCommon
-    Public FileBegingDownloaded As String
+    Public FileBeingDownloaded As String
     Public HTTPURLRinUse As String
 	
     ''' <summary>
@@ -80,10 +80,10 @@ Module WebCommon
                 Kill(pFFn)
             End If
 
-            ' The completion handler checks FileBegingDownloaded, not pFFn, so that global must
+            ' The completion handler checks FileBeingDownloaded, not pFFn, so that global must
             ' name the target before this call.
             If pAsync Then
-                FileBegingDownloaded = pFFn
+                FileBeingDownloaded = pFFn
                 ' Add async handler
                 AddHandler myWebClient.DownloadProgressChanged, AddressOf client_DownloadProgressChanged
                 AddHandler myWebClient.DownloadFileCompleted, AddressOf client_DownloadFileCompleted
@@ -273,7 +273,7 @@ ErrorHandler:
 
         el = el
 
-        If GoodFileDownload(FileBegingDownloaded) Then
+        If GoodFileDownload(FileBeingDownloaded) Then
         End If
 
 
