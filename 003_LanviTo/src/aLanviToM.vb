@@ -106,7 +106,7 @@ Partial Module aLanviToM
     '
     Public Const TheCFNoOf As Integer = 3
     ''' <summary>
-    ''' Three customer keywords are defined below (CustCF1KW, CustCF2KW, CustCF4KW), matching this
+    ''' Three customer keywords are defined below (CustCF1KW, CustCF2KW, CustCF3KW), matching this
     ''' count of 3.
     ''' </summary>
     Public Const TheCustCFNoOf As Integer = 3
@@ -131,11 +131,11 @@ Partial Module aLanviToM
     Public Const PoolNameKW As String = "%poolname%"        'device pool name, NOT polling rate
     Public Const CF1KW As String = "%CF1%"                  'keyword Contractid
     Public Const CF2KW As String = "%CF2%"                  'keyword PO
-    Public Const CF4KW As String = "%CF3%"                  'keyword  3rd field PO
+    Public Const CF3KW As String = "%CF3%"                  'keyword  3rd field PO
     '
     Public Const CustCF1KW As String = "%CustCF1%"          'keyword Cust Reg CF1
     Public Const CustCF2KW As String = "%CustCF2%"          'keyword Cust Reg CF2
-    Public Const CustCF4KW As String = "%CustCF3%"          'keyword Cust Reg CF3
+    Public Const CustCF3KW As String = "%CustCF3%"          'keyword Cust Reg CF3
     '
     Public CustomerNamesExcludedAR() As String
     Public CustomerNamesExcludedUCAR() As String
