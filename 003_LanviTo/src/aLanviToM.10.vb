@@ -353,7 +353,7 @@ ErrorHandlerS:
         DoMergeTest = False
         ' True when the caller passed a sheet. Only when it is False does this function open and
         ' close the file itself.
-        Dim WasPWSNoth As Boolean = (pWS IsNot Nothing)
+        Dim WasPWSPassed As Boolean = (pWS IsNot Nothing)
         pOutReason = ""
         FirstFileIsXerox = False
 
@@ -366,7 +366,7 @@ ErrorHandlerS:
 
         Dim FnPath As String = SlashAdd(FormMain.filInput.Path)
         Fn = FnPath & Fn
-        If Not WasPWSNoth Then
+        If Not WasPWSPassed Then
             openSS(Fn, WB, pWS, "1", False, "O", "", pOutReason) ' done here do not need, group all
         End If
 
@@ -376,7 +376,7 @@ ErrorHandlerS:
         End If
         Dim InTitl As String = pWS.Range("A1").Value
 
-        If Not WasPWSNoth Then
+        If Not WasPWSPassed Then
             closeSS()
         End If
 
@@ -397,7 +397,7 @@ ErrorHandlerS:
         Dim InTitl As String
 
         GetInFileType = InFileType.NA
-        Dim WasPWSNoth As Boolean = (pWS IsNot Nothing)
+        Dim WasPWSPassed As Boolean = (pWS IsNot Nothing)
         pOutReason = ""
 
 
@@ -410,7 +410,7 @@ ErrorHandlerS:
         Dim FnPath As String = SlashAdd(FormMain.filInput.Path)
         Fn = FnPath & Fn
         ' The file is opened here only when neither a sheet nor a field row was passed.
-        If Not WasPWSNoth AndAlso pFlds Is Nothing Then
+        If Not WasPWSPassed AndAlso pFlds Is Nothing Then
             openSS(Fn, WB, pWS, "1", False, "O", "", pOutReason) ' done here do not need, group all
         End If
 
@@ -423,7 +423,7 @@ ErrorHandlerS:
             ' when the second field is empty.
             If pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "" Then
                 InTitl = pWS.Range("A" & InScn).Value
-                If Not WasPWSNoth Then
+                If Not WasPWSPassed Then
                     closeSS()
                 End If
 
