@@ -158,7 +158,7 @@ Partial Module CommonM
     ''' "0".
     ''' </summary>
     Public Const FormatQty As String = "#,###,##0"
-    Public Const FormmatAmtDec As String = "0.00"
+    Public Const FormatAmtDec As String = "0.00"
 
     Public Const ToolTipSep As String = "\"
     Public Const SlashBack As String = "\"

@@ -58,7 +58,7 @@ Partial Module aLanviToM
     Public sAcctNo As String = ""
     Public MfgNo As String = ""
     Public FormSplash As frmMain = frmMain
-    Public Const NSOIntialDate As Date = #7/1/2007#
+    Public Const NSOInitialDate As Date = #7/1/2007#
     Private xxxx As String = ""
     Public HeaderDetailFillColorAR(1) As Integer
     Public DebTxnAR(200) As Object
