@@ -148,7 +148,7 @@ ErrHand:
     ''' then 2.35.
     ''' </summary>
     Function ArithmeticRound(ByVal x As Double, ByVal pDigits As Integer) As Double
-        Dim pwr As Double, preRound As Decimal, withoutCurreny As Double
+        Dim pwr As Double, preRound As Decimal
         Dim c5 As Decimal, r10 As Decimal, r3 As Decimal, rs As Decimal '= Rounded Shifted number
         Dim ri As Integer, rnd As Integer
 
@@ -160,8 +160,7 @@ ErrHand:
         ri = CInt(Fix(preRound))
         rs = CDec(ri / pwr)
         rnd = CInt(Int(rs))
-        withoutCurreny = Convert.ToDouble(rs)
-        Return withoutCurreny
+        Return Convert.ToDouble(rs)
     End Function
 
 
