@@ -362,7 +362,7 @@ Err_:
         If NoDebugging Then Exit Function
 
         ModName = pID
-        If pLevel > Val(CStr(DebugLevel)) Then Exit Function
+        If pLevel > DebugLevel Then Exit Function
 
 xReOpen:
         Dim s As String = ""
