@@ -386,14 +386,14 @@ xReOpen:
             End If
             DebugLogFN = "Debug" & s & ".Log"
             DebugLogFFN = ProdPath & DebugLogFN
-            FileOpen(111, DebugLogFFN, OpenMode.Output)
-            PrintLine(111, Now.ToString(FormatDateTimeYYYY) & vbTab & "LanviTo Debug Log Version " & AppVer & " " & My.Application.Info.AssemblyName & " " & AppPath)
+            FileOpen(TheDebugFileNumber, DebugLogFFN, OpenMode.Output)
+            PrintLine(TheDebugFileNumber, Now.ToString(FormatDateTimeYYYY) & vbTab & "LanviTo Debug Log Version " & AppVer & " " & My.Application.Info.AssemblyName & " " & AppPath)
             DebugIsOpen = True
             ' Lines kept by ReDo are written right after the header, then the buffer is emptied.
             If AddedDebugFlds IsNot Nothing Then
                 If AddedDebugFldsCnt > 0 Then
                     For Cnt = 0 To AddedDebugFldsCnt - 1
-                        PrintLine(111, AddedDebugFlds(Cnt))
+                        PrintLine(TheDebugFileNumber, AddedDebugFlds(Cnt))
                     Next
                     AddedDebugFldsCnt = 0
                     ReDim AddedDebugFlds(0)
@@ -404,7 +404,7 @@ xReOpen:
             ' Later calls append. An error here, such as the file still being open, is ignored.
             If pOpen Then
                 On Error Resume Next
-                FileOpen(111, DebugLogFFN, OpenMode.Append)
+                FileOpen(TheDebugFileNumber, DebugLogFFN, OpenMode.Append)
             End If
         End If
         On Error GoTo Err_
@@ -417,7 +417,7 @@ xReOpen:
             TimDes = Format(TimeDiff - ErrVal, "0000.00000")
         End If
         If pJustData Then
-            PrintLine(111, pID)
+            PrintLine(TheDebugFileNumber, pID)
         Else
             Extra = ""
             If Not DoingQBOE Then
@@ -427,13 +427,13 @@ xReOpen:
                     Extra = " IA=Something"
                 End If
             End If
-            PrintLine(111, Now.ToString(FormatDateTimeYYYY) & vbTab & TimDes & vbTab & pID & " " & WhereAT & " row=" & Row & Extra & " Doing=" & Doing)
+            PrintLine(TheDebugFileNumber, Now.ToString(FormatDateTimeYYYY) & vbTab & TimDes & vbTab & pID & " " & WhereAT & " row=" & Row & Extra & " Doing=" & Doing)
         End If
         ' A caller passing pClose False leaves file 111 open until a later close.
-        If pClose Then FileClose(111)
+        If pClose Then FileClose(TheDebugFileNumber)
         If pCloseIfOpen Then
             On Error Resume Next
-            FileClose(111)
+            FileClose(TheDebugFileNumber)
         End If
         On Error GoTo 0
         'simulate the event DoEvents just long enough for the typing to be viewed and give OS a chance to shift
@@ -445,7 +445,7 @@ xReOpen:
         'normal exit.
 ReDo:
         On Error Resume Next
-        FileClose(111)
+        FileClose(TheDebugFileNumber)
         DebugIsOpen = False
         'there might be multiple messages stored.  The debug log is too important to leave a gap
         ' in the log.  I will store the messages and print them when I reopen the log.

@@ -166,7 +166,7 @@ L0:
             ' The timestamp uses the current culture's date and time format.
             MyMsg = "" : MyMsg = Today & " " & TimeOfDay
             If ErrLogOpened = False Then OpenErrLog("APPEND", True, True, "")
-            PrintLine(122, MyMsg & vbTab & WrkMsg)
+            PrintLine(TheErrFileNumber, MyMsg & vbTab & WrkMsg)
         End With
 
         If pDisplay Then MsgBox(pMsg)   ' in addition to msgreturn
@@ -300,7 +300,7 @@ L0:
         Try
             ' The flag is cleared only after FileClose succeeds. File number 122 is shared with
             ' OpenErrLog and WriteErr.
-            If ErrLogOpened Then FileClose(122) : ErrLogOpened = False
+            If ErrLogOpened Then FileClose(TheErrFileNumber) : ErrLogOpened = False
         Catch ex As Exception
             Ern = Err.Number : Erd = ex.Message
             pOutReason = "Close Err Log Err=" & Err.Number & " " & ex.Message : If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
@@ -329,12 +329,12 @@ L0:
                 If UCase(pHow) = "OUTPUT" Then
                     ' Outside testing, OUTPUT still appends. Only in testing is an existing log
                     ' truncated.
-                    If Not MyTesting Then FileOpen(122, TheErrFFN, OpenMode.Append) Else FileOpen(122, TheErrFFN, OpenMode.Output)
-                    PrintLine(122, Msg)
+                    If Not MyTesting Then FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Append) Else FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Output)
+                    PrintLine(TheErrFileNumber, Msg)
                     ErrLogOpened = True
                 ElseIf UCase(pHow) = "APPEND" Then
-                    FileOpen(122, TheErrFFN, OpenMode.Append)
-                    PrintLine(122, Msg)
+                    FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Append)
+                    PrintLine(TheErrFileNumber, Msg)
                     ErrLogOpened = True
                 Else
                     retB = MyMsgBox("Program err - invalid log open " & pHow, MsgBoxStyle.Critical, "LanviTo", Nothing, Nothing)
