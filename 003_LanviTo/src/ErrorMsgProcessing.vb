@@ -184,8 +184,8 @@ L0:
             ' Severity is matched on the first four letters, ignoring case. TheCountsAR(0) counts
             ' errors and (1) counts warnings. Counting happens before the stop-on filter, so
             ' suppressed messages are still counted.
-            If UCase(Left(Msg2File, 4)) = "ERRO" Then If pAddToErrCnt Then TheCountsAR(0) += 1
-            If UCase(Left(Msg2File, 4)) = "WARN" Then If pAddToErrCnt Then TheCountsAR(1) += 1     ' TheCountsAR() was dimmed in CommonM to have # of entries here. This is warn or error count
+            If UCase(Left(Msg2File, 4)) = "ERRO" Then If pAddToErrCnt Then TheCountsAR(TCErrCntEn) += 1
+            If UCase(Left(Msg2File, 4)) = "WARN" Then If pAddToErrCnt Then TheCountsAR(TCWarnCntEn) += 1     ' TheCountsAR() was dimmed in CommonM to have # of entries here. This is warn or error count
             Dim tMsg As String = Replace(Msg2File, vbNewLine, vbTab)
             If MyTesting Then
                 UB = InStr(Msg2File, vbTab)
@@ -212,11 +212,11 @@ L0:
             ' is set only on ERROR.
             If WrkMsg = "ERROR" Then
                 SkipSPLs = pSetSkip
-                iErrLvl = 9
+                iErrLvl = ErrorLvlEn
             ElseIf WrkMsg = "WARNING" Then
-                iErrLvl = 6
+                iErrLvl = WarningLvlEn
             ElseIf WrkMsg = "INFO" Then
-                iErrLvl = 2
+                iErrLvl = InfoLvlEn
             End If
             retB = 1
             Dim Msg2UserAR() As String = {tMsg}

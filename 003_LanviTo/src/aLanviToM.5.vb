@@ -532,7 +532,7 @@ AutoApplyOk:
                 ' any other request before this point would make the log describe the wrong
                 ' transaction.
                 qbCommon.RequestMsgSet.ClearRequests()
-                TheCountsAR(4) = TheCountsAR(4) + 1
+                TheCountsAR(TrnsAddedEn) = TheCountsAR(TrnsAddedEn) + 1
                 ' ghost payments too ref # is not right all blanks happens for noref on already input into QB one 
                 qbCommon.ReceivePaymentRet = qbCommon.Response.Detail
                 QBGetVal(qbCommon.ReceivePaymentRet.RefNumber, RefNoStr, False, False, False)
