@@ -994,7 +994,7 @@ SkipFld:
             Msg = "Column headings not found. Map does not match the file headings. " & Hdg
             fnDebug(Join(pFlds, "|"), 5, False, True, True, False)
             ErrorMsgProcessing.DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, True, False, True, False)
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 frmMain.lblMsg.Text = "Operation aborted (232)"
             End If
             ' The normal cursor is restored before leaving on this path.
@@ -1019,9 +1019,8 @@ SkipFld:
 
             Msg = "The following map COL A fields are invalid " & vbCrLf & VarWork0
             ErrorMsgProcessing.DoErrorsNoReturnCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            ' retB 2 equals MsgBoxResult.Cancel. Cancelling here returns without writing back the
-            ' program-name and index arrays.
-            If retB = 2 Then
+            ' Cancelling here returns without writing back the program-name and index arrays.
+            If retB = MsgBoxResult.Cancel Then
                 frmMain.lblMsg.Text = "Canceled (FNFNA00401)"
                 Exit Function
             End If
@@ -1763,7 +1762,7 @@ GetKWFromErr:
                             Else
                                 ' retB 2 is the cancel value that SetForNot3Tier and SetFor3Tier
                                 ' stop on.
-                                retB = 2 ' do a cancel
+                                retB = MsgBoxResult.Cancel ' do a cancel
                                 GoTo Rtn
                             End If
                         ElseIf FormMain.optFileTypeNotColorQube.Checked = True Then
@@ -1832,7 +1831,7 @@ Rtn:
             Is3TierFile = False
             If Not WS Is Nothing Then
                 If Not WSContainsFld("COLORLEVEL2-BEG", "Invoice Number", 0, , pOutReason) Then
-                    If retB = 2 Then GoTo Rtn
+                    If retB = MsgBoxResult.Cancel Then GoTo Rtn
                     If pOutReason.Contains("is a colorqube file") Then
                         SetFor3Tier(pOutReason)
                         GoTo Rtn
@@ -1949,7 +1948,7 @@ Rtn:
                 ' Only a result that is not True, together with the cancel flag or a matching
                 ' reason, changes course; otherwise the layout below is applied.
                 If Not WSContainsFld("COLORLEVEL2-BEG", "Invoice Number", 0, , pOutReason) Then
-                    If retB = 2 Then GoTo Rtn
+                    If retB = MsgBoxResult.Cancel Then GoTo Rtn
                     If pOutReason.Contains("not a colorqube file") Then
                         SetForNot3Tier(pOutReason)
                         GoTo Rtn

@@ -229,8 +229,8 @@ resume1:
                         If i = 0 Then
                             CloseWmsg("LanviTo invalid ini record #=" & LoopCnt & NL & InLine)
                             retB = ErrorMsgProcessing.DoErrorsNoReturnStdCancel("Invalid ini record #=" & LoopCnt & NL & InLine & vbCrLf & vbCrLf, ErrorC, "YES to continue, NO to close the app", MsgBoxStyle.YesNo, 7, False, False, True, 1, True)
-                            ' 6 is the Yes answer. Any other answer closes the program.
-                            If Not retB = 6 Then
+                            ' Any answer other than Yes closes the program.
+                            If Not retB = MsgBoxResult.Yes Then
                                 CloseEnd()
                             End If
                             GoTo nxtLn

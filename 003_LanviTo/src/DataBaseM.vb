@@ -501,7 +501,7 @@ NormalExit:
             If MyTesting Then Stop
             If pReportErrs Then
                 ErrorMsgProcessing.DoErrorsNoReturn(pOutReason & vbNewLine & pSQL, "ERROR" & vbTab & vbTab & vbTab & msg, "Click YES to continue, NO to terminate, or Cancel to STOP operation", MsgBoxStyle.YesNoCancel)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     FormMain.lblMsg.Text = " Stopped (4)"
                     GoTo NormalExit
                 End If

@@ -148,7 +148,7 @@ ErrorHandler:
             Resume ExitPoint
         End If
         DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-        If retB = 2 Then frmMain.lblMsg.Text = "Canceled (EFPC000053)"
+        If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = "Canceled (EFPC000053)"
         Resume ExitPoint
     End Function
 
@@ -200,7 +200,7 @@ ErrorHandler:
             If pFFn <> "" Then
                 If Not My.Computer.FileSystem.FileExists(pFFn) Then
                     pOutReason = "File Not found " & pFFn
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     GoTo ExitSub
                 End If
             End If
@@ -317,7 +317,7 @@ SetVisible:
             If Ern = 429 Then Msg &= vbCrLf & "It looks like Excel is not installed on this system"
             DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
             ' retB = 2 and bStop = True are how callers learn that the open failed.
-            retB = 2
+            retB = MsgBoxResult.Cancel
             bStop = True
         End Try
 

@@ -397,7 +397,7 @@ ErrorHandler:
         ' close-out ends this call.
         If LastSerial <> "" And TheSerialNo <> LastSerial Then
             If ExternalDeviceEndProcessing(pOutReason) = False Then
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     GoTo GetOut
                 End If
             End If
@@ -857,7 +857,7 @@ ErrorHandler:
         End If
         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
         SkipSPLs = False
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
             frmMain.lblMsg.Text = "Operation Canceled Web Download (LFL01759)"
         End If
         Resume GetOut

@@ -913,13 +913,13 @@ ErrorGetOut:
             fnDebug(Msg, 5, False, True, True, False)
             Msg = "Error return from SQL " & nl & nl & Msg & nl
             DoErrorsNoReturn(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-            If retB = 2 Then frmMain.lblMsg.Text = "Operation canceled (ODBC189) " & Erd Else frmMain.lblMsg.Text = "Operation continuing (ODBC189B) " & Erd
+            If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = "Operation canceled (ODBC189) " & Erd Else frmMain.lblMsg.Text = "Operation continuing (ODBC189B) " & Erd
             fnDebug("Do ODBC " & frmMain.lblMsg.Text, 5, False, True, True, False)
             If MyTesting Then Stop
             ODBCDBClose()
             If PollingIsOn Then frmMain.lblMsg.Text = "Polling Stopped " & frmMain.lblMsg.Text
             If frmMain.PollingStop() Then i = i
-            retB = 2
+            retB = MsgBoxResult.Cancel
             Return False
         End If
 
@@ -941,7 +941,7 @@ ErrorGetOut:
                     Resume
                 End If
             ElseIf InStr(Erd, "is ambiguous") > 0 Then
-                Msg = "SQL/Map Error - Cannot continue " & Msg : retB = 2
+                Msg = "SQL/Map Error - Cannot continue " & Msg : retB = MsgBoxResult.Cancel
             End If
             DoErrorsNoReturn(Msg, "ERROR" & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
             Return False
@@ -1286,7 +1286,7 @@ ErrorGetOut:
         End If
         lblMsgCurr.Text = pOutReason
         DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & vbTab & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
-        retB = 2
+        retB = MsgBoxResult.Cancel
 
         Resume GetOut2
     End Function
@@ -1432,7 +1432,7 @@ ErrorGetOut:
         Else
             fnDebug(Msg, 5, False, True, True, False)
         End If
-        If retB = 2 Then frmMain.lblMsg.Text = " Stopped (4)" : Return True
+        If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = " Stopped (4)" : Return True
         pOutReason = Msg
 
         Resume GotOut2

@@ -294,9 +294,8 @@ Module OSCommon
 
             If OsIsVista Then
                 LorveTorPublicPath = PublicPath & "Documents" & BackSlash & "LorveTor" & BackSlash
-                ' 7 is the value of vbNo. End stops the process at once, without Finally blocks or
-                ' form closing events.
-                If retB = 7 Then 'jic running on XP
+                ' End stops the process at once, without Finally blocks or form closing events.
+                If retB = MsgBoxResult.No Then 'jic running on XP
                     End
                 End If
                 LorveTorPublicDocumentsPath = LorveTorPublicPath

@@ -53,8 +53,7 @@ Partial Module aLanviToM
                 CurCredMemo = 0
                 ReDim CrCreditAmtApplied(CurCredMemo + 1)
                 ReDim CrMemoName(CurCredMemo + 1)
-                ' retB 2 is the Cancel answer.
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     frmMain.lblMsg.Text = "Operation Canceled (DPBCP002273)"
                 End If
                 Success = True
@@ -102,10 +101,10 @@ Partial Module aLanviToM
             If frmMain.lstPaymentCreditOptions.GetItemChecked(1) Then
                 Msg = "No Exact matching Credit Memos were found For Cust=" & TheName & ", Input Credit Amount=" & Format(pAmtDbl, "0.00")
                 DoErrorsNoReturnStdCancel(Msg, "WARNING", "Hit Yes To Continue ignoring Credit, No To Skip this Transaction, Cancel To Cancel Import", MsgBoxStyle.YesNoCancel, -99, False, False, True, 1, True)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     frmMain.lblMsg.Text = "Operation Canceled (DPBCP06638A)"
                     Exit Function
-                ElseIf retB = 7 Then
+                ElseIf retB = MsgBoxResult.No Then
                     Exit Function
                 Else
                     Exit Function
@@ -160,7 +159,7 @@ Partial Module aLanviToM
                 If D > 0.01 Then
                     Msg = "The existing credit memos amounts were less than the credit amount To be applied In the file, Cust=" & TheName & ", Input Credit Amount=" & Format(pAmtDbl, "0.00") & ", Available Credit Amt=" & Format(pOutCreditAmtApplied, "0.00") & ", Differnce=" & Format(D, "0.00") & ", row=" & CStr(Row) & vbCrLf & vbCrLf
                     DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         frmMain.lblMsg.Text = "Operation Canceled (DPBCP06638)"
                         Exit Function
                     End If

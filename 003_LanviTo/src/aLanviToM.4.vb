@@ -66,8 +66,8 @@ Partial Module aLanviToM
                 ' If the credit memo fails, a retB of 2 returns False. A retB of 7 returns True
                 ' without recording anything further for this payment.
                 If DoPaymentByCreditMemo(TheName, ApplyCreditsAmt, qbCommon.ReceivePaymentAdd, RemainingAmountAmt, True) = False Then
-                    If retB = 2 Then GoTo BypassAll
-                    If retB = 7 Then
+                    If retB = MsgBoxResult.Cancel Then GoTo BypassAll
+                    If retB = MsgBoxResult.No Then
                         ReturnOK = True
                         GoTo BypassAll
                     End If
@@ -104,7 +104,7 @@ Partial Module aLanviToM
                                                   , UsePaymentARAccnt) = False Then
                         ' retB 2 goes to TryNext, which drops the queued requests and resets the
                         ' running total before returning False.
-                        If retB = 2 Then GoTo TryNext
+                        If retB = MsgBoxResult.Cancel Then GoTo TryNext
                     Else
                         ReturnOK = True
                     End If
@@ -315,7 +315,7 @@ NotNoSub:
                     Else
                         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(Msg, "Error" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00648)"
                             GoTo BypassAll
                         End If
@@ -331,7 +331,7 @@ NotNoSub:
                         Msg = "Receive Payment More than 1 invoice found For invoice ref # " & pInvRefNo & ", Rec#=" & InCntWorkingOn
                         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00748)"
                             GoTo BypassAll
                         End If
@@ -426,13 +426,13 @@ NotNoSub:
                             & ", apx row=" & InCntWorkingOn & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & InCnt & vbTab & AmtLeftSegDbl & vbTab & Msg _
                             , "Hit YES to Continue, No to Skip, Cancel to cancel import", vbYesNo, -99, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662)"
                             GoTo BypassAll
                         End If
                         ' Answering No here drops every request queued for this payment and resets
                         ' the running total, so nothing from this record is sent.
-                        If retB = 7 Then
+                        If retB = MsgBoxResult.No Then
                             SkipSPLs = True
                             RPTotalSoFarDbl = 0
                             qbCommon.RequestMsgSet.ClearRequests()
@@ -443,7 +443,7 @@ NotNoSub:
                             & ", apx row=" & InCnt & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662)"
                             GoTo BypassAll
                         End If
@@ -460,11 +460,11 @@ NotNoSub:
                             & ", apx row=" & InCntWorkingOn & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "INFO" & vbTab & InCnt & vbTab & AmtLeftSegDbl & vbTab & Msg _
                             , "Hit YES to Continue, No to Skip, Cancel to cancel import", vbYesNo, -99, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662B)"
                             GoTo BypassAll
                         End If
-                        If retB = 7 Then
+                        If retB = MsgBoxResult.No Then
                             SkipSPLs = True
                             RPTotalSoFarDbl = 0
                             qbCommon.RequestMsgSet.ClearRequests()
@@ -491,7 +491,7 @@ NotNoSub:
                 Else
                     ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "Error" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                         , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         GoTo BypassAll
                     End If
                     SkipSPLs = True

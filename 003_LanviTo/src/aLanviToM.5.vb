@@ -146,7 +146,7 @@ Partial Module aLanviToM
                         DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & pAmt & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
                         ' retB of 2 from the dialog stops the whole run and re-enables the form's
                         ' controls.
-                        If retB = 2 Then ' Cancel or No
+                        If retB = MsgBoxResult.Cancel Then ' Cancel or No
                             frmMainR2FC.lblMsg.Text = "Operation Terminate (RP393OD)"
                             SetCtls(True)
                             GoTo baddone
@@ -360,7 +360,7 @@ Partial Module aLanviToM
                                             DoErrorsNoReturnStdCancel(Msg, "WARNING",
                                                                 "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                 MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                                            If retB = 2 Then
+                                            If retB = MsgBoxResult.Cancel Then
                                                 frmMainR2FC.lblMsg.Text = "Operation Canceled (RPGIFC542)"
                                                 GoTo baddone
                                             End If
@@ -448,7 +448,7 @@ AutoApplyOk:
                     ReceivePaymentLineAddSub(-PaymentAmtAvailDbl, "", "", True, "", "", "", "", "", Accnt2, UsePaymentARAccnt)
                 Else
                     DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-                    If retB = 2 Then ' Cancel or No
+                    If retB = MsgBoxResult.Cancel Then ' Cancel or No
                         frmMainR2FC.lblMsg.Text = "Operation Terminated (RP3939)"
                         SetCtls(True)
                         GoTo baddone
@@ -489,7 +489,7 @@ AutoApplyOk:
                         DoErrorsNoReturnStdCancel(Msg, "WARNING",
                                                                "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                        If retB = 2 Then 'cancel or No 
+                        If retB = MsgBoxResult.Cancel Then 'cancel or No 
                             ' they did not want to have a partial payment filled in so stop the test here, entire multiple line transaction will vanish
                             frmMainR2FC.lblMsg.Text = "Import Aborted (DRP2743)"
                             GoTo baddone
@@ -506,7 +506,7 @@ AutoApplyOk:
                                                            MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
                     ' Any choice other than Cancel accepts the leftover and the function returns
                     ' True.
-                    If retB = 2 Then ' Cancel
+                    If retB = MsgBoxResult.Cancel Then ' Cancel
                         ' they did not want to have a partial payment filled in so stop the test here
 
                         frmMainR2FC.lblMsg.Text = "Import Aborted (DRP2743)"
@@ -565,7 +565,7 @@ AutoApplyOk:
                     SkipSPLs = True ' just skip the rest of processing for this trans
                 Else
                     DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-                    If retB = 2 Then 'cancel or No 
+                    If retB = MsgBoxResult.Cancel Then 'cancel or No 
                         ' they did not want to have a partial payment filled in so stop the test here , entire multiple line transaction will vanish
                         frmMainR2FC.lblMsg.Text = "Operation Terminated (RP003E)"
                         SetCtls(True)

@@ -29,7 +29,7 @@ Partial Module aLanviToM
             DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
             ' A retB of 2 stops the import; any other answer sets SkipSPLs and returns Nothing, as
             ' the abort does.
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 frmMain.lblMsg.Text = "Import Aborted (DAP2743)"
                 Return Nothing
             Else

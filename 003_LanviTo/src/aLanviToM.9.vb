@@ -191,7 +191,7 @@ TESTORTYPETAGS:
                     Msg = "Process it - bad Orir Type=" & ItemName
                     ErrorMsgProcessing.DoErrorsNoReturnStd(Msg, BeyondErrorCon, "Click YES to continue, NO to terminate, Cancel to STOP ",
                              MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                    If (retB = 2) Then
+                    If (retB = MsgBoxResult.Cancel) Then
                         frmMain.lblMsg.Text = "Operation canceled (AITC 120)"
                     End If
                     Return AddItemToARandCollection
