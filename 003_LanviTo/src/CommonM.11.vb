@@ -692,7 +692,7 @@ ReadErr:
         Msg = "Read ini Err=" & Ern & " " & Erd
         ' Error 70 means the file is held by another process. Yes retries from the file-existence
         ' check; No closes the program.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             Msg = TheFFN & " is held by another process, retry?"
             retB = MyMsgBox(Msg, MsgBoxStyle.YesNo, "LanviTo", Nothing, Nothing)
             If retB = MsgBoxResult.No Then CloseEnd()

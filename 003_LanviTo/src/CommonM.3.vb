@@ -348,7 +348,7 @@ L8:     Ern = Err.Number : Erd = Err.Description
         ' Error 70 (permission denied) usually means another process holds the file. Yes retries
         ' from the open step when this call opens the file, otherwise the failed statement. No
         ' ends the program.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             Msg = TheFFN & " is held by another process, retry?"
             retB = MyMsgBox(Msg, MsgBoxStyle.YesNo, "LanviTo", Nothing, Nothing)
             If retB = vbNo Then CloseEnd()

@@ -35,7 +35,7 @@ ERH:   '___________________________________________________
         Msg = "Open Redo  Err=" & Ern & " " & Erd
         ' Error 70 means the file is held by another process. Resume retries FileOpen after the
         ' user answers, and repeats while it stays locked.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             Msg = "The following file is lock by another process. Please release the file then hit Yes" & vbCrLf & RedoFFN & vbCrLf & Msg
             DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, MsgYesNo, MsgBoxStyle.YesNo, 7, False, False, True, False)
             Resume

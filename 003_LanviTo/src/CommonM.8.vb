@@ -380,7 +380,7 @@ ErrorHandler:
     Erd = Err.Description
     Msg = "Add Customer To AR FromRet Err=" & Err.Number & " " & Erd
     ' These two errors, 438 among them, skip only the failing statement and go on.
-    If Ern = 438 Or Ern = -2147220725 Then
+    If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then
         Resume Next
     End If
     If MyTesting Then

@@ -311,7 +311,7 @@ L0:
         Msg = "Get Base Container Err=" & Ern & " " & Erd
         ' 438 is the late-binding "property not supported" error and 91 means Container is Nothing;
         ' both mean no container chain, not a failure to report.
-        If Ern = 438 Or Ern = 91 Then
+        If Ern = ErrFunctionNotSupported438 Or Ern = 91 Then
             GetBaseContainer = Nothing
         Else
             If MyTesting Then Stop : Resume

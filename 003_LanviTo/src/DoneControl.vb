@@ -395,7 +395,7 @@ L2:
         ' Error 70 is the VB "Permission denied" error, raised when another process holds the
         ' control file. The first two hits wait 2 seconds and retry the failing statement. From
         ' the third hit the user is asked, and BadLockCnt keeps counting across each Resume.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             BadLockCnt += 1
             If BadLockCnt > 2 Then
                 pOutReason = "The Done Ctl for is locked by another process " & vbCrLf & FileNameDoneFFn & vbCrLf & vbCrLf & pOutReason

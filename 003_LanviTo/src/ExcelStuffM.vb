@@ -314,7 +314,7 @@ SetVisible:
             If MyTesting AndAlso ex.StackTrace IsNot Nothing Then pOutReason &= " " & ex.StackTrace.ToString
             If MyTesting Then Stop
             If Ern = 9 AndAlso pSheet <> "" Then Msg = "Sheet (" & pSheet & ") not found " & vbCrLf & vbCrLf & Msg
-            If Ern = 429 Then Msg &= vbCrLf & "It looks like Excel is not installed on this system"
+            If Ern = ErrActiveXNotInstalled Then Msg &= vbCrLf & "It looks like Excel is not installed on this system"
             DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
             ' retB = 2 and bStop = True are how callers learn that the open failed.
             retB = MsgBoxResult.Cancel
@@ -461,7 +461,7 @@ DoAgainDel:
 DelErr:
         ' Error 70 (permission denied) means the old target is locked; the user may retry or end
         ' the program with CloseEnd.
-        If Err.Number = 70 Then
+        If Err.Number = ErrFileLockedEn Then
             Msg = "The file (" & pPth & pToFN & ") is being used by another process. Retry?"
             fnDebug("Do The Files " & Msg, 5, False, True, True, False)
             retB = MsgBox(Msg, vbYesNo, "LanviTo")

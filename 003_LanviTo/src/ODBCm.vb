@@ -1424,7 +1424,7 @@ ErrorGetOut:
             pCN.Open(ODBCConnString, "", "")
             Resume
         End If
-        If Ern = 429 Then
+        If Ern = ErrActiveXNotInstalled Then
             Msg = "It appears that the Driver for ODBC is not installed (properly) " & vbCrLf & "Please install the appropriate driver " & vbCrLf & vbCrLf & Msg
         End If
         If pReportErrs Then

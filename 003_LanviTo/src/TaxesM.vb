@@ -223,12 +223,12 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Do Customer Sales Tax By Err=" & Ern & " " & Erd
         If MyTesting Then
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Stop : Resume
         End If
         ' Error 438 (member not supported) and -2147220725 skip to the next statement. Any other
         ' error is reported, and the function returns False.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         If MyTesting Then Stop : Resume
 
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
@@ -402,7 +402,7 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Do Trans Sales Tax By Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
     ''' <summary>
@@ -571,7 +571,7 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Find Tax Code Table Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
     ''' <summary>
@@ -762,14 +762,14 @@ ErrorHandler:
         Msg = "Trans Line Set Tax Err=" & Ern & " " & Erd
         Call fnDebug(Msg, 5, False, True, True, False)
         If MyTesting Then
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Stop
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Resume
         End If
         ' Errors 438 and -2147220725 continue with the next statement. Others are reported, and
         ' the function returns False.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Msg = "The Special Process has failed" & vbCrLf & vbCrLf & Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
         If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = "Operation Canceled (DSP2275)"

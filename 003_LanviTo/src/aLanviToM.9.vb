@@ -238,7 +238,7 @@ ERH:
                 " stack trace=" & Err.GetException.StackTrace
         ' Error 438 (member not supported) and this SDK error resume at the next line, so a
         ' property missing for this item type is skipped.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         If MyTesting Then Stop : Resume
         ErrorMsgProcessing.DoErrorsNoReturnStd(Msg, ErrorToString(),
                 "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, 1, True)
