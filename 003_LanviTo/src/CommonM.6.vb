@@ -378,7 +378,7 @@ L0:
     Function WriteRedo() As Boolean
         On Error GoTo L0
 
-        If frmMain.chks(8).CheckState <> CheckState.Checked Then Return False
+        If frmMain.chks(chksCreateRedoFileEn).CheckState <> CheckState.Checked Then Return False
         ' An iFnoRedo of 0 means the redo file is not open yet.
         If iFnoRedo = 0 Then
             OpenRedo()

@@ -15,7 +15,7 @@ Partial Friend Module CommonM
         On Error GoTo ERH
         ' The check compares CheckState with False, which matches only Unchecked, so an
         ' Indeterminate box still opens the redo file.
-        If frmMain.chks(8).CheckState = False Then Exit Function
+        If frmMain.chks(chksCreateRedoFileEn).CheckState = False Then Exit Function
         ' iFnoRedo stays non-zero once opened, so the file is created only once per run however
         ' often this is called.
         If iFnoRedo = 0 Then

@@ -414,7 +414,7 @@ Err1:
 
         pOutReason = ""
 
-        If FormMain.lstOptSettingsInvoice.GetItemChecked(21) Then   'Pool required (if using Pooled billing)
+        If FormMain.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsPoolingEn) Then   'Pool required (if using Pooled billing)
             '
             ' get the lines that are in this invoice
             '
@@ -460,7 +460,7 @@ Err1:
 
                 NxtCustomerQBName = NxtCustomer
                 NxtCustomerNamePPRaw = NxtCustomer
-                Dim All1Bol As Boolean = FormMain.lstOptSettingsInvoice.GetItemChecked(13)
+                Dim All1Bol As Boolean = FormMain.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn)
                 tA1 = Trim(tNameRaw.ToUpper)
                 tA2 = Trim(nNameRaw.ToUpper)
                 tA5 = Trim(CustomerNm.ToUpper)
@@ -582,7 +582,7 @@ Err1:
             ' that is not found, leaves every amount left at 0.
             ReDim PoolInclAmtLeftAR(pgmFSetsCon - 1)     ' should preserve the count so zeroes all
             '
-            If FormMain.lstOptSettingsInvoice.GetItemChecked(21) Then   'Pool required (if using Pooled billing)
+            If FormMain.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsPoolingEn) Then   'Pool required (if using Pooled billing)
                 '
                 If pNdx < 0 Then
                     ThePoolName = DBGetIfThere("PoolName", ODBCRSCustomerItems, drCustomerItemsCurrent, DBTabNameCustomerItems, True, False, True, pOutReason)

@@ -455,7 +455,7 @@ ErrorHandler:
             If .optTaxLetQBCalculate.Checked Or .optTaxLetQBCalculateCheckChange.Checked Or .optTaxLetQBCalculateCheckWarning.Checked Then
                 Call fnDebug("Set Tax Let QB Do it where=" & pWhere, 5, False, True, True, False)
             End If
-            Call fnDebug("Set Tax " & pWhere & " " & " optTaxAmtAndCodeDecide=" & .optTaxAmtAndCodeDecide.Checked & ", opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ",optTaxLetQBCalculate=" & .optTaxLetQBCalculate.Checked & ",opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ", chkTaxDoLineSetNonTax=" & .chkTaxDoLineSetNonTax(0).CheckState, 5, False, True, True, False)
+            Call fnDebug("Set Tax " & pWhere & " " & " optTaxAmtAndCodeDecide=" & .optTaxAmtAndCodeDecide.Checked & ", opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ",optTaxLetQBCalculate=" & .optTaxLetQBCalculate.Checked & ",opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ", chkTaxDoLineSetNonTax=" & .chkTaxDoLineSetNonTax(chkTaxDoLineSetNonTaxEn).CheckState, 5, False, True, True, False)
             Call GetFldIfThere(TaxCode, pgmFCustomerIsTaxable, True, 0, , False)
             If TaxCode = "Y" Then UseCustTaxCode = qbCommon.DefaultTaxableSalesTaxCode 'true or not cust is taxable
             D = 0
@@ -677,7 +677,7 @@ ErrorHandler:
 
         ' QuickBooks Online takes a taxable flag. Desktop takes a code, using pTaxCode or else the
         ' default taxable code.
-        If frmSettings.chkTaxDoLineSetNonTax(2).Checked Or WeNeedToFlagIsTaxable Then 'when item non taxable, customer is taxable do not flag all invoice lines as non taxable
+        If frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetTaxableEn).Checked Or WeNeedToFlagIsTaxable Then 'when item non taxable, customer is taxable do not flag all invoice lines as non taxable
             If QBCommonBoth.DoingQBOE Then
                 pLineObj.IsTaxable.setValue(True)
                 Result = True
@@ -692,7 +692,7 @@ ErrorHandler:
                     Result = True
                 End If
             End If
-        ElseIf frmSettings.chkTaxDoLineSetNonTax(0).Checked And Not WeNeedToFlagIsTaxable Then 'this is the first case where customer is not taxable and item is taxable
+        ElseIf frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetNonTaxEn).Checked And Not WeNeedToFlagIsTaxable Then 'this is the first case where customer is not taxable and item is taxable
             If QBCommonBoth.DoingQBOE Then
             Else
                 If qbCommon.PaySalesTax > -1 Then
@@ -704,7 +704,7 @@ ErrorHandler:
                     On Error GoTo ErrorHandler
                 End If
             End If
-        ElseIf frmSettings.chkTaxDoLineSetNonTax(1).Checked And dTotalTaxSetIn4Line > 0 And Not WeNeedToFlagIsTaxable Then
+        ElseIf frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetIfTaxCollectedEn).Checked And dTotalTaxSetIn4Line > 0 And Not WeNeedToFlagIsTaxable Then
             'If customer TOTAL tax is set to zero, do not overwrite tax code with the non tax code - Use the customers tax code.
             If QBCommonBoth.DoingQBOE Then
                 pLineObj.IsTaxable.setValue(True)

@@ -98,7 +98,7 @@ Partial Module aLanviToM
             Next I
             ' When option 1 is checked, only an exact single match is accepted; otherwise the
             ' user is warned and no memo is picked.
-            If frmMain.lstPaymentCreditOptions.GetItemChecked(1) Then
+            If frmMain.lstPaymentCreditOptions.GetItemChecked(lstPaymentCreditOptionsOnly1En) Then
                 Msg = "No Exact matching Credit Memos were found For Cust=" & TheName & ", Input Credit Amount=" & Format(pAmtDbl, "0.00")
                 DoErrorsNoReturnStdCancel(Msg, "WARNING", "Hit Yes To Continue ignoring Credit, No To Skip this Transaction, Cancel To Cancel Import", MsgBoxStyle.YesNoCancel, -99, False, False, True, 1, True)
                 If retB = MsgBoxResult.Cancel Then

@@ -75,7 +75,7 @@ Partial Module aLanviToM
 
                 ' When the first credit option is checked, the credit reduces the payment.
                 ' Example: a payment of 100 with a credit of 30 leaves 70 to apply.
-                If frmMain.lstPaymentCreditOptions.GetItemChecked(0) Then
+                If frmMain.lstPaymentCreditOptions.GetItemChecked(lstPaymentCreditOptionsPartOfEn) Then
                     PayAmtDbl = PayAmtDbl - ApplyCreditsAmt
                 Else
                     '~~~~ do not reassign the amount.
@@ -227,7 +227,7 @@ EndRecvPmt:
                 If DoPaymentByCreditMemo(TheName, PayAmtDbl, qbCommon.ReceivePaymentAdd, RemainingAmountAmt, False) = False Then
                 End If
 
-                If frmMain.lstPaymentCreditOptions.GetItemChecked(0) = False Then
+                If frmMain.lstPaymentCreditOptions.GetItemChecked(lstPaymentCreditOptionsPartOfEn) = False Then
                     D = qbCommon.ReceivePaymentAdd.TotalAmount.GetValue
                     D = Math.Round(D + ApplyCreditsAmt, 2)
                     aStr = Format(D, "0.00")
@@ -272,13 +272,13 @@ NotNoSub:
                     ' being applied is in AmtLeftSegDbl.
                     qbCommon.QBGetVal(qbCommon.InvoiceRet.BalanceRemaining, PayAmtDbl, False, False, False)
                     qbCommon.QBGetValFN(qbCommon.InvoiceRet.CustomerRef, aStr, False, False)
-                    If .lstOptSettingsPro.GetItemChecked(1) And CustName = aStr Then
+                    If .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn) And CustName = aStr Then
                         CustName = aStr
                     End If
                     ' Only invoices with a positive balance are kept. They must belong to this
                     ' customer, compared case-insensitively, unless the second settings option
                     ' allows any customer.
-                    If PayAmtDbl > 0 And (UCase(CustName) = nStr Or .lstOptSettingsPro.GetItemChecked(1)) Then
+                    If PayAmtDbl > 0 And (UCase(CustName) = nStr Or .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn)) Then
                         ' These arrays are parallel and share the index itrnNdx. All of them are
                         ' kept at least itrnNdx + 10 long so that every entry's ref number, TxnID,
                         ' amount and AR account stay at the same index.
@@ -327,7 +327,7 @@ NotNoSub:
                 Else
                     ' A blank customer name with the any-customer option is ambiguous when more
                     ' than one invoice matches. The record is skipped after the message.
-                    If pName = "" And .lstOptSettingsPro.GetItemChecked(1) And itrnNdx > 1 Then
+                    If pName = "" And .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn) And itrnNdx > 1 Then
                         Msg = "Receive Payment More than 1 invoice found For invoice ref # " & pInvRefNo & ", Rec#=" & InCntWorkingOn
                         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)

@@ -104,7 +104,7 @@ Partial Module aLanviToM
                         ReDim Preserve TrnsARAccntAR(itrnNdx + 10)
                     End If
                     ' test for an account retrieved for the invoice when the AR account option is checked
-                    If PaymentARAcctStr <> "" And frmMainR2FC.chkPaymentARAccnt(0).Checked Then
+                    If PaymentARAcctStr <> "" And frmMainR2FC.chkPaymentARAccnt(chkPayAccntForceEn).Checked Then
 
                         TrnsARAccntAR(itrnNdx) = PaymentARAcctStr
                     Else

@@ -85,13 +85,13 @@ DoAutoApply_Error:
             ' Checking chks(9) swaps which part is the month; with a day-first setting and the box
             ' unchecked, "05/07/21" gives "2021-07-05".
             If LCase(Left(sRegistryShortDate, 1)) = "d" Then
-                If frmMain.chks(9).Checked Then 'use VB date
+                If frmMain.chks(chksUsingEuroDatesEn).Checked Then 'use VB date
                     QBFixDate = YearStr & "-" & Format(DtParts(0), MaxQBVer) & "-" & Format(DtParts(1), MaxQBVer)
                 Else
                     QBFixDate = YearStr & "-" & Format(DtParts(1), MaxQBVer) & "-" & Format(DtParts(0), MaxQBVer)
                 End If
             Else
-                If frmMain.chks(9).Checked Then 'use VB date
+                If frmMain.chks(chksUsingEuroDatesEn).Checked Then 'use VB date
                     QBFixDate = YearStr & "-" & Format(DtParts(1), MaxQBVer) & "-" & Format(DtParts(0), MaxQBVer)
                 Else
                     QBFixDate = YearStr & "-" & Format(DtParts(0), MaxQBVer) & "-" & Format(DtParts(1), MaxQBVer)
