@@ -53,7 +53,7 @@ Module ErrorMsgProcessing
         ' not written and pDisplay is ignored.
         If thisPV < 5 Then fnDebug(pMsg, 5, False, True, True, False) Else WriteErr(pMsg, pDisplay)
         With frmImportResults
-            If (frmSpecial.chkResultsDisplayDisabled.CheckState <> 1) Then
+            If (frmSpecial.chkResultsDisplayDisabled.CheckState <> CheckState.Checked) Then
                 Dim Flds() As String = Split(pMsg, vbTab)
                 Dim Hdrs As Short = UBound(Flds)
                 If Hdrs > 0 Then
