@@ -69,25 +69,25 @@ Module ErrorMsgProcessing
                                 ' CUSTOMER ADDED" goes to the transaction view. Reordering these
                                 ' tests changes which tab a record lands on.
                                 If InStr(s, "TRANS ") > 0 Or InStr(s, "TRNS ") > 0 Then        ' this field can either be TRANS X or TRANS ADDED.
-                                    iTrns = 0
+                                    iTrns = ImpResTrnsEn
                                 ElseIf InStr(s, "CUSTOMER") > 0 Then
-                                    iTrns = 1
+                                    iTrns = ImpResCustEn
                                 ElseIf InStr(s, "VENDOR") > 0 Then
                                     ' VENDORCREDIT leaves iTrns at its initial 0, so it is shown
                                     ' as a transaction, not a vendor.
                                     If InStr(s, "VENDORCREDIT") > 0 Then
                                         i = i
                                     Else
-                                        iTrns = 4
+                                        iTrns = ImpResVendorEn
                                     End If
                                 ElseIf InStr(s, "EMPLOYEE") > 0 Then
-                                    iTrns = 6
+                                    iTrns = ImpResEmployeeEn
                                 ElseIf InStr(s, "OTHERNAME") > 0 Then
-                                    iTrns = 5
+                                    iTrns = ImpResOtherNameEn
                                 ElseIf InStr(s, "ITEM") > 0 Then
-                                    iTrns = 2
+                                    iTrns = ImpResItemEn
                                 Else
-                                    iTrns = 3
+                                    iTrns = ImpResOtherEn
                                 End If
                                 Exit For
                             End If
@@ -96,35 +96,35 @@ Module ErrorMsgProcessing
                         ' matching field was found; with no match the loop ends with i = -1.
                         If i > 0 Then
                             Select Case iTrns
-                                Case 0
+                                Case ImpResTrnsEn
                                     If .DoViewAddTrans(Flds(0), WName, RefNo, TheAmtStr, TheDate, sDoingTrns, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 1
+                                Case ImpResCustEn
                                     ' iTrns also serves as the index into SSTab1.TabPages, so the
                                     ' Case numbers must stay in step with the tab order.
                                     If .DoViewAddCustomers(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 2
+                                Case ImpResItemEn
                                     If .DoViewAddItems(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 3
+                                Case ImpResOtherEn
                                     sMethod = .SSTab1.TabPages.Item(iTrns).Text
                                     If UBound(Flds) > 3 Then sMethod = Flds(4)
                                     If .DoViewAddOther(Flds(0), WName, RefNo, TheAmtStr, TheDate, sMethod, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 4
+                                Case ImpResVendorEn
                                     If .DoViewAddVendors(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 5
+                                Case ImpResOtherNameEn
                                     If .DoViewAddOtherNames(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 6
+                                Case ImpResEmployeeEn
                                     If .DoViewAddEmployees(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
