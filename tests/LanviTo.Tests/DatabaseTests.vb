@@ -2,7 +2,7 @@ Imports System.Data.Common
 Imports System.Reflection
 Imports LanviTo
 
-' The customer price database (J1 pricing and last-reading write-back, the DB tab's Test) as the
+' The customer price database (the import's pricing and last-reading write-back, the DB tab's Test) as the
 ' program reaches it through ADODB, on a database file made from 003's LanviToDB.sql.
 <Collection("CustomerDatabase")>
 Public Class DatabaseTests

@@ -1,7 +1,7 @@
 Imports System.Xml.Linq
 Imports LanviTo
 
-' The desktop company (J4 connect, J1 invoice post, J6 back-out) through qbCommon, as the program
+' The desktop company (connect, invoice post, back-out) through qbCommon, as the program
 ' drives it, against a company store file seeded with one customer, one service item and an
 ' income account.
 <Collection("ProgramState")>

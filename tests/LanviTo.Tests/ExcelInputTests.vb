@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports LanviTo
 Imports NPOI.SS.UserModel
 
-' J1's first steps on a billing workbook: the file is opened through the Excel interop the
+' The import's first steps on a billing workbook: the file is opened through the Excel interop the
 ' program uses (DoTheFileOpen), its type found (DetermineFileType) and its rows read by pass 1.
 <Collection("CustomerDatabase")>
 Public Class ExcelInputTests

@@ -1,6 +1,6 @@
 Imports LanviTo
 
-' J10: frmFTPSettings' Download All, set up the way the program loads it (the ini's
+' frmFTPSettings' Download All, set up the way the program loads it (the ini's
 ' [frmFTPSettings] section and CTL\FTPControls.ctl), against the FTP server tests/services.sh
 ' starts (127.0.0.1:2121, Unix-style listings, home $LANVITO_SVC_DIR/ftp). "Stop on: None" keeps
 ' the run from asking anything; any box that still comes up is answered and noted.
@@ -10,7 +10,7 @@ Public Class FtpDownloadTests
 
   Private ReadOnly Dir As String
   Private ReadOnly DataDir As String
-  Private ReadOnly RemoteName As String = "j10" & Guid.NewGuid().ToString("N").Substring(0, 8)
+  Private ReadOnly RemoteName As String = "lvt" & Guid.NewGuid().ToString("N").Substring(0, 8)
   Private ReadOnly RemoteDir As String
   Private ReadOnly SavedProdPath As String = OSCommon.ProdPath
   Private ReadOnly SavedCTLPath As String = OSCommon.CTLPath
@@ -139,7 +139,7 @@ Public Class FtpDownloadTests
     Assert.Equal({"notes.txt", "r1.csv"}, Remote())
   End Sub
 
-  ''' <summary>J3: /DOWNLOAD_ALL runs the main window's "FTP download only" once the load has
+  ''' <summary>/DOWNLOAD_ALL runs the main window's "FTP download only" once the load has
   ''' finished (the argument pass after MainComplete), not during the load's first pass.</summary>
   <Fact>
   Public Sub DownloadAllOnTheCommandLineDownloadsOnceLoaded()

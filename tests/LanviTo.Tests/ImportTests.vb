@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Xml.Linq
 Imports LanviTo
 
-' J1 (a tab-delimited meter file imported into invoices, and a vendor bill, in the desktop company)
-' and J6 (backing out what was just imported), driven through frmMain's own routines against a
+' The import (a tab-delimited meter file imported into invoices, and a vendor bill, in the desktop company)
+' and the back-out of what was just imported, driven through frmMain's own routines against a
 ' company store file, after the program's Main on a start.sh-like folder layout. The company's
 ' name is one of the program's test companies, so the licence step gives its level (Gold) the way
 ' the program does; "Stop on: None" keeps the import from asking anything. Back-out's own
@@ -473,7 +473,7 @@ Public Class ImportTests
     End Try
   End Sub
 
-  ''' <summary>J2: a monitoring run as Timer1's tick starts it (DoFolderMonitor calls PreDoIt, not
+  ''' <summary>A folder-monitoring run as Timer1's tick starts it (DoFolderMonitor calls PreDoIt, not
   ''' DoTheFile) imports every file of the folder once, then moves it to the move-to folder.</summary>
   <Fact>
   Public Sub FolderMonitoringImportsEachFileOnceAndMovesIt()
@@ -520,7 +520,7 @@ Public Class ImportTests
     End Try
   End Sub
 
-  ''' <summary>J3: QBFFN= on the command line names the company the invoices go to, over the
+  ''' <summary>QBFFN= on the command line names the company the invoices go to, over the
   ''' unattended settings a saved ini holds (read as the load reads frmSettingsBase).</summary>
   <Fact>
   Public Sub QBFFNOnTheCommandLinePutsTheInvoicesInTheNamedCompany()

@@ -2,8 +2,8 @@ Imports System.Reflection
 Imports System.Windows.Forms
 Imports LanviTo
 
-' The smaller jobs as their menus and buttons start them: J12 check for update, J11 online
-' activation, J13 See Log, J14 help documents, J9 external output file, J5 settings and profiles.
+' The smaller jobs as their menus and buttons start them: check for update, online
+' activation, See Log, help documents, external output file, settings and profiles.
 ' The program's folders are a fresh temp folder (backslashes, as the program builds its paths;
 ' MONO_IOMAP maps them); "Stop on: None" keeps logged errors from asking; any box the program
 ' still shows is answered by PromptAnswerer and noted.
@@ -69,7 +69,7 @@ Public Class JobsTests
     Return Path.Combine(Dir, pName)
   End Function
 
-  ' ---- J12 ----
+  ' ---- check for update ----
   <Fact>
   Public Sub UpdateCheckAtStartEndsUnreachedAndLicenceStaysAsItWas()
     CommonM.pvTrial = True
@@ -129,7 +129,7 @@ Public Class JobsTests
     Assert.Equal(0, CommonM.ProductStatus)
   End Sub
 
-  ' ---- J11 ----
+  ' ---- online activation ----
   <Fact>
   Public Sub OnlineActivationWithoutReplyFailsAndWritesNoActivation()
     CommonM.pvTrial = True
@@ -150,7 +150,7 @@ Public Class JobsTests
     Assert.Empty(Answers.Seen)
   End Sub
 
-  ' ---- J13 ----
+  ' ---- See Log ----
   <Fact>
   Public Sub SeeLogCopiesTheLogAndOpensTheCopy()
     ErrorMsgProcessing.WriteErr("INFO" & vbTab & "jobs see log", False)
@@ -197,7 +197,7 @@ Public Class JobsTests
     End Try
   End Sub
 
-  ' ---- J14 ----
+  ' ---- help documents ----
   <Fact>
   Public Sub SeeDocWithoutTheDocumentOffersTheWebCopy()
     GetType(frmMain).GetMethod("mnuSeeDoc_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain, {Nothing, EventArgs.Empty})
@@ -212,7 +212,7 @@ Public Class JobsTests
     Assert.Contains("Copyright", Answers.Seen(0))
   End Sub
 
-  ' ---- J5 ----
+  ' ---- settings and profiles ----
   ''' <summary>As the start-up gathers them: each settings form's controls in the form list.</summary>
   Private Shared Sub GatherSettingsForms()
     ReDim CommonM.CtlCollectionAR(2), CommonM.FormsAR(2), CommonM.FormsNdxAR(2)
@@ -364,7 +364,7 @@ Public Class JobsTests
     End Try
   End Sub
 
-  ' ---- J9 ----
+  ' ---- external output file ----
   ''' <summary>The external output file as an import writes it: one invoice line held while the invoice
   ''' is built (the detail call of the line add), the invoice written once it is posted ("Done"), the
   ''' file closed at the end of the run ("Close"); the same arguments as the import's calls.</summary>
@@ -507,7 +507,7 @@ Public Class JobsTests
     End Try
   End Sub
 
-  ' ---- J16 ----
+  ' ---- Clear Tabs ----
   <Fact>
   Public Sub ClearTabsRemovesEverySpareTab()
     Dim f As frmMain = aLanviToM.FormMain

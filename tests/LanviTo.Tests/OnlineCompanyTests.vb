@@ -1,7 +1,7 @@
 Imports LanviTo
 Imports BRIRORO
 
-' J4 online connect and disconnect, and the J1 online invoice post, through the program's own
+' Online connect and disconnect, and the online invoice post, through the program's own
 ' routines against the local online company (the SDK stand-in's store, IPP_LOCAL_COMPANY_FOLDER),
 ' seeded with one customer, one service item and an income account. The token profile is the one
 ' a previous sign-in leaves: written by the program's saveProfileToDisk in its working folder.

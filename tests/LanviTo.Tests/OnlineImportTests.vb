@@ -1,7 +1,7 @@
 Imports System.Windows.Forms
 Imports LanviTo
 
-' Imports in the online edition (issue 26), on StartupTests' started program (its window shown):
+' Imports in the online edition, on StartupTests' started program (its window shown):
 ' connected to a local online company as a sign-in leaves it (the saved token profile, then the
 ' open and the lists as the load reads them, QBInit), then a meter file picked and imported with Go.
 ' The company holds two customers, the two items, a vendor and its payables account. Each test
@@ -113,7 +113,7 @@ Partial Public Class StartupTests
     End Try
   End Sub
 
-  ' A back out of all that follows deletes and counts only what is left (issue 31).
+  ' A back out of all that follows deletes and counts only what is left.
   <Fact>
   Public Sub BackOutOfInvoicesOnlyLeavesTheBillAndCountsTheInvoices()
     Dim f As frmMain = Started.Main
@@ -151,7 +151,7 @@ Partial Public Class StartupTests
       Dim seen As String = Import("Online3.tdt", "Bayside Dental", "Pier Clinic")
       Dim rows = results.Items.Cast(Of ListViewItem).Skip(before).Select(Function(x) x.SubItems(1).Text & "=" & x.SubItems(3).Text).ToArray()
       Assert.True(rows.Contains("Bayside Dental=70.00") AndAlso rows.Contains("Pier Clinic=71.00"), seen & vbLf & String.Join(vbLf, rows))
-      ' The bill's and the check's rows carry the vendor, the amount and the TxnID (issue 31).
+      ' The bill's and the check's rows carry the vendor, the amount and the TxnID.
       Started.Main.cboVendors.Text = "Copier Supply Co"
       Started.Main.OptBill.Checked = True
       Started.Main.cboAccntPayables.Text = "Accounts Payable"

@@ -1,7 +1,7 @@
 Imports Microsoft.Win32
 Imports LanviTo
 
-' J4 with several online-edition companies: the connection tickets kept per company under
+' Connecting with several online-edition companies: the connection tickets kept per company under
 ' HKCU\Software\Intuit\QBOEQBXMLRP\<app> are listed (QBOECommon.GetQBConnTktFromRegistry), and
 ' picking a company makes its ticket and installation id the active ones (SwapQBOERegistryEntries).
 <Collection("ProgramState")>

@@ -3,7 +3,7 @@ Imports System.Windows.Forms
 Imports System.Xml.Linq
 Imports LanviTo
 
-' The start (issue 14): frmMain shown the way the application framework shows its main form, on a
+' The start: frmMain shown the way the application framework shows its main form, on a
 ' fresh machine laid out as start.sh lays it out (Windows folder variables pointing into a temp
 ' folder, the program and its App.Config in Program Files\LorveTor\LanviTo). Its Load runs
 ' aLanviToM.Main, Timer1 then runs Logical_Form_Load: the trial is created, the desktop company

@@ -1,6 +1,6 @@
 Imports LanviTo
 
-' Start-up overrides (LanviTo.SYS), the command line (J3), done-file tracking (J1) and the licence
+' Start-up overrides (LanviTo.SYS), the command line, done-file tracking and the licence
 ' disabling of Go, through the program's own routines.
 <Collection("ProgramState")>
 Public Class WiringTests
