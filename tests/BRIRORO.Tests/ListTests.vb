@@ -106,10 +106,10 @@ Public Class ListTests
     Dim itm As Item = Nothing, sId As String = "", sST As String = ""
     Assert.True(aQBCom.ItemServiceAddSub("Trash " & sTag, "Trash pickup", "9.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
 
-    Dim pOutObj As Item = Nothing, pCol As New Collection
+    Dim foundItem As Item = Nothing, itemCol As New Collection
     Assert.True(aQBCom.ItemQuerySub("Trash " & sTag,
                                     QBCommonCL.ENActiveStatus.ActiveOnly, "", "", "", "", -9, "", Nothing, "", False, True, 100, "",
-                                    pOutObj, Nothing, -3, False, "", "", pCol, True, "", "", QBCommonCL.ENMatchCriterion.qbDefault, True,
+                                    foundItem, Nothing, -3, False, "", "", itemCol, True, "", "", QBCommonCL.ENMatchCriterion.qbDefault, True,
                                     -5,
                                     "", "", Nothing, Nothing, Nothing, -33,
                                     Nothing, Nothing, False, 0, False, False,
@@ -117,7 +117,7 @@ Public Class ListTests
                                     True, False, False,
                                     Nothing, False, False,
                                     sReason), sReason)
-    Assert.Equal(sId, pOutObj.Id)
+    Assert.Equal(sId, foundItem.Id)
   End Sub
 
   <Fact>
@@ -127,11 +127,11 @@ Public Class ListTests
     Dim sName As String = "Owner " & Guid.NewGuid().ToString("N").Substring(0, 6)
     Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutReason:=sReason), sReason)
 
-    Dim pOutRet As Customer = Nothing, pCol As New Collection, sListId As String = ""
+    Dim foundCust As Customer = Nothing, custCol As New Collection, sListId As String = ""
     Assert.True(aQBCom.CustomerQuerySub(sName, "", "", "", "", "", "", "", True, 500,
-                pCol, False, "", False, sListId, "", pOutRet, False, "", "", False, "",
+                custCol, False, "", False, sListId, "", foundCust, False, "", "", False, "",
                 Date.MinValue, Date.MinValue, "", False, sReason), sReason)
-    Assert.Equal(cust.Id, pOutRet.Id)
+    Assert.Equal(cust.Id, foundCust.Id)
   End Sub
 
   <Fact>

@@ -66,7 +66,7 @@ Public Class ExcelInputTests
     f.filInput.Pattern = "*.*" ' an earlier test's Browse may have left another pattern
     f.filInput.Path = Dir
     f.filInput.SelectedIndex = 0
-    Dim pFFn As String = VB6CommonM.SlashAdd(f.filInput.Path) & f.filInput.Items(0)
+    Dim ffn As String = VB6CommonM.SlashAdd(f.filInput.Path) & f.filInput.Items(0)
     CommonM.FExt = Path.GetExtension(pFn).TrimStart("."c).ToLower
     ' The trial row limits Main sets; this level stays a trial, so pass 1 reads at most 40 rows.
     ReDim CommonM.pvTrialMaxAR(3)
@@ -79,7 +79,7 @@ Public Class ExcelInputTests
     ' No company is open, so the customers are not looked up in it (Base Settings option).
     aLanviToM.FormSettingsBase.chkBypassCustomerQuery.Checked = True
     f.cboSort.Items.Clear()
-    Dim open As Object() = {pFFn, CShort(0), ""}
+    Dim open As Object() = {ffn, CShort(0), ""}
     Assert.True(CallForm("DoTheFileOpen", open), CStr(open(2)))
     Dim typ As Object() = {""}
     Assert.True(CallForm("DetermineFileType", typ), CStr(typ(0)))

@@ -25,8 +25,8 @@ Public Class OnlineCompanyTests
     Dir = Path.Combine(Path.GetTempPath(), "lvt-qbo-" & Guid.NewGuid().ToString("N"))
     Store = Path.Combine(Dir, "ipp")
     Dim r As String = Path.Combine(Store, Realm)
-    For Each sub1 As String In {"CompanyInfo", "Account", "Customer", "Item"}
-      Directory.CreateDirectory(Path.Combine(r, sub1))
+    For Each entity As String In {"CompanyInfo", "Account", "Customer", "Item"}
+      Directory.CreateDirectory(Path.Combine(r, entity))
     Next
     ' The company's name values as the online company answers them (the program reads both).
     File.WriteAllText(Path.Combine(r, "CompanyInfo", "1.json"), "{""CompanyName"":""Harbor Office Supply"",""Country"":""US"",""NameValue"":[" &

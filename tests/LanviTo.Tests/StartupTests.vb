@@ -212,13 +212,13 @@ Public Class StartupTests
   ' The box set as a click sets it: the program's own file is started again with "restarting" (ended here).
   Private Shared Sub SwitchAndRestart(ByVal f As frmMain, ByVal pOnline As Boolean, ByVal answers As PromptAnswerer)
     f.chkOnlineEdition.CheckState = If(pOnline, CheckState.Checked, CheckState.Unchecked)
-    Dim me1 As Integer = Process.GetCurrentProcess().Id
+    Dim ownPid As Integer = Process.GetCurrentProcess().Id
     ' Looked for again for a while: until the started process has loaded its program, its command line is still this one's.
     For tries As Integer = 1 To 50
       For Each d As String In Directory.GetDirectories("/proc")
         Try
           If File.ReadAllText(Path.Combine(d, "cmdline")).Replace(ChrW(0), " ").Contains(GetType(frmMain).Assembly.Location & " restarting") AndAlso
-             File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & me1) Then
+             File.ReadAllLines(Path.Combine(d, "status")).Contains("PPid:" & vbTab & ownPid) Then
             Dim p As Process = Process.GetProcessById(CInt(Path.GetFileName(d)))
             p.Kill()
             p.WaitForExit(5000)
