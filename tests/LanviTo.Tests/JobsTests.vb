@@ -328,8 +328,7 @@ Public Class JobsTests
       aLanviToM.DoNewProfile = True
       f.filProfiles.Path = OSCommon.ProdPath
       Dim ctls As String() = {"OptStop*", ""}
-      Dim ok As Boolean = CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {ctls}))
-      Assert.True(ok)
+      Assert.True(CBool(GetType(frmMain).GetMethod("DoProfiles", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {ctls})))
       Assert.Equal(OSCommon.ProdPath & "Water.ini", CommonM.iniFFn)
       Assert.True(CommonM.ReadIni(f, False, True, ctls))
       Assert.True(f.optStopOnError.Checked)
