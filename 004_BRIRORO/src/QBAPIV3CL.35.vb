@@ -346,7 +346,7 @@ Partial Public Class QBAPIV3Cl
         ' Proceeds when getQBIds succeeds or when RetB is anything but 2. Otherwise the add is
         ' skipped and the function exits with False and whatever reason is already set.
         If getQBIds(tmpCustomerId, tmpVendorId, tmpEmployeeId, tmpItemId, tmpClassId, tmpDepartmentId, tmpCustomer, tmpVendor, tmpEmployee, tmpItem, tmpClass, tmpDepartment, tmpCustomerId2, tmpVendorId2, tmpEmployeeId2, strOut) _
-            OrElse (RetB <> 2) Then
+            OrElse (RetB <> vbCancel) Then
             ' A Date compared with Nothing is compared with Date.MinValue. A missing pDate falls
             ' back to pStartTime. If both are missing, no TxnDate is sent.
             If pDate > Nothing OrElse pStartTime > Nothing Then

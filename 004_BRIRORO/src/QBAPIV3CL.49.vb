@@ -375,7 +375,7 @@ GotItem:
                     If FoundNdx < 0 Then
                         B = AddItemToARandCollection(pOutItemName, OutItem1, ThisItemType, FIRR, FoundNdx, pAddToCol, pCol, False, RetS)
                         pOutReason = pOutReason & RetS
-                        If B = False AndAlso RetB = 2 Then
+                        If B = False AndAlso RetB = vbCancel Then
                             GoTo LXit
                         End If
                         If FoundNdx > -1 Then

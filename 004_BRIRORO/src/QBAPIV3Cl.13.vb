@@ -469,7 +469,7 @@ ErrHandler:
         CommonStubNew.DoErrorsNoReturnStd(CommonStubNew.Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' A RetB of 2 only changes the label text. Both choices go on to ExitPoint, so the exit is
         ' still logged.
-        If CommonStubNew.RetB = 2 Then
+        If CommonStubNew.RetB = vbCancel Then
             CommonStubNew.formMainlblMsgText = "Operation aborted (ILA38)"
         End If
         Resume ExitPoint

@@ -108,7 +108,7 @@ Partial Public Class QBAPIV3Cl
                     ' Only RetB = 2 aborts the query; other failures to record a row are passed
                     ' over. Exit Try also skips the parent-linking step below.
                     If AddToClassArrayFromObj(RetObj, True, pOutReason) = False Then
-                        If RetB = 2 Then Exit Try
+                        If RetB = vbCancel Then Exit Try
                     End If
                 Next
 
@@ -463,7 +463,7 @@ ErrorExit:
                     If AddToTermArrayFromObj(RetObj, True, True, pOutReason) = False Then
                         ' RetB = 2 stops reading, but the terms collected so far are still
                         ' returned.
-                        If RetB = 2 Then GoTo ErrorExit
+                        If RetB = vbCancel Then GoTo ErrorExit
                     End If
 
                 Next

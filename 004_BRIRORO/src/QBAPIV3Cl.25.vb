@@ -245,7 +245,7 @@ Partial Public Class QBAPIV3Cl
                     If pAddToARAndCollection Then
                         ' A failed add stops the query only when RetB is 2. Any other failure is
                         ' left in pOutReason, and processing continues.
-                        If Not AddItemToARandCollection(theItem.Name, theItem, theItem.Type, Nothing, ItemXndx, True, ItemCollection, False, pOutReason) AndAlso CommonStubNew.RetB = 2 Then
+                        If Not AddItemToARandCollection(theItem.Name, theItem, theItem.Type, Nothing, ItemXndx, True, ItemCollection, False, pOutReason) AndAlso CommonStubNew.RetB = vbCancel Then
                             Exit Try
                         End If
                     End If
@@ -282,7 +282,7 @@ Partial Public Class QBAPIV3Cl
                             If itemIndex = 0 AndAlso pOutCnt > 0 Then
                                 itemIndex = pOutCnt
                             End If
-                            If Not AddItemToARandCollection(theItem.Name, theItem, theItem.Type, Nothing, itemIndex, True, ItemCollection, False, pOutReason) AndAlso CommonStubNew.RetB = 2 Then
+                            If Not AddItemToARandCollection(theItem.Name, theItem, theItem.Type, Nothing, itemIndex, True, ItemCollection, False, pOutReason) AndAlso CommonStubNew.RetB = vbCancel Then
                                 Exit Try
                             End If
                         End If

@@ -507,7 +507,7 @@ gInf_Error:
             ' This path leaves the result False and sets RetB to 2.
             If bStop Then
                 bStopIgnore = False
-                RetB = 2
+                RetB = vbCancel
                 GoTo Continue_ARandColl
             End If
 
@@ -537,7 +537,7 @@ gInf_Error:
                 pOutReason = Msg
                 pOutReason = Msg
                 DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", MsgBoxStyle.YesNoCancel, MsgBoxResult.No, False, False, True, 1, True, Nothing)
-                If RetB = 2 Then
+                If RetB = vbCancel Then
                     frmMain_lblMsg_Text = "Operation canceled (AITC 120)"
 
                     GoTo Continue_ARandColl

@@ -537,7 +537,7 @@ FTRHErr:
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' RetB of 2 changes only the status text. Either way, execution resumes at End1 and
         ' returns False.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
         Resume End1

@@ -168,7 +168,7 @@ ehE:
 		bAnyTransErrs = False
 		pOutReason = Msg
 		' 2 is the Cancel result of the three-button prompt.
-		If CommonStubNew.RetB = 2 Then
+		If CommonStubNew.RetB = vbCancel Then
 			formMainlblMsgText = "Operation Canceled Amazon New Settlement Process (GAFFA23990)"
 		End If
 		Resume ExitLbl

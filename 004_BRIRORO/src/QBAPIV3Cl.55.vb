@@ -214,7 +214,7 @@ ErrorHandler:
                     If AddItemToARandCollection(pLO.Name, pLO, pLO.Type, Nothing, ItemXndx, True, ItemCollection, False, pOutReason) = False Then
                         ' When RetB is 2 the function stops at once and returns the items gathered
                         ' so far. The jump bypasses ExitHere, so pOutOrObj is not recopied.
-                        If RetB = 2 Then GoTo ExitReturn
+                        If RetB = vbCancel Then GoTo ExitReturn
                     End If
                 End If
 
@@ -238,7 +238,7 @@ ErrorHandler:
                     ' qualified-name test above rejected.
                     If pAddToARAndCollection Then
                         If AddItemToARandCollection(pLO.Name, pLO, pLO.Type, Nothing, ItemXndx, True, ItemCollection, False, pOutReason) = False Then
-                            If RetB = 2 Then GoTo ExitReturn
+                            If RetB = vbCancel Then GoTo ExitReturn
                         End If
                     End If
                 End If

@@ -472,7 +472,7 @@ FoundInArray:
                     pOutInTermsId = TermReadTemp.Item(0).Id
                     If Not (AddToTermArrayFromObj(TermReadTemp.Item(0), True, True, pOutReason)) Then
                         GetTermNdx = -3
-                        If RetB = 2 Then
+                        If RetB = vbCancel Then
                             GoTo Cleanup
                         End If
                     End If
