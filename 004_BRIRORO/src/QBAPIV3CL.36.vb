@@ -223,10 +223,10 @@ Partial Public Class QBAPIV3Cl
                     pEmployee.PrimaryAddr.Line3 = pAddrAR(2)
                     pEmployee.PrimaryAddr.Line4 = pAddrAR(3)
                     pEmployee.PrimaryAddr.Line5 = pAddrAR(4)
-                    pEmployee.PrimaryAddr.City = pAddrAR(13)
-                    pEmployee.PrimaryAddr.CountrySubDivisionCode = pAddrAR(14)
-                    pEmployee.PrimaryAddr.PostalCode = pAddrAR(15)
-                    pEmployee.PrimaryAddr.Country = pAddrAR(16)
+                    pEmployee.PrimaryAddr.City = pAddrAR(AddrCityEn)
+                    pEmployee.PrimaryAddr.CountrySubDivisionCode = pAddrAR(AddrCountrySubDivisionEn)
+                    pEmployee.PrimaryAddr.PostalCode = pAddrAR(AddrZipEn)
+                    pEmployee.PrimaryAddr.Country = pAddrAR(AddrCountryEn)
                 End If
 
                 ' All four numbers are built anew every time, so existing numbers are replaced

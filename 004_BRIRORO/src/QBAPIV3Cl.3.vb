@@ -578,12 +578,12 @@ QBAPITaxLineAddNonUSError:
 
         ' City, country, region, postal code and note are copied as given, even when empty. They
         ' come from indices 13, 16, 14, 15 and 11.
-        XxAddr.City = pAddrAR(13)
-        XxAddr.Country = pAddrAR(16)
+        XxAddr.City = pAddrAR(AddrCityEn)
+        XxAddr.Country = pAddrAR(AddrCountryEn)
 
-        XxAddr.CountrySubDivisionCode = pAddrAR(14)
-        XxAddr.PostalCode = pAddrAR(15)
-        XxAddr.Note = pAddrAR(11)
+        XxAddr.CountrySubDivisionCode = pAddrAR(AddrCountrySubDivisionEn)
+        XxAddr.PostalCode = pAddrAR(AddrZipEn)
+        XxAddr.Note = pAddrAR(AddrNoteEn)
 
         Return XxAddr
 

@@ -161,10 +161,10 @@ Partial Public Class QBAPIV3Cl
                     CommonStubNew.iAD += 1
                     billPayCheck.PayeeAddr.Line5 = pAddrAR(CommonStubNew.iAD)
                     CommonStubNew.iAD += 1
-                    billPayCheck.PayeeAddr.City = pAddrAR(13)
-                    billPayCheck.PayeeAddr.CountrySubDivisionCode = pAddrAR(14)
-                    billPayCheck.PayeeAddr.CountryCode = pAddrAR(16)
-                    billPayCheck.PayeeAddr.PostalCode = pAddrAR(15)
+                    billPayCheck.PayeeAddr.City = pAddrAR(CommonStubNew.AddrCityEn)
+                    billPayCheck.PayeeAddr.CountrySubDivisionCode = pAddrAR(CommonStubNew.AddrCountrySubDivisionEn)
+                    billPayCheck.PayeeAddr.CountryCode = pAddrAR(CommonStubNew.AddrCountryEn)
+                    billPayCheck.PayeeAddr.PostalCode = pAddrAR(CommonStubNew.AddrZipEn)
                 End If
                 pOutBillPayment.AnyIntuitObject = billPayCheck
             Else
