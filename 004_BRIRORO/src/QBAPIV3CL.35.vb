@@ -363,7 +363,7 @@ Partial Public Class QBAPIV3Cl
                 ' match is used. A miss ends the add.
                 If String.IsNullOrEmpty(tmpItemPayrollId) Then
 
-                    Dim itemQueryResp As List(Of Intuit.Ipp.Data.Item) = QBAPIItemQuerySub(pItemPayroll, Nothing, "", False, -1, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
+                    Dim itemQueryResp As List(Of Intuit.Ipp.Data.Item) = QBAPIItemQuerySub(pItemPayroll, Nothing, "", False, -1, "", Nothing, True, True, False, ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
                     If Not itemQueryResp Is Nothing AndAlso itemQueryResp.Count > 0 Then
                         tmpItemPayrollId = DirectCast(itemQueryResp(0), IntuitEntity).Id
                         pTimeActivityAdd.PayrollItemRef = New ReferenceType() With {

@@ -115,7 +115,7 @@ Partial Public Class QBAPIV3Cl
             pOutReason = "Adding Item Based Exp for item=" & pItemName
             If aIsNotNil(pItemName) Then
                 Dim tTheItemName As String = pItemName
-                Dim tId = QBAPIItemQuerySub(tTheItemName, Nothing, "", False, -1, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
+                Dim tId = QBAPIItemQuerySub(tTheItemName, Nothing, "", False, -1, "", Nothing, True, True, False, ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
                 If tId Is Nothing OrElse tId.Count < 1 Then
                     pOutReason = "item not found " & pItemName
                     ' pSuccess is still False here, so the call fails without writing the exit

@@ -29,7 +29,7 @@ Partial Public Class QBCommonCL
                         Optional ByRef pCol As Collection = Nothing, Optional pDoAddColBol As Boolean = True,
                         Optional pNameStartsWith As String = "",
                         Optional pNameEndsWith As String = "",
-                        Optional pMatchCriteria As ENMatchCriterion = -4,
+                        Optional pMatchCriteria As ENMatchCriterion = ENMatchCriterion.qbDefault,
                         Optional pDoCol As Boolean = True, Optional pOrType As ItemTypeEnum = -5,
                         Optional ByRef pOutListID As String = "", Optional ByRef pOutEditSequence As String = "",
                         Optional ByRef pOutItemFNAR As String() = Nothing, Optional ByRef pOutItemNameAR As String() = Nothing, Optional ByRef pOutItemOrTypeAR As ItemTypeEnum() = Nothing, Optional ByRef pOutItemNdx As Integer = -33,

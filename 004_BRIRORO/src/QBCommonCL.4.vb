@@ -63,7 +63,7 @@ Partial Public Class QBCommonCL
             ' The body runs at most once: every path leaves by Return, GoTo or Exit Do.
             Do While Retry
 
-                vQBResp = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, 9, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
+                vQBResp = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, 9, "", Nothing, True, True, False, QBAPIV3Cl.ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
                 StatusCode = Response.StatusCode
                 StatusMessage = Response.StatusMessage
                 StatusSeverity = Response.StatusSeverity
