@@ -72,7 +72,7 @@ Partial Module qbCommon
             AcntInvAdj = FormMain.txtAccntInvAdj.Text
 
             'the input file may contain an account for this row
-            If FormMain.chks(13).Checked Then
+            If FormMain.chks(chksAccntsInHdrEn).Checked Then
                 GetIfThereEither(AcntFullName, 49, False, Nothing, HdrRowFlds, False, False, "")
             Else
                 GetIfThereEither(AcntFullName, 49, False, Nothing, Nothing, False, False, "")

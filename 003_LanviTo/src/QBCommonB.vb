@@ -85,7 +85,7 @@ Partial Module qbCommon
                 RefNumber = "***None***" '9/14/12
                 On Error Resume Next    '9/14/12   9/30/12
                 RefNumber = PurchaseOrderRet.RefNumber.GetValue()
-                If FormMain.chks(7).Checked Then RefNumber = Replace(RefNumber, ",", "") '12/31/12
+                If FormMain.chks(chksTakeCommasOutEn).Checked Then RefNumber = Replace(RefNumber, ",", "") '12/31/12
                 ' This also turns off the CloseIt handler, so later errors in the loop are not
                 ' sent there.
                 On Error GoTo 0

@@ -301,7 +301,7 @@ Partial Public Class frmMain
             WhereAT = "ATH, opt " & QBTag
             ' When chks(13) is checked, the deposit account is read from the header row fields
             ' instead of the current row.
-            If chks(13).Checked = True Then
+            If chks(chksAccntsInHdrEn).Checked = True Then
                 Call GetIfThereEither(DepositToAccnt, 50, False, Nothing, HdrRowFlds, False, False, "")
             Else
                 Call GetIfThereEither(DepositToAccnt, 50, False, Nothing, Nothing, False, False, "")

@@ -355,7 +355,7 @@ ErrorRoutine:
                         BillCollection.Add(BillRet, BillRet.TxnID.GetValue(), , )
                         InvDate = BillRet.TxnDate.GetValue
                         QBGetVal(BillRet.RefNumber, InvoiceNum, False, False)
-                        If FormMain.chks(7).Checked Then InvoiceNum = Replace(InvoiceNum, ",", "")
+                        If FormMain.chks(chksTakeCommasOutEn).Checked Then InvoiceNum = Replace(InvoiceNum, ",", "")
                         If BillRet.ORItemLineRetList Is Nothing = False Then
                             Dim I As Short
                             For I = 0 To BillRet.ORItemLineRetList.Count - 1
@@ -373,7 +373,7 @@ ErrorRoutine:
                 BillCollection.Add(BillRet, BillRet.TxnID.GetValue(), , )
                 InvDate = BillRet.TxnDate.GetValue
                 QBGetVal(BillRet.RefNumber, InvoiceNum, False, False)
-                If FormMain.chks(7).Checked Then InvoiceNum = Replace(InvoiceNum, ",", "")
+                If FormMain.chks(chksTakeCommasOutEn).Checked Then InvoiceNum = Replace(InvoiceNum, ",", "")
                 If BillRet.ORItemLineRetList Is Nothing = False Then
                     Dim I As Short
                     For I = 0 To BillRet.ORItemLineRetList.Count - 1

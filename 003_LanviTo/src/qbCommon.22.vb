@@ -103,7 +103,7 @@ TryQBReceivePaymentQuery:
                 Amt = RF.TotalAmount.GetValue
                 QBGetVal(RF.RefNumber, REFN, False, False, False)
                 ' When option 7 is checked, commas are removed, so "1,024" becomes "1024".
-                If FormMain.chks(7).Checked Then REFN = Replace(REFN, ",", "")
+                If FormMain.chks(chksTakeCommasOutEn).Checked Then REFN = Replace(REFN, ",", "")
                 QBGetVal(RF.TxnDate, RD, False, False, False)
                 QBGetVal(RF.Memo, CM, False, False, False)
                 ' MAM starts as the total amount and is replaced by the unused payment, then by
@@ -263,7 +263,7 @@ TryQBCreditMemoQuery:
                 CreditMemoCollection.Add(CreditMemoRet)
                 ' This becomes True only if at least one memo passed the filter and was collected.
                 CreditMemoQuerySub = True
-                If FormMain.chks(7).Checked Then Refnum = Replace(Refnum, ",", "")
+                If FormMain.chks(chksTakeCommasOutEn).Checked Then Refnum = Replace(Refnum, ",", "")
                 ' This turns off the L0 handler for the rest of the function, so any later error
                 ' in the loop goes to the caller instead of to L0.
                 On Error GoTo 0

@@ -213,7 +213,7 @@ Partial Module qbCommon
                 End If
             ElseIf aLanviToM.FormInternal.optTempVendorCredit.Checked Then
                 LP = VendorCreditAdd
-                If aLanviToM.FormMain.chks(18).Checked Then
+                If aLanviToM.FormMain.chks(chksFromQBReportEn).Checked Then
                     ' Vendor credits flip the amount sign when chks(18) is ticked, e.g. "25"
                     ' becomes "-25". Non-numeric text goes through Val and becomes "0".
                     If Not pAmount = "" Then

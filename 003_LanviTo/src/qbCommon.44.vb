@@ -136,7 +136,7 @@ Partial Module qbCommon
         On Error GoTo ErrExit
         ' With chks(13) checked, the bank account comes from the header row fields, passed in
         ' place of pDispOpt, instead of the current row.
-        If aLanviToM.FormMain.chks(13).Checked Then
+        If aLanviToM.FormMain.chks(chksAccntsInHdrEn).Checked Then
             f1 = FixedHeaderFields.fBankDrawnOn
             pEOFok = False
             pMultNdxW = Nothing
@@ -165,7 +165,7 @@ Partial Module qbCommon
         ' 'Payables Account' select from modal form and used for all bills to be paid
         fldVal = pAccntPayable
         If fldVal = "" Then
-            If aLanviToM.FormMain.chks(13).Checked Then
+            If aLanviToM.FormMain.chks(chksAccntsInHdrEn).Checked Then
                 f1 = FixedHeaderFields.fBankDrawnOn
                 pEOFok = False
                 pMultNdxW = Nothing
