@@ -265,7 +265,7 @@ ERH:
         ' unless that memo is empty.
         If pMemo <> "" Then Memo = pMemo
         If Memo = "" Then Memo = Desc
-        If Val(pAmt) = 0 And Not FormMain.lstOptSettings.GetItemChecked(12) Then Exit Function 'can be negative if Credit card cash back enabled
+        If Val(pAmt) = 0 And Not FormMain.lstOptSettings.GetItemChecked(lstOptSettingsAllowJE0AmtEn) Then Exit Function 'can be negative if Credit card cash back enabled
         DoThisAmt = pAmt
         ' Direction comes from pDC first, then from field 68 of the row. A row "C" flips the sign:
         ' 40 becomes -40, which is sent as a credit of 40.

@@ -51,10 +51,10 @@ Partial Public Class frmMain
         Dim TheLineNo As Short = 0
         Dim MonoBegNdx As Short = CShort(pgmFMonoBeg)
         Dim UseTPriceStr As String = "", SendEmailStr As String = "", UseMemoStr As String = ""
-        Dim BillableStr As String = CStr(lstOptSettingsPayable.GetItemChecked(2))
+        Dim BillableStr As String = CStr(lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableEn))
         ' BillableStr keeps the option 2 text only when option 3 is on and option 4 is off;
         ' otherwise it is empty.
-        If Not lstOptSettingsPayable.GetItemChecked(3) OrElse lstOptSettingsPayable.GetItemChecked(4) Then BillableStr = ""
+        If Not lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableNOTEn) OrElse lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableCustomerNameDONTEn) Then BillableStr = ""
         Dim TrnsCounter As Integer = 0
         Dim i4 As Short
         Dim TheServAmt As Integer, TheServQty As Short, TheServCost As Integer
@@ -192,9 +192,9 @@ Partial Public Class frmMain
 
             WhereAT = "PTR 2019-10-31 A1A2 "
 
-            If lstOptSettingsInvoice.GetItemChecked(1) = True Then MyMemo = "True"
-            If lstOptSettingsInvoice.GetItemChecked(3) = True Then MyTPrice = "True"
-            If lstOptSettingsInvoice.GetItemChecked(4) = True Then MyNPrice = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn) = True Then MyMemo = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn) = True Then MyTPrice = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) = True Then MyNPrice = "True"
             Dim CustDeliveryMethod As String = ""
             If thisPV >= 7 AndAlso Not IsDeliveryMethodNOTSupported AndAlso lstOptSettingsInvoice.GetItemChecked(2) Then
                 QBGetVal(ThisCustomerRet.DeliveryMethod, CustDeliveryMethod)
@@ -314,8 +314,8 @@ Partial Public Class frmMain
 
             UseTPriceStr = "" : SendEmailStr = "" : UseMemoStr = ""
 
-            If lstOptSettingsInvoice.GetItemChecked(1) = True Then UseMemoStr = "True"
-            If lstOptSettingsInvoice.GetItemChecked(3) = True Then UseTPriceStr = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn) = True Then UseMemoStr = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn) = True Then UseTPriceStr = "True"
             If ThisCustomerRet Is Nothing Then p = p
 
             ' Because PTRSaveName is blanked here, the name tests before the email lookup and the
@@ -351,7 +351,7 @@ Partial Public Class frmMain
                             If thisPV >= 7 AndAlso Not IsDeliveryMethodNOTSupported AndAlso lstOptSettingsInvoice.GetItemChecked(2) Then QBGetVal(CustRet.DeliveryMethod, CustDeliveryMethod)
 
                             ' Make sure there is an email
-                            If lstOptSettingsInvoice.GetItemChecked(4) OrElse (CustDeliveryMethod <> "" AndAlso CustDeliveryMethod.StartsWith("E")) Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) OrElse (CustDeliveryMethod <> "" AndAlso CustDeliveryMethod.StartsWith("E")) Then
 
                                 ' Only checks that both "@" and "." appear somewhere. An empty
                                 ' address fails and prompts; "x.y@z" passes.
@@ -432,7 +432,7 @@ Partial Public Class frmMain
                         GoTo lMethodEnd
                     End If
                 End If
-                If lstOptSettingsInvoice.GetItemChecked(0) Then
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceCombineEn) Then
                     ' This is the New Order area
                 End If
 
@@ -471,10 +471,10 @@ NextRecord:
             If DoingQBOE AndAlso myNxtCustomerQBUP = "" AndAlso IPPLineAR IsNot Nothing AndAlso IPPLineAR.Count > 0 Then myIsQBNameDiffernt = True : myIsInNameDiffernt = True
 
             Dim myIsShipToBlockDifferent As Boolean = (UCase(CustomerShipToBlock) <> UCase(NxtCustomerShipToBlock))
-            Dim myIsLstOptDontBreakOnQBNm As Boolean = lstOptSettingsInvoice.GetItemChecked(13)
+            Dim myIsLstOptDontBreakOnQBNm As Boolean = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn)
 
             ' Option 14 ignores file-name changes whenever the next QB name is known.
-            If lstOptSettingsInvoice.GetItemChecked(14) AndAlso myNxtCustomerQBUP <> "" Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnInNmEn) AndAlso myNxtCustomerQBUP <> "" Then
                 fnDebug("Process the Record should I break myIsInNameDiffernt=" & myIsInNameDiffernt & " changing to false", 5)
                 myIsInNameDiffernt = False
             End If

@@ -132,7 +132,7 @@ Partial Module qbCommon
                             D2 = 1
                         End If
                         If ItemCost <> "" Then
-                            If FormMain.lstOptSettings.GetItemChecked(9) Then
+                            If FormMain.lstOptSettings.GetItemChecked(lstOptSettingsUseEstimatMarkupXQtyEn) Then
                                 D2 = 1
                             End If
                             ORate = Val(ItemCost) * D2
@@ -188,7 +188,7 @@ Partial Module qbCommon
                     CommonM.D = CommonM.FixVal(ItemMarkup, False, True)
                     ' When option 9 is checked, the markup sent is the FixVal result to five
                     ' decimals. Otherwise it is the markup text as given.
-                    If FormMain.lstOptSettings.GetItemChecked(9) Then
+                    If FormMain.lstOptSettings.GetItemChecked(lstOptSettingsUseEstimatMarkupXQtyEn) Then
                         If QtyIn <> "" Then CommonM.D2 = Val(QtyIn)
                         ErrStr = VB6.Format(CommonM.D, "0.00000")
                     End If
@@ -267,7 +267,7 @@ ErrorHandler:
         QBCommonBoth.Doing = "L"
         Dim tempObj As Object = pPending '2021 chnags all to object
         ' An empty pending value falls back to invoice option item 1.
-        If Len(tempObj) = 0 Then tempObj = oForm.lstOptSettingsInvoice.GetItemChecked(1)
+        If Len(tempObj) = 0 Then tempObj = oForm.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn)
         Dim tempstr As String = ""
         QBOpen(tempstr, ENOpenMode.omDontCare, "", "")
         ' Drops any requests already queued, so this set carries only this estimate.

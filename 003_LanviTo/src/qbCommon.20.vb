@@ -15,7 +15,7 @@ Partial Module qbCommon
             ' An empty pPending falls back to the second item of the invoice settings list.
             Pending = pPending
             If Len(Pending) = 0 Then
-                Pending = .lstOptSettingsInvoice.GetItemChecked(1)
+                Pending = .lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn)
             End If
 
             Call QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", "")
@@ -48,7 +48,7 @@ Partial Module qbCommon
 
                 ' The settings list supplies the default for emailing. A non-empty pToEmail
                 ' overrides it and must be text CBool accepts, such as "True".
-                ToBeSent = .lstOptSettingsInvoice.GetItemChecked(4)
+                ToBeSent = .lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn)
                 If Len(pToEmail) > 0 Then
                     ToBeSent = CBool(pToEmail)
                 End If
@@ -72,7 +72,7 @@ Partial Module qbCommon
 
             ' ToBeSent is reused here for printing, with its default from the fourth settings
             ' item.
-            ToBeSent = .lstOptSettingsInvoice.GetItemChecked(3)
+            ToBeSent = .lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn)
             If Len(pToPrint) > 0 Then
                 ToBeSent = CBool(pToPrint)
             End If

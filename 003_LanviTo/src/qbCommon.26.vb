@@ -43,7 +43,7 @@ Partial Module qbCommon
 120:        x = pCustomerAddModObj.CreditCardInfo.CreditCardPostalCode
 130:        Call QBSetVal(x, pCreditCardPostal, False, False, False, "")
 
-140:        If Len(lWk2) > 0 And bCanDoCC = True And FormMain.lstOptSettingsPro.GetItemChecked(0) = True And (Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Mod" Or Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Add") Then
+140:        If Len(lWk2) > 0 And bCanDoCC = True And FormMain.lstOptSettingsPro.GetItemChecked(lstOptSettingsProUpdateCustCCEn) = True And (Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Mod" Or Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Add") Then
 150:            y = CStr(pCreditCard)
 160:            CreditCardNumb = y
 170:            If y = "" Then y = CreditCardNumb

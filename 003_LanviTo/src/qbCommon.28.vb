@@ -224,7 +224,7 @@ L3:
 
         QBSetVal(CreditMemoAdd.Memo, pMemo, False, False, False, "")
         QBSetVal(CreditMemoAdd.CustomerMsgRef.FullName, pMsg, False, False, False, "")
-        Dim ToPrint As Boolean = aLanviToM.FormMain.lstOptSettingsInvoice.GetItemChecked(3)
+        Dim ToPrint As Boolean = aLanviToM.FormMain.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn)
         QBSetVal(CreditMemoAdd.IsToBePrinted, pToPrint, False, False, False, "")
         If QBCountry = "US" Then
             Dim DefaultTaxableSalesTaxCodeX As Object = DefaultTaxableSalesTaxCode

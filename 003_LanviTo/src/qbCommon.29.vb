@@ -108,7 +108,7 @@ L0:
 
         ' If the header cannot be created, the function returns False and no line is added.
         If PurchaseOrderAddSub(pName, pDate, , , , myFormHandle.cboTemplatePurchase.Text, ,
-             myFormHandle.lstOptSettingsInvoice.GetItemChecked(3), myFormHandle.lstOptSettingsInvoice.GetItemChecked(4), , , ,
+             myFormHandle.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn), myFormHandle.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn), , , ,
                             myFormHandle.cboClassPurchase.Text, pCust, TheVendor) = False Then Exit Function
 
 NoOrderLine:
