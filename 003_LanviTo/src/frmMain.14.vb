@@ -577,7 +577,7 @@ Partial Public Class frmMain
 ' Reached by falling through or from the skip paths above. pDOPayablesOnly tells ProcessTheRecord
 ' whether to create only payables.
 NxtRec01:
-                        lblMsg.Text = "Doing import for sorted row=" & SortPtr & " out of " & cboSort.Items.Count & " original row=" & ExcelStuffM.Row + ExcelStuffM.RowStart & " " & CustomerNm & ", Trans Added=" & TheCountsAR(4)
+                        lblMsg.Text = "Doing import for sorted row=" & SortPtr & " out of " & cboSort.Items.Count & " original row=" & ExcelStuffM.Row + ExcelStuffM.RowStart & " " & CustomerNm & ", Trans Added=" & TheCountsAR(TrnsAddedEn)
                         lblMsg.Refresh()
 
                         WhereAT = "PTF, XABD, B4 PI yyyy " & lblMsg.Text

@@ -56,7 +56,7 @@ Partial Public Class frmMain
         BillAdd = Nothing
         CheckAdd = Nothing
 
-        ReDim CommonM.TheCountsAR(20)
+        ReDim CommonM.TheCountsAR(TheCntMaxEn)
         ReDim TheTransAmtsARNotUsed(TheTransAmtsMaxEn)
 
         ReDim TheServAmtsDblAR(10)
@@ -332,7 +332,7 @@ GotCust:
                         lblMsg.Text = StatusMessage
                         lblMsg.Refresh()
                     Else
-                        CommonM.TheCountsAR(4) += 1
+                        CommonM.TheCountsAR(TrnsAddedEn) += 1
                         DoWriteLog(If(DoingQBOE, VendorName, ""), "", "", "", "TRNS", "", LTxnObject,
                                    "Added")
                         ' Grows all three arrays together so one index keeps the ID, reference
@@ -399,15 +399,15 @@ GotCust:
                 pEOF = True
                 bEOF = True
 
-                lblMsg.Text = "Import Complete Transactions added=" & Format(CommonM.TheCountsAR(4), "#,###,##0")
+                lblMsg.Text = "Import Complete Transactions added=" & Format(CommonM.TheCountsAR(TrnsAddedEn), "#,###,##0")
                 lblMsg.Refresh()
                 WriteLog(lblMsg.Text, False, False, "", "", "", "", "", "")
                 s = "OK"
                 If retB = vbCancel OrElse bStop Then
                     s = "Canceled/stopped"
-                ElseIf TheCountsAR(0) > 0 Then
+                ElseIf TheCountsAR(TCErrCntEn) > 0 Then
                     s = "Had Errors"
-                ElseIf TheCountsAR(1) > 0 Then
+                ElseIf TheCountsAR(TCWarnCntEn) > 0 Then
                     s = "Had Warnings"
                 End If
 

@@ -350,8 +350,7 @@ ErrorHandler:
                     rc = pOutObj.ListID.getValue
 
                 End If
-                ' Slot 10 of TheCountsAR counts items added.
-                TheCountsAR(10) = TheCountsAR(10) + 1
+                TheCountsAR(ItemsAddedEn) = TheCountsAR(ItemsAddedEn) + 1
                 ItemRet = Response.Detail ' item returns
                 If ItemRet IsNot Nothing Then
                     ' ListID and EditSequence are updated only when a returned record exists;

@@ -541,7 +541,7 @@ NextRecord:
                         If Not ExternalPopulateSub("Done2", Nothing, Nothing, Nothing, Nothing, False, True, False, False, False, False, False, pOutReason) Then p = p
 
                     Else
-                        TheCountsAR(4) += 1 ' invoice added ok
+                        TheCountsAR(TrnsAddedEn) += 1 ' invoice added ok
                         If Not DoingQBOE Then
                             InvoiceRet = Response.Detail
                             D = InvoiceRet.Subtotal.GetValue : D2 = InvoiceRet.SalesTaxTotal.GetValue
