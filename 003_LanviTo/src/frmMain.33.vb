@@ -345,10 +345,10 @@ ExitTheSub:
                 iFld += 1
                 qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.Addr4, AddrAR(iFld), False, False, False, "")
                 iFld += 1
-                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.City, AddrAR(13), False, False, False, "")
-                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.State, AddrAR(14), False, False, False, "")
-                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.PostalCode, AddrAR(15), False, False, False, "")
-                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.Country, AddrAR(16), False, False, False, "")
+                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.City, AddrAR(AddrCityEn), False, False, False, "")
+                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.State, AddrAR(AddrStateEn), False, False, False, "")
+                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.PostalCode, AddrAR(AddrZipEn), False, False, False, "")
+                qbCommon.QBSetVal(qbCommon.InvoiceAdd.ShipAddress.Country, AddrAR(AddrCountryEn), False, False, False, "")
                 CustomerShipToBlock = Join(AddrAR, "")
                 DoShipToInAddObj = True
             End If
@@ -397,7 +397,7 @@ ErrorHandler:
         ' Rebuilds AddrAR with 17 slots (0 to 16) on every call. Slot 0 is the customer, slots 1
         ' to 3 are the street lines, and slots 13 to 16 are city, state, postal code and country.
         ' Slots 4 to 12 stay empty here.
-        ReDim AddrAR(16)
+        ReDim AddrAR(AddrMaxEn)
         ' Street lines are packed from slot 1 so a missing line leaves no gap. With only the first
         ' and third address present, they land in slots 1 and 2.
         iAD = 1
@@ -416,10 +416,10 @@ ErrorHandler:
             AddrAR(iAD) = Addr1FieldForAdd
             iAD += 1
         End If
-        CommonHeadingsM.GetFldIfThere(AddrAR(13), CommonHeadingsM.pgmFCity, False, 0, pFlds, False)
-        CommonHeadingsM.GetFldIfThere(AddrAR(14), CommonHeadingsM.pgmFStateProvince, False, 0, pFlds, False)
-        CommonHeadingsM.GetFldIfThere(AddrAR(15), CommonHeadingsM.pgmFZipPostal, False, 0, pFlds, False)
-        CommonHeadingsM.GetFldIfThere(AddrAR(16), CommonHeadingsM.pgmFCountry, False, 0, pFlds, False)
+        CommonHeadingsM.GetFldIfThere(AddrAR(AddrCityEn), CommonHeadingsM.pgmFCity, False, 0, pFlds, False)
+        CommonHeadingsM.GetFldIfThere(AddrAR(AddrStateEn), CommonHeadingsM.pgmFStateProvince, False, 0, pFlds, False)
+        CommonHeadingsM.GetFldIfThere(AddrAR(AddrZipEn), CommonHeadingsM.pgmFZipPostal, False, 0, pFlds, False)
+        CommonHeadingsM.GetFldIfThere(AddrAR(AddrCountryEn), CommonHeadingsM.pgmFCountry, False, 0, pFlds, False)
         pOutPutInBlock = Join(AddrAR, pPutInSep)
 
         ' The customer goes into slot 0 only when some address part was found, so an empty address

@@ -105,20 +105,20 @@ Xit:
             QBSetVal(pObj.BillAddress.Addr2, pBAddrAR(1))
             QBSetVal(pObj.BillAddress.Addr3, pBAddrAR(2))
             QBSetVal(pObj.BillAddress.Addr4, pBAddrAR(3))
-            QBSetVal(pObj.BillAddress.City, pBAddrAR(13))
-            QBSetVal(pObj.BillAddress.State, pBAddrAR(14))
-            QBSetVal(pObj.BillAddress.PostalCode, pBAddrAR(15))
-            QBSetVal(pObj.BillAddress.Country, pBAddrAR(16))
+            QBSetVal(pObj.BillAddress.City, pBAddrAR(AddrCityEn))
+            QBSetVal(pObj.BillAddress.State, pBAddrAR(AddrStateEn))
+            QBSetVal(pObj.BillAddress.PostalCode, pBAddrAR(AddrZipEn))
+            QBSetVal(pObj.BillAddress.Country, pBAddrAR(AddrCountryEn))
         End If
         If IsNothing(pSAddrAR) = False Then
             QBSetVal(pObj.ShipAddress.Addr1, pSAddrAR(0))
             QBSetVal(pObj.ShipAddress.Addr2, pSAddrAR(1))
             QBSetVal(pObj.ShipAddress.Addr3, pSAddrAR(2))
             QBSetVal(pObj.ShipAddress.Addr4, pSAddrAR(3))
-            QBSetVal(pObj.ShipAddress.City, pSAddrAR(13))
-            QBSetVal(pObj.ShipAddress.State, pSAddrAR(14))
-            QBSetVal(pObj.ShipAddress.PostalCode, pSAddrAR(15))
-            QBSetVal(pObj.ShipAddress.Country, pSAddrAR(16))
+            QBSetVal(pObj.ShipAddress.City, pSAddrAR(AddrCityEn))
+            QBSetVal(pObj.ShipAddress.State, pSAddrAR(AddrStateEn))
+            QBSetVal(pObj.ShipAddress.PostalCode, pSAddrAR(AddrZipEn))
+            QBSetVal(pObj.ShipAddress.Country, pSAddrAR(AddrCountryEn))
         End If
         Return True
 Xit:

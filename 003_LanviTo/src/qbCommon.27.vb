@@ -83,10 +83,10 @@ Partial Module qbCommon
             QBSetVal(pCustomerAddModObj.BillAddress.Addr2, pBAddrAR(1))
             QBSetVal(pCustomerAddModObj.BillAddress.Addr3, pBAddrAR(2))
             QBSetVal(pCustomerAddModObj.BillAddress.Addr4, pBAddrAR(3))
-            QBSetVal(pCustomerAddModObj.BillAddress.City, pBAddrAR(13))
-            QBSetVal(pCustomerAddModObj.BillAddress.State, pBAddrAR(14))
-            QBSetVal(pCustomerAddModObj.BillAddress.PostalCode, pBAddrAR(15))
-            QBSetVal(pCustomerAddModObj.BillAddress.Country, pBAddrAR(16))
+            QBSetVal(pCustomerAddModObj.BillAddress.City, pBAddrAR(AddrCityEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.State, pBAddrAR(AddrStateEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.PostalCode, pBAddrAR(AddrZipEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.Country, pBAddrAR(AddrCountryEn))
         End If
 
         If IsNothing(pSAddrAR) Then
@@ -96,10 +96,10 @@ Partial Module qbCommon
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr2, pSAddrAR(1))
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr3, pSAddrAR(2))
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr4, pSAddrAR(3))
-            QBSetVal(pCustomerAddModObj.ShipAddress.City, pSAddrAR(13))
-            QBSetVal(pCustomerAddModObj.ShipAddress.State, pSAddrAR(14))
-            QBSetVal(pCustomerAddModObj.ShipAddress.PostalCode, pSAddrAR(15))
-            QBSetVal(pCustomerAddModObj.ShipAddress.Country, pSAddrAR(16))
+            QBSetVal(pCustomerAddModObj.ShipAddress.City, pSAddrAR(AddrCityEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.State, pSAddrAR(AddrStateEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.PostalCode, pSAddrAR(AddrZipEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.Country, pSAddrAR(AddrCountryEn))
         End If
 
         QBSetVal(pCustomerAddModObj.TermsRef.FullName, pTerms)

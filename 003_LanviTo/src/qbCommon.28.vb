@@ -170,7 +170,7 @@ L3:
         QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", "")
 
         ' 17 slots, 0 to 16. Replaced by the caller's billing array when one is given.
-        ReDim CommonM.AddrAR(16)
+        ReDim CommonM.AddrAR(AddrMaxEn)
         If Not IsNothing(pBAddrAR) Then
             'UPGRADE_WARNING: Couldn't resolve default property of object pBAddrAR. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             CommonM.AddrAR = pBAddrAR

@@ -161,15 +161,15 @@ ErrHand:
                 i = i + 1
                 QBSetVal(CheckAdd.Address.Addr5, pAddrAR(i), False, False, False, "")
                 i = i + 1
-                QBSetVal(CheckAdd.Address.City, pAddrAR(13), False, False, False, "")
+                QBSetVal(CheckAdd.Address.City, pAddrAR(AddrCityEn), False, False, False, "")
                 i = i + 1
-                QBSetVal(CheckAdd.Address.State, pAddrAR(14), False, False, False, "")
+                QBSetVal(CheckAdd.Address.State, pAddrAR(AddrStateEn), False, False, False, "")
                 i = i + 1
-                QBSetVal(CheckAdd.Address.PostalCode, pAddrAR(15), False, False, False, "")
+                QBSetVal(CheckAdd.Address.PostalCode, pAddrAR(AddrZipEn), False, False, False, "")
                 i = i + 1
-                QBSetVal(CheckAdd.Address.Country, pAddrAR(16), False, False, False, "")
+                QBSetVal(CheckAdd.Address.Country, pAddrAR(AddrCountryEn), False, False, False, "")
                 i = i + 1
-                QBSetVal(CheckAdd.Address.Note, pAddrAR(11), False, False, False, "")
+                QBSetVal(CheckAdd.Address.Note, pAddrAR(AddrNoteEn), False, False, False, "")
                 i = i + 1
             End If
 

@@ -100,10 +100,10 @@ Partial Module qbCommon
                     Val = pAddrAR(I)
                     QBSetVal(OtherNameAdd.OtherNameAddress.Addr4, Val, False, False, False, "")
                     I = I + 1
-                    QBSetVal(OtherNameAdd.OtherNameAddress.City, pAddrAR(13), False, False, False, "")
-                    QBSetVal(OtherNameAdd.OtherNameAddress.State, pAddrAR(14), False, False, False, "")
-                    QBSetVal(OtherNameAdd.OtherNameAddress.PostalCode, pAddrAR(15), False, False, False, "")
-                    QBSetVal(OtherNameAdd.OtherNameAddress.Country, pAddrAR(16), False, False, False, "")
+                    QBSetVal(OtherNameAdd.OtherNameAddress.City, pAddrAR(AddrCityEn), False, False, False, "")
+                    QBSetVal(OtherNameAdd.OtherNameAddress.State, pAddrAR(AddrStateEn), False, False, False, "")
+                    QBSetVal(OtherNameAdd.OtherNameAddress.PostalCode, pAddrAR(AddrZipEn), False, False, False, "")
+                    QBSetVal(OtherNameAdd.OtherNameAddress.Country, pAddrAR(AddrCountryEn), False, False, False, "")
 
                 End If
             End If

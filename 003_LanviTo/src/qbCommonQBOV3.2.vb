@@ -570,15 +570,15 @@ L1:
 
         aQBCom.QBSetVal(pAddrObj.Line4, pAddrAR(3), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.Note, pAddrAR(11), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.Note, pAddrAR(AddrNoteEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.Country, pAddrAR(16), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.Country, pAddrAR(AddrCountryEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.City, pAddrAR(13), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.City, pAddrAR(AddrCityEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.State, pAddrAR(14), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.State, pAddrAR(AddrStateEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.PostalCode, pAddrAR(15), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.PostalCode, pAddrAR(AddrZipEn), pBlanksOK, False, False, True, False, "")
 
         Return True
 L0:
