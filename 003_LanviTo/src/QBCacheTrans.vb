@@ -172,7 +172,7 @@ Err_Renamed:
         ' of 7 (No) ends the program through CloseEnd.
         If Ern = 70 Then '' file is locked by another process
             Msg = "The output file is locked by another process. Hit YES after the file is unlocked or NO to TERMINATE" & vbCrLf & QBCacheTransRptFFn
-            RetB = MsgBox(Msg, MsgBoxStyle.YesNo) : If RetB = 7 Then CloseEnd()
+            RetB = MsgBox(Msg, MsgBoxStyle.YesNo) : If RetB = MsgBoxResult.No Then CloseEnd()
             Resume
         End If
         If MyTesting = True Then Stop : Resume
