@@ -153,7 +153,7 @@ Partial Public Class frmMain
             ' Item 17 means ignore contract dates. Otherwise the invoice end date must fall
             ' between DateEffective and DateEnd inclusive. The #...# literals need a date string
             ' the database can parse, so the filter is only added when IsDate passes.
-            If IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(17) Then 'ignore contract dates
+            If IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontUseContractDatesEn) Then 'ignore contract dates
                 TheDateStr = " AND #" & pInvoiceEndingDateStr & "# >= DateEffective AND #" & pInvoiceEndingDateStr & "# <= DateEnd  "
             End If
 
@@ -435,7 +435,7 @@ Partial Public Class frmMain
             If ThePeriodEndStr = "" Then ThePeriodEndStr = ThePeriodEndSavedStr
             ' The renewal proration runs only for a renewal with a valid invoice end date and
             ' contract dates not ignored.
-            If ItIsWasRenewal AndAlso IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(17) Then ' that is GETTING PRICE
+            If ItIsWasRenewal AndAlso IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontUseContractDatesEn) Then ' that is GETTING PRICE
                 If TheContractDateEffective = DateNil Then pOutReason = "Contract Effectve date is missing "
                 If TheContractDateEnd = DateNil Then pOutReason &= "Contract end date is missing "
                 ' A missing contract date ends the lookup with False after the warning.

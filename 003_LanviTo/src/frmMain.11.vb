@@ -220,7 +220,7 @@ L2:
         If thisPV >= 7 Then
             ' A backup is offered only when both option items 19 and 20 are checked and the
             ' connection string yields a file name in TheFFN.
-            If lstOptSettingsInvoice.GetItemChecked(19) AndAlso lstOptSettingsInvoice.GetItemChecked(20) Then 'backup
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) Then 'backup
                 If DBParseConnectionString(txtBaseURL.Text, "", "", TheFFN, "", pOutReason) Then
                     CommonM.Msg = "Back the database up by copying it to backup file?"
                     DoErrorsNoReturn(CommonM.Msg, "INFO" & vbTab & vbTab & vbTab & CommonM.Msg, "", MsgBoxStyle.YesNo, -4, False, False, True, False)

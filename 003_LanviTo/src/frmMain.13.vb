@@ -697,7 +697,7 @@ NoDBrec:
                             ' The e-mail address is checked when the customer is eligible for
                             ' external output or invoice option 4 is on. A bad address only
                             ' warns, unless the user cancels.
-                            If DoEmailForCustomer OrElse lstOptSettingsInvoice.GetItemChecked(4) Then
+                            If DoEmailForCustomer OrElse lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) Then
 
                                 Dim CustomerEmail As String = QBGetEmailAddr(qbCommon.ThisCustomerRet)
                                 If EmailValid(CustomerEmail, RetStr) = False Then
@@ -731,7 +731,7 @@ NxtRow1:
                         CustomerStr = CustomerStr & "".PadLeft(41 - n, " ")
                     End If
                     CustomerStr1 = ""
-                    If lstOptSettingsInvoice.GetItemChecked(21) Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsPoolingEn) Then
                         If thisPV >= PVersion.Enterprise Then
                             If Not DoPayablesOnly Then
 
@@ -764,7 +764,7 @@ NxtRow1:
                     If Len(EnterpriseStr) < 30 Then EnterpriseStr = EnterpriseStr & "".PadLeft(30 - n, " ")
                     ' CustomerStr1 stays empty when invoice option 0 is checked. In that case,
                     ' in merge mode, CustomerStr is not replaced.
-                    If lstOptSettingsInvoice.GetItemChecked(0) = False Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceCombineEn) = False Then
 
                         CustomerStr1 = CustomerNm
                         n = CustomerStr1.Length
@@ -797,7 +797,7 @@ NxtRow1:
 
                     End If
                     If optFileTypePrintAudit.Checked Then
-                        If lstOptSettingsInvoice.GetItemChecked(23) = False Then   ' not sort by customer 
+                        If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsSortPrintAuditEn) = False Then   ' not sort by customer 
                             InvcToAllStr = Format(Row, "00000")
                         End If
                     End If
@@ -806,7 +806,7 @@ NxtRow1:
 
                     End If
                     UnitNrStr = ""
-                    If lstOptSettingsInvoice.GetItemChecked(16) Then  ' DO  sec locations
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesSortByLocIDEn) Then  ' DO  sec locations
                         sLocid = ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "LocID", CustomerItemsFieldNmsAR, CommonM.B3, "CustomerItems", pOutReason)
                         UnitNrStr = sLocid
                         If UnitNrStr.Length < 30 Then UnitNrStr = UnitNrStr & "".PadLeft(30 - UnitNrStr.Length, " ")
@@ -814,8 +814,8 @@ NxtRow1:
 
                     ' Option 15 without option 13 puts CustomerStr1 ahead of CustomerStr.
                     ' Otherwise the order is reversed.
-                    If lstOptSettingsInvoice.GetItemChecked(15) = True _
-                        AndAlso lstOptSettingsInvoice.GetItemChecked(13) = False Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesSortByQBNameEn) = True _
+                        AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn) = False Then
                         ' The "^MyNdx^Row" suffix ties the sorted key back to its RecsAR slot
                         ' and file row. For example, MyNdx 7 and Row 12 give "^00007^00012".
                         ' Values above 99999 print six digits and break the fixed width.

@@ -332,8 +332,8 @@ Partial Public Class frmMain
                         ' Options 9 and 10 set the default for ignoring the file ship-to and for
                         ' billing to the ship-to. Database values read further down can override
                         ' them.
-                        CustomerIgnoreFileShipToBol = lstOptSettingsInvoice.GetItemChecked(9)   'ignore shipto customer field in the billing file
-                        CustomerShipToBillingBol = lstOptSettingsInvoice.GetItemChecked(10)     'If true, then this customer requests that the Shipto Address be used on invoices
+                        CustomerIgnoreFileShipToBol = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn)   'ignore shipto customer field in the billing file
+                        CustomerShipToBillingBol = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceShipToBillingEn)     'If true, then this customer requests that the Shipto Address be used on invoices
                         NxtCustomerQBName = NxtCustomer
                         If optDBNone.Checked Then
                         Else
@@ -433,7 +433,7 @@ Partial Public Class frmMain
                                 ' The option sets True first. A non-null database value then
                                 ' replaces it: True for "T" or "1", otherwise True only for "Y".
                                 ' So the database can turn the option off.
-                                If lstOptSettingsInvoice.GetItemChecked(10) Then CustomerShipToBillingBol = True      'If true, then this customer requests that the Shipto Address be used on invoices
+                                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceShipToBillingEn) Then CustomerShipToBillingBol = True      'If true, then this customer requests that the Shipto Address be used on invoices
                                 t = ""
                                 minValue = Nothing
                                 minValue = GetDBFldFromRSIfThere(ODBCRSCustomer, "ShipToBilling", CustomerFieldNmsAR, B3, DBTabNameCustomers, pOutReason)
@@ -479,8 +479,8 @@ Partial Public Class frmMain
                                 TheWorkStr = ""
                                 minValue = Nothing
                                 TheWorkStr = UCase(Strings.Left(GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason), 1))
-                                CustomerIgnoreFileShipToBol = If(TheWorkStr <> "T" AndAlso TheWorkStr <> "1" AndAlso TheWorkStr <> "Y", lstOptSettingsInvoice.GetItemChecked(9), True)
-                                If lstOptSettingsInvoice.GetItemChecked(9) Then CustomerIgnoreFileShipToBol = True      'ignore shipto customer field in the billing file
+                                CustomerIgnoreFileShipToBol = If(TheWorkStr <> "T" AndAlso TheWorkStr <> "1" AndAlso TheWorkStr <> "Y", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn), True)
+                                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn) Then CustomerIgnoreFileShipToBol = True      'ignore shipto customer field in the billing file
                                 WhereAT = "PTF, XABD, afT CI A "
                                 ' Device-level activity, frequency and start month are checked
                                 ' only when OneInvoicePerMachine has a value and option 19 is
@@ -490,7 +490,7 @@ Partial Public Class frmMain
                                     Dim TheFrequencyInField As String = ""
                                     minValue = Nothing
                                     minValue = GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason)
-                                    If lstOptSettingsInvoice.GetItemChecked(19) Then
+                                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) Then
                                         If ODBCRSCustomerItems IsNot Nothing Then
 
                                             MyFrequencyCIStr = ""

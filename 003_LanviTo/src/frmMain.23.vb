@@ -81,7 +81,7 @@ Partial Public Class frmMain
             cName = pName
         End If
 		' When option 2 or 3 is checked, the account number stands in for a missing name.
-		If cName = "" AndAlso (lstOptSettingsPro.GetItemChecked(2) Or lstOptSettingsPro.GetItemChecked(3)) Then 
+		If cName = "" AndAlso (lstOptSettingsPro.GetItemChecked(lstOptSettingsAccntNoIfNoNameEitherEn) Or lstOptSettingsPro.GetItemChecked(lstOptSettingsAccntNoIfNoNameCustEn)) Then 
             cName = sAcctNo
 		End If
         ' A name is needed only to add a customer, since a modify finds the record by ListID and
@@ -132,7 +132,7 @@ Partial Public Class frmMain
         ' Card columns are read only when card handling is available and option 0 is checked. The
         ' rest of the card and billing address columns are read only when a card number is
         ' present, so the card fields are all filled or all empty.
-        If qbCommon.bCanDoCC And lstOptSettingsPro.GetItemChecked(0) Then
+        If qbCommon.bCanDoCC And lstOptSettingsPro.GetItemChecked(lstOptSettingsProUpdateCustCCEn) Then
             Call CommonM.GetIfThereEither(sCardNum, 90, False, Nothing, Nothing, False, False, "")
             If sCardNum <> "" Then
                 Call CommonM.GetIfThereEither(sExpDate, 95, False, Nothing, Nothing, False, False, "")

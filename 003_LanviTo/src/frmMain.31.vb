@@ -211,7 +211,7 @@ Partial Public Class frmMain
         Dim HoldAns As String
 
         Dim LineIsSalesAlso As Boolean
-        LineIsSalesAlso = lstOptSettingsInvoice.GetItemChecked(3)
+        LineIsSalesAlso = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn)
 
         ' Field 72 can only turn the option on, when its first character is T, Y or 1. Any other
         ' value leaves the option setting unchanged.
@@ -230,13 +230,13 @@ Partial Public Class frmMain
         ' Otherwise the option 4 checkbox and field 73 decide.
         If thisPV >= 7 Then
             If IsDeliveryMethodNOTSupported = False Then
-                UseClientEmailOn = lstOptSettingsInvoice.GetItemChecked(2)
+                UseClientEmailOn = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetPreferenceEn)
             End If
         End If
         If UseClientEmailOn = True Then
             Call QBGetVal(ThisCustomerRet.DeliveryMethod, DeliveryMethod, False, False, False)
         Else
-            UseClientEmail = lstOptSettingsInvoice.GetItemChecked(4)
+            UseClientEmail = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn)
             Call GetIfThereEither(HoldAns, 73, True, Nothing, Nothing, False, False, "")
         End If
         ' On the delivery-method path, a method not starting with "E", or an empty one, leaves
@@ -289,7 +289,7 @@ Partial Public Class frmMain
             ''===========================================================================================================================================================================================
             QBTag = "ChargeAddRs"
 
-            If Not ChargeAddSub(pInOutName, "", "", "", "", "", sTrnsDate, ServiceDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, BAddrAR, SAddrAR, PORef, sRefNo, pShipMethod, FOB, Terms, sDueDate, sAccntAR, "", True, False, "", "") Then GoTo aTHS_Exit
+            If Not ChargeAddSub(pInOutName, "", "", "", "", "", sTrnsDate, ServiceDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, BAddrAR, SAddrAR, PORef, sRefNo, pShipMethod, FOB, Terms, sDueDate, sAccntAR, "", True, False, "", "") Then GoTo aTHS_Exit
             ChargeAdd = RequestMsgSet.AppendChargeAddRq()
             TrnsAdd = ChargeAdd
 
@@ -312,7 +312,7 @@ Partial Public Class frmMain
                 DepositToAccnt = B4DLM(cboAccnt2Default.Text, "", "Blank Undeposited Funds or Some Other Account:", Nothing)
             End If
 
-            If SalesReceiptAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, CStr(LineIsSalesAlso), CStr(UseClientEmail), CustomerMsg, sRefNo, BAddrAR, SAddrAR, PORef, PaymentMethod, pShipMethod, FOB, ShipDateStr, Rep, sOrderNo, sClientPO, DepositToAccnt) = False Then GoTo aTHS_Exit
+            If SalesReceiptAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, CStr(LineIsSalesAlso), CStr(UseClientEmail), CustomerMsg, sRefNo, BAddrAR, SAddrAR, PORef, PaymentMethod, pShipMethod, FOB, ShipDateStr, Rep, sOrderNo, sClientPO, DepositToAccnt) = False Then GoTo aTHS_Exit
             TrnsAdd = SalesReceiptAdd
         ElseIf frmInternal.optTempSalesOrder.Checked = True Then
             ''===========================================================================================================================================================================================
@@ -321,7 +321,7 @@ Partial Public Class frmMain
             QBTag = "SalesOrderAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If SalesOrderAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, pShipMethod, sRefNo, BAddrAR, SAddrAR, PORef, FOB, Terms, sDueDate, ShipDateStr, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
+            If SalesOrderAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, pShipMethod, sRefNo, BAddrAR, SAddrAR, PORef, FOB, Terms, sDueDate, ShipDateStr, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
 
             TrnsAdd = SalesOrderAdd
         ElseIf frmInternal.optTempEstimate.Checked = True Then
@@ -331,7 +331,7 @@ Partial Public Class frmMain
             QBTag = "EstimateAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If EstimateAddSub(pInOutName, "", sTrnsDate, "", lstOptSettingsInvoice.GetItemChecked(1), TemplateSales, "", ClassSales, sRefNo, Terms, CustomerMsg, PORef, BAddrAR, SAddrAR, pShipMethod, FOB, sDueDate, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
+            If EstimateAddSub(pInOutName, "", sTrnsDate, "", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), TemplateSales, "", ClassSales, sRefNo, Terms, CustomerMsg, PORef, BAddrAR, SAddrAR, pShipMethod, FOB, sDueDate, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
             TrnsAdd = EstimateAdd
         ElseIf frmInternal.optTempCreditMemo.Checked = True Then
             ''===========================================================================================================================================================================================
@@ -340,7 +340,7 @@ Partial Public Class frmMain
             QBTag = "CreditMemoAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If CreditMemoAddSub(pInOutName, sTrnsDate, sRefNo, ClassSales, "", "", LineIsSalesAlso, UseClientEmail, pShipMethod, "", lstOptSettingsInvoice.GetItemChecked(1), TemplateSales, BAddrAR, SAddrAR, PORef, "", Memo, CustomerMsg, FOB, Rep) = False Then GoTo aTHS_Exit
+            If CreditMemoAddSub(pInOutName, sTrnsDate, sRefNo, ClassSales, "", "", LineIsSalesAlso, UseClientEmail, pShipMethod, "", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), TemplateSales, BAddrAR, SAddrAR, PORef, "", Memo, CustomerMsg, FOB, Rep) = False Then GoTo aTHS_Exit
             TrnsAdd = CreditMemoAdd
         ElseIf frmInternal.optTempReceivePayment.Checked = True Then
         Else

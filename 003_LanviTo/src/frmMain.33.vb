@@ -450,7 +450,7 @@ ExitTheSub:
         Dim sTemp As String = ""
         Dim AR() As Short
 
-        If lstOptSettingsInvoice.GetItemChecked(19) = False Then
+        If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = False Then
             FrequencyIsDueRet = True
             GoTo ExitTheSub
         End If

@@ -210,38 +210,38 @@ L1:
             MainComplete = False : lstOptSettingsInvoice.SetItemChecked(2, False)
             lblMsg.Text = "Preferred Delivery method not supported in this Edition of this program (LanviTo). Gold or better Edition required "
             MsgBox(lblMsg.Text)
-        ElseIf i = 2 Then
-            If lstOptSettingsInvoice.GetItemChecked(2) = True Then
+        ElseIf i = lstOptSettingsInvoiceSetPreferenceEn Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetPreferenceEn) = True Then
                 MainComplete = False
                 If qbCommon.IsDeliveryMethodNOTSupported = True Then
                     lblMsg.Text = "Delivery method not supported in your version of " & AccntAP
-                    lstOptSettingsInvoice.SetItemChecked(2, False)
+                    lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoiceSetPreferenceEn, False)
                     MsgBox(lblMsg.Text)
                 Else
                     ' Item 2 excludes items 3 and 4. Items 3 and 4 each exclude item 2 but may
                     ' both be checked.
-                    lstOptSettingsInvoice.SetItemChecked(4, False) : lstOptSettingsInvoice.SetItemChecked(3, False)
+                    lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoiceSetToEmailEn, False) : lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoiceSetToPrintEn, False)
                 End If
             End If
-        ElseIf i = 3 Then
-            If lstOptSettingsInvoice.GetItemChecked(3) = True Then
+        ElseIf i = lstOptSettingsInvoiceSetToPrintEn Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn) = True Then
                 MainComplete = False
-                lstOptSettingsInvoice.SetItemChecked(2, False)
+                lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoiceSetPreferenceEn, False)
             End If
-        ElseIf i = 4 Then
-            If lstOptSettingsInvoice.GetItemChecked(4) = True Then
+        ElseIf i = lstOptSettingsInvoiceSetToEmailEn Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) = True Then
                 MainComplete = False
-                lstOptSettingsInvoice.SetItemChecked(2, False)
+                lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoiceSetPreferenceEn, False)
             End If
-        ElseIf i = 13 Then
-            If lstOptSettingsInvoice.GetItemChecked(13) = True Then
+        ElseIf i = lstOptSettingsInvoicesDontBreakOnQBNmEn Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn) = True Then
                 MainComplete = False
-                lstOptSettingsInvoice.SetItemChecked(14, False)
+                lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoicesDontBreakOnInNmEn, False)
             End If
-        ElseIf i = 14 Then
-            If lstOptSettingsInvoice.GetItemChecked(14) = True Then
+        ElseIf i = lstOptSettingsInvoicesDontBreakOnInNmEn Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnInNmEn) = True Then
                 MainComplete = False
-                lstOptSettingsInvoice.SetItemChecked(13, False)
+                lstOptSettingsInvoice.SetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn, False)
             End If
         End If
         ' The guard above means savMC is True here, so the list is always re-armed on exit.
@@ -423,13 +423,13 @@ L0:
         ' Items 2 and 3 are mutually exclusive. The item just selected keeps its check and the
         ' other is cleared.
         MainComplete = False
-        If i = 2 Then
-            If lstOptSettingsPayable.GetItemChecked(2) = True AndAlso lstOptSettingsPayable.GetItemChecked(3) = True Then
-                lstOptSettingsPayable.SetItemChecked(3, False)
+        If i = lstOptSettingsPayableBillableEn Then
+            If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableEn) = True AndAlso lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableNOTEn) = True Then
+                lstOptSettingsPayable.SetItemChecked(lstOptSettingsPayableBillableNOTEn, False)
             End If
-        ElseIf i = 3 Then
-            If lstOptSettingsPayable.GetItemChecked(2) = True AndAlso lstOptSettingsPayable.GetItemChecked(3) = True Then
-                lstOptSettingsPayable.SetItemChecked(2, False)
+        ElseIf i = lstOptSettingsPayableBillableNOTEn Then
+            If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableEn) = True AndAlso lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableNOTEn) = True Then
+                lstOptSettingsPayable.SetItemChecked(lstOptSettingsPayableBillableEn, False)
             End If
         End If
 

@@ -219,8 +219,8 @@ Partial Public Class frmMain
                     fnDebug("Process the Base and Lease do Invoice add Name=" & CustomerNm & " Email=" & ToEmailStr & " Addr=" & Email & " Print=" & ToPrintStr & _
                             " qboe=" & DoingQBOE & " Date=" & MyDate & " Memo=" & Memo & " Msg=" & cboCustMsg.Text & " Class=" & ClassSales & " PO=" & ThePONum)
                     If Not InvoiceAddSub(CustomerNm, MyDate, Memo, MarkPendingStr, "", MyTemplateSales, "", ClassSales, ToPrintStr, ToEmailStr,
-                            cboCustMsg.Text, Nothing, Nothing, ThePONum, "", "", "", "", "", Nothing, "", "", "", "", Email, Not lstOptSettingsInvoice.GetItemChecked(27),
-                        Not lstOptSettingsInvoice.GetItemChecked(28), Not lstOptSettingsInvoice.GetItemChecked(29), Not lstOptSettingsInvoice.GetItemChecked(26), pOutReason) Then
+                            cboCustMsg.Text, Nothing, Nothing, ThePONum, "", "", "", "", "", Nothing, "", "", "", "", Email, Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontAllowIPNPaymentEn),
+                        Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontAllowACHPaymentEn), Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontAllowOnlinePaymentEn), Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontAllowCreditCardPaymentEn), pOutReason) Then
                         GoTo processtheBLErr
                     End If
 
@@ -257,7 +257,7 @@ Partial Public Class frmMain
                 TheLeaseAmtStr = TheLeaseAmtDbl
             End If
 
-            If lstOptSettingsInvoice.GetItemChecked(22) Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontSendBlankEn) Then
                 If TheAmtStr = "" Then
                     TheAmtStr = "0"
                 End If
@@ -276,7 +276,7 @@ Partial Public Class frmMain
 
             ' Option 17 skips the base and lease lines for renewals, but the purchase and
             ' other-charge steps still run.
-            If ItIsRenewal AndAlso lstOptSettingsInvoice.GetItemChecked(17) Then
+            If ItIsRenewal AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontUseContractDatesEn) Then
                 fnDebug("Process The Record skipping renewal base charge ")
             Else
 
@@ -289,7 +289,7 @@ Partial Public Class frmMain
                     ' Customer-expense records get no base or lease lines on the invoice.
                     If Not ThisIsCustomerExpense OrElse ThisAccntExpense = "" Then
                         'zhu ktf->base charge
-                        If Not lstOptSettingsInvoice.GetItemChecked(18) OrElse Val(TheAmtStr) > 0 Then
+                        If Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0BaseEn) OrElse Val(TheAmtStr) > 0 Then
                             ' This is reached unless option 18 is set and the amount is not
                             ' positive. The base amount goes into the current service slot,
                             ' transaction totals 0 and 1, and device total 0.
@@ -325,7 +325,7 @@ Partial Public Class frmMain
 
                             ' Option 5 adds a blank IGNORE line after each charge line. A failure
                             ' there stops the record only when retB is 2.
-                            If lstOptSettingsInvoice.GetItemChecked(5) Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterItemEn) Then
                                 If Not DoAddLine("IGNORE", "", "", "", "", "", "",
                           "", "", "", 0, "", "", "", " ", "", "", False, pOutReason) Then
                                     If retB = vbCancel Then
@@ -352,7 +352,7 @@ Partial Public Class frmMain
                                 "", "", TheLeaseAmtStr, ServicePtr, MyTemplateSales, MyPendingStr, cboClassLease.Text, Desc, MyToPrintStr, MyToEmailStr, True, pOutReason) Then
                                 GoTo processtheBLErr
                             End If
-                            If lstOptSettingsInvoice.GetItemChecked(5) Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterItemEn) Then
                                 If Not DoAddLine("IGNORE", "", "", "", "", "", "",
                                       "", "", "", 0, "", "", "", " ", "", "", False, pOutReason) Then
                                     If retB = vbCancel Then
@@ -381,7 +381,7 @@ Partial Public Class frmMain
                         Item = ""
                         ThisAccntExpense = B4DLM(cboAccntExpense.Text, "", "", Nothing)
                     End If
-                    If lstOptSettingsPayable.GetItemChecked(5) Then
+                    If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableClassIsSalesEn) Then
                         ' Without option 5, ClassPurchaseLine keeps whatever value it held from an
                         ' earlier call.
                         ClassPurchaseLine = ClassBase
@@ -400,7 +400,7 @@ Partial Public Class frmMain
                     End If
 
                     ' Option 4 leaves the customer name off the purchase line.
-                    If lstOptSettingsPayable.GetItemChecked(4) Then
+                    If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableCustomerNameDONTEn) Then
                         MyName = ""
                     End If
 
@@ -453,7 +453,7 @@ Partial Public Class frmMain
                                   ClassBase, Desc, MyToPrintStr, MyToEmailStr, True, pOutReason) Then
                     GoTo processtheBLErr
                 End If
-                If lstOptSettingsInvoice.GetItemChecked(5) Then
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterItemEn) Then
                     ' The result of this blank line is not checked, so its failure never stops the
                     ' record.
                     DoAddLine("IGNORE", "", "", "", "", "", "", "",

@@ -156,8 +156,8 @@ Partial Public Class frmMain
                 TheUsageStr = strBeg
 
                 ' Do we have Frequency For this service? AND we are using it then use Last reading + this as beg
-                If lstOptSettingsInvoice.GetItemChecked(19) = True _
-                        AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True _
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True _
+                        AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True _
                         AndAlso FileFrequencyReadingsAR(pServicePtr) <> "" Then
                     ' price set above for banner ads
                     If IsNumeric(FileFrequencyReadingsAR(pServicePtr)) = False Then
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                     fnDebug("Process the service recs Frequency the Beg=" & TheBeg & " end=" & TheEnd & " used=" & TheUsageLng, 5, False, True, True, False)
                 Else
                     ' Option 25 replaces the file usage column with end − start.
-                    If lstOptSettingsInvoice.GetItemChecked(25) = True Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontUseUsageFldEn) = True Then
                         TheUsageLng = TheEnd - TheBeg
                     End If
                 End If
@@ -184,7 +184,7 @@ Partial Public Class frmMain
                 ' Included quantity comes from the customer list unless option 11 is on and that
                 ' entry is blank. In that case the file's include column stays. A blank entry
                 ' gives 0.
-                If lstOptSettingsInvoice.GetItemChecked(11) = False OrElse InclQtyStrAR(pServicePtr) <> "" Then
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceUseXeroxInclIfBlankEn) = False OrElse InclQtyStrAR(pServicePtr) <> "" Then
                     TheIncl = Val(InclQtyStrAR(pServicePtr))
                     TheInclStr = TheIncl
                 End If
@@ -230,7 +230,7 @@ Partial Public Class frmMain
                     GetFldIfThere(rawEnd, pgmFMonoEnd + pMyFldOffset, False, 0, Nothing, False)
                     fnDebug("Process The Service Recs Beg=" & rawData & " end=" & rawEnd & " service ptr=" & pServicePtr, 5, False, True, True, False)
                     ' Frequency BEGEND
-                    If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                         ' price set above for banner ads
                         If FileFrequencyReadingsAR(pServicePtr) <> "" Then
                             rawData = FileFrequencyReadingsAR(pServicePtr)
@@ -256,7 +256,7 @@ Partial Public Class frmMain
                             ' The user is prompted only when frequency is on. Yes takes the
                             ' calculated usage, No takes the file usage, and Cancel aborts. A
                             ' calculated value of exactly 0 leaves the confirmed usage at 0.
-                            If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                                 If rawDataDbl > 0 Then
                                     Msg = "File usage <> file calculated from end (" & rawEnd & ") - start (" & rawData & ") " & strBeg & " Name=" & TheName & " ser=" & TheSerialNo & " " & TheServNm & " Rec#=" & InCntWorkingOn & vbCrLf _
                                     & vbCrLf & "Use Calculated usage of " & rawDataDbl & "?" & vbCrLf
@@ -399,8 +399,8 @@ Partial Public Class frmMain
                     ' Get rid of the Zero / blank lines and the no Overage lines if asked to
                     i = i
                     Dim blnskipzeroUsage, blnskipzeroCharge As Boolean
-                    blnskipzeroUsage = lstOptSettingsInvoice.GetItemChecked(7) ' Skip zero usage
-                    blnskipzeroCharge = lstOptSettingsInvoice.GetItemChecked(8) ' Skip zero overage
+                    blnskipzeroUsage = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) ' Skip zero usage
+                    blnskipzeroCharge = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0BillableQtyEn) ' Skip zero overage
                     ' A service with blank start, end and usage is forced to skip whatever options
                     ' 7 and 8 say.
                     If TheEndStr = "" AndAlso TheBegStr = "" AndAlso TheUsageStr = "" Then
@@ -412,8 +412,8 @@ Partial Public Class frmMain
                     ' The empty branches are deliberate. Zero usage with option 7, or zero overage
                     ' with option 8, writes no line. Otherwise a line is written only when there
                     ' is an overage or option 7 is off.
-                    If TheUsageTrueLng = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(7) Then ' Do we delete zero value lines?
-                    ElseIf TheOverQtyDbl = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(8) Then ' Do we delete zero value lines?
+                    If TheUsageTrueLng = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) Then ' Do we delete zero value lines?
+                    ElseIf TheOverQtyDbl = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0BillableQtyEn) Then ' Do we delete zero value lines?
                     ElseIf TheOverQtyDbl <> 0 OrElse blnskipzeroUsage = False Then
                         ' Overages have to be true else if true duel we don't want to show them
                         ' This is the good end here if usage is 0 then nothing more to do for this service
@@ -484,7 +484,7 @@ Partial Public Class frmMain
                                 retB = MsgBoxResult.Cancel
                                 GoTo ExitPart
                             End If
-                            If lstOptSettingsInvoice.GetItemChecked(5) = True Then ' blank line?
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterItemEn) = True Then ' blank line?
                                 DoAddLine("IGNORE", "", "", "", "", "", "", "", "", "", 0, "", "", "", " ", "", "", False, pOutReason)
                             End If
                         ElseIf thisPV >= ProductVersionEnum.pvPool AndAlso chkExternalFileWrite.Checked Then
@@ -498,7 +498,7 @@ Partial Public Class frmMain
                         ' happens even if the line was skipped for zero usage. While not due,
                         ' usage keeps building from the older start.
                         If CustomerFrequencyUsageNotDueBol = False Then
-                            If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                                 FileFrequencyReadingsAR(pServicePtr) = TheEndStr
                                 fnDebug("Process the service recs Frequency set end beg=" & TheBeg & " end=" & TheEnd & " used=" & TheUsageLng, 5, False, True, True, False)
                             End If
@@ -541,7 +541,7 @@ Partial Public Class frmMain
                         End If
 
                         ' Expense and purchase lines come down here
-                        If lstOptSettingsPayable.GetItemChecked(5) = True Then
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableClassIsSalesEn) = True Then
                             ClassPurchaseLine = ClassSalesLine
                         End If
                         ' usage "IN" the file
@@ -552,7 +552,7 @@ Partial Public Class frmMain
                         Desc = DescReplace(Desc, "")
                         y = CustomerNm
                         ' Option 4 leaves the customer name off the purchase line.
-                        If lstOptSettingsPayable.GetItemChecked(4) = True Then
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableCustomerNameDONTEn) = True Then
                             y = ""
                         End If
                         If Not PurchaseLineAddSub(rPtr, pMyAccntBank, pMyPayDateStr, Item, strBeg, FilePricesDblAR(pServicePtr), pMyPurchaseAmtStr,
@@ -566,7 +566,7 @@ Partial Public Class frmMain
 
                         ' The second call, with blank fields and the print flag set, asks for the
                         ' purchase to print now.
-                        If lstOptSettingsPayable.GetItemChecked(1) = True Then ' print now
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableSkipLineEn) = True Then ' print now
                             If Not PurchaseLineAddSub(rPtr, "", Nothing, "", "", "", "", "", "", "", "", "",
                                                       pBillableStr, True, False, pOutReason) Then
                                 If retB = MsgBoxResult.Cancel Then
@@ -581,7 +581,7 @@ Partial Public Class frmMain
             Next ' end of for
 
             ' Add a sep line if asked to
-            If lstOptSettingsInvoice.GetItemChecked(6) = True Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterDeviceEn) = True Then
                 ItemStrX = " "
                 If Trim(Me.txtDeviceSepLine.Text) <> "" Then
                     ItemStrX = DescReplace(Me.txtDeviceSepLine.Text, "")

@@ -164,7 +164,7 @@ debugPrint:
             fnDebug("Do Add Line From=" & pFromWhere & " Item=" & pItem & " Serv=" & pServNm & " Ser=" & pSerialNo & " Price=" & pPriceStr & " amt=" & pAmtStr & " QBO=" & DoingQBOE, 5, False, True, True, False)
 
             ' Option 7 skips zero-quantity lines, but only for lines with no description.
-            mySkip0Qty = lstOptSettingsInvoice.GetItemChecked(7) AndAlso Trim(pDesc) = ""
+            mySkip0Qty = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) AndAlso Trim(pDesc) = ""
 
 
             ' A line with no item, quantity or amount but with a description is a text-only
