@@ -170,7 +170,7 @@ Err_Renamed:
         Ern = Err.Number : Erd = Err.Description : Msg = "Cache Trans Rpt File Write Err=" & CStr(Ern) & " " & Erd
         ' Error 70 is permission denied. After YES, Resume retries the failing statement; a result
         ' of 7 (No) ends the program through CloseEnd.
-        If Ern = 70 Then '' file is locked by another process
+        If Ern = ErrFileLockedEn Then '' file is locked by another process
             Msg = "The output file is locked by another process. Hit YES after the file is unlocked or NO to TERMINATE" & vbCrLf & QBCacheTransRptFFn
             RetB = MsgBox(Msg, MsgBoxStyle.YesNo) : If RetB = MsgBoxResult.No Then CloseEnd()
             Resume
