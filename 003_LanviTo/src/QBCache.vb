@@ -626,7 +626,7 @@ WriteCache_Error:
         Msg = "Do Customer Write IIF Err=" & Ern & " " & Erd
         ' Error 70 means the file is locked. After the prompt, Resume retries the same statement,
         ' and keeps doing so until the lock clears or the user terminates.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             Msg = "Another Process has locked a cache file. Hit yes AFTER is is released or No to terminate" & vbCrLf & Msg & vbCrLf & vbCrLf & CacheFilTot
             prmpt = "CRITICAL" & vbTab & vbTab & vbTab & Msg
             DoErrorsNoReturn(Msg, prmpt, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, True, False, True, False)
@@ -1403,7 +1403,7 @@ Add_Item_Delta_Error:
             ' Error 438 is raised when a late-bound item object lacks a member, which can happen
             ' with some item types. Resume Next skips that statement and leaves its target
             ' unassigned, so the merge goes on with the next line instead of stopping.
-            If Ern = 438 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Then Resume Next
 
             Msg = "Cache Add Delta Item Err=" & Ern & " " & Erd
             If MyTesting = True Then

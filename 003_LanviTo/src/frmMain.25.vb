@@ -336,7 +336,7 @@ ERH:
         Msg = "Get And Populate CBO CBO Class On Items Err=" & Ern & " hex(" & Hex(Ern) & ") " & Erd
         If MyTesting = True Then Stop : Resume
         ' Errors 438 and 1030 carry on at the next statement without prompting the user.
-        If Ern = 438 Or Ern = 1030 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = 1030 Then Resume Next
         DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
 #End Region ' QuickBooks Common Code

@@ -92,7 +92,7 @@ ErrHandler:
         End If
         ' Errors 438 and 1030 resume at the next statement; any other error goes to the dialog and
         ' the function does not return True.
-        If Ern = 438 Or Ern = 1030 Then
+        If Ern = ErrFunctionNotSupported438 Or Ern = 1030 Then
             Resume Next
         End If
         DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
@@ -176,7 +176,7 @@ ErrHandler:
             Stop
             Resume
         End If
-        If Ern = 438 Or Ern = 1030 Then
+        If Ern = ErrFunctionNotSupported438 Or Ern = 1030 Then
             Resume Next
         End If
         DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)

@@ -266,7 +266,7 @@ derr:
 		Msg = "mnu Help See Log Err=" & Ern & " " & Erd
 
 		' Error 70 is "Permission denied". Resume retries the statement that failed.
-		If Ern = 70 Then ' the file is already opened by another process
+		If Ern = ErrFileLockedEn Then ' the file is already opened by another process
 			Msg = "Another process is using the file(s). Hit OK when it is freed" & vbCrLf & TheErrFFN & vbCrLf & "or" & sFFNdest & vbCrLf & Msg & vbCrLf
 			DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, 7, False, False, True, False)
 			If retB = vbCancel Then

@@ -443,7 +443,7 @@ L0:
         ' Error 438 (object doesn't support this property or method) and this second code resume
         ' at the next statement, so loading carries on. Any other error goes through
         ' DoErrorsNoReturn.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
         If MyTesting Then Stop : Resume
 

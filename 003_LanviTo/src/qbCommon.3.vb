@@ -736,7 +736,7 @@ GetMe:
                     End If
                     ' 429 means COM could not create the QBFC object. The installer is offered,
                     ' and a refusal ends with QBOpen False.
-                    If Ern = 429 Then
+                    If Ern = ErrActiveXNotInstalled Then
                         'Error (429) ActiveX component can't create object qbFCxx
                         fnDebug("QB Open Err 429 ", 5, False, True, True, False)
                         QBClose()

@@ -534,10 +534,10 @@ L1:
         Msg = "Is Item Supports Sites Err=" & Ern & " " & Erd & " Last=" & WhereAT
         If MyTesting Then
             Stop
-            If Ern = -2147220725 Or Ern = 438 Then Resume Next
+            If Ern = -2147220725 Or Ern = ErrFunctionNotSupported438 Then Resume Next
             Resume
         End If
-        If Ern = -2147220725 Or Ern = 438 Then Resume Next
+        If Ern = -2147220725 Or Ern = ErrFunctionNotSupported438 Then Resume Next
         DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, 1, True)
         Resume L0
     End Function
