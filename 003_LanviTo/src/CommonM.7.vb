@@ -15,7 +15,7 @@ Partial Friend Module CommonM
         On Error GoTo ERH
         ' The check compares CheckState with False, which matches only Unchecked, so an
         ' Indeterminate box still opens the redo file.
-        If frmMain.chks(8).CheckState = False Then Exit Function
+        If frmMain.chks(chksCreateRedoFileEn).CheckState = False Then Exit Function
         ' iFnoRedo stays non-zero once opened, so the file is created only once per run however
         ' often this is called.
         If iFnoRedo = 0 Then
@@ -35,7 +35,7 @@ ERH:   '___________________________________________________
         Msg = "Open Redo  Err=" & Ern & " " & Erd
         ' Error 70 means the file is held by another process. Resume retries FileOpen after the
         ' user answers, and repeats while it stays locked.
-        If Ern = 70 Then
+        If Ern = ErrFileLockedEn Then
             Msg = "The following file is lock by another process. Please release the file then hit Yes" & vbCrLf & RedoFFN & vbCrLf & Msg
             DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, MsgYesNo, MsgBoxStyle.YesNo, 7, False, False, True, False)
             Resume

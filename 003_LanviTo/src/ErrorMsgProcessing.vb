@@ -53,7 +53,7 @@ Module ErrorMsgProcessing
         ' not written and pDisplay is ignored.
         If thisPV < 5 Then fnDebug(pMsg, 5, False, True, True, False) Else WriteErr(pMsg, pDisplay)
         With frmImportResults
-            If (frmSpecial.chkResultsDisplayDisabled.CheckState <> 1) Then
+            If (frmSpecial.chkResultsDisplayDisabled.CheckState <> CheckState.Checked) Then
                 Dim Flds() As String = Split(pMsg, vbTab)
                 Dim Hdrs As Short = UBound(Flds)
                 If Hdrs > 0 Then
@@ -69,25 +69,25 @@ Module ErrorMsgProcessing
                                 ' CUSTOMER ADDED" goes to the transaction view. Reordering these
                                 ' tests changes which tab a record lands on.
                                 If InStr(s, "TRANS ") > 0 Or InStr(s, "TRNS ") > 0 Then        ' this field can either be TRANS X or TRANS ADDED.
-                                    iTrns = 0
+                                    iTrns = ImpResTrnsEn
                                 ElseIf InStr(s, "CUSTOMER") > 0 Then
-                                    iTrns = 1
+                                    iTrns = ImpResCustEn
                                 ElseIf InStr(s, "VENDOR") > 0 Then
                                     ' VENDORCREDIT leaves iTrns at its initial 0, so it is shown
                                     ' as a transaction, not a vendor.
                                     If InStr(s, "VENDORCREDIT") > 0 Then
                                         i = i
                                     Else
-                                        iTrns = 4
+                                        iTrns = ImpResVendorEn
                                     End If
                                 ElseIf InStr(s, "EMPLOYEE") > 0 Then
-                                    iTrns = 6
+                                    iTrns = ImpResEmployeeEn
                                 ElseIf InStr(s, "OTHERNAME") > 0 Then
-                                    iTrns = 5
+                                    iTrns = ImpResOtherNameEn
                                 ElseIf InStr(s, "ITEM") > 0 Then
-                                    iTrns = 2
+                                    iTrns = ImpResItemEn
                                 Else
-                                    iTrns = 3
+                                    iTrns = ImpResOtherEn
                                 End If
                                 Exit For
                             End If
@@ -96,35 +96,35 @@ Module ErrorMsgProcessing
                         ' matching field was found; with no match the loop ends with i = -1.
                         If i > 0 Then
                             Select Case iTrns
-                                Case 0
+                                Case ImpResTrnsEn
                                     If .DoViewAddTrans(Flds(0), WName, RefNo, TheAmtStr, TheDate, sDoingTrns, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 1
+                                Case ImpResCustEn
                                     ' iTrns also serves as the index into SSTab1.TabPages, so the
                                     ' Case numbers must stay in step with the tab order.
                                     If .DoViewAddCustomers(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 2
+                                Case ImpResItemEn
                                     If .DoViewAddItems(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 3
+                                Case ImpResOtherEn
                                     sMethod = .SSTab1.TabPages.Item(iTrns).Text
                                     If UBound(Flds) > 3 Then sMethod = Flds(4)
                                     If .DoViewAddOther(Flds(0), WName, RefNo, TheAmtStr, TheDate, sMethod, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 4
+                                Case ImpResVendorEn
                                     If .DoViewAddVendors(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 5
+                                Case ImpResOtherNameEn
                                     If .DoViewAddOtherNames(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
-                                Case 6
+                                Case ImpResEmployeeEn
                                     If .DoViewAddEmployees(Flds(0), WName, RefNo, TheAmtStr, TheDate, .SSTab1.TabPages.Item(iTrns).Text, New String(vbTab, 5) & pMsg) = False Then
                                         i = i       ' already did error
                                     End If
@@ -166,7 +166,7 @@ L0:
             ' The timestamp uses the current culture's date and time format.
             MyMsg = "" : MyMsg = Today & " " & TimeOfDay
             If ErrLogOpened = False Then OpenErrLog("APPEND", True, True, "")
-            PrintLine(122, MyMsg & vbTab & WrkMsg)
+            PrintLine(TheErrFileNumber, MyMsg & vbTab & WrkMsg)
         End With
 
         If pDisplay Then MsgBox(pMsg)   ' in addition to msgreturn
@@ -184,8 +184,8 @@ L0:
             ' Severity is matched on the first four letters, ignoring case. TheCountsAR(0) counts
             ' errors and (1) counts warnings. Counting happens before the stop-on filter, so
             ' suppressed messages are still counted.
-            If UCase(Left(Msg2File, 4)) = "ERRO" Then If pAddToErrCnt Then TheCountsAR(0) += 1
-            If UCase(Left(Msg2File, 4)) = "WARN" Then If pAddToErrCnt Then TheCountsAR(1) += 1     ' TheCountsAR() was dimmed in CommonM to have # of entries here. This is warn or error count
+            If UCase(Left(Msg2File, 4)) = "ERRO" Then If pAddToErrCnt Then TheCountsAR(TCErrCntEn) += 1
+            If UCase(Left(Msg2File, 4)) = "WARN" Then If pAddToErrCnt Then TheCountsAR(TCWarnCntEn) += 1     ' TheCountsAR() was dimmed in CommonM to have # of entries here. This is warn or error count
             Dim tMsg As String = Replace(Msg2File, vbNewLine, vbTab)
             If MyTesting Then
                 UB = InStr(Msg2File, vbTab)
@@ -212,11 +212,11 @@ L0:
             ' is set only on ERROR.
             If WrkMsg = "ERROR" Then
                 SkipSPLs = pSetSkip
-                iErrLvl = 9
+                iErrLvl = ErrorLvlEn
             ElseIf WrkMsg = "WARNING" Then
-                iErrLvl = 6
+                iErrLvl = WarningLvlEn
             ElseIf WrkMsg = "INFO" Then
-                iErrLvl = 2
+                iErrLvl = InfoLvlEn
             End If
             retB = 1
             Dim Msg2UserAR() As String = {tMsg}
@@ -300,7 +300,7 @@ L0:
         Try
             ' The flag is cleared only after FileClose succeeds. File number 122 is shared with
             ' OpenErrLog and WriteErr.
-            If ErrLogOpened Then FileClose(122) : ErrLogOpened = False
+            If ErrLogOpened Then FileClose(TheErrFileNumber) : ErrLogOpened = False
         Catch ex As Exception
             Ern = Err.Number : Erd = ex.Message
             pOutReason = "Close Err Log Err=" & Err.Number & " " & ex.Message : If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
@@ -329,12 +329,12 @@ L0:
                 If UCase(pHow) = "OUTPUT" Then
                     ' Outside testing, OUTPUT still appends. Only in testing is an existing log
                     ' truncated.
-                    If Not MyTesting Then FileOpen(122, TheErrFFN, OpenMode.Append) Else FileOpen(122, TheErrFFN, OpenMode.Output)
-                    PrintLine(122, Msg)
+                    If Not MyTesting Then FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Append) Else FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Output)
+                    PrintLine(TheErrFileNumber, Msg)
                     ErrLogOpened = True
                 ElseIf UCase(pHow) = "APPEND" Then
-                    FileOpen(122, TheErrFFN, OpenMode.Append)
-                    PrintLine(122, Msg)
+                    FileOpen(TheErrFileNumber, TheErrFFN, OpenMode.Append)
+                    PrintLine(TheErrFileNumber, Msg)
                     ErrLogOpened = True
                 Else
                     retB = MyMsgBox("Program err - invalid log open " & pHow, MsgBoxStyle.Critical, "LanviTo", Nothing, Nothing)

@@ -148,7 +148,7 @@ ErrorHandler:
             Resume ExitPoint
         End If
         DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-        If retB = 2 Then frmMain.lblMsg.Text = "Canceled (EFPC000053)"
+        If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = "Canceled (EFPC000053)"
         Resume ExitPoint
     End Function
 
@@ -200,7 +200,7 @@ ErrorHandler:
             If pFFn <> "" Then
                 If Not My.Computer.FileSystem.FileExists(pFFn) Then
                     pOutReason = "File Not found " & pFFn
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     GoTo ExitSub
                 End If
             End If
@@ -314,10 +314,10 @@ SetVisible:
             If MyTesting AndAlso ex.StackTrace IsNot Nothing Then pOutReason &= " " & ex.StackTrace.ToString
             If MyTesting Then Stop
             If Ern = 9 AndAlso pSheet <> "" Then Msg = "Sheet (" & pSheet & ") not found " & vbCrLf & vbCrLf & Msg
-            If Ern = 429 Then Msg &= vbCrLf & "It looks like Excel is not installed on this system"
+            If Ern = ErrActiveXNotInstalled Then Msg &= vbCrLf & "It looks like Excel is not installed on this system"
             DoErrorsNoReturn(pOutReason, "CRITICAL" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
             ' retB = 2 and bStop = True are how callers learn that the open failed.
-            retB = 2
+            retB = MsgBoxResult.Cancel
             bStop = True
         End Try
 
@@ -461,7 +461,7 @@ DoAgainDel:
 DelErr:
         ' Error 70 (permission denied) means the old target is locked; the user may retry or end
         ' the program with CloseEnd.
-        If Err.Number = 70 Then
+        If Err.Number = ErrFileLockedEn Then
             Msg = "The file (" & pPth & pToFN & ") is being used by another process. Retry?"
             fnDebug("Do The Files " & Msg, 5, False, True, True, False)
             retB = MsgBox(Msg, vbYesNo, "LanviTo")
@@ -744,10 +744,10 @@ ExitPoint:
         Dim cnt As Integer
 
         fnDebug("Excel Open and Populate entered " & pFFn, 5, False, True, True, False)
-        If CovertExcel2DataTable(pFFn, "Customers", ODBCm.ODBCRSCustomer, ODBCm.dtCustomers, DataBaseWB, Nothing, pOutReason) = True Then
-            If CovertExcel2DataTable(pFFn, "CustomerItems", ODBCm.ODBCRSCustomerItems, ODBCm.dtCustomerItems, DataBaseWB, Nothing, pOutReason) = True Then
+        If ConvertExcel2DataTable(pFFn, "Customers", ODBCm.ODBCRSCustomer, ODBCm.dtCustomers, DataBaseWB, Nothing, pOutReason) = True Then
+            If ConvertExcel2DataTable(pFFn, "CustomerItems", ODBCm.ODBCRSCustomerItems, ODBCm.dtCustomerItems, DataBaseWB, Nothing, pOutReason) = True Then
                 lReturn = True
-                If DataBaseM.CovertExcel2DataTable(pFFn, "Pools", ODBCm.ODBCRsPools, ODBCm.dtPools, DataBaseWB, Nothing, pOutReason) = True Then
+                If DataBaseM.ConvertExcel2DataTable(pFFn, "Pools", ODBCm.ODBCRsPools, ODBCm.dtPools, DataBaseWB, Nothing, pOutReason) = True Then
                     cnt = cnt
                 Else
                     GoTo ExitPoint

@@ -95,7 +95,7 @@ Partial Module qbCommon
                 Dim TestItem As Boolean
                 Dim X1Col As Collection
                 Dim Exact As Boolean
-                Dim AddIfNotFondFlag As Boolean
+                Dim AddIfNotFoundFlag As Boolean
                 Dim DoMaxVers As Boolean = True
                 Dim NextIndex As String = ""
                 Dim qXName As String = ""
@@ -119,7 +119,7 @@ Partial Module qbCommon
                                                     TestItem,
                                                     X1Col,
                                                     Exact,
-                                                    AddIfNotFondFlag,
+                                                    AddIfNotFoundFlag,
                                                     DoMaxVers,
                                                     NextIndex,
                                                     -9,
@@ -251,7 +251,7 @@ Partial Module qbCommon
                                                                   "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                   MsgBoxStyle.YesNo, 7, False, False, True, False)
 
-                    If retB = 2 Then GoTo fini
+                    If retB = MsgBoxResult.Cancel Then GoTo fini
                 End If
             End If
 
@@ -309,7 +309,7 @@ Partial Module qbCommon
                                                                       "Click YES to continue, NO to terminate, Cancel to STOP ",
                                                                       MsgBoxStyle.YesNo, 7, False, False, True, False)
 
-                        If retB = 2 Then GoTo fini
+                        If retB = MsgBoxResult.Cancel Then GoTo fini
                     End If
                 End If
 

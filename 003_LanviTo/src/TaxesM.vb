@@ -223,12 +223,12 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Do Customer Sales Tax By Err=" & Ern & " " & Erd
         If MyTesting Then
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Stop : Resume
         End If
         ' Error 438 (member not supported) and -2147220725 skip to the next statement. Any other
         ' error is reported, and the function returns False.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         If MyTesting Then Stop : Resume
 
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
@@ -402,7 +402,7 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Do Trans Sales Tax By Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
     ''' <summary>
@@ -455,7 +455,7 @@ ErrorHandler:
             If .optTaxLetQBCalculate.Checked Or .optTaxLetQBCalculateCheckChange.Checked Or .optTaxLetQBCalculateCheckWarning.Checked Then
                 Call fnDebug("Set Tax Let QB Do it where=" & pWhere, 5, False, True, True, False)
             End If
-            Call fnDebug("Set Tax " & pWhere & " " & " optTaxAmtAndCodeDecide=" & .optTaxAmtAndCodeDecide.Checked & ", opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ",optTaxLetQBCalculate=" & .optTaxLetQBCalculate.Checked & ",opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ", chkTaxDoLineSetNonTax=" & .chkTaxDoLineSetNonTax(0).CheckState, 5, False, True, True, False)
+            Call fnDebug("Set Tax " & pWhere & " " & " optTaxAmtAndCodeDecide=" & .optTaxAmtAndCodeDecide.Checked & ", opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ",optTaxLetQBCalculate=" & .optTaxLetQBCalculate.Checked & ",opttTaxSetCustTaxCodeToZeroTax=" & .opttTaxSetCustTaxCodeToZeroTax.Checked & ", chkTaxDoLineSetNonTax=" & .chkTaxDoLineSetNonTax(chkTaxDoLineSetNonTaxEn).CheckState, 5, False, True, True, False)
             Call GetFldIfThere(TaxCode, pgmFCustomerIsTaxable, True, 0, , False)
             If TaxCode = "Y" Then UseCustTaxCode = qbCommon.DefaultTaxableSalesTaxCode 'true or not cust is taxable
             D = 0
@@ -571,7 +571,7 @@ ErrorHandler:
         Erd = Err.Description
         Msg = "Find Tax Code Table Err=" & Ern & " " & Erd
         If MyTesting Then Stop : Resume
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Call DoErrorsNoReturn(Msg, "INFO" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
     ''' <summary>
@@ -677,7 +677,7 @@ ErrorHandler:
 
         ' QuickBooks Online takes a taxable flag. Desktop takes a code, using pTaxCode or else the
         ' default taxable code.
-        If frmSettings.chkTaxDoLineSetNonTax(2).Checked Or WeNeedToFlagIsTaxable Then 'when item non taxable, customer is taxable do not flag all invoice lines as non taxable
+        If frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetTaxableEn).Checked Or WeNeedToFlagIsTaxable Then 'when item non taxable, customer is taxable do not flag all invoice lines as non taxable
             If QBCommonBoth.DoingQBOE Then
                 pLineObj.IsTaxable.setValue(True)
                 Result = True
@@ -692,7 +692,7 @@ ErrorHandler:
                     Result = True
                 End If
             End If
-        ElseIf frmSettings.chkTaxDoLineSetNonTax(0).Checked And Not WeNeedToFlagIsTaxable Then 'this is the first case where customer is not taxable and item is taxable
+        ElseIf frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetNonTaxEn).Checked And Not WeNeedToFlagIsTaxable Then 'this is the first case where customer is not taxable and item is taxable
             If QBCommonBoth.DoingQBOE Then
             Else
                 If qbCommon.PaySalesTax > -1 Then
@@ -704,7 +704,7 @@ ErrorHandler:
                     On Error GoTo ErrorHandler
                 End If
             End If
-        ElseIf frmSettings.chkTaxDoLineSetNonTax(1).Checked And dTotalTaxSetIn4Line > 0 And Not WeNeedToFlagIsTaxable Then
+        ElseIf frmSettings.chkTaxDoLineSetNonTax(chkTaxDoLineSetIfTaxCollectedEn).Checked And dTotalTaxSetIn4Line > 0 And Not WeNeedToFlagIsTaxable Then
             'If customer TOTAL tax is set to zero, do not overwrite tax code with the non tax code - Use the customers tax code.
             If QBCommonBoth.DoingQBOE Then
                 pLineObj.IsTaxable.setValue(True)
@@ -762,14 +762,14 @@ ErrorHandler:
         Msg = "Trans Line Set Tax Err=" & Ern & " " & Erd
         Call fnDebug(Msg, 5, False, True, True, False)
         If MyTesting Then
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Stop
-            If Ern = 438 Or Ern = -2147220725 Then Resume Next
+            If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
             Resume
         End If
         ' Errors 438 and -2147220725 continue with the next statement. Others are reported, and
         ' the function returns False.
-        If Ern = 438 Or Ern = -2147220725 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = -2147220725 Then Resume Next
         Msg = "The Special Process has failed" & vbCrLf & vbCrLf & Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
         If retB = MsgBoxResult.Cancel Then frmMain.lblMsg.Text = "Operation Canceled (DSP2275)"

@@ -66,8 +66,8 @@ Partial Module aLanviToM
                 ' If the credit memo fails, a retB of 2 returns False. A retB of 7 returns True
                 ' without recording anything further for this payment.
                 If DoPaymentByCreditMemo(TheName, ApplyCreditsAmt, qbCommon.ReceivePaymentAdd, RemainingAmountAmt, True) = False Then
-                    If retB = 2 Then GoTo BypassAll
-                    If retB = 7 Then
+                    If retB = MsgBoxResult.Cancel Then GoTo BypassAll
+                    If retB = MsgBoxResult.No Then
                         ReturnOK = True
                         GoTo BypassAll
                     End If
@@ -75,7 +75,7 @@ Partial Module aLanviToM
 
                 ' When the first credit option is checked, the credit reduces the payment.
                 ' Example: a payment of 100 with a credit of 30 leaves 70 to apply.
-                If frmMain.lstPaymentCreditOptions.GetItemChecked(0) Then
+                If frmMain.lstPaymentCreditOptions.GetItemChecked(lstPaymentCreditOptionsPartOfEn) Then
                     PayAmtDbl = PayAmtDbl - ApplyCreditsAmt
                 Else
                     '~~~~ do not reassign the amount.
@@ -104,7 +104,7 @@ Partial Module aLanviToM
                                                   , UsePaymentARAccnt) = False Then
                         ' retB 2 goes to TryNext, which drops the queued requests and resets the
                         ' running total before returning False.
-                        If retB = 2 Then GoTo TryNext
+                        If retB = MsgBoxResult.Cancel Then GoTo TryNext
                     Else
                         ReturnOK = True
                     End If
@@ -227,7 +227,7 @@ EndRecvPmt:
                 If DoPaymentByCreditMemo(TheName, PayAmtDbl, qbCommon.ReceivePaymentAdd, RemainingAmountAmt, False) = False Then
                 End If
 
-                If frmMain.lstPaymentCreditOptions.GetItemChecked(0) = False Then
+                If frmMain.lstPaymentCreditOptions.GetItemChecked(lstPaymentCreditOptionsPartOfEn) = False Then
                     D = qbCommon.ReceivePaymentAdd.TotalAmount.GetValue
                     D = Math.Round(D + ApplyCreditsAmt, 2)
                     aStr = Format(D, "0.00")
@@ -272,13 +272,13 @@ NotNoSub:
                     ' being applied is in AmtLeftSegDbl.
                     qbCommon.QBGetVal(qbCommon.InvoiceRet.BalanceRemaining, PayAmtDbl, False, False, False)
                     qbCommon.QBGetValFN(qbCommon.InvoiceRet.CustomerRef, aStr, False, False)
-                    If .lstOptSettingsPro.GetItemChecked(1) And CustName = aStr Then
+                    If .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn) And CustName = aStr Then
                         CustName = aStr
                     End If
                     ' Only invoices with a positive balance are kept. They must belong to this
                     ' customer, compared case-insensitively, unless the second settings option
                     ' allows any customer.
-                    If PayAmtDbl > 0 And (UCase(CustName) = nStr Or .lstOptSettingsPro.GetItemChecked(1)) Then
+                    If PayAmtDbl > 0 And (UCase(CustName) = nStr Or .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn)) Then
                         ' These arrays are parallel and share the index itrnNdx. All of them are
                         ' kept at least itrnNdx + 10 long so that every entry's ref number, TxnID,
                         ' amount and AR account stay at the same index.
@@ -315,7 +315,7 @@ NotNoSub:
                     Else
                         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(Msg, "Error" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00648)"
                             GoTo BypassAll
                         End If
@@ -327,11 +327,11 @@ NotNoSub:
                 Else
                     ' A blank customer name with the any-customer option is ambiguous when more
                     ' than one invoice matches. The record is skipped after the message.
-                    If pName = "" And .lstOptSettingsPro.GetItemChecked(1) And itrnNdx > 1 Then
+                    If pName = "" And .lstOptSettingsPro.GetItemChecked(LstOptSettingsProRPLookupInvEn) And itrnNdx > 1 Then
                         Msg = "Receive Payment More than 1 invoice found For invoice ref # " & pInvRefNo & ", Rec#=" & InCntWorkingOn
                         ErrorMsgProcessing.DoErrorsNoReturnStdCancel(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00748)"
                             GoTo BypassAll
                         End If
@@ -426,13 +426,13 @@ NotNoSub:
                             & ", apx row=" & InCntWorkingOn & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & InCnt & vbTab & AmtLeftSegDbl & vbTab & Msg _
                             , "Hit YES to Continue, No to Skip, Cancel to cancel import", vbYesNo, -99, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662)"
                             GoTo BypassAll
                         End If
                         ' Answering No here drops every request queued for this payment and resets
                         ' the running total, so nothing from this record is sent.
-                        If retB = 7 Then
+                        If retB = MsgBoxResult.No Then
                             SkipSPLs = True
                             RPTotalSoFarDbl = 0
                             qbCommon.RequestMsgSet.ClearRequests()
@@ -443,7 +443,7 @@ NotNoSub:
                             & ", apx row=" & InCnt & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "ERROR" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                             , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662)"
                             GoTo BypassAll
                         End If
@@ -460,11 +460,11 @@ NotNoSub:
                             & ", apx row=" & InCntWorkingOn & ", Date=" & pTrnsDate & ", rec#=" & InCnt
                         ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "INFO" & vbTab & InCnt & vbTab & AmtLeftSegDbl & vbTab & Msg _
                             , "Hit YES to Continue, No to Skip, Cancel to cancel import", vbYesNo, -99, False, False, True, False)
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             frmMain.lblMsg.Text = "Operation Canceled (DRP00662B)"
                             GoTo BypassAll
                         End If
-                        If retB = 7 Then
+                        If retB = MsgBoxResult.No Then
                             SkipSPLs = True
                             RPTotalSoFarDbl = 0
                             qbCommon.RequestMsgSet.ClearRequests()
@@ -491,7 +491,7 @@ NotNoSub:
                 Else
                     ErrorMsgProcessing.DoErrorsNoReturnCancelStop(Msg, "Error" & vbTab & InCnt & vbTab & pAmt & vbTab & Msg _
                         , "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNo, 7, False, False, True, False)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         GoTo BypassAll
                     End If
                     SkipSPLs = True

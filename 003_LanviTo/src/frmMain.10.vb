@@ -153,7 +153,7 @@ Partial Public Class frmMain
             ' Item 17 means ignore contract dates. Otherwise the invoice end date must fall
             ' between DateEffective and DateEnd inclusive. The #...# literals need a date string
             ' the database can parse, so the filter is only added when IsDate passes.
-            If IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(17) Then 'ignore contract dates
+            If IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontUseContractDatesEn) Then 'ignore contract dates
                 TheDateStr = " AND #" & pInvoiceEndingDateStr & "# >= DateEffective AND #" & pInvoiceEndingDateStr & "# <= DateEnd  "
             End If
 
@@ -435,7 +435,7 @@ Partial Public Class frmMain
             If ThePeriodEndStr = "" Then ThePeriodEndStr = ThePeriodEndSavedStr
             ' The renewal proration runs only for a renewal with a valid invoice end date and
             ' contract dates not ignored.
-            If ItIsWasRenewal AndAlso IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(17) Then ' that is GETTING PRICE
+            If ItIsWasRenewal AndAlso IsDate(pInvoiceEndingDateStr) AndAlso Not lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceDontUseContractDatesEn) Then ' that is GETTING PRICE
                 If TheContractDateEffective = DateNil Then pOutReason = "Contract Effectve date is missing "
                 If TheContractDateEnd = DateNil Then pOutReason &= "Contract end date is missing "
                 ' A missing contract date ends the lookup with False after the warning.
@@ -450,20 +450,20 @@ Partial Public Class frmMain
                 CommonHeadingsM.GetFldIfThere(ThePeriodEndStr, pgmFInvoicePeriodEnd, False, 0, Nothing, False) 'Invoice Ending
                 If ThePeriodBeginStr = "" Then ThePeriodBeginStr = ThePeriodBeginSavedStr
                 If ThePeriodEndStr = "" Then ThePeriodEndStr = ThePeriodEndSavedStr
-                Dim CurrenBillingEndDate As Date
+                Dim CurrentBillingEndDate As Date
 
                 ' CDate throws on a non-date period string. The Catch below then reports it and
                 ' the result is False.
-                CurrenBillingEndDate = CDate(ThePeriodEndStr)
+                CurrentBillingEndDate = CDate(ThePeriodEndStr)
 
                 WhereAT = "Get Prices - Renewal get pc "
                 ' CalculatePCinMonth may change the price slots in place.
-                If Not CalculatePCinMonth(CurrenBillingEndDate, CDate(ThePeriodBeginStr), CDate(ThePeriodEndStr),
+                If Not CalculatePCinMonth(CurrentBillingEndDate, CDate(ThePeriodBeginStr), CDate(ThePeriodEndStr),
                                            TheContractDateEffective, TheContractDateEnd, pOutPriceDblAR, pOutReason) Then
                     WhereAT = "Get Prices - Renewal get pc failed "
                     ' A failed proration stops the lookup only when retB is 2. Otherwise the
                     ' prices are returned as they stand and the result is True.
-                    If retB = 2 Then Exit Try
+                    If retB = vbCancel Then Exit Try
                 Else
                     WhereAT = "Get Prices - Renewal get pc returned "
                 End If

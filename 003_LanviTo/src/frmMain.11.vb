@@ -43,8 +43,8 @@ Partial Public Class frmMain
 
         On Error GoTo L2
         'get first day of period start & last day
-        Dim myFirstDayOfMo As Date
-        Dim myLastDayOfMo As Date
+        Dim myDateEffective As Date
+        Dim myDateEnd As Date
         i = i
         Dim daycount As Short, frac As Double, iim As Integer
         Dim sSql As String, rc As Integer
@@ -102,11 +102,11 @@ Partial Public Class frmMain
                 If NoMore Then
                     Exit Do
                 End If
-                myLastDayOfMo = ODBCm.ODBCRSCustomerItems.Fields("DateEnd").Value
-                myFirstDayOfMo = ODBCm.ODBCRSCustomerItems.Fields("DateEffective").Value
+                myDateEnd = ODBCm.ODBCRSCustomerItems.Fields("DateEnd").Value
+                myDateEffective = ODBCm.ODBCRSCustomerItems.Fields("DateEffective").Value
 
-                WhereAT = "CPCinMO have one" & myFirstDayOfMo & "/" & myLastDayOfMo
-                If pPeriodEnd >= myFirstDayOfMo AndAlso pPeriodEnd <= myLastDayOfMo Then
+                WhereAT = "CPCinMO have one" & myDateEffective & "/" & myDateEnd
+                If pPeriodEnd >= myDateEffective AndAlso pPeriodEnd <= myDateEnd Then
                     Dim v As Object
 
                     v = Nothing
@@ -127,11 +127,11 @@ Partial Public Class frmMain
                 End If
                 CIRow = ODBCm.drCustomerItemsAR(x1 - 1)
                 'get dates
-                myLastDayOfMo = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEnd", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
-                myFirstDayOfMo = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEffective", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
+                myDateEnd = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEnd", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
+                myDateEffective = CDate(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "DateEffective", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
 
-                WhereAT = "CPCinMO(dt) have one" & myFirstDayOfMo & "/" & myLastDayOfMo
-                If pPeriodEnd >= myFirstDayOfMo AndAlso pPeriodEnd <= myLastDayOfMo Then
+                WhereAT = "CPCinMO(dt) have one" & myDateEffective & "/" & myDateEnd
+                If pPeriodEnd >= myDateEffective AndAlso pPeriodEnd <= myDateEnd Then
                     dRenewalBase = Val(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "BaseAmt", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
                     dRenewalLease = Val(ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "LeaseAmt", CustomerItemsFieldNmsAR, B, "CustomerItems", pOutReason))
                 End If
@@ -147,7 +147,7 @@ Partial Public Class frmMain
             'iif frac is full month then nothing should change
             'apply frac to renewal amts
 
-            WhereAT = "CPCinMO have 222 " & myFirstDayOfMo & "/" & myLastDayOfMo
+            WhereAT = "CPCinMO have 222 " & myDateEffective & "/" & myDateEnd
             ' Scaling happens on every pass of the loop, not only for the row whose dates cover
             ' pPeriodEnd, so the row-count checks above bound how many times the factor is
             ' applied.
@@ -169,7 +169,7 @@ Partial Public Class frmMain
                 ' ends instead when x1 passes the array length.
                 ODBCm.ODBCRSCustomerItems.MoveNext()
             End If
-            WhereAT = "CPCinMO Moved Next " & myFirstDayOfMo & "/" & myLastDayOfMo
+            WhereAT = "CPCinMO Moved Next " & myDateEffective & "/" & myDateEnd
             ' The result becomes True only after a full pass, so an empty recordset or array
             ' returns False.
             CalculatePCinMonth = True
@@ -220,21 +220,20 @@ L2:
         If thisPV >= 7 Then
             ' A backup is offered only when both option items 19 and 20 are checked and the
             ' connection string yields a file name in TheFFN.
-            If lstOptSettingsInvoice.GetItemChecked(19) AndAlso lstOptSettingsInvoice.GetItemChecked(20) Then 'backup
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) Then 'backup
                 If DBParseConnectionString(txtBaseURL.Text, "", "", TheFFN, "", pOutReason) Then
                     CommonM.Msg = "Back the database up by copying it to backup file?"
                     DoErrorsNoReturn(CommonM.Msg, "INFO" & vbTab & vbTab & vbTab & CommonM.Msg, "", MsgBoxStyle.YesNo, -4, False, False, True, False)
-                    ' 6 is the Yes answer of the message box.
-                    If retB = 6 Then
+                    If retB = vbYes Then
                         If Not DBBackupFile(TheFFN, pOutReason) Then
                             ' This check runs before the warning, so a retB of 2 already present
                             ' after the backup attempt skips the import.
-                            If retB = 2 Then GoTo L1
+                            If retB = vbCancel Then GoTo L1
                             pOutReason = "Failed to backup the database. Continue?" & vbCrLf & vbCrLf & pOutReason
                             DoErrorsNoReturn(pOutReason, "WARNING" & vbTab & vbTab & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
                             ' Only Cancel (2) abandons the import here. Any other answer goes on
                             ' to process the file without a backup.
-                            If retB = 2 Then GoTo L1
+                            If retB = vbCancel Then GoTo L1
                         Else
                             lblMsg.Text = "Dabaes backed up to " & DBBUFFn
                             lblMsg.Refresh()
@@ -257,10 +256,10 @@ L2:
                 CommonM.Msg = "Do Billing import for file" & vbCrLf & InputFFn & "?"
                 CommonM.Msg &= vbCrLf & vbCrLf & "File name was previously imported on " & pdDateProcess.ToString("yyyy-MM-dd HH:mm:ss") & vbCrLf & " Status=" & pdStatus _
                     & pdMsg & vbCrLf & "Company=" & pdCompany
-                retB = MsgBox(CommonM.Msg, CType(MsgBoxStyle.YesNo, MsgBoxStyle))
+                retB = MsgBox(CommonM.Msg, MsgBoxStyle.YesNo)
                 ' No (7) re-enables the controls and returns without importing. Yes imports the
                 ' file again.
-                If retB = 7 Then
+                If retB = vbNo Then
                     CommonM.SetCtls(True)
                     GoTo L1
                 End If

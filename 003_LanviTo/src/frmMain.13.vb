@@ -27,7 +27,7 @@ Partial Public Class frmMain
         Dim RetStr As String = ""
 
         Dim Str As String
-        Dim SerNo As String = ""
+        Dim ModelStr As String = ""
 
         Dim CustomerStr As String = ""
         Dim CustomerStr1 As String = ""
@@ -119,7 +119,7 @@ Partial Public Class frmMain
                 DoEvents()
                 If bStop = True Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = vbCancel
                     GoTo PTFRExit
                 End If
                 If aLanviToM.FormInternal.chkReadXLS.Checked OrElse DoingXLS OrElse (FExt <> "" AndAlso FExt.StartsWith("xls")) OrElse (FExt = "csv" AndAlso aLanviToM.FormSettingsBase.chkUseExcelForCSV.Checked) OrElse DoingXLS Then
@@ -349,20 +349,20 @@ Partial Public Class frmMain
                     Else
                         WhereAT = "DTT -  opt DB None " & Row
                         MySerNo = ""
-                        Call GetFldIfThere(SerNo, pgmFModel, False, 0, Nothing, False)
+                        Call GetFldIfThere(ModelStr, pgmFModel, False, 0, Nothing, False)
                         ' Rows whose model is in the ignore list are dropped. An exact match
                         ' is tried first, then a trimmed, case-insensitive pass. The loop
                         ' reuses s, so its earlier value is lost.
                         If thisPV >= PVersion.Professional AndAlso IgnoreModelsAR IsNot Nothing AndAlso IgnoreModelsNdx > 0 Then
 
-                            If SerNo <> "" Then
-                                If IgnoreModelsAR.Contains(SerNo) Then
+                            If ModelStr <> "" Then
+                                If IgnoreModelsAR.Contains(ModelStr) Then
                                     GoTo NxtRow
                                 Else
                                     For Each s In IgnoreModelsAR
                                         s = Trim(s)
                                         If s <> "" Then
-                                            If s.ToUpper = SerNo.ToUpper Then
+                                            If s.ToUpper = ModelStr.ToUpper Then
                                                 ' This name is in the list of names to ignore
                                                 GoTo NxtRow
 
@@ -384,7 +384,7 @@ Partial Public Class frmMain
                                 bStopIgnore = False
                                 GoTo PTFRExit
                             End If
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 GoTo PTFRExit
                             End If
                             If TmpStr = "NextRow" Then GoTo NxtRow
@@ -400,7 +400,7 @@ Partial Public Class frmMain
 
                             pOutReason = "Invalid Go To " & TmpStr & " " & pOutReason
                             bStop = True
-                            retB = 2
+                            retB = vbCancel
                             fnDebug(pOutReason, 5, False, True, True, False)
                             GoTo PTFRExit
 
@@ -588,7 +588,7 @@ NoDBrec:
                                         ' The user can skip the row or stop. retB = 2 means
                                         ' stop.
                                         DoErrorsNoReturnCancelStop(pOutReason, WarMsg, "Click YES to skip and Continue, No to Terminate, Cancel to STOP", vbYesNo, 7, False, False, True, False)
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
 
 
                                         GoTo NxtRow
@@ -697,7 +697,7 @@ NoDBrec:
                             ' The e-mail address is checked when the customer is eligible for
                             ' external output or invoice option 4 is on. A bad address only
                             ' warns, unless the user cancels.
-                            If DoEmailForCustomer OrElse lstOptSettingsInvoice.GetItemChecked(4) Then
+                            If DoEmailForCustomer OrElse lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) Then
 
                                 Dim CustomerEmail As String = QBGetEmailAddr(qbCommon.ThisCustomerRet)
                                 If EmailValid(CustomerEmail, RetStr) = False Then
@@ -706,10 +706,10 @@ NoDBrec:
 
                                     ' A cancel from an earlier dialog is honoured before
                                     ' another one is shown.
-                                    If retB = 2 Then GoTo PTFRExit
+                                    If retB = vbCancel Then GoTo PTFRExit
                                     WarMsg = "WARNING" & vbTab & CommonM.InCntWorkingOn & vbTab & MyQBNameOrPPFromGetCustomer & vbTab & pOutReason
                                     DoErrorsNoReturnCancel(pOutReason, WarMsg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNo, 7, False, False, True)
-                                    If retB = 2 Then GoTo PTFRExit
+                                    If retB = vbCancel Then GoTo PTFRExit
 
                                 End If
                             End If
@@ -731,7 +731,7 @@ NxtRow1:
                         CustomerStr = CustomerStr & "".PadLeft(41 - n, " ")
                     End If
                     CustomerStr1 = ""
-                    If lstOptSettingsInvoice.GetItemChecked(21) Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsPoolingEn) Then
                         If thisPV >= PVersion.Enterprise Then
                             If Not DoPayablesOnly Then
 
@@ -742,12 +742,12 @@ NxtRow1:
                                     ' An unknown pool name only warns. The row is still kept
                                     ' unless the user cancels.
                                     If PoolDoesNameExists(ThePoolName, ThisPoolNdx, pOutReason) = False Then
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
                                         pOutReason = "Pool Name (" & ThePoolName & ") not found in Pool table  Cust=" & MyQBNameOrPPFromGetCustomer & " Billing File Record#=" & InCntWorkingOn & vbCrLf & pOutReason
 
                                         WarMsg = "WARNING" & vbTab & CommonM.InCntWorkingOn & vbTab & MyQBNameOrPPFromGetCustomer & vbTab & pOutReason
                                         DoErrorsNoReturnCancel(pOutReason, WarMsg, "Click YES to continue, NO to terminate, Cancel to cancel operation", vbYesNo, 7, False, False, True)
-                                        If retB = 2 Then GoTo PTFRExit
+                                        If retB = vbCancel Then GoTo PTFRExit
 
                                     End If
 
@@ -764,7 +764,7 @@ NxtRow1:
                     If Len(EnterpriseStr) < 30 Then EnterpriseStr = EnterpriseStr & "".PadLeft(30 - n, " ")
                     ' CustomerStr1 stays empty when invoice option 0 is checked. In that case,
                     ' in merge mode, CustomerStr is not replaced.
-                    If lstOptSettingsInvoice.GetItemChecked(0) = False Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceCombineEn) = False Then
 
                         CustomerStr1 = CustomerNm
                         n = CustomerStr1.Length
@@ -797,7 +797,7 @@ NxtRow1:
 
                     End If
                     If optFileTypePrintAudit.Checked Then
-                        If lstOptSettingsInvoice.GetItemChecked(23) = False Then   ' not sort by customer 
+                        If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsSortPrintAuditEn) = False Then   ' not sort by customer 
                             InvcToAllStr = Format(Row, "00000")
                         End If
                     End If
@@ -806,7 +806,7 @@ NxtRow1:
 
                     End If
                     UnitNrStr = ""
-                    If lstOptSettingsInvoice.GetItemChecked(16) Then  ' DO  sec locations
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesSortByLocIDEn) Then  ' DO  sec locations
                         sLocid = ODBCm.GetDBFldFromRSIfThere(ODBCm.ODBCRSCustomerItems, "LocID", CustomerItemsFieldNmsAR, CommonM.B3, "CustomerItems", pOutReason)
                         UnitNrStr = sLocid
                         If UnitNrStr.Length < 30 Then UnitNrStr = UnitNrStr & "".PadLeft(30 - UnitNrStr.Length, " ")
@@ -814,8 +814,8 @@ NxtRow1:
 
                     ' Option 15 without option 13 puts CustomerStr1 ahead of CustomerStr.
                     ' Otherwise the order is reversed.
-                    If lstOptSettingsInvoice.GetItemChecked(15) = True _
-                        AndAlso lstOptSettingsInvoice.GetItemChecked(13) = False Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesSortByQBNameEn) = True _
+                        AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn) = False Then
                         ' The "^MyNdx^Row" suffix ties the sorted key back to its RecsAR slot
                         ' and file row. For example, MyNdx 7 and Row 12 give "^00007^00012".
                         ' Values above 99999 print six digits and break the fixed width.

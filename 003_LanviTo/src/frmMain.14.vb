@@ -105,7 +105,7 @@ Partial Public Class frmMain
                  AndAlso qbCommonQBOV3.IPPLineAR Is Nothing Then
 
                     If Not PoolGetUsages(SortPtr, RecsAR, MyNdx, pOutReason) Then
-                        If retB = 2 Then GoTo GetOut
+                        If retB = vbCancel Then GoTo GetOut
                     End If
                 End If
                 WhereAT = "DTT -  Sort cnt=" & cboSort.Items.Count & " ptr=" & SortPtr
@@ -200,7 +200,7 @@ Partial Public Class frmMain
                 End If
                 If doingMergeFiles Then
                     If Not DoMergeRecords(pOutReason) Then
-                        If retB = 2 Then GoTo GetOut
+                        If retB = vbCancel Then GoTo GetOut
                     End If
                 End If
 
@@ -233,7 +233,7 @@ Partial Public Class frmMain
                     tQBName = MyQBNameOrPPFromGetCustomer
                     nQBName = GetCustomer("", "", nxtFlds, "", "", 0, "", MySN, False, pOutReason)
                     If nQBName = "" Then
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             GoTo GetOut
                         End If
                     End If
@@ -321,7 +321,7 @@ Partial Public Class frmMain
                     CommonM.DoEvents()
                     If bStop Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = vbCancel
                         lblMsg.Text = "User Cancelled (PTF001286)"
                         GoTo GetOut
                     End If
@@ -332,19 +332,19 @@ Partial Public Class frmMain
                         ' Options 9 and 10 set the default for ignoring the file ship-to and for
                         ' billing to the ship-to. Database values read further down can override
                         ' them.
-                        CustomerIgnoreFileShipToBol = lstOptSettingsInvoice.GetItemChecked(9)   'ignore shipto customer field in the billing file
-                        CustomerShipToBillingBol = lstOptSettingsInvoice.GetItemChecked(10)     'If true, then this customer requests that the Shipto Address be used on invoices
+                        CustomerIgnoreFileShipToBol = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn)   'ignore shipto customer field in the billing file
+                        CustomerShipToBillingBol = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceShipToBillingEn)     'If true, then this customer requests that the Shipto Address be used on invoices
                         NxtCustomerQBName = NxtCustomer
                         If optDBNone.Checked Then
                         Else
                             NxtCustomerQBName = GetCustomer("", MySN, nxtFlds, "", "", 0, "", TheErrMsg, False, MySN)
-                            If retB = 2 Then GoTo GetOut
+                            If retB = vbCancel Then GoTo GetOut
                             If NxtCustomerQBName = "" Then
                                 NxtCustomerQBName = NxtCustomer
                             End If
                             pOutReason &= Trim(" " & MySN)
                             MyQBNameOrPPFromGetCustomer = GetCustomer("", ExtractedSerNo, Nothing, "", "", 0, "", DBClassCustomer, False, pOutReason)
-                            If MyQBNameOrPPFromGetCustomer = "" AndAlso retB = 2 Then
+                            If MyQBNameOrPPFromGetCustomer = "" AndAlso retB = vbCancel Then
                                 GoTo GetOut
                             End If
                             If MyQBNameOrPPFromGetCustomer = "" AndAlso TheName <> "" Then
@@ -358,7 +358,7 @@ Partial Public Class frmMain
                                 Msg = "Database record not found for " & CustomerNm & vbCrLf & "Serial no=" & ExtractedSerNo & vbCrLf & "Record#=" & ExcelStuffM.Row
                                 If Not ThisCustomerNameExcluded Then
                                     DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         pOutReason = "User Cancelled (PTF001784)"
                                         lblMsg.Text = pOutReason
                                         GoTo GetOut
@@ -378,7 +378,7 @@ Partial Public Class frmMain
                                 Msg = "Could not find the database information for " & CustomerNm & vbCrLf & "Serial no=" & ExtractedSerNo & vbCrLf & "Record#=" & ExcelStuffM.Row
                                 pOutReason = Msg
                                 DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                                If retB = 2 Then
+                                If retB = vbCancel Then
                                     pOutReason = "User Cancelled (PTF001784A)"
                                     lblMsg.Text = pOutReason
                                     GoTo GetOut
@@ -433,7 +433,7 @@ Partial Public Class frmMain
                                 ' The option sets True first. A non-null database value then
                                 ' replaces it: True for "T" or "1", otherwise True only for "Y".
                                 ' So the database can turn the option off.
-                                If lstOptSettingsInvoice.GetItemChecked(10) Then CustomerShipToBillingBol = True      'If true, then this customer requests that the Shipto Address be used on invoices
+                                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceShipToBillingEn) Then CustomerShipToBillingBol = True      'If true, then this customer requests that the Shipto Address be used on invoices
                                 t = ""
                                 minValue = Nothing
                                 minValue = GetDBFldFromRSIfThere(ODBCRSCustomer, "ShipToBilling", CustomerFieldNmsAR, B3, DBTabNameCustomers, pOutReason)
@@ -479,8 +479,8 @@ Partial Public Class frmMain
                                 TheWorkStr = ""
                                 minValue = Nothing
                                 TheWorkStr = UCase(Strings.Left(GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason), 1))
-                                CustomerIgnoreFileShipToBol = If(TheWorkStr <> "T" AndAlso TheWorkStr <> "1" AndAlso TheWorkStr <> "Y", lstOptSettingsInvoice.GetItemChecked(9), True)
-                                If lstOptSettingsInvoice.GetItemChecked(9) Then CustomerIgnoreFileShipToBol = True      'ignore shipto customer field in the billing file
+                                CustomerIgnoreFileShipToBol = If(TheWorkStr <> "T" AndAlso TheWorkStr <> "1" AndAlso TheWorkStr <> "Y", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn), True)
+                                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceIgnoreFileShipToEn) Then CustomerIgnoreFileShipToBol = True      'ignore shipto customer field in the billing file
                                 WhereAT = "PTF, XABD, afT CI A "
                                 ' Device-level activity, frequency and start month are checked
                                 ' only when OneInvoicePerMachine has a value and option 19 is
@@ -490,7 +490,7 @@ Partial Public Class frmMain
                                     Dim TheFrequencyInField As String = ""
                                     minValue = Nothing
                                     minValue = GetDBFldFromRSIfThere(ODBCRSCustomerItems, "ShipToID", CustomerItemsFieldNmsAR, B3, "CustomerItems", pOutReason)
-                                    If lstOptSettingsInvoice.GetItemChecked(19) Then
+                                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) Then
                                         If ODBCRSCustomerItems IsNot Nothing Then
 
                                             MyFrequencyCIStr = ""
@@ -570,14 +570,14 @@ Partial Public Class frmMain
                         CommonM.DoEvents()
                         If bStop Then
                             bStopIgnore = False
-                            retB = 2
+                            retB = vbCancel
                             GoTo GetOut
                         End If
 
 ' Reached by falling through or from the skip paths above. pDOPayablesOnly tells ProcessTheRecord
 ' whether to create only payables.
 NxtRec01:
-                        lblMsg.Text = "Doing import for sorted row=" & SortPtr & " out of " & cboSort.Items.Count & " original row=" & ExcelStuffM.Row + ExcelStuffM.RowStart & " " & CustomerNm & ", Trans Added=" & TheCountsAR(4)
+                        lblMsg.Text = "Doing import for sorted row=" & SortPtr & " out of " & cboSort.Items.Count & " original row=" & ExcelStuffM.Row + ExcelStuffM.RowStart & " " & CustomerNm & ", Trans Added=" & TheCountsAR(TrnsAddedEn)
                         lblMsg.Refresh()
 
                         WhereAT = "PTF, XABD, B4 PI yyyy " & lblMsg.Text
@@ -587,7 +587,7 @@ NxtRec01:
                         ' goes on unless the user cancelled.
                         If Not ProcessTheRecord((pDOPayablesOnly), "") Then
                             lblMsg.Text = "Doing Import Failed on sorted row=" & SortPtr & " original row=" & (ExcelStuffM.Row + ExcelStuffM.RowStart) & " " & CustomerNm
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 GoTo GetOut
                             End If
 

@@ -81,7 +81,7 @@ Partial Public Class frmMain
             cName = pName
         End If
 		' When option 2 or 3 is checked, the account number stands in for a missing name.
-		If cName = "" AndAlso (lstOptSettingsPro.GetItemChecked(2) Or lstOptSettingsPro.GetItemChecked(3)) Then 
+		If cName = "" AndAlso (lstOptSettingsPro.GetItemChecked(lstOptSettingsAccntNoIfNoNameEitherEn) Or lstOptSettingsPro.GetItemChecked(lstOptSettingsAccntNoIfNoNameCustEn)) Then 
             cName = sAcctNo
 		End If
         ' A name is needed only to add a customer, since a modify finds the record by ListID and
@@ -91,7 +91,7 @@ Partial Public Class frmMain
             ' Whichever button is clicked, the function returns False here. The caller reads retB
             ' to tell a cancel (2) from a continue.
             Call ErrorMsgProcessing.DoErrorsNoReturnCancel(CommonM.Msg, "ERROR" & vbTab & CommonM.Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            If CommonM.retB = 2 Then Exit Function
+            If CommonM.retB = vbCancel Then Exit Function
             Exit Function
         End If
 		
@@ -121,18 +121,18 @@ Partial Public Class frmMain
 		
 		' Set to empty strings so the add and modify calls receive "" rather than Nothing when
 		' card columns are not read.
-		sCardNum = CStr("")
-		sCardNum = CStr("")
-        sExpDate = CStr("")
-        sCardName = CStr("")
-        sCVV2 = CStr("")
-        sIAddr1 = CStr("")
-        sICity = CStr("")
-        sIState = CStr("")
+		sCardNum = ""
+		sCardNum = ""
+        sExpDate = ""
+        sCardName = ""
+        sCVV2 = ""
+        sIAddr1 = ""
+        sICity = ""
+        sIState = ""
         ' Card columns are read only when card handling is available and option 0 is checked. The
         ' rest of the card and billing address columns are read only when a card number is
         ' present, so the card fields are all filled or all empty.
-        If qbCommon.bCanDoCC And lstOptSettingsPro.GetItemChecked(0) Then
+        If qbCommon.bCanDoCC And lstOptSettingsPro.GetItemChecked(lstOptSettingsProUpdateCustCCEn) Then
             Call CommonM.GetIfThereEither(sCardNum, 90, False, Nothing, Nothing, False, False, "")
             If sCardNum <> "" Then
                 Call CommonM.GetIfThereEither(sExpDate, 95, False, Nothing, Nothing, False, False, "")
@@ -169,7 +169,7 @@ Partial Public Class frmMain
 		If CommonM.bStop Then
 			 CommonM.bStop = False
 			 lblMsg.Text = "Cancelled (AMTC13305) "
-			 CommonM.retB = 2
+			 CommonM.retB = vbCancel
 			 Exit Function
 		End If
 		
@@ -450,7 +450,7 @@ Partial Public Class frmMain
                                     ' the function with False. Any other answer moves on to the
                                     ' next field.
                                     If Not qbCommon.DataExtAddListSub(sCFNm, tVal, QBCommonBoth.ListID, Interop.QBFC16.ENListDataExtType.ldetCustomer, "0", False) Then
-                                        If CommonM.retB = 2 Then Exit Function
+                                        If CommonM.retB = vbCancel Then Exit Function
                                     End If
                                 End If
                             End If

@@ -124,9 +124,9 @@ ERH:
             If BuildListARsFromCache() = True Then
             End If
         Else
-            ' In this branch chkCacheEnabled is unchecked, so only chkBypassCustomerQueryLogcal
+            ' In this branch chkCacheEnabled is unchecked, so only chkBypassCustomerQueryLogical
             ' decides whether customers are queried.
-            If chkBypassCustomerQueryLogcal = False AndAlso (FormSettingsBase.chkCacheEnabled.Checked = False OrElse FormSettingsBase.chkCacheCustomers.Checked = False) Then
+            If chkBypassCustomerQueryLogical = False AndAlso (FormSettingsBase.chkCacheEnabled.Checked = False OrElse FormSettingsBase.chkCacheCustomers.Checked = False) Then
                 On Error Resume Next
                 FormSplash.lblMsg.Text = "Getting Customers from " & AccntAP & " " & QBCompanyName
                 FormSplash.lblMsg.Refresh()
@@ -336,7 +336,7 @@ ERH:
         Msg = "Get And Populate CBO CBO Class On Items Err=" & Ern & " hex(" & Hex(Ern) & ") " & Erd
         If MyTesting = True Then Stop : Resume
         ' Errors 438 and 1030 carry on at the next statement without prompting the user.
-        If Ern = 438 Or Ern = 1030 Then Resume Next
+        If Ern = ErrFunctionNotSupported438 Or Ern = 1030 Then Resume Next
         DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
     End Function
 #End Region ' QuickBooks Common Code

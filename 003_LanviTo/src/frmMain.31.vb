@@ -40,7 +40,7 @@ Partial Public Class frmMain
         ' Any failure to read the header data ends the call with False, whether or not retB
         ' signals a cancel.
         If Not GetHdrData(pInOutName, pShipMethod, "Sales", "", pOutNxtName, "") Then
-            If retB = 2 Then GoTo aTHS_Exit
+            If retB = vbCancel Then GoTo aTHS_Exit
             GoTo aTHS_Exit
         End If
 
@@ -74,11 +74,11 @@ Partial Public Class frmMain
                 GetListID = DoingName.ListID.GetValue
                 GetEditSequence = DoingName.EditSequence.GetValue
                 If Not AddModTheCustomer(True, GetListID, GetEditSequence, CustomerNm, CustModMsg) Then
-                    If retB = 2 Then GoTo aTHS_Exit
+                    If retB = vbCancel Then GoTo aTHS_Exit
                     Msg = "Unable to modifify customer " & TheName & ", Row=" & Row
                     Call DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
                     ' retB holds the message box reply: 2 is Cancel, 6 is Yes, 7 is No.
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Operation Canceled (ATHS00342)"
                         GoTo aTHS_Exit
                     End If
@@ -188,18 +188,18 @@ Partial Public Class frmMain
                         ErrSeverity = "INFO"
                     End If
                     Call DoErrorsNoReturnStd(Msg, ErrSeverity, "Click YES to continue, NO to terminate, Cancel to Stop Import", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Import Stopped (PIT3350)"
                         GoTo aTHS_Exit
                     End If
                     ' This reads as (ERROR and the reply is not Yes) Or do-not-create. For
                     ' example, ERROR with a No reply (7) skips the order, while a Yes reply (6)
                     ' lets it continue unless chkDupsDoNotCreate is checked.
-                    If ErrSeverity = "ERROR" And retB <> 6 Or chkDupsDoNotCreate.Checked = True Then
+                    If ErrSeverity = "ERROR" And retB <> vbYes Or chkDupsDoNotCreate.Checked = True Then
                         bSkipOrder = True
                         GoTo aTHS_Exit
                     End If
-                ElseIf retB = 2 Then
+                ElseIf retB = vbCancel Then
                     GoTo aTHS_Exit
                 End If
             End If
@@ -211,7 +211,7 @@ Partial Public Class frmMain
         Dim HoldAns As String
 
         Dim LineIsSalesAlso As Boolean
-        LineIsSalesAlso = lstOptSettingsInvoice.GetItemChecked(3)
+        LineIsSalesAlso = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn)
 
         ' Field 72 can only turn the option on, when its first character is T, Y or 1. Any other
         ' value leaves the option setting unchanged.
@@ -230,13 +230,13 @@ Partial Public Class frmMain
         ' Otherwise the option 4 checkbox and field 73 decide.
         If thisPV >= 7 Then
             If IsDeliveryMethodNOTSupported = False Then
-                UseClientEmailOn = lstOptSettingsInvoice.GetItemChecked(2)
+                UseClientEmailOn = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetPreferenceEn)
             End If
         End If
         If UseClientEmailOn = True Then
             Call QBGetVal(ThisCustomerRet.DeliveryMethod, DeliveryMethod, False, False, False)
         Else
-            UseClientEmail = lstOptSettingsInvoice.GetItemChecked(4)
+            UseClientEmail = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn)
             Call GetIfThereEither(HoldAns, 73, True, Nothing, Nothing, False, False, "")
         End If
         ' On the delivery-method path, a method not starting with "E", or an empty one, leaves
@@ -289,7 +289,7 @@ Partial Public Class frmMain
             ''===========================================================================================================================================================================================
             QBTag = "ChargeAddRs"
 
-            If Not ChargeAddSub(pInOutName, "", "", "", "", "", sTrnsDate, ServiceDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, BAddrAR, SAddrAR, PORef, sRefNo, pShipMethod, FOB, Terms, sDueDate, sAccntAR, "", True, False, "", "") Then GoTo aTHS_Exit
+            If Not ChargeAddSub(pInOutName, "", "", "", "", "", sTrnsDate, ServiceDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, BAddrAR, SAddrAR, PORef, sRefNo, pShipMethod, FOB, Terms, sDueDate, sAccntAR, "", True, False, "", "") Then GoTo aTHS_Exit
             ChargeAdd = RequestMsgSet.AppendChargeAddRq()
             TrnsAdd = ChargeAdd
 
@@ -301,7 +301,7 @@ Partial Public Class frmMain
             WhereAT = "ATH, opt " & QBTag
             ' When chks(13) is checked, the deposit account is read from the header row fields
             ' instead of the current row.
-            If chks(13).Checked = True Then
+            If chks(chksAccntsInHdrEn).Checked = True Then
                 Call GetIfThereEither(DepositToAccnt, 50, False, Nothing, HdrRowFlds, False, False, "")
             Else
                 Call GetIfThereEither(DepositToAccnt, 50, False, Nothing, Nothing, False, False, "")
@@ -312,7 +312,7 @@ Partial Public Class frmMain
                 DepositToAccnt = B4DLM(cboAccnt2Default.Text, "", "Blank Undeposited Funds or Some Other Account:", Nothing)
             End If
 
-            If SalesReceiptAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, CStr(LineIsSalesAlso), CStr(UseClientEmail), CustomerMsg, sRefNo, BAddrAR, SAddrAR, PORef, PaymentMethod, pShipMethod, FOB, ShipDateStr, Rep, sOrderNo, sClientPO, DepositToAccnt) = False Then GoTo aTHS_Exit
+            If SalesReceiptAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, CStr(LineIsSalesAlso), CStr(UseClientEmail), CustomerMsg, sRefNo, BAddrAR, SAddrAR, PORef, PaymentMethod, pShipMethod, FOB, ShipDateStr, Rep, sOrderNo, sClientPO, DepositToAccnt) = False Then GoTo aTHS_Exit
             TrnsAdd = SalesReceiptAdd
         ElseIf frmInternal.optTempSalesOrder.Checked = True Then
             ''===========================================================================================================================================================================================
@@ -321,7 +321,7 @@ Partial Public Class frmMain
             QBTag = "SalesOrderAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If SalesOrderAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(1), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, pShipMethod, sRefNo, BAddrAR, SAddrAR, PORef, FOB, Terms, sDueDate, ShipDateStr, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
+            If SalesOrderAddSub(pInOutName, sTrnsDate, Memo, lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), "", TemplateSales, "", ClassSales, LineIsSalesAlso, UseClientEmail, CustomerMsg, pShipMethod, sRefNo, BAddrAR, SAddrAR, PORef, FOB, Terms, sDueDate, ShipDateStr, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
 
             TrnsAdd = SalesOrderAdd
         ElseIf frmInternal.optTempEstimate.Checked = True Then
@@ -331,7 +331,7 @@ Partial Public Class frmMain
             QBTag = "EstimateAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If EstimateAddSub(pInOutName, "", sTrnsDate, "", lstOptSettingsInvoice.GetItemChecked(1), TemplateSales, "", ClassSales, sRefNo, Terms, CustomerMsg, PORef, BAddrAR, SAddrAR, pShipMethod, FOB, sDueDate, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
+            If EstimateAddSub(pInOutName, "", sTrnsDate, "", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), TemplateSales, "", ClassSales, sRefNo, Terms, CustomerMsg, PORef, BAddrAR, SAddrAR, pShipMethod, FOB, sDueDate, Rep, sOrderNo, sClientPO) = False Then GoTo aTHS_Exit
             TrnsAdd = EstimateAdd
         ElseIf frmInternal.optTempCreditMemo.Checked = True Then
             ''===========================================================================================================================================================================================
@@ -340,7 +340,7 @@ Partial Public Class frmMain
             QBTag = "CreditMemoAddRs"
             WhereAT = "ATH, opt " & QBTag
 
-            If CreditMemoAddSub(pInOutName, sTrnsDate, sRefNo, ClassSales, "", "", LineIsSalesAlso, UseClientEmail, pShipMethod, "", lstOptSettingsInvoice.GetItemChecked(1), TemplateSales, BAddrAR, SAddrAR, PORef, "", Memo, CustomerMsg, FOB, Rep) = False Then GoTo aTHS_Exit
+            If CreditMemoAddSub(pInOutName, sTrnsDate, sRefNo, ClassSales, "", "", LineIsSalesAlso, UseClientEmail, pShipMethod, "", lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn), TemplateSales, BAddrAR, SAddrAR, PORef, "", Memo, CustomerMsg, FOB, Rep) = False Then GoTo aTHS_Exit
             TrnsAdd = CreditMemoAdd
         ElseIf frmInternal.optTempReceivePayment.Checked = True Then
         Else
@@ -349,7 +349,7 @@ Partial Public Class frmMain
             SSTab1.SelectedIndex = 1
             optInvoice.Focus()
             ' Setting retB = 2 makes the caller treat this as a cancel.
-            retB = 2
+            retB = vbCancel
             GoTo aTHS_Exit
         End If
 

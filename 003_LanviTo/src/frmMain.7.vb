@@ -13,7 +13,7 @@ Partial Public Class frmMain
     ''' overwritten as working values. pOutReason carries the failure text.
     ''' </summary>
     Private Function ProcessTheServiceRecs(ByRef pServicePtr As Int32, ByRef pCBONOinSet As Int16, ByRef pNdxPgm As Int32,
-                                           ByRef pMyCBOOFfset As Int32, ByRef pCBOPtr As Int32, ByRef pMyFldOffsset As Int32,
+                                           ByRef pMyCBOOFfset As Int32, ByRef pCBOPtr As Int32, ByRef pMyFldOffset As Int32,
                                            ByRef pCBOUsageEn As Integer, ByRef pBillableStr As String, ByRef pMyAccntBank As String,
                                            ByRef pMyPayDateStr As String, ByRef pmyPendingStr As String, ByRef pMyPurchaseAmtStr As String,
                                            ByRef pMyTemplateSales As String, ByVal pMyToEmailStr As String, ByVal pMyToPrintStr As String,
@@ -53,9 +53,9 @@ Partial Public Class frmMain
                 ' Control and field offsets are per service set. For example, with 4 controls per
                 ' set, service 2 starts at control 8.
                 pMyCBOOFfset = pServicePtr * pCBONOinSet
-                pMyFldOffsset = pServicePtr * pgmFNoInFileSetCon
-                GetFldIfThere(strBeg, pgmFMonoBeg + pMyFldOffsset, False, 0, Nothing, False)
-                GetFldIfThere(strEnd, pgmFMonoEnd + pMyFldOffsset, False, 0, Nothing, False)
+                pMyFldOffset = pServicePtr * pgmFNoInFileSetCon
+                GetFldIfThere(strBeg, pgmFMonoBeg + pMyFldOffset, False, 0, Nothing, False)
+                GetFldIfThere(strEnd, pgmFMonoEnd + pMyFldOffset, False, 0, Nothing, False)
                 reterr = strBeg <> "" AndAlso strEnd <> "" _
                         AndAlso strBeg.Contains(".") = False AndAlso strEnd.Contains(".") = False _
                         AndAlso (Val(strBeg) <> 0 OrElse Val(strEnd) <> 0)
@@ -96,7 +96,7 @@ Partial Public Class frmMain
                 DoEvents()
                 If bStop Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = MsgBoxResult.Cancel
                     lblMsg.Text = "User Cancelled (PTR00781)"
                     GoTo ExitPart
                 End If
@@ -108,7 +108,7 @@ Partial Public Class frmMain
                 ClassSalesLine = ""
                 TheOverQtyDbl = 0
                 pMyCBOOFfset = pServicePtr * pCBONOinSet
-                pMyFldOffsset = pServicePtr * pgmFNoInFileSetCon
+                pMyFldOffset = pServicePtr * pgmFNoInFileSetCon
                 pCBOPtr = pMyCBOOFfset + pCBOUsageEn
                 If optFileTypeAxess.Checked Then ' Charter AXESS
                     GetFldIfThere(strBeg, pgmfServiceType, True, 0, Nothing, reterr)
@@ -125,7 +125,7 @@ Partial Public Class frmMain
                     If strBeg.EndsWith("COLOR") Then
                         pServicePtr = pServicePtr + 1
                         pMyCBOOFfset = pServicePtr * pCBONOinSet
-                        pMyFldOffsset = 0
+                        pMyFldOffset = 0
                         pCBOPtr = pMyCBOOFfset + pCBOUsageEn
                         Item = cboItemsListOf.Item(pCBOPtr).Text
                     End If
@@ -135,29 +135,29 @@ Partial Public Class frmMain
                 ThePriceDbl = CustPricesDblAR(pServicePtr)
 
                 ' usage "IN" the file
-                pNdxPgm = pgmFMonoBeg + pMyFldOffsset
+                pNdxPgm = pgmFMonoBeg + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 ' Val returns 0 for blank or non-numeric text and stops at the first non-numeric
                 ' character, so "12abc" gives 12.
                 TheBeg = Val(strBeg)
                 TheBegStr = strBeg
-                pNdxPgm = pgmFMonoEnd + pMyFldOffsset
+                pNdxPgm = pgmFMonoEnd + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheEnd = Val(strBeg)
                 TheEndStr = strBeg
-                pNdxPgm = pgmFMonoInclude + pMyFldOffsset
+                pNdxPgm = pgmFMonoInclude + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheIncl = Val(strBeg)
                 TheInclStr = strBeg
-                pNdxPgm = pgmFMonoUsage + pMyFldOffsset
+                pNdxPgm = pgmFMonoUsage + pMyFldOffset
                 GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                 TheUsageLng = Val(strBeg)
                 TheUsageTrueLng = TheUsageLng
                 TheUsageStr = strBeg
 
                 ' Do we have Frequency For this service? AND we are using it then use Last reading + this as beg
-                If lstOptSettingsInvoice.GetItemChecked(19) = True _
-                        AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True _
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True _
+                        AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True _
                         AndAlso FileFrequencyReadingsAR(pServicePtr) <> "" Then
                     ' price set above for banner ads
                     If IsNumeric(FileFrequencyReadingsAR(pServicePtr)) = False Then
@@ -176,7 +176,7 @@ Partial Public Class frmMain
                     fnDebug("Process the service recs Frequency the Beg=" & TheBeg & " end=" & TheEnd & " used=" & TheUsageLng, 5, False, True, True, False)
                 Else
                     ' Option 25 replaces the file usage column with end − start.
-                    If lstOptSettingsInvoice.GetItemChecked(25) = True Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsDontUseUsageFldEn) = True Then
                         TheUsageLng = TheEnd - TheBeg
                     End If
                 End If
@@ -184,7 +184,7 @@ Partial Public Class frmMain
                 ' Included quantity comes from the customer list unless option 11 is on and that
                 ' entry is blank. In that case the file's include column stays. A blank entry
                 ' gives 0.
-                If lstOptSettingsInvoice.GetItemChecked(11) = False OrElse InclQtyStrAR(pServicePtr) <> "" Then
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceUseXeroxInclIfBlankEn) = False OrElse InclQtyStrAR(pServicePtr) <> "" Then
                     TheIncl = Val(InclQtyStrAR(pServicePtr))
                     TheInclStr = TheIncl
                 End If
@@ -218,19 +218,19 @@ Partial Public Class frmMain
                 Else
 
                     ' Get the overage info from the Excel file
-                    pNdxPgm = pgmFMonoOverage + pMyFldOffsset
+                    pNdxPgm = pgmFMonoOverage + pMyFldOffset
                     GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                     TheOverQtyDbl = Val(strBeg)
-                    pNdxPgm = pgmFMonoAdj + pMyFldOffsset
+                    pNdxPgm = pgmFMonoAdj + pMyFldOffset
                     GetFldIfThere(strBeg, pNdxPgm, False, 0, Nothing, False)
                     MyAdj = Val(strBeg)
 
-                    GetFldIfThere(rawData, pgmFMonoBeg + pMyFldOffsset, False, 0, Nothing, False)
+                    GetFldIfThere(rawData, pgmFMonoBeg + pMyFldOffset, False, 0, Nothing, False)
                     ' and we calculate out end with Beg above + the usage (it should be the beg + what is in the file)
-                    GetFldIfThere(rawEnd, pgmFMonoEnd + pMyFldOffsset, False, 0, Nothing, False)
+                    GetFldIfThere(rawEnd, pgmFMonoEnd + pMyFldOffset, False, 0, Nothing, False)
                     fnDebug("Process The Service Recs Beg=" & rawData & " end=" & rawEnd & " service ptr=" & pServicePtr, 5, False, True, True, False)
                     ' Frequency BEGEND
-                    If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                    If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                         ' price set above for banner ads
                         If FileFrequencyReadingsAR(pServicePtr) <> "" Then
                             rawData = FileFrequencyReadingsAR(pServicePtr)
@@ -256,7 +256,7 @@ Partial Public Class frmMain
                             ' The user is prompted only when frequency is on. Yes takes the
                             ' calculated usage, No takes the file usage, and Cancel aborts. A
                             ' calculated value of exactly 0 leaves the confirmed usage at 0.
-                            If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                                 If rawDataDbl > 0 Then
                                     Msg = "File usage <> file calculated from end (" & rawEnd & ") - start (" & rawData & ") " & strBeg & " Name=" & TheName & " ser=" & TheSerialNo & " " & TheServNm & " Rec#=" & InCntWorkingOn & vbCrLf _
                                     & vbCrLf & "Use Calculated usage of " & rawDataDbl & "?" & vbCrLf
@@ -399,8 +399,8 @@ Partial Public Class frmMain
                     ' Get rid of the Zero / blank lines and the no Overage lines if asked to
                     i = i
                     Dim blnskipzeroUsage, blnskipzeroCharge As Boolean
-                    blnskipzeroUsage = lstOptSettingsInvoice.GetItemChecked(7) ' Skip zero usage
-                    blnskipzeroCharge = lstOptSettingsInvoice.GetItemChecked(8) ' Skip zero overage
+                    blnskipzeroUsage = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) ' Skip zero usage
+                    blnskipzeroCharge = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0BillableQtyEn) ' Skip zero overage
                     ' A service with blank start, end and usage is forced to skip whatever options
                     ' 7 and 8 say.
                     If TheEndStr = "" AndAlso TheBegStr = "" AndAlso TheUsageStr = "" Then
@@ -412,8 +412,8 @@ Partial Public Class frmMain
                     ' The empty branches are deliberate. Zero usage with option 7, or zero overage
                     ' with option 8, writes no line. Otherwise a line is written only when there
                     ' is an overage or option 7 is off.
-                    If TheUsageTrueLng = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(7) Then ' Do we delete zero value lines?
-                    ElseIf TheOverQtyDbl = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(8) Then ' Do we delete zero value lines?
+                    If TheUsageTrueLng = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) Then ' Do we delete zero value lines?
+                    ElseIf TheOverQtyDbl = 0 AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0BillableQtyEn) Then ' Do we delete zero value lines?
                     ElseIf TheOverQtyDbl <> 0 OrElse blnskipzeroUsage = False Then
                         ' Overages have to be true else if true duel we don't want to show them
                         ' This is the good end here if usage is 0 then nothing more to do for this service
@@ -481,10 +481,10 @@ Partial Public Class frmMain
 
                             If bStop Then
                                 bStopIgnore = False
-                                retB = 2
+                                retB = MsgBoxResult.Cancel
                                 GoTo ExitPart
                             End If
-                            If lstOptSettingsInvoice.GetItemChecked(5) = True Then ' blank line?
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterItemEn) = True Then ' blank line?
                                 DoAddLine("IGNORE", "", "", "", "", "", "", "", "", "", 0, "", "", "", " ", "", "", False, pOutReason)
                             End If
                         ElseIf thisPV >= ProductVersionEnum.pvPool AndAlso chkExternalFileWrite.Checked Then
@@ -498,7 +498,7 @@ Partial Public Class frmMain
                         ' happens even if the line was skipped for zero usage. While not due,
                         ' usage keeps building from the older start.
                         If CustomerFrequencyUsageNotDueBol = False Then
-                            If lstOptSettingsInvoice.GetItemChecked(19) = True AndAlso lstOptSettingsInvoice.GetItemChecked(20) = True Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingEnabledGoldEn) = True AndAlso lstOptSettingsInvoice.GetItemChecked(lstOptSettingsFrequencyBillingByUsageEnabledEn) = True Then
                                 FileFrequencyReadingsAR(pServicePtr) = TheEndStr
                                 fnDebug("Process the service recs Frequency set end beg=" & TheBeg & " end=" & TheEnd & " used=" & TheUsageLng, 5, False, True, True, False)
                             End If
@@ -541,35 +541,35 @@ Partial Public Class frmMain
                         End If
 
                         ' Expense and purchase lines come down here
-                        If lstOptSettingsPayable.GetItemChecked(5) = True Then
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableClassIsSalesEn) = True Then
                             ClassPurchaseLine = ClassSalesLine
                         End If
                         ' usage "IN" the file
-                        GetFldIfThere(strBeg, pgmFMonoOverage + pMyFldOffsset, False, 0, Nothing, False)
+                        GetFldIfThere(strBeg, pgmFMonoOverage + pMyFldOffset, False, 0, Nothing, False)
                         i = Val(strBeg) + MyAdj ' Adjust the overage by the adjustment 12/26/22
                         If MyAdj <> 0 Then strBeg = CStr(i)
 
                         Desc = DescReplace(Desc, "")
                         y = CustomerNm
                         ' Option 4 leaves the customer name off the purchase line.
-                        If lstOptSettingsPayable.GetItemChecked(4) = True Then
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableCustomerNameDONTEn) = True Then
                             y = ""
                         End If
                         If Not PurchaseLineAddSub(rPtr, pMyAccntBank, pMyPayDateStr, Item, strBeg, FilePricesDblAR(pServicePtr), pMyPurchaseAmtStr,
                                                   Desc, y, ClassPurchaseLine, "", ThisAccntExpense, pBillableStr, False, False, pOutReason) Then
                             ' A failed purchase line is ignored unless retB is 2, the user stop
                             ' value.
-                            If retB = 2 Then
+                            If retB = MsgBoxResult.Cancel Then
                                 GoTo ExitPart
                             End If
                         End If ' not reterr
 
                         ' The second call, with blank fields and the print flag set, asks for the
                         ' purchase to print now.
-                        If lstOptSettingsPayable.GetItemChecked(1) = True Then ' print now
+                        If lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableSkipLineEn) = True Then ' print now
                             If Not PurchaseLineAddSub(rPtr, "", Nothing, "", "", "", "", "", "", "", "", "",
                                                       pBillableStr, True, False, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If ' not reterr
@@ -581,7 +581,7 @@ Partial Public Class frmMain
             Next ' end of for
 
             ' Add a sep line if asked to
-            If lstOptSettingsInvoice.GetItemChecked(6) = True Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceLineAfterDeviceEn) = True Then
                 ItemStrX = " "
                 If Trim(Me.txtDeviceSepLine.Text) <> "" Then
                     ItemStrX = DescReplace(Me.txtDeviceSepLine.Text, "")
@@ -601,14 +601,14 @@ Partial Public Class frmMain
                         i = txtExtraSpaceLines(3).Text
                         For j = 1 To i
                             If Not DoAddLine("SubTotal Before", "", "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If
                         Next
                     End If
                     If Not DoAddLine("SubTotal", cboItemSubtotal.Text, "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                        If retB = 2 Then
+                        If retB = MsgBoxResult.Cancel Then
                             GoTo ExitPart
                         End If
                     End If
@@ -617,7 +617,7 @@ Partial Public Class frmMain
                         i = txtExtraSpaceLines(2).Text
                         For j = 1 To i
                             If Not DoAddLine("SubTotal After", "", "", "", "", "", "", "", "", "", 0, "", "", "", "", "", "", True, pOutReason) Then
-                                If retB = 2 Then
+                                If retB = MsgBoxResult.Cancel Then
                                     GoTo ExitPart
                                 End If
                             End If

@@ -34,8 +34,8 @@ Partial Public Class frmMain
         Dim bQBRequestDone As Boolean = False
         Dim i As Integer = 0
         Dim p As Integer = 0
-        Dim imatch As Integer = 0
-        Dim xxx As Integer = 0
+        Dim DotPos As Integer = 0
+        Dim AtPos As Integer = 0
         Dim TheFlds As String = "" ' first fields usually date, type, ref no to next blank field
         Dim JunkEmail As String = ""
         Dim TheInvNo As String = ""
@@ -51,10 +51,10 @@ Partial Public Class frmMain
         Dim TheLineNo As Short = 0
         Dim MonoBegNdx As Short = CShort(pgmFMonoBeg)
         Dim UseTPriceStr As String = "", SendEmailStr As String = "", UseMemoStr As String = ""
-        Dim BillableStr As String = CStr(lstOptSettingsPayable.GetItemChecked(2))
+        Dim BillableStr As String = CStr(lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableEn))
         ' BillableStr keeps the option 2 text only when option 3 is on and option 4 is off;
         ' otherwise it is empty.
-        If Not lstOptSettingsPayable.GetItemChecked(3) OrElse lstOptSettingsPayable.GetItemChecked(4) Then BillableStr = ""
+        If Not lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableBillableNOTEn) OrElse lstOptSettingsPayable.GetItemChecked(lstOptSettingsPayableCustomerNameDONTEn) Then BillableStr = ""
         Dim TrnsCounter As Integer = 0
         Dim i4 As Short
         Dim TheServAmt As Integer, TheServQty As Short, TheServCost As Integer
@@ -69,7 +69,7 @@ Partial Public Class frmMain
             DoEvents()
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 ProcessTheRecord = False
                 lblMsg.Text = "User Canceled (DTF000584)"
                 GoTo lMethodEnd
@@ -169,7 +169,7 @@ Partial Public Class frmMain
                 If Not AddTrnsHdrSales(TheFlds, ShipMethod, "", Accnt3) Then
                     ' A header failure other than a cancel only marks bSkipOrder and the record
                     ' goes on.
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         lblMsg.Text = "Operation terminated (33)"
                         SetCtls(True)
                         GoTo lMethodEnd
@@ -192,9 +192,9 @@ Partial Public Class frmMain
 
             WhereAT = "PTR 2019-10-31 A1A2 "
 
-            If lstOptSettingsInvoice.GetItemChecked(1) = True Then MyMemo = "True"
-            If lstOptSettingsInvoice.GetItemChecked(3) = True Then MyTPrice = "True"
-            If lstOptSettingsInvoice.GetItemChecked(4) = True Then MyNPrice = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn) = True Then MyMemo = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn) = True Then MyTPrice = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) = True Then MyNPrice = "True"
             Dim CustDeliveryMethod As String = ""
             If thisPV >= 7 AndAlso Not IsDeliveryMethodNOTSupported AndAlso lstOptSettingsInvoice.GetItemChecked(2) Then
                 QBGetVal(ThisCustomerRet.DeliveryMethod, CustDeliveryMethod)
@@ -266,7 +266,7 @@ Partial Public Class frmMain
             DoEvents()
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 GoTo lMethodEnd
             End If
 
@@ -293,7 +293,7 @@ Partial Public Class frmMain
             ' record goes on to the line steps below.
             If Not GetPrices(CustomerNm, TheDeviceModel, FilePricesDblAR, CustPricesDblAR, TheSerialNo, cdPeriodBeginSt, cdPeriodEndSt, 0, i4, "", "", FileFrequencyReadingsAR, pOutReason) Then
                 p = p
-                If retB = 2 Then
+                If retB = vbCancel Then
                     GoTo lMethodEnd
                 End If
                 lblMsg.Text = pOutReason
@@ -307,15 +307,15 @@ Partial Public Class frmMain
                 lblMsg.Text = Msg
                 'Returns Cancel=2, No = 7, Yes =6
                 DoErrorsNoReturnCancel(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & CustomerNm & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
-                If retB = 2 Then
+                If retB = vbCancel Then
                     GoTo lMethodEnd
                 End If
             End If
 
             UseTPriceStr = "" : SendEmailStr = "" : UseMemoStr = ""
 
-            If lstOptSettingsInvoice.GetItemChecked(1) = True Then UseMemoStr = "True"
-            If lstOptSettingsInvoice.GetItemChecked(3) = True Then UseTPriceStr = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceMarkPendingEn) = True Then UseMemoStr = "True"
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn) = True Then UseTPriceStr = "True"
             If ThisCustomerRet Is Nothing Then p = p
 
             ' Because PTRSaveName is blanked here, the name tests before the email lookup and the
@@ -351,13 +351,13 @@ Partial Public Class frmMain
                             If thisPV >= 7 AndAlso Not IsDeliveryMethodNOTSupported AndAlso lstOptSettingsInvoice.GetItemChecked(2) Then QBGetVal(CustRet.DeliveryMethod, CustDeliveryMethod)
 
                             ' Make sure there is an email
-                            If lstOptSettingsInvoice.GetItemChecked(4) OrElse (CustDeliveryMethod <> "" AndAlso CustDeliveryMethod.StartsWith("E")) Then
+                            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToEmailEn) OrElse (CustDeliveryMethod <> "" AndAlso CustDeliveryMethod.StartsWith("E")) Then
 
                                 ' Only checks that both "@" and "." appear somewhere. An empty
                                 ' address fails and prompts; "x.y@z" passes.
-                                xxx = InStr(JunkEmail, "@")
-                                imatch = InStr(JunkEmail, ".")
-                                If xxx = 0 OrElse imatch = 0 Then
+                                AtPos = InStr(JunkEmail, "@")
+                                DotPos = InStr(JunkEmail, ".")
+                                If AtPos = 0 OrElse DotPos = 0 Then
 
                                     Msg = "Email address (" & JunkEmail & ") is invalid for cust=" & CustomerNm & vbCrLf &
                                     "Will you fix in QB first then Continue or NO to NOT set to email "
@@ -366,10 +366,10 @@ Partial Public Class frmMain
                                     DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & Msg, TheInvNo, MsgBoxStyle.YesNo, -3)
                                     ' YES keeps email sending, NO (7) turns it off for this
                                     ' record, and 2 stops the import.
-                                    If retB = 2 Then ' Stop now
+                                    If retB = vbCancel Then ' Stop now
                                         pOutReason = Msg
                                         GoTo lMethodEnd
-                                    ElseIf retB = 7 Then ' turn off send email
+                                    ElseIf retB = vbNo Then ' turn off send email
                                         SendEmailStr = ""
                                     End If
                                 End If
@@ -382,7 +382,7 @@ Partial Public Class frmMain
 
             If bStop Then
                 bStopIgnore = False
-                retB = 2
+                retB = vbCancel
                 GoTo lMethodEnd
             End If
 
@@ -413,7 +413,7 @@ Partial Public Class frmMain
                 ' On failure, unless retB = 2, the services and the invoice-break check are
                 ' skipped for this record.
                 If Not ProcessTheBaseAndLease(TheLineNo, UseMemoStr, TheTrnsDate, TheBillTo, TemplateSalesNm, UseTPriceStr, SendEmailStr, BillableStr, BankAcct, TodayStr, MyMemo, UsePartNumber, MyNPrice, MyTPrice, pOutReason) Then
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                     GoTo lNoPoll3
@@ -422,24 +422,24 @@ Partial Public Class frmMain
                 ' After the prompt, continuing keeps the lines already added for this record.
                 If Not ProcessTheServiceRecs(TheLineNo, ChargeType.SVC, MonoBegNdx, TheServAmt, TheServQty, TheServCost, FreqOption.Billing, BillableStr, BankAcct, TodayStr, MyMemo, UsePartNumber, TemplateSalesNm, MyNPrice, MyTPrice, pOutReason) Then
                     L = L ' line for a bp then leave it in for debugging
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                     lblMsg.Text = "Failed to add lines " & pOutReason
                     DoErrorsNoReturnCancel(lblMsg.Text, "ERROR" & vbTab & InCntWorkingOn & vbTab & CustomerNm & vbTab & lblMsg.Text, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7)
 
-                    If retB = 2 Then
+                    If retB = vbCancel Then
                         GoTo lMethodEnd
                     End If
                 End If
-                If lstOptSettingsInvoice.GetItemChecked(0) Then
+                If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceCombineEn) Then
                     ' This is the New Order area
                 End If
 
                 DoEvents()
                 If bStop Then
                     bStopIgnore = False
-                    retB = 2
+                    retB = vbCancel
                     ProcessTheRecord = False
                     lblMsg.Text = "Cancelled (PTR001018)"
                     GoTo lMethodEnd
@@ -471,10 +471,10 @@ NextRecord:
             If DoingQBOE AndAlso myNxtCustomerQBUP = "" AndAlso IPPLineAR IsNot Nothing AndAlso IPPLineAR.Count > 0 Then myIsQBNameDiffernt = True : myIsInNameDiffernt = True
 
             Dim myIsShipToBlockDifferent As Boolean = (UCase(CustomerShipToBlock) <> UCase(NxtCustomerShipToBlock))
-            Dim myIsLstOptDontBreakOnQBNm As Boolean = lstOptSettingsInvoice.GetItemChecked(13)
+            Dim myIsLstOptDontBreakOnQBNm As Boolean = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnQBNmEn)
 
             ' Option 14 ignores file-name changes whenever the next QB name is known.
-            If lstOptSettingsInvoice.GetItemChecked(14) AndAlso myNxtCustomerQBUP <> "" Then
+            If lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoicesDontBreakOnInNmEn) AndAlso myNxtCustomerQBUP <> "" Then
                 fnDebug("Process the Record should I break myIsInNameDiffernt=" & myIsInNameDiffernt & " changing to false", 5)
                 myIsInNameDiffernt = False
             End If
@@ -533,7 +533,7 @@ NextRecord:
                     If Not qbDoRequest(QBTag, False, Nothing, Nothing, True, True, Nothing,
                                      False, TheInvDate, TheInvNo, PTRHdrLine, False, oRequestMsgSet, pOutReason) Then
                         p = p
-                        If retB = 2 Then
+                        If retB = vbCancel Then
                             GoTo lMethodEnd
                         End If
                         ' On a failed post that is not a cancel, the "Done2" external record is
@@ -541,7 +541,7 @@ NextRecord:
                         If Not ExternalPopulateSub("Done2", Nothing, Nothing, Nothing, Nothing, False, True, False, False, False, False, False, pOutReason) Then p = p
 
                     Else
-                        TheCountsAR(4) += 1 ' invoice added ok
+                        TheCountsAR(TrnsAddedEn) += 1 ' invoice added ok
                         If Not DoingQBOE Then
                             InvoiceRet = Response.Detail
                             D = InvoiceRet.Subtotal.GetValue : D2 = InvoiceRet.SalesTaxTotal.GetValue
@@ -581,7 +581,7 @@ NextRecord:
 
                         If Not DoInvoiceCustomFieldsAfter(CFDataAR, InvoiceRet, pOutReason) Then
                             p = p
-                            If retB = 2 Then GoTo lMethodEnd
+                            If retB = vbCancel Then GoTo lMethodEnd
                         End If
 
                         If ThisCustomerRet Is Nothing AndAlso chkExternalFileWrite.Checked Then
@@ -601,7 +601,7 @@ NextRecord:
                         Not (UpdateLastServices(FileFrequencyReadingsAR, TheSerialNo, "LastBilledReading", pOutReason)) Then
                             pOutReason = "Failed to update Frequency Billing usages for serial no=" & TheSerialNo & " Name=" & CustomerNm & vbCrLf & pOutReason & vbCrLf & vbCrLf & "Readings will be incorrect for next cycle"
                             DoErrorsNoReturnCancelStop(pOutReason, "WARNING" & vbTab & InCntWorkingOn & vbTab & TheSerialNo & vbTab & Replace(pOutReason, vbCrLf, " "), "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7)
-                            If retB = 2 Then GoTo lMethodEnd
+                            If retB = vbCancel Then GoTo lMethodEnd
                         Else
                             p = p
                         End If

@@ -118,8 +118,8 @@ Partial Public Class frmMain
             ' reason starts with "xxx".
             pOutReason = "xxx Err=" & Err.Number & " " & ex.Message
             If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
-            Dim foo As String
-            foo = Strings.Right(ex.StackTrace, 10)
+            Dim StackTail As String
+            StackTail = Strings.Right(ex.StackTrace, 10)
             If MyTesting Then Stop
             DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
 
@@ -132,7 +132,7 @@ debugPrint:
 
     End Function
     Private Function DoAddLine(ByVal pFromWhere As String, ByVal pItem As String, ByVal pServNm As String, ByVal pDevice As String, ByVal pSerialNo As String, ByVal pBegStr As String, ByVal pEndStr As String, ByVal pQtyStr As String, ByVal pPriceStr As String, ByVal pAmtStr As String, ByVal pServicePtr As Short, ByVal pTemplateSales As String, ByVal pPendingStr As String, ByVal pClass As String, ByVal pDesc As String, ByVal pToPrintStr As String, ByVal pToEmailStr As String, Optional ByVal pForceDo As Boolean = False, Optional ByRef pOutReason As String = "") As Boolean
-        Dim pClassCombo As System.Windows.Forms.ComboBox = CType(Nothing, System.Windows.Forms.ComboBox)
+        Dim pClassCombo As System.Windows.Forms.ComboBox = Nothing
         Dim L As Integer
         Dim O As Integer
         Dim I As Integer
@@ -164,7 +164,7 @@ debugPrint:
             fnDebug("Do Add Line From=" & pFromWhere & " Item=" & pItem & " Serv=" & pServNm & " Ser=" & pSerialNo & " Price=" & pPriceStr & " amt=" & pAmtStr & " QBO=" & DoingQBOE, 5, False, True, True, False)
 
             ' Option 7 skips zero-quantity lines, but only for lines with no description.
-            mySkip0Qty = lstOptSettingsInvoice.GetItemChecked(7) AndAlso Trim(pDesc) = ""
+            mySkip0Qty = lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSkip0QtyEn) AndAlso Trim(pDesc) = ""
 
 
             ' A line with no item, quantity or amount but with a description is a text-only
@@ -189,10 +189,10 @@ debugPrint:
                         If Not CustomerInactiveBol AndAlso Not CustomerDeviceInactiveBol Then
                             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & Row & vbTab & pSerialNo & vbTab & Msg & vbTab & Row, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
                             ' retB = 2 is the Cancel reply; the line is not added.
-                            If retB = 2 Then
+                            If retB = vbCancel Then
                                 pOutReason &= " Reply cancel " & retB
                                 GoTo fun0
-                            ElseIf retB = 2 Then
+                            ElseIf retB = vbCancel Then
                                 GoTo fun0
                             End If
 
@@ -257,7 +257,7 @@ debugPrint:
                     ' callers see a cancel.
                     If bStop Then
                         bStopIgnore = False
-                        retB = 2
+                        retB = vbCancel
                         GoTo fun0
                     End If
                     Desc = DescReplace(pDesc)
@@ -328,12 +328,12 @@ debugPrint:
                             If Not ExternalPopulateSub(pFromWhere, qbCommon.InvoiceAdd, CType(qbCommon.ThisCustomerRet, Interop.QBFC16.ICustomerRet), qbCommon.InvoiceLineAdd, Nothing, False, False, False, False, False, False, False, pOutReason) Then
                                 ' retB = 2 means the external write was cancelled. The invoice
                                 ' line is already added, but the function leaves early.
-                                If retB = 2 Then
+                                If retB = vbCancel Then
                                     GoTo fun0
                                 Else
                                     pOutReason = "Write to Extern file failed " & pOutReason
                                     DoErrorsNoReturnCancelStop(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
-                                    If retB = 2 Then
+                                    If retB = vbCancel Then
                                         ' Cancel only changes the return value to False; the
                                         ' line added above stays on the invoice.
                                         QBOLIBol = False
@@ -358,9 +358,9 @@ debugPrint:
             ' to the reason.
             If Ern > 70 AndAlso Ern < 80 Then pOutReason &= " FFn=" & TheFFN
             If ex.InnerException IsNot Nothing Then pOutReason &= " " & ex.InnerException.Message
-            Dim foo As String
+            Dim StackTail As String
 
-            foo = Strings.Right(ex.StackTrace, 20)
+            StackTail = Strings.Right(ex.StackTrace, 20)
             If MyTesting Then Stop
             DoErrorsNoReturn(pOutReason, "ERROR" & vbTab & InCntWorkingOn & vbTab & TheName & vbTab & pOutReason, "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, False)
 

@@ -201,8 +201,8 @@ Partial Public Class frmMain
 		On Error GoTo derr
 
         Dim TextLine As String = ""
-        ' eicl records whether the log was open, so that it can be reopened afterwards.
-        Dim eicl As Boolean = ErrLogOpened 'close and open log file if necessary
+        ' ErrLogWasOpen records whether the log was open, so that it can be reopened afterwards.
+        Dim ErrLogWasOpen As Boolean = ErrLogOpened 'close and open log file if necessary
         Dim TheErrFFNSave As String = TheErrFFN
         Dim sCRLF As String
         Dim sFFNdest As String
@@ -246,7 +246,7 @@ Partial Public Class frmMain
                     Sleep(1000)
 
 
-                    If eicl Then
+                    If ErrLogWasOpen Then
                         OpenErrLog("APPEND", True, True, "")
                     End If
                 Else
@@ -266,7 +266,7 @@ derr:
 		Msg = "mnu Help See Log Err=" & Ern & " " & Erd
 
 		' Error 70 is "Permission denied". Resume retries the statement that failed.
-		If Ern = 70 Then ' the file is already opened by another process
+		If Ern = ErrFileLockedEn Then ' the file is already opened by another process
 			Msg = "Another process is using the file(s). Hit OK when it is freed" & vbCrLf & TheErrFFN & vbCrLf & "or" & sFFNdest & vbCrLf & Msg & vbCrLf
 			DoErrorsNoReturn(Msg, "WARNING" & vbTab & vbTab & vbTab & Msg, "Click YES to continue, NO to terminate", vbYesNo, 7, False, False, True, False)
 			If retB = vbCancel Then

@@ -43,7 +43,7 @@ Partial Module qbCommon
 120:        x = pCustomerAddModObj.CreditCardInfo.CreditCardPostalCode
 130:        Call QBSetVal(x, pCreditCardPostal, False, False, False, "")
 
-140:        If Len(lWk2) > 0 And bCanDoCC = True And FormMain.lstOptSettingsPro.GetItemChecked(0) = True And (Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Mod" Or Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Add") Then
+140:        If Len(lWk2) > 0 And bCanDoCC = True And FormMain.lstOptSettingsPro.GetItemChecked(lstOptSettingsProUpdateCustCCEn) = True And (Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Mod" Or Right$(pCustomerAddModObj.Type.GetAsString, 3) = "Add") Then
 150:            y = CStr(pCreditCard)
 160:            CreditCardNumb = y
 170:            If y = "" Then y = CreditCardNumb
@@ -81,7 +81,7 @@ DoCustCreditCard_Error:
 330:    End If
 340:    Msg = "Unable to complete Customer Add/Upd " & vbCrLf & Msg
 350:    Call DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate, Cancel to STOP ", vbYesNoCancel, 7, False, False, True, 1, True)
-360:    If retB = 2 Then FormMain.lblMsg.Text = "Operation aborted (CAU38)"
+360:    If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operation aborted (CAU38)"
     End Function
     ''' <summary>
     ''' Always returns an empty string.

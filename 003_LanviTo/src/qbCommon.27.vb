@@ -83,10 +83,10 @@ Partial Module qbCommon
             QBSetVal(pCustomerAddModObj.BillAddress.Addr2, pBAddrAR(1))
             QBSetVal(pCustomerAddModObj.BillAddress.Addr3, pBAddrAR(2))
             QBSetVal(pCustomerAddModObj.BillAddress.Addr4, pBAddrAR(3))
-            QBSetVal(pCustomerAddModObj.BillAddress.City, pBAddrAR(13))
-            QBSetVal(pCustomerAddModObj.BillAddress.State, pBAddrAR(14))
-            QBSetVal(pCustomerAddModObj.BillAddress.PostalCode, pBAddrAR(15))
-            QBSetVal(pCustomerAddModObj.BillAddress.Country, pBAddrAR(16))
+            QBSetVal(pCustomerAddModObj.BillAddress.City, pBAddrAR(AddrCityEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.State, pBAddrAR(AddrStateEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.PostalCode, pBAddrAR(AddrZipEn))
+            QBSetVal(pCustomerAddModObj.BillAddress.Country, pBAddrAR(AddrCountryEn))
         End If
 
         If IsNothing(pSAddrAR) Then
@@ -96,10 +96,10 @@ Partial Module qbCommon
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr2, pSAddrAR(1))
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr3, pSAddrAR(2))
             QBSetVal(pCustomerAddModObj.ShipAddress.Addr4, pSAddrAR(3))
-            QBSetVal(pCustomerAddModObj.ShipAddress.City, pSAddrAR(13))
-            QBSetVal(pCustomerAddModObj.ShipAddress.State, pSAddrAR(14))
-            QBSetVal(pCustomerAddModObj.ShipAddress.PostalCode, pSAddrAR(15))
-            QBSetVal(pCustomerAddModObj.ShipAddress.Country, pSAddrAR(16))
+            QBSetVal(pCustomerAddModObj.ShipAddress.City, pSAddrAR(AddrCityEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.State, pSAddrAR(AddrStateEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.PostalCode, pSAddrAR(AddrZipEn))
+            QBSetVal(pCustomerAddModObj.ShipAddress.Country, pSAddrAR(AddrCountryEn))
         End If
 
         QBSetVal(pCustomerAddModObj.TermsRef.FullName, pTerms)
@@ -170,7 +170,7 @@ DidIt:
         End If
 
         ' 6 is the Yes dialog result and 2 is Cancel. Success leaves retB at 6.
-        retB = 6
+        retB = MsgBoxResult.Yes
         ' QBOE also treats status 530 as success. Only the first response in the list is
         ' examined.
         If Response.StatusCode = 0 Or (DoingQBOE And Response.StatusCode = 530) Then
@@ -206,7 +206,7 @@ DidIt:
                 DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & n & vbTab & Msg,
                     "Click YES to continue, NO to terminate, Cancel to STOP ",
                     MsgBoxStyle.YesNo, 7, False, False, True, False)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     FormMain.lblMsg.Text = "Operation Aborted (CAS5823)"
                 End If
                 Return False
@@ -216,14 +216,14 @@ DidIt:
                 "Click YES to continue, NO to terminate, Cancel to cancel operation",
                 MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
 
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (CAS123)"
                 Return False
             End If
 
             ' The first Yes resends the same request from DidIt. NoPromptOnDup blocks a second
             ' resend, so the request goes out at most twice.
-            If retB = 6 And Not NoPromptOnDup Then
+            If retB = MsgBoxResult.Yes And Not NoPromptOnDup Then
                 NoPromptOnDup = True
                 GoTo DidIt
             Else

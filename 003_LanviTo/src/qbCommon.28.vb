@@ -68,7 +68,7 @@ Partial Module qbCommon
             If CommonM.iFlds < 0 Then
                 Msg = "Cust record has Blank name " & InCnt
                 DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & InCnt & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     aLanviToM.FormMain.lblMsg.Text = "Importation Aborted (CASI2812)"
                 End If
             Else
@@ -95,7 +95,7 @@ Partial Module qbCommon
                         WhereAT = "CAS, after CAMS, Ptr=" & iPart & " " & bAdded
                         If bAdded Then
                             WhereAT = "CAS, after CAMS, Add worked Ptr=" & iPart
-                            TheCountsAR(6) = TheCountsAR(6) + 1
+                            TheCountsAR(CustomersAddedEn) = TheCountsAR(CustomersAddedEn) + 1
                             ' Response is module state. This reads the reply left there after the
                             ' add succeeded.
                             CustRet = Response.Detail
@@ -170,7 +170,7 @@ L3:
         QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", "")
 
         ' 17 slots, 0 to 16. Replaced by the caller's billing array when one is given.
-        ReDim CommonM.AddrAR(16)
+        ReDim CommonM.AddrAR(AddrMaxEn)
         If Not IsNothing(pBAddrAR) Then
             'UPGRADE_WARNING: Couldn't resolve default property of object pBAddrAR. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
             CommonM.AddrAR = pBAddrAR
@@ -224,7 +224,7 @@ L3:
 
         QBSetVal(CreditMemoAdd.Memo, pMemo, False, False, False, "")
         QBSetVal(CreditMemoAdd.CustomerMsgRef.FullName, pMsg, False, False, False, "")
-        Dim ToPrint As Boolean = aLanviToM.FormMain.lstOptSettingsInvoice.GetItemChecked(3)
+        Dim ToPrint As Boolean = aLanviToM.FormMain.lstOptSettingsInvoice.GetItemChecked(lstOptSettingsInvoiceSetToPrintEn)
         QBSetVal(CreditMemoAdd.IsToBePrinted, pToPrint, False, False, False, "")
         If QBCountry = "US" Then
             Dim DefaultTaxableSalesTaxCodeX As Object = DefaultTaxableSalesTaxCode

@@ -34,7 +34,7 @@ Partial Module qbCommon
         If bStop Then
             ' A pending stop is consumed here: the flag is reset and retB is set to 2 so the run
             ' reads as stopped, and nothing is sent.
-            VendorAddSub = False : bStop = False : retB = 2 : Exit Function
+            VendorAddSub = False : bStop = False : retB = MsgBoxResult.Cancel : Exit Function
         End If
         Dim vendorB As Boolean
         Dim pAddObjC As Object = pAddObj
@@ -84,7 +84,7 @@ Partial Module qbCommon
         ' Checked again after the address copy so a stop requested meanwhile ends the add before
         ' the common fields are built.
         If bStop Then
-            VendorAddSub = False : bStop = False : retB = 2 : Exit Function
+            VendorAddSub = False : bStop = False : retB = MsgBoxResult.Cancel : Exit Function
         End If
         'VENDOR COMN ADD MOD
         'BIG MACRO CALL
@@ -96,7 +96,7 @@ Partial Module qbCommon
             Exit Function
         End If
         ' Slot 11 counts successful vendor adds; slot 12 counts changes.
-        TheCountsAR(11) = TheCountsAR(11) + 1
+        TheCountsAR(VendorsAddedEn) = TheCountsAR(VendorsAddedEn) + 1
         Return True
 
 Err_Renamed:
@@ -186,7 +186,7 @@ Err_Renamed:
 
             If VendorModSub Then
                 ' Counted and logged only when the common builder reports success.
-                TheCountsAR(12) = TheCountsAR(12) + 1 'Number modded   - VERY BROAD THIS CAN CONTROL
+                TheCountsAR(VendorsModedEn) = TheCountsAR(VendorsModedEn) + 1 'Number modded   - VERY BROAD THIS CAN CONTROL
                 Call WriteErr("INFO" & vbTab & "Vendor " & TheName & " Changed", False) 'Sends to Errors form
             End If
 
@@ -203,6 +203,6 @@ Err_Renamed:
         Msg = "An internal error has prevented the update of the Vendor " & vbCrLf & Msg
         Call DoErrorsNoReturnStdCancel(Msg, "WARNING", "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True) 'pauses pgm indefinitely & displays msg
         ' A retB of 2 after the dialog is shown on the main form as a cancel.
-        If retB = 2 Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
+        If retB = MsgBoxResult.Cancel Then FormMain.lblMsg.Text = "Operations Canceled (CMS05835)"
     End Function
 End Module

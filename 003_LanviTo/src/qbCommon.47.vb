@@ -52,10 +52,10 @@ Partial Module qbCommon
                 Call QBSetVal(.VendorAddress.Addr2, pBAddrAR(1), False, False, False, "")
                 Call QBSetVal(.VendorAddress.Addr3, pBAddrAR(2), False, False, False, "")
                 Call QBSetVal(.VendorAddress.Addr4, pBAddrAR(3), False, False, False, "")
-                Call QBSetVal(.VendorAddress.City, pBAddrAR(13), False, False, False, "")
-                Call QBSetVal(.VendorAddress.State, pBAddrAR(14), False, False, False, "")
-                Call QBSetVal(.VendorAddress.PostalCode, pBAddrAR(15), False, False, False, "")
-                Call QBSetVal(.VendorAddress.Country, pBAddrAR(16), False, False, False, "")
+                Call QBSetVal(.VendorAddress.City, pBAddrAR(AddrCityEn), False, False, False, "")
+                Call QBSetVal(.VendorAddress.State, pBAddrAR(AddrStateEn), False, False, False, "")
+                Call QBSetVal(.VendorAddress.PostalCode, pBAddrAR(AddrZipEn), False, False, False, "")
+                Call QBSetVal(.VendorAddress.Country, pBAddrAR(AddrCountryEn), False, False, False, "")
             End If
             Call QBSetVal(.TermsRef.FullName, pTerms, False, False, False, "")
             Call QBSetVal(.CompanyName, pCompany, False, False, False, "")
@@ -124,7 +124,7 @@ Partial Module qbCommon
             QBCommonBoth.EditSequence = pVRet.EditSequence.GetValue()        ' do we care?
         End If
 
-        retB = 6
+        retB = MsgBoxResult.Yes
         QBCommonBoth.StatusCode = Response.StatusCode
         QBCommonBoth.StatusMessage = Response.StatusMessage
         QBCommonBoth.StatusSeverity = Response.StatusSeverity
@@ -149,14 +149,14 @@ Partial Module qbCommon
                     Msg = "Vendor Add failed, Vendor Already Defined " & lNOC & ", rec#=" & InCntWorkingOn & vbCrLf & Msg
                     Call fnDebug(Msg, 5, False, True, True, False)
                     Call DoErrorsNoReturnCancelStop(Msg, "WARNING" & vbTab & lNOC & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
-                    If retB = 2 Then
+                    If retB = MsgBoxResult.Cancel Then
                         aLanviToM.FormMain.lblMsg.Text = "Operation Aborted (CAS5823)"
                     End If
                     Exit Function
                 End If
                 lNOC = "Vendor " & lNOC & " in  transaction () not defined in " & AccntAP & ". Please correct and redo(CustAddComHdr)" & vbCrLf & "Continue? "
                 Call DoErrorsNoReturn(Msg & vbCrLf & lNOC, "ERROR" & vbTab & ExcelStuffM.Row & vbTab & vbTab, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNoCancel, 7, False, False, True, False)
-                If retB = 2 Then
+                If retB = MsgBoxResult.Cancel Then
                     aLanviToM.FormMain.lblMsg.Text = "Operation Canceled (CAS123)"
                     Exit Function
                 End If

@@ -83,13 +83,13 @@ Partial Module qbCommon
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & ExcelStuffM.Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
             ' Whether retB is 2 or not, the function returns False here. The label just tells the
             ' user the run was canceled.
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
                 Exit Function
             End If
         Else
             ' Counts only successful other name adds. Slot 11 counts vendor adds.
-            TheCountsAR(13) += 1 'other name add
+            TheCountsAR(OtherNmAddedEn) += 1 'other name add
             ' The added record is kept in the shared field so callers can read it after a True
             ' return.
             OtherNameRet = Response.Detail
@@ -179,12 +179,12 @@ ErrHandler:          ' ******************* here on after error with err number a
         If StatusCode > 1 Then
             Msg = "Error Adding other name " & pName & vbCrLf & Msg
             DoErrorsNoReturnCancel(Msg, "WARNING" & vbTab & ExcelStuffM.Row & vbTab & pName & vbTab & Msg, "Click YES to continue, NO to terminate, Cancel to cancel operation", MsgBoxStyle.YesNo, 7, False, False, True)
-            If retB = 2 Then
+            If retB = MsgBoxResult.Cancel Then
                 FormMain.lblMsg.Text = "Operation Canceled (ONAS03323)"
             End If
         Else
             VendorRet = Response.Detail
-            TheCountsAR(11) += 1 'vendor ret
+            TheCountsAR(VendorsAddedEn) += 1 'vendor ret
             Ok = True
         End If
         CommonM.fnDebug("Vendor Add From Check Sub Exit " & Ok, 5, False, True, True, False)

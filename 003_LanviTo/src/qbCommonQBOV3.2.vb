@@ -145,7 +145,7 @@ Module qbCommonQBOV3
     Public CurrencyDecPlacesIntAR() As Short
     Public CurrencySymbolAR() As String
     Public CurrencyThousandSepAR() As String
-    Public CurrencySysmbolPosAR() As Short
+    Public CurrencySymbolPosAR() As Short
     Public CurrencyXRateAR() As Double
     Public CurrencyDecSepAR() As String
     Public ThisCurrencyNdx As Short
@@ -534,10 +534,10 @@ L1:
         Msg = "Is Item Supports Sites Err=" & Ern & " " & Erd & " Last=" & WhereAT
         If MyTesting Then
             Stop
-            If Ern = -2147220725 Or Ern = 438 Then Resume Next
+            If Ern = -2147220725 Or Ern = ErrFunctionNotSupported438 Then Resume Next
             Resume
         End If
-        If Ern = -2147220725 Or Ern = 438 Then Resume Next
+        If Ern = -2147220725 Or Ern = ErrFunctionNotSupported438 Then Resume Next
         DoErrorsNoReturnStd(Msg, "ERROR", "Click YES to continue, NO to terminate", MsgBoxStyle.YesNo, 7, False, False, True, 1, True)
         Resume L0
     End Function
@@ -570,15 +570,15 @@ L1:
 
         aQBCom.QBSetVal(pAddrObj.Line4, pAddrAR(3), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.Note, pAddrAR(11), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.Note, pAddrAR(AddrNoteEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.Country, pAddrAR(16), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.Country, pAddrAR(AddrCountryEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.City, pAddrAR(13), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.City, pAddrAR(AddrCityEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.State, pAddrAR(14), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.State, pAddrAR(AddrStateEn), pBlanksOK, False, False, True, False, "")
 
-        aQBCom.QBSetVal(pAddrObj.PostalCode, pAddrAR(15), pBlanksOK, False, False, True, False, "")
+        aQBCom.QBSetVal(pAddrObj.PostalCode, pAddrAR(AddrZipEn), pBlanksOK, False, False, True, False, "")
 
         Return True
 L0:
@@ -900,7 +900,7 @@ L1:
         If QBOpened Then Return True
         ' retB = 2 is the cancel answer from the connect dialog, and the function then returns
         ' False.
-        If retB = 2 Then GoTo L2
+        If retB = MsgBoxResult.Cancel Then GoTo L2
 
 
         QBOpenV3 = QBOpenIt(False, False, False, False, pOutReason)
@@ -1432,7 +1432,7 @@ L21:
 
         DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNoCancel, 7, False, False, True, 1, True)
         ' retB = 2 is Cancel, and the reason is then also shown on the main form label.
-        If retB = 2 Then
+        If retB = MsgBoxResult.Cancel Then
 
             FormMain.lblMsg.Text = pOutReason
 
@@ -1588,7 +1588,7 @@ L0:
                             ' treat as a cancel.
                             If bStop Then
                                 bStopIgnore = False
-                                retB = 2
+                                retB = MsgBoxResult.Cancel
                                 GoTo L0
                             End If
                             ' With no company passed in, the user picks one from a modal form.

@@ -264,7 +264,7 @@ Partial Public Class QBAPIV3Cl
     ''' <summary>
     ''' TimeActivity Add_Sub
     ''' </summary>
-    Public Shared Function QBAPIdTimeActivityAddSub(ByVal pDate As Date,
+    Public Shared Function QBAPITimeActivityAddSub(ByVal pDate As Date,
                                           ByVal pStartTime As Date,
                                           ByVal pEndTime As Date,
                                           ByVal pHours As Integer,
@@ -346,7 +346,7 @@ Partial Public Class QBAPIV3Cl
         ' Proceeds when getQBIds succeeds or when RetB is anything but 2. Otherwise the add is
         ' skipped and the function exits with False and whatever reason is already set.
         If getQBIds(tmpCustomerId, tmpVendorId, tmpEmployeeId, tmpItemId, tmpClassId, tmpDepartmentId, tmpCustomer, tmpVendor, tmpEmployee, tmpItem, tmpClass, tmpDepartment, tmpCustomerId2, tmpVendorId2, tmpEmployeeId2, strOut) _
-            OrElse (RetB <> 2) Then
+            OrElse (RetB <> vbCancel) Then
             ' A Date compared with Nothing is compared with Date.MinValue. A missing pDate falls
             ' back to pStartTime. If both are missing, no TxnDate is sent.
             If pDate > Nothing OrElse pStartTime > Nothing Then
@@ -363,7 +363,7 @@ Partial Public Class QBAPIV3Cl
                 ' match is used. A miss ends the add.
                 If String.IsNullOrEmpty(tmpItemPayrollId) Then
 
-                    Dim itemQueryResp As List(Of Intuit.Ipp.Data.Item) = QBAPIItemQuerySub(pItemPayroll, Nothing, "", False, -1, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
+                    Dim itemQueryResp As List(Of Intuit.Ipp.Data.Item) = QBAPIItemQuerySub(pItemPayroll, Nothing, "", False, -1, "", Nothing, True, True, False, ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", "")
                     If Not itemQueryResp Is Nothing AndAlso itemQueryResp.Count > 0 Then
                         tmpItemPayrollId = DirectCast(itemQueryResp(0), IntuitEntity).Id
                         pTimeActivityAdd.PayrollItemRef = New ReferenceType() With {

@@ -187,7 +187,7 @@ Partial Public Class QBAPIV3Cl
                 QBSetVal(NewVal, pName)
                 .DisplayName = NewVal
 
-                .FamilyName = QBTrunc(pLName, 25)
+                .FamilyName = QBTrunc(pLName, QBOFldMaxLen.FamilyName)
                 .GivenName = pFName
                 .MiddleName = pMName
                 .Title = pTitle
@@ -223,23 +223,23 @@ Partial Public Class QBAPIV3Cl
                     pEmployee.PrimaryAddr.Line3 = pAddrAR(2)
                     pEmployee.PrimaryAddr.Line4 = pAddrAR(3)
                     pEmployee.PrimaryAddr.Line5 = pAddrAR(4)
-                    pEmployee.PrimaryAddr.City = pAddrAR(13)
-                    pEmployee.PrimaryAddr.CountrySubDivisionCode = pAddrAR(14)
-                    pEmployee.PrimaryAddr.PostalCode = pAddrAR(15)
-                    pEmployee.PrimaryAddr.Country = pAddrAR(16)
+                    pEmployee.PrimaryAddr.City = pAddrAR(AddrCityEn)
+                    pEmployee.PrimaryAddr.CountrySubDivisionCode = pAddrAR(AddrCountrySubDivisionEn)
+                    pEmployee.PrimaryAddr.PostalCode = pAddrAR(AddrZipEn)
+                    pEmployee.PrimaryAddr.Country = pAddrAR(AddrCountryEn)
                 End If
 
                 ' All four numbers are built anew every time, so existing numbers are replaced
                 ' even when no value is passed. Values longer than 21 characters are cut to 21.
                 Dim pphone_ As New TelephoneNumber
                 .PrimaryPhone = New TelephoneNumber
-                .PrimaryPhone.FreeFormNumber = Left(pPhone, 21)
+                .PrimaryPhone.FreeFormNumber = Left(pPhone, QBOFldMaxLen.Phone)
                 .AlternatePhone = New TelephoneNumber
-                .AlternatePhone.FreeFormNumber = Left(pPhoneAlt, 21)
+                .AlternatePhone.FreeFormNumber = Left(pPhoneAlt, QBOFldMaxLen.Phone)
                 .Mobile = New TelephoneNumber
-                .Mobile.FreeFormNumber = Left(pPhoneMobile, 21)
+                .Mobile.FreeFormNumber = Left(pPhoneMobile, QBOFldMaxLen.Phone)
                 .Fax = New TelephoneNumber
-                .Fax.FreeFormNumber = Left(pFax, 21)
+                .Fax.FreeFormNumber = Left(pFax, QBOFldMaxLen.Phone)
 
                 NewVal = .SSN
                 QBSetVal(NewVal, pSSn)

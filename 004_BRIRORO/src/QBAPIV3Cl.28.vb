@@ -18,7 +18,7 @@ Partial Public Class QBAPIV3Cl
 	Public Shared Function QBAPIEstimateQuerySub(Optional ByVal pName As String = Nothing,
 		Optional ByVal pId As String = "",
 		Optional ByVal pNameId As String = "",
-		Optional ByVal pFullyQualifiedpName As String = "",
+		Optional ByVal pFullyQualifiedName As String = "",
 		Optional ByVal pDocNum As String = "",
 		Optional ByVal pTxnDateFrom As String = "", Optional ByVal pTxnDateTo As String = "",
 		Optional ByVal pModDateFrom As String = "", Optional ByVal pModTimeFrom As String = "",
@@ -73,7 +73,7 @@ Partial Public Class QBAPIV3Cl
 					' For a qualified name, only the last colon-separated part is looked up, e.g.
 					' "A:B:C" becomes "C".
 					If pName.Contains(":") Then
-						pFullyQualifiedpName = pName
+						pFullyQualifiedName = pName
 						Dim splits() As String = Split(pName, ":")
 						pName = splits(splits.Length - 1)
 					End If
@@ -158,8 +158,8 @@ Partial Public Class QBAPIV3Cl
 		End Try
 
 		Dim sRet As String = ""
-		Dim batchNum As Integer
-		batchNum = Val(myCountSt)
+		Dim batchSize As Integer
+		batchSize = Val(myCountSt)
 		Try
 			' pOutCollection was cleared on entry, so every call fills a fresh collection.
 			If pOutCollection Is Nothing Then
@@ -171,7 +171,7 @@ Partial Public Class QBAPIV3Cl
 			Do
 				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
+				sRet = sql1.Replace("%start%", Format(bigCt * batchSize + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Estimate Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)
@@ -221,7 +221,7 @@ fini:
 	Public Shared Function QBAPIInvoiceQuerySub(Optional ByVal pName As String = Nothing,
 		Optional ByVal pId As String = "",
 		Optional ByVal pNameId As String = "",
-		Optional ByVal pFullyQualifiedpName As String = "",
+		Optional ByVal pFullyQualifiedName As String = "",
 		Optional ByVal pDocNum As String = "",
 		Optional ByVal pDocNumFrom As String = "",
 		Optional ByVal pDocNumTo As String = "",
@@ -274,7 +274,7 @@ fini:
 					WhereIs = " AND "
 				ElseIf pName <> "" Then
 					If pName.Contains(":") Then
-						pFullyQualifiedpName = pName
+						pFullyQualifiedName = pName
 						Dim splits() As String = Split(pName, ":")
 						pName = splits(splits.Length - 1)
 					End If
@@ -410,8 +410,8 @@ fini:
 		End Try
 
 		Dim sRet As String = ""
-		Dim batchNum As Integer
-		batchNum = Val(myCountSt)
+		Dim batchSize As Integer
+		batchSize = Val(myCountSt)
 		Try
 			If pOutCollection Is Nothing Then
 				pOutCollection = New Collection
@@ -422,7 +422,7 @@ fini:
 			Do
 				' Batch n starts at n * page size + 1. For example, bigCt 2 with page size 1000 gives
 				' STARTPOSITION 2001.
-				sRet = sql1.Replace("%start%", Format(bigCt * batchNum + 1, "0"))
+				sRet = sql1.Replace("%start%", Format(bigCt * batchSize + 1, "0"))
 
 				CommonStubNew.fnDebug("AB API Invoice Query Sub SQL=" & sRet, 5)
 				objRe = myQueryService.ExecuteIdsQuery(sRet)

@@ -22,7 +22,7 @@ Partial Public Class QBAPIV3Cl
     ''' records are returned and also added to pOutCollection. A string left at Nothing compares
     ''' equal to "" here, so an unset pName counts as empty.
     ''' </summary>
-    Public Shared Function QBAPITimeActivityQuerySub(Optional pName As String = Nothing, Optional pId As String = "", Optional pNameId As String = "", Optional pFullyQualifiedpName As String = "", Optional pDocNum As String = "", Optional pDocNumFrom As String = "", Optional pDocNumTo As String = "", Optional pTxnDateFrom As String = "", Optional pTxnDateTo As String = "", Optional pModDateFrom As String = "", Optional pModTimeFrom As String = "", Optional pModDateTo As String = "", Optional pModTimeTo As String = "", Optional pCreateDateFrom As String = Nothing, Optional pCreateTimeFrom As String = Nothing, Optional pCreateDateTo As String = Nothing, Optional pCreateTimeTo As String = Nothing, Optional pIDAR() As String = Nothing, Optional pPaidStatus As QBAPIV3Cl.enPaidStatus = enPaidStatus.psAll, Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As TimeActivity = Nothing, Optional ByRef pOutCollection As Collection = Nothing, Optional pSortFld As String = "", Optional pSortOrderDescending As Boolean = False, Optional pDoStartingWith As Boolean = False, Optional pEndingWildCard As String = "", Optional ByRef pOutReason As String = "") As List(Of TimeActivity)
+    Public Shared Function QBAPITimeActivityQuerySub(Optional pName As String = Nothing, Optional pId As String = "", Optional pNameId As String = "", Optional pFullyQualifiedName As String = "", Optional pDocNum As String = "", Optional pDocNumFrom As String = "", Optional pDocNumTo As String = "", Optional pTxnDateFrom As String = "", Optional pTxnDateTo As String = "", Optional pModDateFrom As String = "", Optional pModTimeFrom As String = "", Optional pModDateTo As String = "", Optional pModTimeTo As String = "", Optional pCreateDateFrom As String = Nothing, Optional pCreateTimeFrom As String = Nothing, Optional pCreateDateTo As String = Nothing, Optional pCreateTimeTo As String = Nothing, Optional pIDAR() As String = Nothing, Optional pPaidStatus As QBAPIV3Cl.enPaidStatus = enPaidStatus.psAll, Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As TimeActivity = Nothing, Optional ByRef pOutCollection As Collection = Nothing, Optional pSortFld As String = "", Optional pSortOrderDescending As Boolean = False, Optional pDoStartingWith As Boolean = False, Optional pEndingWildCard As String = "", Optional ByRef pOutReason As String = "") As List(Of TimeActivity)
         Dim sCols As String = "" ' only applies to QBO for QB passed as is from Connector
         Dim sCriteria As String = ""
         Dim sSQL As String = "SELECT * FROM TimeActivity "
@@ -69,7 +69,7 @@ Partial Public Class QBAPIV3Cl
                     ' In a colon-separated name, only the last segment is looked up. For example,
                     ' "Parent:Child" becomes "Child".
                     If pName.Contains(":") Then
-                        pFullyQualifiedpName = pName
+                        pFullyQualifiedName = pName
                         Dim sa As String()
                         sa = Split(pName, ":", , vbTextCompare)
                         pName = sa(sa.Length - 1)
@@ -217,8 +217,8 @@ Partial Public Class QBAPIV3Cl
             ' Pages are fetched until one comes back empty. The "%start%" placeholder is rewritten
             ' as page index times the page size plus one: with the 1000 limit, the 1-based
             ' positions are 1, 1001, 2001 and so on. 99999 caps the number of pages.
-            For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
+            For pageNdx = 0 To 99999
+                sSQL2 = sSQL.Replace("%start%", Format(pageNdx * resultsCount + 1, "0"))
                 trc = "AB API TimeActivity Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)
@@ -274,7 +274,7 @@ Catch1:
     ''' are returned and also added to pOutCollection. Modification-date and creation-date arguments
     ''' add no filter.
     ''' </summary>
-    Public Shared Function QBAPIPaymentQuerySub(Optional pName As String = Nothing, Optional pId As String = Nothing, Optional pNameId As String = "", Optional pFullyQualifiedpName As String = Nothing, Optional pDocNum As String = Nothing, Optional pTxnDateFrom As String = Nothing, Optional pTxnDateTo As String = Nothing, Optional pModDateFrom As String = Nothing, Optional pModTimeFrom As String = Nothing, Optional pModDateTo As String = Nothing, Optional pModTimeTo As String = Nothing, Optional pCreateDateFrom As String = Nothing, Optional pCreateTimeFrom As String = Nothing, Optional pCreateDateTo As String = Nothing, Optional pCreateTimeTo As String = Nothing, Optional pIDAR() As String = Nothing, Optional pPaidStatus As QBAPIV3Cl.enPaidStatus = enPaidStatus.psAll, Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Payment = Nothing, Optional ByRef pOutCollection As Collection = Nothing, Optional pDoQueryIfNotInArray As Boolean = True, Optional ByRef pOutIsProject As Boolean = False, Optional ByRef pOutReason As String = "") As List(Of Intuit.Ipp.Data.Payment)
+    Public Shared Function QBAPIPaymentQuerySub(Optional pName As String = Nothing, Optional pId As String = Nothing, Optional pNameId As String = "", Optional pFullyQualifiedName As String = Nothing, Optional pDocNum As String = Nothing, Optional pTxnDateFrom As String = Nothing, Optional pTxnDateTo As String = Nothing, Optional pModDateFrom As String = Nothing, Optional pModTimeFrom As String = Nothing, Optional pModDateTo As String = Nothing, Optional pModTimeTo As String = Nothing, Optional pCreateDateFrom As String = Nothing, Optional pCreateTimeFrom As String = Nothing, Optional pCreateDateTo As String = Nothing, Optional pCreateTimeTo As String = Nothing, Optional pIDAR() As String = Nothing, Optional pPaidStatus As QBAPIV3Cl.enPaidStatus = enPaidStatus.psAll, Optional ByRef pOutID As String = "", Optional ByRef pOutSyncToken As String = "", Optional ByRef pOutRetObj As Intuit.Ipp.Data.Payment = Nothing, Optional ByRef pOutCollection As Collection = Nothing, Optional pDoQueryIfNotInArray As Boolean = True, Optional ByRef pOutIsProject As Boolean = False, Optional ByRef pOutReason As String = "") As List(Of Intuit.Ipp.Data.Payment)
         Dim sCols As String = "" ' only applies to QBO for QB passed as is from Connector
         Dim sCriteria As String = ""
         Dim sSQL As String = "SELECT * FROM Payment "
@@ -406,8 +406,8 @@ Catch1:
                 pOutCollection = New Collection
             End If
             Dim rec As Intuit.Ipp.Data.Payment = Nothing
-            For startPos = 0 To 99999
-                sSQL2 = sSQL.Replace("%start%", Format(startPos * resultsCount + 1, "0"))
+            For pageNdx = 0 To 99999
+                sSQL2 = sSQL.Replace("%start%", Format(pageNdx * resultsCount + 1, "0"))
                 trc = "AB API Payment Query Sub SQL=" & sSQL2
                 Call fnDebug(trc, 5, False, True)
                 entities = results.ExecuteIdsQuery(sSQL2)

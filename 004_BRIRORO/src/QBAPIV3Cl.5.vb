@@ -245,7 +245,7 @@ Err_Renamed:
         End If
 
         ' The document number is passed through QBTrunc with a length of 21.
-        pOutTransfer.DocNumber = QBTrunc(pDocNo, 21, False, "")
+        pOutTransfer.DocNumber = QBTrunc(pDocNo, QBOFldMaxLen.DocNo, False, "")
         pOutTransfer.TxnSource = pTxnSource
 
 
@@ -537,7 +537,7 @@ FTRHErr:
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' RetB of 2 changes only the status text. Either way, execution resumes at End1 and
         ' returns False.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (ILA38)"
         End If
         Resume End1

@@ -167,7 +167,7 @@ Partial Public Class QBAPIV3Cl
         pVendorCredit.VendorRef = New ReferenceType()
         pVendorCredit.VendorRef.Value = InVendorId
         '================
-        If pDocNum <> "" Then pVendorCredit.DocNumber = QBTrunc(pDocNum, 21, False, "")  'QB TXN_NUM 21 char 
+        If pDocNum <> "" Then pVendorCredit.DocNumber = QBTrunc(pDocNum, QBOFldMaxLen.DocNo, False, "")  'QB TXN_NUM 21 char 
         '================
         If pTxnDate <> "" Then
             ' IsDate is checked first so that Date.Parse, which uses the current culture, is not
@@ -227,8 +227,8 @@ Partial Public Class QBAPIV3Cl
             ' keeps only the first match.
             If String.IsNullOrEmpty(tmpDepartmentID) Then
                 'Dept not found by Id, try by name
-                Dim tmpDeparmentAr As List(Of Department) = QBAPIDepartmentQuerySub(pDepartment, Nothing, "", "", Nothing, "")
-                If tmpDeparmentAr Is Nothing OrElse tmpDeparmentAr.Count < 1 Then
+                Dim tmpDepartmentAr As List(Of Department) = QBAPIDepartmentQuerySub(pDepartment, Nothing, "", "", Nothing, "")
+                If tmpDepartmentAr Is Nothing OrElse tmpDepartmentAr.Count < 1 Then
                     pOutReason = "Department/Location not found " & pDepartment
                     Return False
                 Else

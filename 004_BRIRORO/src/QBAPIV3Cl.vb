@@ -49,7 +49,7 @@ Partial Public Class QBAPIV3Cl
     ''' <summary>
     ''' These account subtype names are held per instance, unlike the Shared data around them.
     ''' </summary>
-    Public AcccountNoSubTypesAR() As String = {"UndepositedFunds", "OpeningBalanceEquity", "RetainedEarnings", _
+    Public AccountNoSubTypesAR() As String = {"UndepositedFunds", "OpeningBalanceEquity", "RetainedEarnings", _
                                                "CashReceiptIncome", "CashExpenditureExpense", "ExchangeGainOrLoss"}
     Public Const Unauthorized401Con As String = "Unauthorized-401"
     Public Shared QBOSubscriptionStatus As String = ""
@@ -777,8 +777,7 @@ Partial Public Class QBAPIV3Cl
             OkNow = True
         End If
         ' Concatenating the Boolean puts "True" or "False" into the text.
-        Dim TCNM As String = "Country House Keeper Exit " & OkNow & " " & pOutReason & " country=" & QBCountry
-        CommonStubNew.fnDebug(TCNM, 5, False, True, True, False, False)
+        CommonStubNew.fnDebug("Country House Keeper Exit " & OkNow & " " & pOutReason & " country=" & QBCountry, 5, False, True, True, False, False)
         ' This always returns True, whether or not the tax codes loaded. Callers can learn the
         ' outcome only from pOutReason and the debug line above.
         Return True

@@ -101,7 +101,7 @@ NxtTime:
                     ' Joins the date part of pFromModDate with the time of day of pFromModTime;
                     ' for example "5/11/2010" and "12:01 AM" give 2010-05-11 00:01:00. With no
                     ' from time, FromModDateTime keeps its default Date value.
-                    FromModDateTime = CDate(CStr(dto.ToString("yyyy-MM-dd")) & " " & CStr(CDate(pFromModTime).ToString("HH:mm:ss")))
+                    FromModDateTime = CDate(dto.ToString("yyyy-MM-dd") & " " & CDate(pFromModTime).ToString("HH:mm:ss"))
                 End If
             End If
 
@@ -155,7 +155,7 @@ NxtTime:
                     ' otherwise the remaining matches are still processed.
                     If pAddToARandCollection Then
                         'Bug 8052
-                        If Not AddCustomerToARFromRet(CustomerRet, CustomerNdx, True, Nothing, True, "", False, -5, pOutReason) Then If RetB = 2 Then GoTo BailOutOfNo
+                        If Not AddCustomerToARFromRet(CustomerRet, CustomerNdx, True, Nothing, True, "", False, -5, pOutReason) Then If RetB = vbCancel Then GoTo BailOutOfNo
                     End If
                 Next
                 Exit Do
@@ -201,7 +201,7 @@ CustomerQuerySubErr:
         Msg = "Unable to complete Customer Query " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (CUQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (CUQ38)"
         Resume BailOutOfNo
 
     End Function

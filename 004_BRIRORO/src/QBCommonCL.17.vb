@@ -40,8 +40,7 @@ Partial Public Class QBCommonCL
                 Exit Try
             End If
 
-            Dim Tst1 As String = ""
-            QBOpen(Tst1, True, False, "", False, True, "XML", "")
+            QBOpen("", True, False, "", False, True, "XML", "")
             QBAPIV3Cl.CustomerMod = New Intuit.Ipp.Data.Customer
             QBAPIV3Cl.CustomerMod.Id = pListID
             QBAPIV3Cl.CustomerMod.SyncToken = pEditSequence
@@ -70,7 +69,7 @@ Partial Public Class QBCommonCL
 
             DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
             ' A RetB of 2 only sets a status message. The function still returns False.
-            If RetB = 2 Then
+            If RetB = vbCancel Then
                 formMainlblMsgText = "Operation aborted (CMD38)"
             End If
 
@@ -90,7 +89,7 @@ Jmd2:
         ' Purpose:   Add line to sales receipt on remote server 
         '------------------------------------------------------------------------------
         Dim XX As Boolean
-        Dim nCust As Integer = 0
+        Dim TaxNdx As Integer = 0
         Dim Erm As String
         Dim res As Integer
         Dim RetI As Integer
@@ -114,12 +113,12 @@ Jmd2:
             If pTaxableStr.ToUpper.StartsWith("Y") OrElse
                 pTaxableStr.ToUpper.StartsWith("T") OrElse
                 pTaxableStr.ToUpper.StartsWith("1") Then
-                nCust = QBAPIV3Cl.GetTaxCodeNdx("", False, pOutInTaxCodeId, "")
-                If nCust < 0 Then
+                TaxNdx = QBAPIV3Cl.GetTaxCodeNdx("", False, pOutInTaxCodeId, "")
+                If TaxNdx < 0 Then
                     pOutReason = "Tax Code Id not found " & pOutInTaxCodeId & " " & pName
                     GoTo Jmd5
                 End If
-                pTaxCode = QBAPIV3Cl.TaxCodeAR(nCust)
+                pTaxCode = QBAPIV3Cl.TaxCodeAR(TaxNdx)
             End If
         End If
         ' When Doing is "L", the receipt header step is skipped and only the line is built.
@@ -161,7 +160,7 @@ Jmd6:
         Msg = "Unable to complete Customer Add  " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (CAAA38)"
         End If
 
@@ -203,7 +202,7 @@ Jmd5:
         Msg = "Unable to complete TrnsSales Line Add " & vbCrLf & Msg
         pOutReason = Msg
         DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation aborted (TST38)"
         End If
         Exit Function

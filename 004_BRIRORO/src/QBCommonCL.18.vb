@@ -174,7 +174,7 @@ CatchErr:
 		pOutReason = Msg
 		DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
 		' A dialog result of 2 sets the main form message to report the operation as aborted.
-		If RetB = 2 Then formMainlblMsgText = "Operation aborted (CMD38)"
+		If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (CMD38)"
 		' Resume clears the error state, so the exit logging below runs as it would after a normal
 		' return.
 		Resume Exitpt
@@ -214,11 +214,11 @@ Exitpt:
 		QBSetVal(pAddrObj.Addr2, pAddrAR(1), pBlanksOK, False, False, True, False, "")
 		QBSetVal(pAddrObj.Addr3, pAddrAR(2), pBlanksOK, False, False, True, False, "")
 		QBSetVal(pAddrObj.Addr4, pAddrAR(3), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.Note, pAddrAR(11), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.Country, pAddrAR(16), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.City, pAddrAR(13), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.CountrySubDivisionCode, pAddrAR(14), pBlanksOK, False, False, True, False, "")
-		QBSetVal(pAddrObj.PostalCode, pAddrAR(15), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.Note, pAddrAR(AddrNoteEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.Country, pAddrAR(AddrCountryEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.City, pAddrAR(AddrCityEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.CountrySubDivisionCode, pAddrAR(AddrCountrySubDivisionEn), pBlanksOK, False, False, True, False, "")
+		QBSetVal(pAddrObj.PostalCode, pAddrAR(AddrZipEn), pBlanksOK, False, False, True, False, "")
 		Return True
 
 CatchErr:

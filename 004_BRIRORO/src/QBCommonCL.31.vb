@@ -46,14 +46,11 @@ Partial Public Class QBCommonCL
                                          Optional pObj As Object = Nothing,
                                          Optional pBillable As String = "",
                                          Optional ByRef pOutReason As String = "") As Boolean
-        Dim D8 As String
-        Dim D09 As String
-        Dim D11Sr As Intuit.Ipp.Data.Account
+        Dim AccountObj As Intuit.Ipp.Data.Account
         pOutReason = ""
 
         Try
-            D8 = "Purchase Line Add Sub Entered " & pName & " Item=" & pItem & " Accnt=" & pAccnt
-            Call fnDebug(D8, 5, False, True, True, False, False)
+            Call fnDebug("Purchase Line Add Sub Entered " & pName & " Item=" & pItem & " Accnt=" & pAccnt, 5, False, True, True, False, False)
 
 
             ' With nothing to post against, the line is refused and the function returns False;
@@ -85,7 +82,7 @@ Partial Public Class QBCommonCL
                                                          pClear, pBillable, False, pOutReason)
             ElseIf pAccnt <> "" Then
                 PurchaseLineAddSub = QBAPIAccountBasedExpenseLineAdd(pLineAR, pAmt, pAccnt, pOutInAccntId, pDesc, pTaxCode, Nothing,
-                                                              pClass, pOutInClassListId, pCust, pOutInCustListId, "", "", D11Sr, "", pClear, pBillable, False, pOutReason)
+                                                              pClass, pOutInClassListId, pCust, pOutInCustListId, "", "", AccountObj, "", pClear, pBillable, False, pOutReason)
 
             ElseIf pItem = "" And pListID = "" Then
                 pOutReason = "Item and Account, etc. are missing "
@@ -107,8 +104,7 @@ Partial Public Class QBCommonCL
 CloseNow:
         ' PurchaseLineAddSub still holds False here when the check above failed or an exception
         ' came before a branch set it.
-        D09 = "Purchase Line Add Sub Exit " & PurchaseLineAddSub & " " & pOutReason
-        Call fnDebug(D09, 5, False, True, True, False, False)
+        Call fnDebug("Purchase Line Add Sub Exit " & PurchaseLineAddSub & " " & pOutReason, 5, False, True, True, False, False)
 
         Return PurchaseLineAddSub
 
@@ -139,12 +135,11 @@ CloseNow:
                                          Optional ByRef pObj As Object = Nothing,
                                          Optional ByRef pOutReason As String = "") As Boolean
 
-        Dim D07Bool As Boolean
-        Dim D08 As String
+        Dim RetBool As Boolean
         pOutReason = ""
 
         Try
-            D07Bool = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing,
+            RetBool = QBAPIAddItemBasedExpenseLine(pLineAR, pItem, pListID, pDesc, pCost, pQty, pAmt, Nothing,
                                                      pTaxCode, Nothing, pClass, pOutInClassListID, Nothing, Nothing, Nothing, Nothing, "", "", pCLear, "", False, pOutReason)
         Catch ex As Exception
             Ern = Err.Number
@@ -156,11 +151,10 @@ CloseNow:
                              "Hit YES to continue, NO to terminate", 4, 7, False, False, True, 1, True, Nothing)
         End Try
 
-        D08 = "Item Line Add Sub Exit " & D07Bool & " " & pOutReason
-        Call fnDebug(D08, 5, False, True, True, False, False)
+        Call fnDebug("Item Line Add Sub Exit " & RetBool & " " & pOutReason, 5, False, True, True, False, False)
         ' Returns the result of the item line add; pOutReason and the log give the reason for a
         ' failure.
-        Return D07Bool
+        Return RetBool
 
     End Function
     ''' <summary>
@@ -209,9 +203,7 @@ CloseNow:
 
 
 CloseNow:
-        Dim DCO As String
-        DCO = "Journal Entry Add Sub Exit " & JournalEntryAddSub & " " & pOutReason
-        Call fnDebug(DCO, 5, False, True, True, False, False)
+        Call fnDebug("Journal Entry Add Sub Exit " & JournalEntryAddSub & " " & pOutReason, 5, False, True, True, False, False)
 
         Return JournalEntryAddSub
 
@@ -264,12 +256,11 @@ JEASErr:
                                             Optional pTaxOnStr As String = "",
                                             Optional ByRef pOutReason As String = "") As Boolean
         Dim D07 As String = ""
-        Dim D08 As String
+        Dim CreditAmtStr As String
         On Error GoTo JEASErr
         pOutReason = ""
 
-        D08 = "Journal Entry line Add Sub Enetred " & pAccnt & " " & pAmt & " " & pDate & " Tax Code=" & pTaxCode & " Tax CodeId=" & pTaxCodeId & " TaxOn=" & pTaxOnStr & " Class=" & pClass & " ClassID=" & pClassID
-        Call fnDebug(D08, 5, False, True, True, False, False)
+        Call fnDebug("Journal Entry line Add Sub Enetred " & pAccnt & " " & pAmt & " " & pDate & " Tax Code=" & pTaxCode & " Tax CodeId=" & pTaxCodeId & " TaxOn=" & pTaxOnStr & " Class=" & pClass & " ClassID=" & pClassID, 5, False, True, True, False, False)
         If pLineAR Is Nothing Then pLineAR = New List(Of Intuit.Ipp.Data.Line)
         ' Starting a new entry through JournalEntryAddSub replaces pLineAR with an empty list, so
         ' lines already collected are dropped whenever pJournalEntryAdd is Nothing or Doing is not
@@ -302,8 +293,8 @@ JEASErr:
         ElseIf (Val(pAmt) < 0) Or (pDC = "C") Then
             ' The credit line takes the absolute amount: "-250" gives 250, and "100" with pDC "C"
             ' gives 100.
-            D08 = Math.Abs(CDbl(pAmt))
-            JournalEntryLineAddSub = JournalEntryCreditLineAddSub(D08, pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID,
+            CreditAmtStr = Math.Abs(CDbl(pAmt))
+            JournalEntryLineAddSub = JournalEntryCreditLineAddSub(CreditAmtStr, pLineAR, pDate, pMemo, pAccnt, pOutInAccntID, pName, pNameID,
                                                         pNameTypeStr, pClass, pClassID, pDepartment, pDepartmentId, pTaxCode, pTaxCodeId, Nothing, False, pTaxOnStr, pOutReason)
         Else
             JournalEntryLineAddSub = JournalEntryDebitLineAddSub(pAmt, pLineAR, pAccnt, pOutInAccntID, pDate, pMemo, pName, pNameID,

@@ -55,19 +55,15 @@ Partial Public Class QBCommonCL
 
         vDebugStr = ""
 
-        Dim vMode As Boolean = True
-        Dim vSql As Boolean = False
-        Dim vBuff As String = ""
-        Dim vReset As Boolean = False
         'Cant do this for this one - only a single item - get it by name - get will be explicit
 
-        If QBOpen(vDebugStr, vMode, vSql, vBuff, vReset, True, "XML", pOutReason) Then    'Nothing is read if QB did not open
+        If QBOpen(vDebugStr, True, False, "", False, True, "XML", pOutReason) Then    'Nothing is read if QB did not open
 
             Dim Retry As Integer = 1
             ' The body runs at most once: every path leaves by Return, GoTo or Exit Do.
             Do While Retry
 
-                vQBResp = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, 9, "", Nothing, True, True, False, -4, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
+                vQBResp = QBAPIV3Cl.QBAPIItemQuerySub(pName, Nothing, "", False, 9, "", Nothing, True, True, False, QBAPIV3Cl.ENMatchCriterion.enDefault, "", "", False, "", False, Nothing, 0, -33, -3, Nothing, Nothing, False, "", "", "", "", "", "", "", "", "", "", False, "", pOutReason)
                 StatusCode = Response.StatusCode
                 StatusMessage = Response.StatusMessage
                 StatusSeverity = Response.StatusSeverity
@@ -333,7 +329,7 @@ L1:
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
         ' A RetB of 2 sets bStop so the running process halts.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If
@@ -356,7 +352,7 @@ L4: 'Signal Errors
         Msg = Msg & " Data=" & pDat
         pOutReason = Msg
         DoErrorsNoReturn(Msg, "ERROR" & vbTab & InCntWorkingOn & vbTab & Msg, "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             bStop = True
             formMainlblMsgText = "Operation Stopped (QSV2057)"
         End If

@@ -37,10 +37,7 @@ Partial Public Class QBCommonCL
 
         fnDebug("ReceivePayment Mod sub entered " & pTxnID & "/" & pEditSeq, 5)
 
-        Dim openedStr As String = ""
-        Dim closedStr As String = ""
-
-        QBOpen(openedStr, True, False, closedStr, False)
+        QBOpen("", True, False, "", False)
 
         ' Clears any earlier requests so that only this modification is sent.
         RequestMsgSet.ClearRequests()
@@ -92,7 +89,7 @@ CommonHandler:
         pOutReason = Msg
         DoErrorsNoReturnStdCancel(Msg, ErrorToString(), "Hit YES to continue, NO to terminate, Cancel to STOP process")
         ' A return of 2 means the user chose Cancel.
-        If RetB = 2 Then
+        If RetB = vbCancel Then
             formMainlblMsgText = "Operation Canceled (IMS2829)"
         End If
         ' Jumps to the exit label so the exit log is always written, and clears the error.
@@ -122,21 +119,18 @@ CommonHandler:
                             Optional ByVal pOpenedStr As String = "",
                             Optional ByRef pOutReason As String = "") As Boolean
 
-        On Error GoTo ItemQueryError
+        On Error GoTo CreditMemoQueryError
         pOutReason = ""
         pOutTxnID = ""
         pOutEditSequence = ""
         pOutRetObj = Nothing
         ' pCol stays Nothing unless pDoCollection is set and at least one memo is found.
         pCol = Nothing
-        Dim openedStr As String = ""
-        Dim closedStr As String = ""
-
         fnDebug("CreditMemo Query Sub " & pName & ", " & pRefNo & ", " & pFromTxnDate & "-" & pToTxnDate & ", " & MyTesting, 5)
         WhereAt = "IQS,  Entry "
 
 
-        QBOpen(openedStr, True, False, closedStr, False)
+        QBOpen("", True, False, "", False)
         CreditMemoRetList = QBAPICreditMemoQuerySub(pName, pTxnID, pRefNo, pFromTxnDate, pToTxnDate, pFromModDate, pFromModTime, pToModDate, pToModTime, , , , pTxnIDAR, pOutTxnID, pOutEditSequence, , pOpenedStr, pOutReason)
 
         ' True only when the query returns at least one credit memo.
@@ -145,8 +139,8 @@ CommonHandler:
 
             If pDoCollection = True Then
                 pCol = New Collection
-                For Each ReceivePaymentObj As Intuit.Ipp.Data.CreditMemo In CreditMemoRetList
-                    pCol.Add(ReceivePaymentObj)
+                For Each CreditMemoObj As Intuit.Ipp.Data.CreditMemo In CreditMemoRetList
+                    pCol.Add(CreditMemoObj)
                 Next
             End If
 
@@ -157,7 +151,7 @@ CreditMemoQuerySubExit:
         fnDebug("CreditMemo Query Sub Exit " & CreditMemoQuerySub & " " & pOutReason, 5)
         Exit Function
 
-ItemQueryError:
+CreditMemoQueryError:
         Ern = Err.Number
         Erd = Err.Description
 

@@ -65,8 +65,6 @@ Partial Public Class QBCommonCL
 
         Call fnDebug("CreditMemo Add Sub " & pName, 5, False, True, True, False, False)
 
-        Dim LocStr As String
-        Dim SlwConnect As Boolean
         Dim LocItemID As String
         CreditMemoLinesAR = New List(Of Intuit.Ipp.Data.Line)
 
@@ -76,7 +74,7 @@ Partial Public Class QBCommonCL
             LPrintStatus = pPrintStatus
         Else
             If pSetToPrint = True Then
-                LPrintStatus = "NeedToPrint".ToString()
+                LPrintStatus = "NeedToPrint"
             End If
         End If
 
@@ -88,13 +86,11 @@ Partial Public Class QBCommonCL
             LEmailStatus = pEmailStatus
         Else
             If pSetToEmail = True Then
-                LEmailStatus = "NeedToSend".ToString()
+                LEmailStatus = "NeedToSend"
             End If
         End If
 
-        LocStr = ""
-        SlwConnect = True
-        Call QBOpen(LocStr, SlwConnect, False, "", False, True, "XML", "")
+        Call QBOpen("", True, False, "", False, True, "XML", "")
 
         On Error GoTo L0
         pOutReason = ""
@@ -213,7 +209,7 @@ L0:     Ern = Err().Number
         Msg = "Unable to complete CreditMemo add " & vbCrLf & Msg
         pOutReason = Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (AAQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (AAQ38)"
     End Function
 
     Public Function OrderAddSub(
@@ -288,7 +284,7 @@ L0:     Ern = Err().Number
                 LPrintStatus = pPrintStatus
             Else
                 If pSetToPrint = True Then
-                    LPrintStatus = "NeedToPrint".ToString()
+                    LPrintStatus = "NeedToPrint"
                 End If
             End If
 
@@ -296,7 +292,7 @@ L0:     Ern = Err().Number
                 LEmailStatus = pEmailStatus
             Else
                 If pSetToEmail = True Then
-                    LEmailStatus = "NeedToSend".ToString()
+                    LEmailStatus = "NeedToSend"
                 End If
             End If
 
@@ -407,7 +403,7 @@ L1:     Ern = Err().Number
         Msg = "Unable to complete Order add " & vbCrLf & Msg
         pOutReason = Msg
         Call DoErrorsNoReturnStd(Msg, "ERROR", "Hit YES to continue, NO to terminate, Cancel to STOP process", 3, 7, False, False, True, 1, True, Nothing)
-        If RetB = 2 Then formMainlblMsgText = "Operation aborted (AAQ38)"
+        If RetB = vbCancel Then formMainlblMsgText = "Operation aborted (AAQ38)"
         ' Resume L0 clears the error state and leaves through Exit Function. The result keeps
         ' whatever was assigned before the error, which is False if nothing was.
         Resume L0

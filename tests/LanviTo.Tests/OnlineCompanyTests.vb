@@ -1,7 +1,7 @@
 Imports LanviTo
 Imports BRIRORO
 
-' J4 online connect and disconnect, and the J1 online invoice post, through the program's own
+' Online connect and disconnect, and the online invoice post, through the program's own
 ' routines against the local online company (the SDK stand-in's store, IPP_LOCAL_COMPANY_FOLDER),
 ' seeded with one customer, one service item and an income account. The token profile is the one
 ' a previous sign-in leaves: written by the program's saveProfileToDisk in its working folder.
@@ -25,8 +25,8 @@ Public Class OnlineCompanyTests
     Dir = Path.Combine(Path.GetTempPath(), "lvt-qbo-" & Guid.NewGuid().ToString("N"))
     Store = Path.Combine(Dir, "ipp")
     Dim r As String = Path.Combine(Store, Realm)
-    For Each sub1 As String In {"CompanyInfo", "Account", "Customer", "Item"}
-      Directory.CreateDirectory(Path.Combine(r, sub1))
+    For Each entity As String In {"CompanyInfo", "Account", "Customer", "Item"}
+      Directory.CreateDirectory(Path.Combine(r, entity))
     Next
     ' The company's name values as the online company answers them (the program reads both).
     File.WriteAllText(Path.Combine(r, "CompanyInfo", "1.json"), "{""CompanyName"":""Harbor Office Supply"",""Country"":""US"",""NameValue"":[" &
