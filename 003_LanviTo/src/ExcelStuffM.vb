@@ -474,14 +474,11 @@ DelErr:
         Resume
 
 DelYes:
-        ' The last argument makes the copy overwrite an existing target.
-        SysFileObj.CopyFile(pPth & pFromFN, pPth & pToFN, True)
 DoAgainDel2:
-        If My.Computer.FileSystem.FileExists(pPth & pToFN) Then
-            On Error GoTo ErrorHandler2
-            Kill(pPth & pToFN)
-            On Error GoTo 0
-        End If
+        ' The last argument makes the copy overwrite an existing target; a failed copy may be retried.
+        On Error GoTo ErrorHandler2
+        SysFileObj.CopyFile(pPth & pFromFN, pPth & pToFN, True)
+        On Error GoTo 0
         Exit Sub
 ErrorHandler2:
         Msg = "File " & pPth & pToFN & " can not be accessed. Retry?"

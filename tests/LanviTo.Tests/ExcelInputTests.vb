@@ -106,4 +106,12 @@ Public Class ExcelInputTests
     WriteBillingFile(New NPOI.HSSF.UserModel.HSSFWorkbook(), "March.xls")
     ReadThroughPass1("March.xls")
   End Sub
+
+  <Fact>
+  Public Sub TemplateCopyStaysAtItsTarget()
+    If CommonM.SysFileObj Is Nothing Then CommonM.SysFileObj = CreateObject("Scripting.FileSystemObject")
+    File.WriteAllText(Path.Combine(Dir, "Template.xls"), "template")
+    ExcelStuffM.DoTheFiles("Template.xls", "Report.xls", Dir & Path.DirectorySeparatorChar)
+    Assert.Equal("template", File.ReadAllText(Path.Combine(Dir, "Report.xls")))
+  End Sub
 End Class
