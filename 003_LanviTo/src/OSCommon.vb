@@ -685,7 +685,8 @@ derrTrap:
                 FileClose(FN)
             End If
         End If
-        If S <> "" Then
+        ' FN is set only when one of the two files was read.
+        If FN <> 0 Then
             WhereAT = "OSSC, not ts nothing "
             SystemParmsAR = Split(SVRSys, vbCrLf)
 

@@ -43,6 +43,18 @@ Public Class WiringTests
   End Sub
 
   <Fact>
+  Public Sub LanviToSysEndingInABlankLineIsApplied()
+    Dim df As String = Directory.CreateDirectory(Path.Combine(Dir, "debug")).FullName
+    OSCommon.LorveTorProdExePath = Path.Combine(Dir, "noexe") & Path.DirectorySeparatorChar
+    OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
+    OSCommon.osProductName = "Test"
+    File.WriteAllText(Path.Combine(Dir, "LanviTo.SYS"), "DF=" & df & vbCrLf & vbCrLf)
+
+    Assert.True(OSCommon.OSServerChecks())
+    Assert.Equal(VB6CommonM.SlashAdd(df), OSCommon.DebugPath)
+  End Sub
+
+  <Fact>
   Public Sub ServerSwitchOnTheCommandLineIsAccepted()
     ' "/SERVER" is taken by Main; the argument pass must neither end the program nor drop the
     ' words after it.
