@@ -578,6 +578,10 @@ Module OSCommon
         End Try
     End Function
 
+    ''' <summary>
+    ''' Same join for the interface types of the disk drives, e.g. "IDE, USB"; pDrive is not used.
+    ''' An exception is logged.
+    ''' </summary>
     Public Function GetDiskClass(Optional pDrive As String = "C") As String
         Dim HDModel As Object
         Dim Types As New Collection
@@ -588,11 +592,14 @@ Module OSCommon
         Try
             objDisks = New System.Management.ManagementObjectSearcher("SELECT * FROM Win32_DiskDrive")
             For Each diskdrive In objDisks.Get()
+                HDModel = New With {.Model = "", .Type = ""}
                 HDModel.Model = diskdrive("Model").ToString()
                 HDModel.Type = diskdrive("InterfaceType").ToString()
 
                 Types.Add(HDModel)
+                GetDiskClass &= ", " & HDModel.Type
             Next
+            If Len(GetDiskClass) > 0 Then GetDiskClass = GetDiskClass.Substring(2)
         Catch ex As Exception
             Dim InE As String
             If ex.InnerException IsNot Nothing Then
