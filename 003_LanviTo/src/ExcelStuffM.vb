@@ -491,7 +491,7 @@ ErrorHandler2:
     ''' <summary>
     ''' Finds each named range listed in cColAR on WS and stores its column number, column letter
     ''' and row under the same index. It then reads the widths of columns A to AD at the first data
-    ''' row.
+    ''' row, and returns True; a missing name or an error ends the program through CloseWmsg.
     ''' </summary>
     Public Function GetNamedCells() As Boolean
 
@@ -573,6 +573,7 @@ ErrorHandler2:
             ColWidthAR(cN) = WS.Range(i).ColumnWidth
         Next cN
 
+        lReturn = True
         fnDebug("Get Named Cells Exit ", 5, False, True, True, False)
         Return lReturn
 
