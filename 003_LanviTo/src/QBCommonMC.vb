@@ -204,15 +204,15 @@ Label0:
         RequestMsgSetQ.ClearRequests()
         UnitOfMeasureQuery = RequestMsgSetQ.AppendUnitOfMeasureSetQueryRq()
         If pListID <> "" Then
-            UnitOfMeasureQuery.ORListQuery.ListFilter.ActiveStatus.SetValue(pActive)
+            QBAddVal(UnitOfMeasureQuery.ORListQuery.ListIDList, pListID, False)
         Else
             If pName <> "" Then
-                UnitOfMeasureQuery.ORListQuery.ListFilter.ActiveStatus.SetValue(pActive)
+                QBAddVal(UnitOfMeasureQuery.ORListQuery.FullNameList, pName, False)
             Else
                 CollectionClear(UnitOfMeasureSetCollection)
                 CollectionClear(UnitOfMeasureCollection)
                 CheckUOMBounds(True, 2000, 1000, Nothing, False)
-                QBAddVal(UnitOfMeasureQuery.ORListQuery.FullNameList, pName, False)
+                UnitOfMeasureQuery.ORListQuery.ListFilter.ActiveStatus.SetValue(pActive)
             End If
         End If
 

@@ -137,6 +137,18 @@ Public Class DesktopCompanyTests
     Assert.Equal({"Hourly Regular", "Old Salary"}, names)
   End Sub
 
+  ' A unit of measure set asked for by name: only that set is read into the rows.
+  <Fact>
+  Public Sub UnitOfMeasureSetIsFoundByItsName()
+    AddToStore(<UnitOfMeasureSetRet><Name>Weight</Name><UnitOfMeasureType>uomtOther</UnitOfMeasureType><BaseUnit><Name>pound</Name><Abbreviation>lb</Abbreviation></BaseUnit></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Length</Name><UnitOfMeasureType>uomtLength</UnitOfMeasureType><BaseUnit><Name>foot</Name><Abbreviation>ft</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub("Length"))
+    Assert.Equal(1, qbCommon.UOMNdx)
+    Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
+  End Sub
+
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
   ' payment for that amount, applied to the invoice.
   <Fact>
