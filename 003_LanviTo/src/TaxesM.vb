@@ -86,11 +86,11 @@ Module TaxesM
                 GoTo eDoCustomerSalesTaxBy
             ElseIf OptsTaxesAR(ChksTaxesOffEn) Then
                 pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
-                pOutTaxItem = frmSettings.cboTaxItem.Text
+                pOutTaxItem = frmSettings.cboNonTaxItem.Text
                 If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
             ElseIf OptsTaxesAR(ChksTaxesOnEn) Then
                 pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
-                pOutTaxItem = frmSettings.cboNonTaxItem.Text
+                pOutTaxItem = frmSettings.cboTaxItem.Text
                 If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
             Else
 CalcTax:

@@ -149,6 +149,25 @@ Public Class DesktopCompanyTests
     Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
   End Sub
 
+  ' Settings' taxes-off and taxes-on options for a new customer: each code goes with its own item.
+  <Fact>
+  Public Sub TaxesOffAndOnPairEachTaxCodeWithItsItem()
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    qbCommon.PaySalesTax = 0 : qbCommon.DefaultTaxableSalesTaxCode = "Tax" : qbCommon.DefaultNonTaxableSalesTaxCode = "Non"
+    s.cboTaxItem.Text = "State Tax" : s.cboNonTaxItem.Text = "Out of State"
+    Dim item As String = "", code As String = ""
+    Try
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = True
+      Assert.True(TaxesM.DoCustomerSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Non", "Out of State"}, {code, item})
+      s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = True
+      Assert.True(TaxesM.DoCustomerSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Tax", "State Tax"}, {code, item})
+    Finally
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = False : s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = False
+    End Try
+  End Sub
+
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
   ' payment for that amount, applied to the invoice.
   <Fact>
