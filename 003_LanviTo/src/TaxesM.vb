@@ -278,11 +278,11 @@ ErrorHandler:
                 ElseIf OptsTaxesAR(ChksTaxesOffEn) Then
                     pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
                     Ok = True
-                    pOutTaxItem = frmSettings.cboTaxItem.Text
+                    pOutTaxItem = frmSettings.cboNonTaxItem.Text
                     If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
                 ElseIf OptsTaxesAR(ChksTaxesOnEn) Then
                     pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
-                    pOutTaxItem = frmSettings.cboNonTaxItem.Text
+                    pOutTaxItem = frmSettings.cboTaxItem.Text
                     If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
                     Ok = True
                 Else

@@ -149,7 +149,8 @@ Public Class DesktopCompanyTests
     Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
   End Sub
 
-  ' Settings' taxes-off and taxes-on options for a new customer: each code goes with its own item.
+  ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
+  ' goes with its own item.
   <Fact>
   Public Sub TaxesOffAndOnPairEachTaxCodeWithItsItem()
     Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
@@ -163,6 +164,11 @@ Public Class DesktopCompanyTests
       s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = True
       Assert.True(TaxesM.DoCustomerSalesTaxBy(Nothing, item, code, ""))
       Assert.Equal({"Tax", "State Tax"}, {code, item})
+      Assert.True(TaxesM.DoTransSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Tax", "State Tax"}, {code, item})
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = True
+      Assert.True(TaxesM.DoTransSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Non", "Out of State"}, {code, item})
     Finally
       s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = False : s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = False
     End Try
