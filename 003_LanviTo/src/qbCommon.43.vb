@@ -27,6 +27,12 @@ Partial Module qbCommon
 L0:
         Dim z1 As String
         On Error GoTo ErrorHandler
+        ' As on a charge line, "H" means already billed and any other text is read as True or False.
+        If pBillable = "H" Then
+            pBillableX = ENBillableStatus.bsHasBeenBilled
+        ElseIf pBillable <> "" Then
+            pBillableX = If(CBool(pBillable), ENBillableStatus.bsBillable, ENBillableStatus.bsNotBillable)
+        End If
         ' A non-empty item name makes an item line, where pAccnt overrides the item's account.
         ' Otherwise it is an expense line posted to pAccnt.
         If Len(pItem) > 0 Then

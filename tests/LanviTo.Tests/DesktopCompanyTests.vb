@@ -174,6 +174,15 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' A credit card credit's expense line marked not billable, in the charge line's True/False form.
+  <Fact>
+  Public Sub CreditCardCreditLineKeepsTheBillableStatusAskedFor()
+    OpenCompany(CompanyFile)
+    QBCommonBoth.Doing = ""
+    Assert.True(qbCommon.CreditCardCreditLineAddSub("25", "", "Copier Income", pCustomer:="Bayside Dental", pAccntTrns:="Visa", pDate:="2025-03-31", pBillable:="False"))
+    Assert.Equal(CInt(Interop.QBFC16.ENBillableStatus.bsNotBillable), CInt(qbCommon.ExpenseLineAdd.BillableStatus.GetValue))
+  End Sub
+
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
   ' payment for that amount, applied to the invoice.
   <Fact>
