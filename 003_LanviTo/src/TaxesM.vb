@@ -145,7 +145,7 @@ CalcTax:
                         CountryInCust = St1
                         If CountryInCust = "" Then CountryInCust = ShipState
                         CustState = CustPostalCode
-                        If CustState = "" Then CustState = CustPostalCode
+                        If CustState = "" Then CustState = PostalCodeToUse
                         CountyToUse = CustCounty
                     ElseIf OptsTaxesAR(ChksTaxesShippingEn) Then
                         CountryInCust = ShipState
@@ -322,7 +322,7 @@ CalcTax:
                         StCode = BillState
                         If StCode = "" Then StCode = ShipState
                         CustState = BillPostalCode
-                        If CustState = "" Then CustState = BillPostalCode
+                        If CustState = "" Then CustState = ShipPostalCode
                         PostalCodeToUse = BillCountry
                         If PostalCodeToUse = "" Then PostalCodeToUse = ShipCountry
                     ElseIf OptsTaxesAR(ChksTaxesShippingEn) Then

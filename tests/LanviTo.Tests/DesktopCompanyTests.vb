@@ -174,6 +174,26 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' The tax table keyed by postal code, with the billing address chosen: a bill address without a
+  ' postal code falls back to the shipping one, as the state does.
+  <Fact>
+  Public Sub BillingPostalCodeFallsBackToTheShippingOne()
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    Dim inv As Object = New Interop.QBFC16.QBSessionManagerClass().CreateMsgSetRequest("US", 16, 0).AppendInvoiceAddRq()
+    inv.ShipAddress.PostalCode.SetValue("02134")
+    qbCommon.PaySalesTax = 0 : TaxesM.TaxCodesTabNdx = 1
+    TaxesM.TaxCodesTabKeyAR = {"02134"} : TaxesM.TaxCodesTabCodeAR = {"MA"} : TaxesM.TaxCodesTabItemAR = {"Mass Tax"}
+    Dim item As String = "", code As String = ""
+    Try
+      s.optTaxesNewCust(TaxesM.ChksTaxesBillingEn).Checked = True : s.optTaxUsePostalCodeExternalFile.Checked = True
+      TaxesM.DoTransSalesTaxBy(inv, item, code, "")
+      Assert.Equal({"MA", "Mass Tax"}, {code, item})
+    Finally
+      s.optTaxesNewCust(TaxesM.ChksTaxesBillingEn).Checked = False : s.optTaxUsePostalCodeExternalFile.Checked = False
+      TaxesM.TaxCodesTabNdx = 0
+    End Try
+  End Sub
+
   ' A credit card credit's expense line marked not billable, in the charge line's True/False form.
   <Fact>
   Public Sub CreditCardCreditLineKeepsTheBillableStatusAskedFor()
