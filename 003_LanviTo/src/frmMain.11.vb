@@ -75,7 +75,7 @@ Partial Public Class frmMain
         WhereAT = "CPCinMO Fraction Of Month " & frac
 
         If ODBCm.dtCustomerItems Is Nothing Then
-            If ODBCm.ODBCRSCustomerItems.RecordCount > 2 Then
+            If ODBCm.ODBCRSCustomerItems.RecordCount > 1 Then
                 pOutReason = "Renewal has multiple database customer item records. Need just 1. Cust=" & CustomerNm & " Serial=" & TheSerialNo
                 DoErrorsNoReturnCancelStop(pOutReason, "ERROR" & vbTab & pOutReason, "Click YES to continue, NO to terminate, Cancel to STOP ", MsgBoxStyle.YesNo, 7, False, False, True, False)
                 GoTo L1

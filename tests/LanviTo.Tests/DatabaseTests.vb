@@ -156,6 +156,32 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
+  Public Sub RenewalWithTwoPriceRowsIsNotProratedTwice()
+    ' Two rows for XRX100: the renewal is refused, not halved once per row.
+    Using cn = OpenDb()
+      Insert(cn, "INSERT INTO CustomerItems (SerialNo, CustomerName, BaseAmt, DateEffective, DateEnd) VALUES (@p0, @p1, @p2, @p3, @p4)",
+             "XRX100", "Bayside Dental", 45.0, "2026-01-01", "2026-12-31")
+    End Using
+    Dim reason As String = ""
+    Assert.True(DataBaseM.GetCustomerBySerial("XRX100", reason), reason)
+    Dim prices As Double() = New Double(10) {}
+    prices(5) = 120.0
+    CommonM.DaysInMoAR(6) = 30 ' as the program's start sets it
+    aLanviToM.InclQtyStrAR = New String() {"1000"}
+    aLanviToM.ItIsWasRenewal = True
+    Try
+      Using answers As New PromptAnswerer(Function(t) "Yes")
+        GetType(frmMain).GetMethod("CalculatePCinMonth", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(aLanviToM.FormMain,
+          New Object() {#6/30/2025#, #6/16/2025#, #6/30/2025#, #1/1/2025#, #12/31/2025#, prices, ""})
+      End Using
+    Finally
+      aLanviToM.ItIsWasRenewal = False
+    End Try
+    Assert.Equal(120.0, prices(5))
+    Assert.Equal("1000", aLanviToM.InclQtyStrAR(0))
+  End Sub
+
+  <Fact>
   Public Sub InvoiceAfterTheContractEndFindsNoPrice()
     Dim args As Object() = Nothing
     Assert.False(PriceDevice("1/31/2026", args))
