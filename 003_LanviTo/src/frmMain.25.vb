@@ -185,7 +185,7 @@ ERH:
         CollectionClear(ItemPaymentCollection)
         ItemXndx = 0
         CheckItemXBounds(True, 0, 1000, -33)
-        If chkBypassItemQueryLogical = False OrElse (FormSettingsBase.chkCacheEnabled.Checked Or FormSettingsBase.chkCacheItems.Checked = False) Then
+        If chkBypassItemQueryLogical = False Then
             On Error Resume Next
             FormSplash.lblMsg.Text = "Getting Items from " & AccntAP & " " & QBCompanyName
             FormSplash.lblMsg.Refresh()

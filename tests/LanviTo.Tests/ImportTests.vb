@@ -720,4 +720,17 @@ Public Class ImportTests
       Next
     End Try
   End Sub
+
+  <Fact>
+  Public Sub BypassedItemQueryIsNotRun()
+    aLanviToM.FormSettingsBase.chkBypassItemQuery.Checked = True
+    aLanviToM.chkBypassItemQueryLogical = True ' as the load sets it from the box
+    Try
+      Assert.True(aLanviToM.FormMain.GetLists())
+      Assert.Equal(0, QBCommonBoth.ItemCollection.Count) ' the company's two items were not read
+    Finally
+      aLanviToM.FormSettingsBase.chkBypassItemQuery.Checked = False
+      aLanviToM.chkBypassItemQueryLogical = False
+    End Try
+  End Sub
 End Class
