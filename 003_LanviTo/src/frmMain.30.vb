@@ -166,10 +166,10 @@ ERH:
         If False And QBCommonBoth.ItemCollection Is Nothing Then
             CommonM.retB = CommonM.MyMsgBox("It appears that the items were Not yet loaded. Load Then now?",
                     MsgBoxStyle.YesNo, "", Nothing, Nothing)
-        ElseIf False And QBCommonBoth.ItemCollection.Count = 0 Then
+        ElseIf False AndAlso QBCommonBoth.ItemCollection.Count = 0 Then
             CommonM.retB = CommonM.MyMsgBox("It appears that the items were Not yet loaded Or there where no items. Load Then now?",
                     MsgBoxStyle.YesNo, "", Nothing, Nothing)
-        ElseIf True Or QBCommonBoth.ItemCollection.Count > 0 Then
+        ElseIf True OrElse QBCommonBoth.ItemCollection.Count > 0 Then
             PopulateItemsCBO(pCBO)
         End If
         If CommonM.retB = Windows.Forms.DialogResult.Yes Then

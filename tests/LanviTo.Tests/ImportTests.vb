@@ -733,4 +733,16 @@ Public Class ImportTests
       aLanviToM.chkBypassItemQueryLogical = False
     End Try
   End Sub
+
+  <Fact>
+  Public Sub ItemDropDownBeforeTheItemsAreLoadedShowsTheKnownItems()
+    Dim saved As Collection = QBCommonBoth.ItemCollection
+    QBCommonBoth.ItemCollection = Nothing
+    Try
+      Assert.True(CBool(CallForm("LoadItemsAsk", aLanviToM.FormMain.cboItemOther)))
+      Assert.Contains("Lease", aLanviToM.FormMain.cboItemOther.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+    Finally
+      QBCommonBoth.ItemCollection = saved
+    End Try
+  End Sub
 End Class
