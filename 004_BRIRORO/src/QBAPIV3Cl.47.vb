@@ -438,13 +438,9 @@ ExitingDAOrItem:
         Dim lMsg As String = ""
         CheckItemXBounds(lFixAccnt, lMaxLen, lMaxPLen, lDefVal, lDefLen, lEnforceLen, lMsg)
 
-        ' The slot is pNdx when 0 or more, else ThisItemNdx when 0 or more, else ItemXndx.
+        ' The slot is pNdx when 0 or more, else ItemXndx.
         If pNdx < 0 Then
-            If ThisItemNdx > -1 Then
-                pItemXndxLocal = ThisItemNdx
-            Else
-                pItemXndxLocal = ItemXndx
-            End If
+            pItemXndxLocal = ItemXndx
         Else
             pItemXndxLocal = pNdx
         End If
@@ -561,9 +557,8 @@ ExitingDAOrItem:
 
         WhereAt = "AITAR after Data Ext  List 2"
         ' Without pNdx, ItemXndx ends one past the slot just written and ThisItemNdx points at
-        ' that slot. For example, ThisItemNdx -1 with ItemXndx 5 writes slot 5 and leaves 5 and 6.
-        ' ThisItemNdx 2 writes slot 2 and sets ItemXndx to 3, whatever it held before. With pNdx
-        ' given, ItemXndx is left alone.
+        ' that slot. For example, ItemXndx 5 writes slot 5 and leaves 5 and 6. With pNdx given,
+        ' ItemXndx is left alone.
         If pNdx < 0 Then
             If ThisItemNdx < 0 Then
                 ThisItemNdx = pItemXndxLocal

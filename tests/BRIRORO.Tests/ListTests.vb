@@ -60,6 +60,16 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub AddItemToAR_TwoCallsWithoutIndex_KeepsBothItems()
+    Dim sReason As String = "", sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    For Each sItem In {"Gas " & sTag, "Oil " & sTag}
+      Assert.True(QBAPIV3Cl.AddItemToAR(sItem, New Item With {.Name = sItem, .FullyQualifiedName = sItem}, pOutReason:=sReason), sReason)
+    Next
+    Assert.Contains("Gas " & sTag, QBAPIV3Cl.ItemXFNAR)
+    Assert.Contains("Oil " & sTag, QBAPIV3Cl.ItemXFNAR)
+  End Sub
+
+  <Fact>
   Public Sub GetThisItemNdx_UnknownItem_IsNotFound()
     Dim sReason As String = ""
     Dim ndx = QBAPIV3Cl.GetThisItemNdx("No such item " & Guid.NewGuid().ToString("N"), -4, "", True, Nothing, Nothing, Nothing, False, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, sReason)
