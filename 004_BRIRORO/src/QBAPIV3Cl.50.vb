@@ -76,7 +76,7 @@ Partial Public Class QBAPIV3Cl
 				For X = 0 To UBound(AccountFNAR) - 1
 					useAccntI = UCase(AccountFNAR(X))
 					If useAccnt = useAccntI Then
-						GetAccntTypeFromArray = X
+						pOutNdx = X
 						Exit For
 					End If
 				Next
@@ -90,7 +90,7 @@ Partial Public Class QBAPIV3Cl
 					useAccntI = qbAccount.FullyQualifiedName
 					useAccntI = UCase(useAccntI)
 					If useAccnt = useAccntI Then
-						GetAccntTypeFromArray = X
+						GetAccntTypeFromArray = qbAccount.AccountType
 						Exit For
 					End If
 					X = X + 1
@@ -98,7 +98,7 @@ Partial Public Class QBAPIV3Cl
 
 			End If
 		End If
-		If pOutNdx > 0 Then GetAccntTypeFromArray = AccountTypeAR(pOutNdx)
+		If pOutNdx > -1 Then GetAccntTypeFromArray = AccountTypeAR(pOutNdx)
 		'end pre process
 
 		If pDoQueryAlways OrElse pDoQueryIfNotFnd AndAlso CInt(GetAccntTypeFromArray) < 0 Then

@@ -231,6 +231,14 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub GetAccntTypeFromArray_NameInOtherCase_GivesItsTypeAndSlot()
+    AddAccount("Meter Costs " & Tag, AccountTypeEnum.Expense)
+    Dim ndx As Integer
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray(" meter costs " & Tag & " ", "", ndx))
+    Assert.Equal("Meter Costs " & Tag, QBAPIV3Cl.AccountFNAR(ndx), ignoreCase:=True)
+  End Sub
+
+  <Fact>
   Public Sub AccountQuerySub_SubAccountByFullName_FindsIt()
     Dim sReason As String = "", sListId As String = ""
     Dim parentId = AddAccount("Utilities " & Tag, AccountTypeEnum.Expense)
