@@ -175,6 +175,20 @@ Partial Public Class QBAPIV3Cl
 
             End If
 
+            ' A given department id is used as is; a name alone is looked up, and an unknown name
+            ' fails the call.
+            If pDepartment <> "" OrElse Not String.IsNullOrEmpty(pDepartmentId) Then
+                If String.IsNullOrEmpty(pDepartmentId) Then
+                    i = GetDepartmentNdx(pDepartment, "", False, True, pOutReason)
+                    If i < 0 Then
+                        pOutReason = "Department not found " & pDepartment
+                        Return tot
+                    End If
+                    pDepartmentId = DepartmentIDAR(i)
+                End If
+                pJournalEntry.DepartmentRef = New Intuit.Ipp.Data.ReferenceType With {.name = pDepartment, .Value = pDepartmentId}
+            End If
+
             If pDocNum <> "" Then
                 ' Document numbers longer than 21 characters are cut to 21.
                 pJournalEntry.DocNumber = qbTrunc(pDocNum, QBOFldMaxLen.DocNo, False)

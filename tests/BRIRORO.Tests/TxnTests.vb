@@ -239,6 +239,14 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub JournalEntryAddSub_WithDepartment_PutsItOnTheEntry()
+    Dim sReason As String = "", je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
+    Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = "Yard " & Tag})
+    Assert.True(aQBCom.JournalEntryAddSub(je, "2024-03-01", lines, pDepartment:="Yard " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal(dept.Id, je.DepartmentRef?.Value)
+  End Sub
+
+  <Fact>
   Public Sub AccountQuerySub_SubAccountByFullName_FindsIt()
     Dim sReason As String = "", sListId As String = ""
     Dim parentId = AddAccount("Utilities " & Tag, AccountTypeEnum.Expense)
