@@ -44,8 +44,8 @@ Partial Public Class QBCommonCL
             QBAddVal(TermsQuery.Id, pListID)
         End If
 
-        ' Only pName and pOutReason reach the query; pListID and pActive are not passed.
-        pOutListOf = QBAPITermQuerySub(pName, , , , , pOutReason)
+        ' Only pName, pListID and pOutReason reach the query; pActive is not passed.
+        pOutListOf = QBAPITermQuerySub(pName, pListID, , , , pOutReason)
 
        
         If pOutListOf IsNot Nothing AndAlso pOutListOf.Count > 0 Then

@@ -169,6 +169,16 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub TermsQuerySub_ByIdOnly_ReturnsThatTerm()
+    Dim sReason As String = "", sListId As String = "", terms As List(Of Term) = Nothing
+    QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 10 " & Guid.NewGuid().ToString("N").Substring(0, 6)})
+    Dim term = QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 60 " & Guid.NewGuid().ToString("N").Substring(0, 6)})
+
+    Assert.True(aQBCom.TermsQuerySub(New Collection, "", term.Id, "", terms, sListId, "", sReason), sReason)
+    Assert.Equal(term.Id, sListId)
+  End Sub
+
+  <Fact>
   Public Sub GetTaxCodeNdx_UnknownId_IsNotFound()
     Dim sReason As String = ""
     QBAPIV3Cl.TheDataService.Add(New TaxCode With {.Name = "GST" & Guid.NewGuid().ToString("N").Substring(0, 6), .Active = True, .ActiveSpecified = True})
