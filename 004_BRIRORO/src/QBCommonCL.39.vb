@@ -40,7 +40,7 @@ Partial Public Class QBCommonCL
 
 			' Customers are searched first, so a name that is also a vendor or employee
 			' resolves to the customer.
-			pOutNdx = GetCustomerNdx(pName, True, False, "", True, "", "", pOutObj, pOutName, "", False, "", False, pOutReason)
+			pOutNdx = GetCustomerNdx(pName, True, False, "", True, pOutListID, pOutEditSequence, pOutObj, pOutName, "", False, "", False, pOutReason)
 			If pOutNdx > -1 Then
 				pOutTypeStr = "Customer"
 			Else

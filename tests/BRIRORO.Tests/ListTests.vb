@@ -45,6 +45,18 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub EntityQuerySub_Customer_ReturnsItsIdAndSyncToken()
+    Dim sReason As String = "", cust As Customer = Nothing, sType As String = "", sEditSeq As String = "", sListId As String = ""
+    Dim sName As String = "Tenant " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.EntityQuerySub(sName, "", "", Nothing, Nothing, sType, sEditSeq, sListId, pOutReason:=sReason), sReason)
+    Assert.Equal("Customer", sType)
+    Assert.Equal(cust.Id, sListId)
+    Assert.Equal(cust.SyncToken, sEditSeq)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceAdd_ThenGetThisItemNdx_FindsItsPrice()
     Dim sReason As String = ""
     Dim sAccnt = AddIncomeAccount()
