@@ -147,11 +147,12 @@ Partial Public Class QBCommonCL
         Dim ret = QBAPIItemQuerySub(pName, pListID, , , , , , True, True, False, QBAPIV3Cl.ENMatchCriterion.mcContains, nameReq, , , , , , , , , , , , , , pFromModDate, , , , , , , , , , pOutReason)
 
         ' RequestMsgSetI and ResponseMsgSetI are late-bound Objects; ToXMLString is resolved at
-        ' run time.
-        Dim r = RequestMsgSetI.ToXMLString
+        ' run time. The online query leaves them Nothing, so each is logged only when set.
+        Dim r = ""
+        If RequestMsgSetI IsNot Nothing Then r = RequestMsgSetI.ToXMLString
         fnDebug(r)
 
-        r = ResponseMsgSetI.ToXMLString
+        If ResponseMsgSetI IsNot Nothing Then r = ResponseMsgSetI.ToXMLString
         fnDebug(r)
 
         If ret Is Nothing OrElse ret.Count = 0 Then

@@ -89,6 +89,16 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemInventoryQuerySub_ByName_ReturnsTheItem()
+    Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
+    Dim sItem = "Toner " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.ItemServiceAddSub(sItem, "Toner", "3.00", AddIncomeAccount(), pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.ItemInventoryQuerySub(sItem, pOutReason:=sReason), sReason)
+    Assert.Equal(sId, aQBCom.ListID)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceMod_WithStaleSyncToken_Fails()
     Dim sReason As String = ""
     Dim sAccnt = AddIncomeAccount()
