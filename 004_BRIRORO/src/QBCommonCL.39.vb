@@ -158,7 +158,7 @@ Partial Public Class QBCommonCL
 		pOutListOf = QBAPIDepositQuerySub(pName, pTxnID, pRefNo, pRefNoFrom, pRefNoTo, Intuit.Ipp.Data.PaymentTypeEnum.Check, pFromTxnDate, pToTxnDate, fromMod, ToMod, "", "",
 			  pTxnIDAR, pOutTxnID, pOutEditSequence, pOutRetObj, pAccntBank, pOutInAccntBankId, pDoCollection, pColClear, pCol, -4, "1000", pOutReason)
 
-		If pOutListOf.Count = 0 Then
+		If pOutListOf Is Nothing OrElse pOutListOf.Count = 0 Then
 			' This overwrites any reason the query itself set.
 			pOutReason = "No Records found "
 		Else
@@ -241,7 +241,7 @@ EndFunc:
 		tmpList = QBAPIBillPaymentQuerySub(pName, pTxnID, pRefNo, pRefNoFrom, pRefNoTo, Intuit.Ipp.Data.PaymentTypeEnum.Check, pFromTxnDate, pToTxnDate, fromMod, ToMod, "", "",
 			pTxnIDAR, pOutTxnID, pOutEditSequence, pOutRetObj, pAccntBank, pOutInAccntBankId, pDoCollection, pColClear, pCol, -4, "1000", pOutReason)
 
-		If tmpList.Count = 0 Then
+		If tmpList Is Nothing OrElse tmpList.Count = 0 Then
 			' This overwrites any reason the query itself set.
 			pOutReason = "No Records found "
 		Else
