@@ -423,9 +423,6 @@ ErrorHandlerS:
             ' when the second field is empty.
             If pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "" Then
                 InTitl = pWS.Range("A" & InScn).Value
-                If Not WasPWSPassed Then
-                    closeSS()
-                End If
 
             Else
                 InTitl = pFlds(1)
@@ -447,6 +444,8 @@ ErrorHandlerS:
         ' Reached only when no scanned row matched, and the result stays NA.
         pOutReason = "Unknown type first field =" & InTitl
 ExitGetInFileType:
+        ' A file opened here is closed once its rows have been scanned.
+        If Not WasPWSPassed AndAlso pFlds Is Nothing AndAlso pWS IsNot Nothing Then closeSS()
         fnDebug("Get In File Type Exit " & GetInFileType.ToString() & ", Reason=" & pOutReason, 5, False, True, True, False)
     End Function
 
