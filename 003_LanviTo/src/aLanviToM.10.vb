@@ -414,14 +414,15 @@ ErrorHandlerS:
             openSS(Fn, WB, pWS, "1", False, "O", "", pOutReason) ' done here do not need, group all
         End If
 
-        If pWS Is Nothing Then
+        If pWS Is Nothing AndAlso pFlds Is Nothing Then
             pOutReason = "Could not open file "
             GoTo ExitGetInFileType
         End If
-        For InScn = 1 To pWS.UsedRange.Rows.Count - 1
-            ' AndAlso binds tighter than OrElse. The sheet is read when no fields were passed, or
-            ' when the second field is empty.
-            If pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "" Then
+        ' With no sheet, the passed field row is examined once.
+        For InScn = 1 To If(pWS Is Nothing, 1, pWS.UsedRange.Rows.Count - 1)
+            ' AndAlso binds tighter than OrElse. A sheet, when there is one, is read when no fields
+            ' were passed, or when the second field is empty.
+            If pWS IsNot Nothing AndAlso (pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "") Then
                 InTitl = pWS.Range("A" & InScn).Value
 
             Else

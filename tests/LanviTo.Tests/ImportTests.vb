@@ -407,6 +407,14 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub TextFileHeadingRowGivesTheFileType()
+    ' A text file has no sheet: its heading row is passed, and "Customer" first marks PrintAudit.
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    SelectInput(WriteMeterFile("Audit.tdt"))
+    Assert.Equal(aLanviToM.InFileType.PrintAudit, aLanviToM.GetInFileType(Nothing, {"", "Customer", "Model"}))
+  End Sub
+
+  <Fact>
   Public Sub InvoiceFileCountsEachDevicesUsageOnce()
     ' "Write Invoices data to file" (Platinum): the invoice's row carries its usage totals, each
     ' copy once.
