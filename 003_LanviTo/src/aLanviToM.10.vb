@@ -374,7 +374,7 @@ ErrorHandlerS:
             pOutReason = "Could not open file "
             Exit Function
         End If
-        Dim InTitl As String = pWS.Range("A1").Value
+        Dim InTitl As String = pWS.Range("A1").Value & "" ' an empty A1 reads as no title
 
         If Not WasPWSPassed Then
             closeSS()

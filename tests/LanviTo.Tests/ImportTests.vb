@@ -415,6 +415,17 @@ Public Class ImportTests
   End Sub
 
   <Fact>
+  Public Sub MergeTakesAFirstFileWithAnEmptyA1()
+    ' Merge looks for a title in the first file's A1; an empty A1 is just not a Xerox file.
+    Dim ffn As String = Path.Combine(InDir, "Blank.tdt")
+    File.WriteAllLines(ffn, {"", "Customer"})
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    SelectInput(ffn)
+    Assert.True(aLanviToM.DoMergeTest(Nothing, ""))
+    Assert.False(aLanviToM.FirstFileIsXerox)
+  End Sub
+
+  <Fact>
   Public Sub InvoiceFileCountsEachDevicesUsageOnce()
     ' "Write Invoices data to file" (Platinum): the invoice's row carries its usage totals, each
     ' copy once.
