@@ -325,11 +325,12 @@ L2:
                     If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
+                    If ie2 < 0 Then ie2 = Len(s)
                     If ie <= 0 AndAlso ie2 > 0 Then ie = ie2
                     grpGeneralMain.Text = "Database=" & Join(sAR, "\")
-                    ' Keeps the text before the keyword and everything from the next ";" onward,
-                    ' and writes the keyword in upper case. Example: "Provider=P;Data
-                    ' Source='C:\a.mdb';X=1" with D:\b.mdb picked becomes "Provider=P;DATA
+                    ' Keeps the text before the keyword and everything from the next ";" onward
+                    ' (nothing when no ";" follows), and writes the keyword in upper case. Example:
+                    ' "Provider=P;Data Source='C:\a.mdb';X=1" with D:\b.mdb picked becomes "Provider=P;DATA
                     ' SOURCE='D:\b.mdb';X=1".
                     sConnStr = Microsoft.VisualBasic.Left(s, i) & "DATA SOURCE=" & "'" & Join(sAR, "\") & "'" & Mid(s, ie2 + 1)
                     i = i
@@ -339,6 +340,7 @@ L2:
                     If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
+                    If ie2 < 0 Then ie2 = Len(s)
                     If ie <= 0 AndAlso ie2 > 0 Then ie = ie2
                     grpGeneralMain.Text = "Database=" & Join(sAR, "\")
                     sConnStr = Microsoft.VisualBasic.Left(s, i) & "DATA SOURCE=" & "'" & Join(sAR, "\") & "'" & Mid(s, ie2 + 1)

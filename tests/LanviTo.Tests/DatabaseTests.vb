@@ -248,6 +248,16 @@ Public Class DatabaseTests
   End Sub
 
   <Fact>
+  Public Sub BrowsedDatabaseFileGoesIntoTheConnectionString()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.txtBaseURL.Text = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source='old.mdb'" ' no ";" after the data source
+    Using ImportTests.PickInOpenDialog(DbFile)
+      GetType(frmMain).GetMethod("cmdBrowse4DB_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdBrowse4DB, EventArgs.Empty})
+    End Using
+    Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;DATA SOURCE='" & DbFile & "'", f.txtBaseURL.Text)
+  End Sub
+
+  <Fact>
   Public Sub TestConnectionCountsEachWorkbookSheetUnderItsName()
     ' A workbook database: two customers, three devices, one pool; read through ADODB, then
     ' through the Excel interface.

@@ -368,7 +368,7 @@ Public Class ImportTests
   End Sub
 
   ''' <summary>The program's open-file dialog (CDOpen) answered with the file picked, until disposed.</summary>
-  Private Shared Function PickInOpenDialog(ByVal pFFn As String) As System.Windows.Forms.Timer
+  Friend Shared Function PickInOpenDialog(ByVal pFFn As String) As System.Windows.Forms.Timer
     Dim pick As New System.Windows.Forms.Timer With {.Interval = 100}
     AddHandler pick.Tick, Sub()
                             For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(x) x.Modal).ToList()
