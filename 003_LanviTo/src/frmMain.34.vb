@@ -322,7 +322,7 @@ L2:
 
                 If Me.optDBExcel.Checked = True Then
                     i = s.ToUpper.IndexOf("DATA SOURCE=")
-                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
+                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg : Exit Sub
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
                     If ie2 < 0 Then ie2 = Len(s)
@@ -337,7 +337,7 @@ L2:
                     Me.txtBaseURL.Text = sConnStr
                 ElseIf Me.optDBAccess.Checked = True Then
                     i = s.ToUpper.IndexOf(AccessDataMark)
-                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
+                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg : Exit Sub
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
                     If ie2 < 0 Then ie2 = Len(s)

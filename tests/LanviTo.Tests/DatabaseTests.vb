@@ -255,6 +255,12 @@ Public Class DatabaseTests
       GetType(frmMain).GetMethod("cmdBrowse4DB_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdBrowse4DB, EventArgs.Empty})
     End Using
     Assert.Equal("Provider=Microsoft.Jet.OLEDB.4.0;DATA SOURCE='" & DbFile & "'", f.txtBaseURL.Text)
+    f.txtBaseURL.Text = "DSN=Prices" ' no data source keyword: said, string kept
+    Using ImportTests.PickInOpenDialog(DbFile)
+      GetType(frmMain).GetMethod("cmdBrowse4DB_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdBrowse4DB, EventArgs.Empty})
+    End Using
+    Assert.Equal("DSN=Prices", f.txtBaseURL.Text)
+    Assert.Equal("Cound not find data source keywords", f.lblMsg.Text)
   End Sub
 
   <Fact>
