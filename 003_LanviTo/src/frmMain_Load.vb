@@ -322,7 +322,7 @@ derr:
                     MainComplete = True
                     Return
                 Else
-                    chkDBUseExcelInterface.Checked = False
+                    chkDBUseExcelInterface.Checked = True
                 End If
             End If
         End If

@@ -240,6 +240,12 @@ Public Class DatabaseTests
       End Using
       Assert.True(CommonM.MainComplete)
       Assert.False(f.chkDBUseExcelInterface.Checked)
+      f.chkDBUseExcelInterface.Checked = True ' ticking asks nothing
+      Using answers As New PromptAnswerer(Function(t) "No")
+        f.chkDBUseExcelInterface.Checked = False
+        Assert.Single(answers.Seen)
+      End Using
+      Assert.True(f.chkDBUseExcelInterface.Checked) ' No keeps the interface
     Finally
       CommonM.MainComplete = False
       f.chkDBUseExcelInterface.Checked = True
