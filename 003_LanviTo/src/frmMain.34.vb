@@ -57,7 +57,7 @@ Partial Class frmMain
         End If
         If My.Computer.FileSystem.FileExists(lblExternalPgmInvokeFFn.Text) Then
             fvi = FileVersionInfo.GetVersionInfo(lblExternalPgmInvokeFFn.Text)
-            sExtPgmVer = fvi.FileVersion.ToString
+            sExtPgmVer = fvi.FileVersion
             lblMsg.Text = sExtPgm & " Ver=" & sExtPgmVer
         Else
             lblMsg.Text = "External Program not found " & lblExternalPgmInvokeFFn.Text
@@ -90,7 +90,7 @@ Partial Class frmMain
 
         If My.Computer.FileSystem.FileExists(lblExternalPgmInvokeFFn.Text) Then
             fvi = FileVersionInfo.GetVersionInfo(lblExternalPgmInvokeFFn.Text)
-            sExtPgmVer = fvi.FileVersion.ToString
+            sExtPgmVer = fvi.FileVersion
             lblMsg.Text = lblExternalPgmInvokeFFn.Text & " Version=" & sExtPgmVer & " was found"
             lblMsg.Refresh()
         Else

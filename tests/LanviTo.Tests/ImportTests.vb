@@ -345,6 +345,8 @@ Public Class ImportTests
     Dim pgm As String = WriteMeterFile("Statements.exe")
     Dim saved As String = f.lblExternalPgmInvokeFFn.Text
     Try
+      f.lblExternalPgmInvokeFFn.Text = WriteMeterFile("Old.cmd") ' a program without version details
+      CallForm("lblExternalPgmInvokeFFn_Click", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
       Using PickInOpenDialog(pgm)
         CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
       End Using
