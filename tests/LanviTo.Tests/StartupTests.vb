@@ -128,8 +128,11 @@ Public Class StartupTests
                            pages.AddRange(DirectCast(dlg.Controls.Find("SSTab1", True)(0), TabControl).TabPages.Cast(Of TabPage).Select(Function(p) p.Text))
                            DirectCast(dlg.Controls.Find("cmdReturn", True)(0), Button).PerformClick()
                          End Sub
-      t.Start()
+      ' The timer starts once the dialog is shown, so it never reads the pages mid-load.
+      Dim startTimer As EventHandler = Sub() t.Start()
+      AddHandler dlg.Shown, startTimer
       kv.Key.PerformClick()
+      RemoveHandler dlg.Shown, startTimer
       t.Dispose()
     Next
     Assert.Equal({"General", "Settings", "Custom Fields Mapping"}, pages.ToArray())
