@@ -474,14 +474,11 @@ DelErr:
         Resume
 
 DelYes:
-        ' The last argument makes the copy overwrite an existing target.
-        SysFileObj.CopyFile(pPth & pFromFN, pPth & pToFN, True)
 DoAgainDel2:
-        If My.Computer.FileSystem.FileExists(pPth & pToFN) Then
-            On Error GoTo ErrorHandler2
-            Kill(pPth & pToFN)
-            On Error GoTo 0
-        End If
+        ' The last argument makes the copy overwrite an existing target; a failed copy may be retried.
+        On Error GoTo ErrorHandler2
+        SysFileObj.CopyFile(pPth & pFromFN, pPth & pToFN, True)
+        On Error GoTo 0
         Exit Sub
 ErrorHandler2:
         Msg = "File " & pPth & pToFN & " can not be accessed. Retry?"
@@ -494,7 +491,7 @@ ErrorHandler2:
     ''' <summary>
     ''' Finds each named range listed in cColAR on WS and stores its column number, column letter
     ''' and row under the same index. It then reads the widths of columns A to AD at the first data
-    ''' row.
+    ''' row, and returns True; a missing name or an error ends the program through CloseWmsg.
     ''' </summary>
     Public Function GetNamedCells() As Boolean
 
@@ -576,6 +573,7 @@ ErrorHandler2:
             ColWidthAR(cN) = WS.Range(i).ColumnWidth
         Next cN
 
+        lReturn = True
         fnDebug("Get Named Cells Exit ", 5, False, True, True, False)
         Return lReturn
 

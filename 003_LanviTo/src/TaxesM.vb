@@ -86,11 +86,11 @@ Module TaxesM
                 GoTo eDoCustomerSalesTaxBy
             ElseIf OptsTaxesAR(ChksTaxesOffEn) Then
                 pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
-                pOutTaxItem = frmSettings.cboTaxItem.Text
+                pOutTaxItem = frmSettings.cboNonTaxItem.Text
                 If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
             ElseIf OptsTaxesAR(ChksTaxesOnEn) Then
                 pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
-                pOutTaxItem = frmSettings.cboNonTaxItem.Text
+                pOutTaxItem = frmSettings.cboTaxItem.Text
                 If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
             Else
 CalcTax:
@@ -145,7 +145,7 @@ CalcTax:
                         CountryInCust = St1
                         If CountryInCust = "" Then CountryInCust = ShipState
                         CustState = CustPostalCode
-                        If CustState = "" Then CustState = CustPostalCode
+                        If CustState = "" Then CustState = PostalCodeToUse
                         CountyToUse = CustCounty
                     ElseIf OptsTaxesAR(ChksTaxesShippingEn) Then
                         CountryInCust = ShipState
@@ -278,11 +278,11 @@ ErrorHandler:
                 ElseIf OptsTaxesAR(ChksTaxesOffEn) Then
                     pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
                     Ok = True
-                    pOutTaxItem = frmSettings.cboTaxItem.Text
+                    pOutTaxItem = frmSettings.cboNonTaxItem.Text
                     If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultNonTaxableSalesTaxCode
                 ElseIf OptsTaxesAR(ChksTaxesOnEn) Then
                     pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
-                    pOutTaxItem = frmSettings.cboNonTaxItem.Text
+                    pOutTaxItem = frmSettings.cboTaxItem.Text
                     If pOutTaxCode = "" Then pOutTaxCode = qbCommon.DefaultTaxableSalesTaxCode
                     Ok = True
                 Else
@@ -322,7 +322,7 @@ CalcTax:
                         StCode = BillState
                         If StCode = "" Then StCode = ShipState
                         CustState = BillPostalCode
-                        If CustState = "" Then CustState = BillPostalCode
+                        If CustState = "" Then CustState = ShipPostalCode
                         PostalCodeToUse = BillCountry
                         If PostalCodeToUse = "" Then PostalCodeToUse = ShipCountry
                     ElseIf OptsTaxesAR(ChksTaxesShippingEn) Then

@@ -374,7 +374,7 @@ ErrorHandlerS:
             pOutReason = "Could not open file "
             Exit Function
         End If
-        Dim InTitl As String = pWS.Range("A1").Value
+        Dim InTitl As String = pWS.Range("A1").Value & "" ' an empty A1 reads as no title
 
         If Not WasPWSPassed Then
             closeSS()
@@ -414,18 +414,16 @@ ErrorHandlerS:
             openSS(Fn, WB, pWS, "1", False, "O", "", pOutReason) ' done here do not need, group all
         End If
 
-        If pWS Is Nothing Then
+        If pWS Is Nothing AndAlso pFlds Is Nothing Then
             pOutReason = "Could not open file "
             GoTo ExitGetInFileType
         End If
-        For InScn = 1 To pWS.UsedRange.Rows.Count - 1
-            ' AndAlso binds tighter than OrElse. The sheet is read when no fields were passed, or
-            ' when the second field is empty.
-            If pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "" Then
+        ' With no sheet, the passed field row is examined once.
+        For InScn = 1 To If(pWS Is Nothing, 1, pWS.UsedRange.Rows.Count - 1)
+            ' AndAlso binds tighter than OrElse. A sheet, when there is one, is read when no fields
+            ' were passed, or when the second field is empty.
+            If pWS IsNot Nothing AndAlso (pFlds Is Nothing OrElse pFlds.Length > 1 AndAlso pFlds(1) = "") Then
                 InTitl = pWS.Range("A" & InScn).Value
-                If Not WasPWSPassed Then
-                    closeSS()
-                End If
 
             Else
                 InTitl = pFlds(1)
@@ -447,6 +445,8 @@ ErrorHandlerS:
         ' Reached only when no scanned row matched, and the result stays NA.
         pOutReason = "Unknown type first field =" & InTitl
 ExitGetInFileType:
+        ' A file opened here is closed once its rows have been scanned.
+        If Not WasPWSPassed AndAlso pFlds Is Nothing AndAlso pWS IsNot Nothing Then closeSS()
         fnDebug("Get In File Type Exit " & GetInFileType.ToString() & ", Reason=" & pOutReason, 5, False, True, True, False)
     End Function
 

@@ -57,7 +57,7 @@ Partial Class frmMain
         End If
         If My.Computer.FileSystem.FileExists(lblExternalPgmInvokeFFn.Text) Then
             fvi = FileVersionInfo.GetVersionInfo(lblExternalPgmInvokeFFn.Text)
-            sExtPgmVer = fvi.FileVersion.ToString
+            sExtPgmVer = fvi.FileVersion
             lblMsg.Text = sExtPgm & " Ver=" & sExtPgmVer
         Else
             lblMsg.Text = "External Program not found " & lblExternalPgmInvokeFFn.Text
@@ -90,7 +90,7 @@ Partial Class frmMain
 
         If My.Computer.FileSystem.FileExists(lblExternalPgmInvokeFFn.Text) Then
             fvi = FileVersionInfo.GetVersionInfo(lblExternalPgmInvokeFFn.Text)
-            sExtPgmVer = fvi.FileVersion.ToString
+            sExtPgmVer = fvi.FileVersion
             lblMsg.Text = lblExternalPgmInvokeFFn.Text & " Version=" & sExtPgmVer & " was found"
             lblMsg.Refresh()
         Else
@@ -322,23 +322,25 @@ L2:
 
                 If Me.optDBExcel.Checked = True Then
                     i = s.ToUpper.IndexOf("DATA SOURCE=")
-                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
+                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg : Exit Sub
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
+                    If ie2 < 0 Then ie2 = Len(s)
                     If ie <= 0 AndAlso ie2 > 0 Then ie = ie2
                     grpGeneralMain.Text = "Database=" & Join(sAR, "\")
-                    ' Keeps the text before the keyword and everything from the next ";" onward,
-                    ' and writes the keyword in upper case. Example: "Provider=P;Data
-                    ' Source='C:\a.mdb';X=1" with D:\b.mdb picked becomes "Provider=P;DATA
+                    ' Keeps the text before the keyword and everything from the next ";" onward
+                    ' (nothing when no ";" follows), and writes the keyword in upper case. Example:
+                    ' "Provider=P;Data Source='C:\a.mdb';X=1" with D:\b.mdb picked becomes "Provider=P;DATA
                     ' SOURCE='D:\b.mdb';X=1".
                     sConnStr = Microsoft.VisualBasic.Left(s, i) & "DATA SOURCE=" & "'" & Join(sAR, "\") & "'" & Mid(s, ie2 + 1)
                     i = i
                     Me.txtBaseURL.Text = sConnStr
                 ElseIf Me.optDBAccess.Checked = True Then
                     i = s.ToUpper.IndexOf(AccessDataMark)
-                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg
+                    If i < 0 Then sMsg = "Cound not find data source keywords" : lblMsg.Text = sMsg : Exit Sub
                     ie = s.ToUpper.IndexOf("'", i)
                     ie2 = s.ToUpper.IndexOf(";", i)
+                    If ie2 < 0 Then ie2 = Len(s)
                     If ie <= 0 AndAlso ie2 > 0 Then ie = ie2
                     grpGeneralMain.Text = "Database=" & Join(sAR, "\")
                     sConnStr = Microsoft.VisualBasic.Left(s, i) & "DATA SOURCE=" & "'" & Join(sAR, "\") & "'" & Mid(s, ie2 + 1)

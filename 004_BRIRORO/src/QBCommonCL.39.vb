@@ -40,7 +40,7 @@ Partial Public Class QBCommonCL
 
 			' Customers are searched first, so a name that is also a vendor or employee
 			' resolves to the customer.
-			pOutNdx = GetCustomerNdx(pName, True, False, "", True, "", "", pOutObj, pOutName, "", False, "", False, pOutReason)
+			pOutNdx = GetCustomerNdx(pName, True, False, "", True, pOutListID, pOutEditSequence, pOutObj, pOutName, "", False, "", False, pOutReason)
 			If pOutNdx > -1 Then
 				pOutTypeStr = "Customer"
 			Else
@@ -158,7 +158,7 @@ Partial Public Class QBCommonCL
 		pOutListOf = QBAPIDepositQuerySub(pName, pTxnID, pRefNo, pRefNoFrom, pRefNoTo, Intuit.Ipp.Data.PaymentTypeEnum.Check, pFromTxnDate, pToTxnDate, fromMod, ToMod, "", "",
 			  pTxnIDAR, pOutTxnID, pOutEditSequence, pOutRetObj, pAccntBank, pOutInAccntBankId, pDoCollection, pColClear, pCol, -4, "1000", pOutReason)
 
-		If pOutListOf.Count = 0 Then
+		If pOutListOf Is Nothing OrElse pOutListOf.Count = 0 Then
 			' This overwrites any reason the query itself set.
 			pOutReason = "No Records found "
 		Else
@@ -241,7 +241,7 @@ EndFunc:
 		tmpList = QBAPIBillPaymentQuerySub(pName, pTxnID, pRefNo, pRefNoFrom, pRefNoTo, Intuit.Ipp.Data.PaymentTypeEnum.Check, pFromTxnDate, pToTxnDate, fromMod, ToMod, "", "",
 			pTxnIDAR, pOutTxnID, pOutEditSequence, pOutRetObj, pAccntBank, pOutInAccntBankId, pDoCollection, pColClear, pCol, -4, "1000", pOutReason)
 
-		If tmpList.Count = 0 Then
+		If tmpList Is Nothing OrElse tmpList.Count = 0 Then
 			' This overwrites any reason the query itself set.
 			pOutReason = "No Records found "
 		Else

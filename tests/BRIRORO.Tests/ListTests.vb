@@ -45,6 +45,18 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub EntityQuerySub_Customer_ReturnsItsIdAndSyncToken()
+    Dim sReason As String = "", cust As Customer = Nothing, sType As String = "", sEditSeq As String = "", sListId As String = ""
+    Dim sName As String = "Tenant " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.EntityQuerySub(sName, "", "", Nothing, Nothing, sType, sEditSeq, sListId, pOutReason:=sReason), sReason)
+    Assert.Equal("Customer", sType)
+    Assert.Equal(cust.Id, sListId)
+    Assert.Equal(cust.SyncToken, sEditSeq)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceAdd_ThenGetThisItemNdx_FindsItsPrice()
     Dim sReason As String = ""
     Dim sAccnt = AddIncomeAccount()
@@ -60,10 +72,30 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub AddItemToAR_TwoCallsWithoutIndex_KeepsBothItems()
+    Dim sReason As String = "", sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    For Each sItem In {"Gas " & sTag, "Oil " & sTag}
+      Assert.True(QBAPIV3Cl.AddItemToAR(sItem, New Item With {.Name = sItem, .FullyQualifiedName = sItem}, pOutReason:=sReason), sReason)
+    Next
+    Assert.Contains("Gas " & sTag, QBAPIV3Cl.ItemXFNAR)
+    Assert.Contains("Oil " & sTag, QBAPIV3Cl.ItemXFNAR)
+  End Sub
+
+  <Fact>
   Public Sub GetThisItemNdx_UnknownItem_IsNotFound()
     Dim sReason As String = ""
     Dim ndx = QBAPIV3Cl.GetThisItemNdx("No such item " & Guid.NewGuid().ToString("N"), -4, "", True, Nothing, Nothing, Nothing, False, Nothing, False, False, True, "", -9, "", "", "", 0, False, False, False, "", True, "", Nothing, sReason)
     Assert.True(ndx < 0)
+  End Sub
+
+  <Fact>
+  Public Sub ItemInventoryQuerySub_ByName_ReturnsTheItem()
+    Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
+    Dim sItem = "Toner " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.ItemServiceAddSub(sItem, "Toner", "3.00", AddIncomeAccount(), pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.ItemInventoryQuerySub(sItem, pOutReason:=sReason), sReason)
+    Assert.Equal(sId, aQBCom.ListID)
   End Sub
 
   <Fact>
@@ -156,6 +188,16 @@ Public Class ListTests
 
     Assert.True(ndx > -1, sReason)
     Assert.Equal(sId, QBAPIV3Cl.TermIDAR(ndx))
+  End Sub
+
+  <Fact>
+  Public Sub TermsQuerySub_ByIdOnly_ReturnsThatTerm()
+    Dim sReason As String = "", sListId As String = "", terms As List(Of Term) = Nothing
+    QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 10 " & Guid.NewGuid().ToString("N").Substring(0, 6)})
+    Dim term = QBAPIV3Cl.TheDataService.Add(New Term With {.Name = "Net 60 " & Guid.NewGuid().ToString("N").Substring(0, 6)})
+
+    Assert.True(aQBCom.TermsQuerySub(New Collection, "", term.Id, "", terms, sListId, "", sReason), sReason)
+    Assert.Equal(term.Id, sListId)
   End Sub
 
   <Fact>

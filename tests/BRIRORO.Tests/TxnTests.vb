@@ -231,6 +231,22 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub GetAccntTypeFromArray_NameInOtherCase_GivesItsTypeAndSlot()
+    AddAccount("Meter Costs " & Tag, AccountTypeEnum.Expense)
+    Dim ndx As Integer
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray(" meter costs " & Tag & " ", "", ndx))
+    Assert.Equal("Meter Costs " & Tag, QBAPIV3Cl.AccountFNAR(ndx), ignoreCase:=True)
+  End Sub
+
+  <Fact>
+  Public Sub JournalEntryAddSub_WithDepartment_PutsItOnTheEntry()
+    Dim sReason As String = "", je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
+    Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = "Yard " & Tag})
+    Assert.True(aQBCom.JournalEntryAddSub(je, "2024-03-01", lines, pDepartment:="Yard " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal(dept.Id, je.DepartmentRef?.Value)
+  End Sub
+
+  <Fact>
   Public Sub AccountQuerySub_SubAccountByFullName_FindsIt()
     Dim sReason As String = "", sListId As String = ""
     Dim parentId = AddAccount("Utilities " & Tag, AccountTypeEnum.Expense)

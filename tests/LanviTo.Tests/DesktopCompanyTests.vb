@@ -137,6 +137,72 @@ Public Class DesktopCompanyTests
     Assert.Equal({"Hourly Regular", "Old Salary"}, names)
   End Sub
 
+  ' A unit of measure set asked for by name: only that set is read into the rows.
+  <Fact>
+  Public Sub UnitOfMeasureSetIsFoundByItsName()
+    AddToStore(<UnitOfMeasureSetRet><Name>Weight</Name><UnitOfMeasureType>uomtOther</UnitOfMeasureType><BaseUnit><Name>pound</Name><Abbreviation>lb</Abbreviation></BaseUnit></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Length</Name><UnitOfMeasureType>uomtLength</UnitOfMeasureType><BaseUnit><Name>foot</Name><Abbreviation>ft</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub("Length"))
+    Assert.Equal(1, qbCommon.UOMNdx)
+    Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
+  End Sub
+
+  ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
+  ' goes with its own item.
+  <Fact>
+  Public Sub TaxesOffAndOnPairEachTaxCodeWithItsItem()
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    qbCommon.PaySalesTax = 0 : qbCommon.DefaultTaxableSalesTaxCode = "Tax" : qbCommon.DefaultNonTaxableSalesTaxCode = "Non"
+    s.cboTaxItem.Text = "State Tax" : s.cboNonTaxItem.Text = "Out of State"
+    Dim item As String = "", code As String = ""
+    Try
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = True
+      Assert.True(TaxesM.DoCustomerSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Non", "Out of State"}, {code, item})
+      s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = True
+      Assert.True(TaxesM.DoCustomerSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Tax", "State Tax"}, {code, item})
+      Assert.True(TaxesM.DoTransSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Tax", "State Tax"}, {code, item})
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = True
+      Assert.True(TaxesM.DoTransSalesTaxBy(Nothing, item, code, ""))
+      Assert.Equal({"Non", "Out of State"}, {code, item})
+    Finally
+      s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = False : s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = False
+    End Try
+  End Sub
+
+  ' The tax table keyed by postal code, with the billing address chosen: a bill address without a
+  ' postal code falls back to the shipping one, as the state does.
+  <Fact>
+  Public Sub BillingPostalCodeFallsBackToTheShippingOne()
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    Dim inv As Object = New Interop.QBFC16.QBSessionManagerClass().CreateMsgSetRequest("US", 16, 0).AppendInvoiceAddRq()
+    inv.ShipAddress.PostalCode.SetValue("02134")
+    qbCommon.PaySalesTax = 0 : TaxesM.TaxCodesTabNdx = 1
+    TaxesM.TaxCodesTabKeyAR = {"02134"} : TaxesM.TaxCodesTabCodeAR = {"MA"} : TaxesM.TaxCodesTabItemAR = {"Mass Tax"}
+    Dim item As String = "", code As String = ""
+    Try
+      s.optTaxesNewCust(TaxesM.ChksTaxesBillingEn).Checked = True : s.optTaxUsePostalCodeExternalFile.Checked = True
+      TaxesM.DoTransSalesTaxBy(inv, item, code, "")
+      Assert.Equal({"MA", "Mass Tax"}, {code, item})
+    Finally
+      s.optTaxesNewCust(TaxesM.ChksTaxesBillingEn).Checked = False : s.optTaxUsePostalCodeExternalFile.Checked = False
+      TaxesM.TaxCodesTabNdx = 0
+    End Try
+  End Sub
+
+  ' A credit card credit's expense line marked not billable, in the charge line's True/False form.
+  <Fact>
+  Public Sub CreditCardCreditLineKeepsTheBillableStatusAskedFor()
+    OpenCompany(CompanyFile)
+    QBCommonBoth.Doing = ""
+    Assert.True(qbCommon.CreditCardCreditLineAddSub("25", "", "Copier Income", pCustomer:="Bayside Dental", pAccntTrns:="Visa", pDate:="2025-03-31", pBillable:="False"))
+    Assert.Equal(CInt(Interop.QBFC16.ENBillableStatus.bsNotBillable), CInt(qbCommon.ExpenseLineAdd.BillableStatus.GetValue))
+  End Sub
+
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
   ' payment for that amount, applied to the invoice.
   <Fact>

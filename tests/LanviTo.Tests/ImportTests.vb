@@ -345,6 +345,8 @@ Public Class ImportTests
     Dim pgm As String = WriteMeterFile("Statements.exe")
     Dim saved As String = f.lblExternalPgmInvokeFFn.Text
     Try
+      f.lblExternalPgmInvokeFFn.Text = WriteMeterFile("Old.cmd") ' a program without version details
+      CallForm("lblExternalPgmInvokeFFn_Click", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
       Using PickInOpenDialog(pgm)
         CallForm("lblCustomStatementsPgmFFn_DoubleClick", f.lblExternalPgmInvokeFFn, EventArgs.Empty)
       End Using
@@ -368,7 +370,7 @@ Public Class ImportTests
   End Sub
 
   ''' <summary>The program's open-file dialog (CDOpen) answered with the file picked, until disposed.</summary>
-  Private Shared Function PickInOpenDialog(ByVal pFFn As String) As System.Windows.Forms.Timer
+  Friend Shared Function PickInOpenDialog(ByVal pFFn As String) As System.Windows.Forms.Timer
     Dim pick As New System.Windows.Forms.Timer With {.Interval = 100}
     AddHandler pick.Tick, Sub()
                             For Each frm As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms.Cast(Of System.Windows.Forms.Form).Where(Function(x) x.Modal).ToList()
@@ -404,6 +406,25 @@ Public Class ImportTests
       aLanviToM.InputTextStream = Nothing
       f.txtNonColorQubeCol.Text = ""
     End Try
+  End Sub
+
+  <Fact>
+  Public Sub TextFileHeadingRowGivesTheFileType()
+    ' A text file has no sheet: its heading row is passed, and "Customer" first marks PrintAudit.
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    SelectInput(WriteMeterFile("Audit.tdt"))
+    Assert.Equal(aLanviToM.InFileType.PrintAudit, aLanviToM.GetInFileType(Nothing, {"", "Customer", "Model"}))
+  End Sub
+
+  <Fact>
+  Public Sub MergeTakesAFirstFileWithAnEmptyA1()
+    ' Merge looks for a title in the first file's A1; an empty A1 is just not a Xerox file.
+    Dim ffn As String = Path.Combine(InDir, "Blank.tdt")
+    File.WriteAllLines(ffn, {"", "Customer"})
+    File.WriteAllText(Path.Combine(InDir, "Other.tdt"), "")
+    SelectInput(ffn)
+    Assert.True(aLanviToM.DoMergeTest(Nothing, ""))
+    Assert.False(aLanviToM.FirstFileIsXerox)
   End Sub
 
   <Fact>
@@ -718,6 +739,31 @@ Public Class ImportTests
       For i As Integer = 0 To boxes.Length - 1
         boxes(i).Checked = saved(i)
       Next
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub BypassedItemQueryIsNotRun()
+    aLanviToM.FormSettingsBase.chkBypassItemQuery.Checked = True
+    aLanviToM.chkBypassItemQueryLogical = True ' as the load sets it from the box
+    Try
+      Assert.True(aLanviToM.FormMain.GetLists())
+      Assert.Equal(0, QBCommonBoth.ItemCollection.Count) ' the company's two items were not read
+    Finally
+      aLanviToM.FormSettingsBase.chkBypassItemQuery.Checked = False
+      aLanviToM.chkBypassItemQueryLogical = False
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub ItemDropDownBeforeTheItemsAreLoadedShowsTheKnownItems()
+    Dim saved As Collection = QBCommonBoth.ItemCollection
+    QBCommonBoth.ItemCollection = Nothing
+    Try
+      Assert.True(CBool(CallForm("LoadItemsAsk", aLanviToM.FormMain.cboItemOther)))
+      Assert.Contains("Lease", aLanviToM.FormMain.cboItemOther.Items.Cast(Of Object).Select(Function(x) CStr(x)))
+    Finally
+      QBCommonBoth.ItemCollection = saved
     End Try
   End Sub
 End Class
