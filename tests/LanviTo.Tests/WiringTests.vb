@@ -35,22 +35,11 @@ Public Class WiringTests
     OSCommon.LorveTorProdExePath = Path.Combine(Dir, "noexe") & Path.DirectorySeparatorChar
     OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
     OSCommon.osProductName = "Test"
-    File.WriteAllText(Path.Combine(Dir, "LanviTo.SYS"), "WF=" & wf & vbCrLf & "DF=" & df & vbCrLf)
+    ' The file ends in a blank line, which must not stop the lines before it being applied.
+    File.WriteAllText(Path.Combine(Dir, "LanviTo.SYS"), "WF=" & wf & vbCrLf & "DF=" & df & vbCrLf & vbCrLf)
 
     Assert.True(OSCommon.OSServerChecks())
     Assert.Equal(VB6CommonM.SlashAdd(wf), OSCommon.ProdPath)
-    Assert.Equal(VB6CommonM.SlashAdd(df), OSCommon.DebugPath)
-  End Sub
-
-  <Fact>
-  Public Sub LanviToSysEndingInABlankLineIsApplied()
-    Dim df As String = Directory.CreateDirectory(Path.Combine(Dir, "debug")).FullName
-    OSCommon.LorveTorProdExePath = Path.Combine(Dir, "noexe") & Path.DirectorySeparatorChar
-    OSCommon.ProdPath = Dir & Path.DirectorySeparatorChar
-    OSCommon.osProductName = "Test"
-    File.WriteAllText(Path.Combine(Dir, "LanviTo.SYS"), "DF=" & df & vbCrLf & vbCrLf)
-
-    Assert.True(OSCommon.OSServerChecks())
     Assert.Equal(VB6CommonM.SlashAdd(df), OSCommon.DebugPath)
   End Sub
 
