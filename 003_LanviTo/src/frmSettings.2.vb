@@ -67,9 +67,9 @@ Partial Friend Class frmSettings
                 ' Only Yes starts the timer. With No the box stays checked and monitoring stays
                 ' stopped.
                 If retB = vbYes Then
-                    ' The seconds text is converted implicitly to milliseconds, so "30" gives
-                    ' 30000.
-                    TimerRunningLng = txtFolderMonitoringSecs.Text * 1000
+                    ' The seconds are read with Val, as Timer1's tick reads them, so "30" gives
+                    ' 30000 (milliseconds) and a blank box 0.
+                    TimerRunningLng = Val(txtFolderMonitoringSecs.Text) * 1000
                     mFm.Timer1.Enabled = True
                     mFm.mnuFolderMonitorStart.Enabled = False
                     ' The Stop menu is always the opposite of the Start menu.

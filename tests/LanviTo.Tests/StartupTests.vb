@@ -158,6 +158,28 @@ Public Class StartupTests
   End Sub
 
   <Fact>
+  Public Sub XtraSettingsStartMonitoringWithTheSecondsBoxLeftBlank()
+    ' A blank box never entered is never checked; Yes to Start Now reads it as the tick does.
+    Dim s As frmSettings = aLanviToM.FormSettings
+    s.optDispMoveFile.Checked = True
+    s.txtDispMoveToFolder.Text = Started.Home
+    s.txtFolderMonitoringSecs.Text = ""
+    Try
+      Using answers As New PromptAnswerer(Function(t) If(t.EndsWith("Start Now?"), "Yes", ""))
+        s.chkFolderMonitoringActive.CheckState = CheckState.Checked ' as a click sets it
+        Assert.Single(answers.Seen)
+      End Using
+      Assert.True(Started.Main.Timer1.Enabled)
+      Assert.False(Started.Main.mnuFolderMonitorStart.Enabled)
+    Finally
+      s.chkFolderMonitoringActive.CheckState = CheckState.Unchecked ' stops Timer1
+      s.txtFolderMonitoringSecs.Text = "600"
+      s.optDispRenameFileDont.Checked = True
+      s.txtDispMoveToFolder.Text = ""
+    End Try
+  End Sub
+
+  <Fact>
   Public Sub XtraSettingsListTheCompanyAccountsByType()
     ' Each entry is the account's name, padding, "~" and its type; the blank entry left aside.
     Dim names As Func(Of ComboBox, String()) = Function(c) c.Items.Cast(Of Object).Select(Function(x) Trim(Split(CStr(x), "~")(0))).Where(Function(x) x <> "").ToArray()
