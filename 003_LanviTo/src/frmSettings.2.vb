@@ -113,7 +113,7 @@ Partial Friend Class frmSettings
     End Sub
     Private Sub txtPartNoSep_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtPartNoSep.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
-        txtPartNoSep.Text = txtPartNoSep.Text & vbLf
+        txtPartNoSep.Text = VB.Replace(txtPartNoSep.Text, vbLf, "")
 		eventArgs.Cancel = Cancel
 	End Sub
     ''' <summary>

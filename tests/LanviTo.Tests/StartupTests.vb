@@ -180,6 +180,16 @@ Public Class StartupTests
   End Sub
 
   <Fact>
+  Public Sub XtraSettingsKeepThePartNumberSeparatorWhenLeft()
+    Dim s As frmSettings = aLanviToM.FormSettings
+    Dim leave As MethodInfo = GetType(frmSettings).GetMethod("txtPartNoSep_Validating", BindingFlags.Instance Or BindingFlags.NonPublic)
+    s.txtPartNoSep.Text = "/"
+    leave.Invoke(s, {s.txtPartNoSep, New System.ComponentModel.CancelEventArgs()})
+    leave.Invoke(s, {s.txtPartNoSep, New System.ComponentModel.CancelEventArgs()})
+    Assert.Equal("/", s.txtPartNoSep.Text)
+  End Sub
+
+  <Fact>
   Public Sub XtraSettingsListTheCompanyAccountsByType()
     ' Each entry is the account's name, padding, "~" and its type; the blank entry left aside.
     Dim names As Func(Of ComboBox, String()) = Function(c) c.Items.Cast(Of Object).Select(Function(x) Trim(Split(CStr(x), "~")(0))).Where(Function(x) x <> "").ToArray()
