@@ -74,6 +74,9 @@ Partial Public Class frmMain
         MainComplete = True
     End Sub
 
+    ' The pages cmdClearTabs_Click takes off, for cmdShowTabs_Click to put back.
+    Private ClearedTabs As New ArrayList
+
     Private Sub cmdClearTabs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdClearTabs.Click
 
         Dim i As Integer = 0
@@ -87,6 +90,7 @@ Partial Public Class frmMain
             If S.StartsWith("tab ") Or Strings.Left(S, 8) = "internal" Or S.StartsWith("tabpage") _
 				Or S.Contains("not used") Then
                 SSTab1.TabPages.Remove(TabPage)
+                ClearedTabs.Add(TabPage)
             End If
         Next
 
@@ -96,14 +100,15 @@ Partial Public Class frmMain
         Dim i As Integer = 0
         Dim S As String = ""
 
-        ' Uses the same caption rules as cmdClearTabs_Click.
-        For Each TabPage In SSTab1.TabPages
+        ' Puts back the pages cmdClearTabs_Click took off (same caption rules).
+        For Each TabPage In ClearedTabs
             S = TabPage.Text.ToLower
             If S.StartsWith("tab ") Or Strings.Left(S, 8) = "internal" Or S.StartsWith("tabpage") _
 				Or S.Contains("not used") Then
                 SSTab1.TabPages.Add(TabPage)
             End If
         Next
+        ClearedTabs.Clear()
 
 
     End Sub

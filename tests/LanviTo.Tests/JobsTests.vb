@@ -521,4 +521,21 @@ Public Class JobsTests
       f.SSTab1.TabPages.AddRange(pages)
     End Try
   End Sub
+
+  <Fact>
+  Public Sub ShowTabsPutsBackTheClearedTabs()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim pages As TabPage() = f.SSTab1.TabPages.Cast(Of TabPage).ToArray()
+    Dim spare As New TabPage("Tab spare")
+    f.SSTab1.TabPages.Add(spare)
+    Try
+      GetType(frmMain).GetMethod("cmdClearTabs_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdClearTabs, EventArgs.Empty})
+      Assert.DoesNotContain(spare, f.SSTab1.TabPages.Cast(Of TabPage))
+      GetType(frmMain).GetMethod("cmdShowTabs_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdShowTabs, EventArgs.Empty})
+      Assert.Contains(spare, f.SSTab1.TabPages.Cast(Of TabPage))
+    Finally
+      f.SSTab1.TabPages.Clear()
+      f.SSTab1.TabPages.AddRange(pages)
+    End Try
+  End Sub
 End Class
