@@ -169,6 +169,7 @@ L1:
                 lblMsg.Text = "No Change"
             Else
                 lblExternFileFolder.Text = SlashAdd(s)
+                doFolderDiaglog = True
             End If
         End With
     End Function

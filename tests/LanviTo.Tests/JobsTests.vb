@@ -469,6 +469,20 @@ Public Class JobsTests
     End Try
   End Sub
 
+  <Fact>
+  Public Sub OutputFolderPickerTellsWhetherTheFolderChanged()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.lblExternFileFolder.Text = ""
+    Try
+      Assert.True(f.doFolderDiaglog())
+      Assert.Equal(OSCommon.DataPath, f.lblExternFileFolder.Text)
+      Assert.False(f.doFolderDiaglog()) ' the same folder again
+      Assert.Equal(2, Answers.Seen.Count)
+    Finally
+      f.lblExternFileFolder.Text = ""
+    End Try
+  End Sub
+
   ''' <summary>After the import the program named for the external file is started on it.</summary>
   <Fact>
   Public Sub ExternalProgramIsStartedOnTheFile()
