@@ -34,11 +34,11 @@ Partial Module qbCommon
 
         QBOpen(N, qbopenType, Ownr, Co)
 
-        ' In Add the clear runs before the pDoOnly jump, so pClear must be False to send requests
-        ' queued by earlier calls.
-        If pClear Then RequestMsgSetDE.ClearRequests()
-
+        ' Jumping before the clear keeps requests queued by earlier calls with pDoNow False, so
+        ' they are all sent together here.
         If pDoOnly Then GoTo DoIt
+
+        If pClear Then RequestMsgSetDE.ClearRequests()
 
         DataExtAdd = RequestMsgSetDE.AppendDataExtAddRq
         DataExtAdd.OwnerID.SetValue(pOwner)

@@ -194,6 +194,23 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' Custom fields queued for an invoice, then sent by a send-only add with the default clear: both are written.
+  <Fact>
+  Public Sub QueuedInvoiceCustomFieldsAreSentBySendOnlyAdd()
+    AddToStore(<DataExtDefRet><OwnerID>0</OwnerID><DataExtName>Meter ID</DataExtName><DataExtType>STR255TYPE</DataExtType></DataExtDefRet>,
+               <DataExtDefRet><OwnerID>0</OwnerID><DataExtName>Reading</DataExtName><DataExtType>STR255TYPE</DataExtType></DataExtDefRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pDoTax:=False))
+    Dim txnId As String = "", reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+    Assert.True(qbCommon.DataExtAddTxnSub("Meter ID", "M-17", txnId, pDoNow:=False))
+    Assert.True(qbCommon.DataExtAddTxnSub("Reading", "1200", txnId, pDoNow:=False, pClear:=False))
+    Assert.True(qbCommon.DataExtAddTxnSub("Reading", "1200", txnId, pDoOnly:=True))
+    Dim values = StoreRecords("InvoiceRet").Single().Descendants("DataExtValue").Select(Function(v) v.Value)
+    Assert.Equal({"M-17", "1200"}, values)
+  End Sub
+
   ' A credit card credit's expense line marked not billable, in the charge line's True/False form.
   <Fact>
   Public Sub CreditCardCreditLineKeepsTheBillableStatusAskedFor()
