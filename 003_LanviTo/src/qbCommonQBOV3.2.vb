@@ -1477,7 +1477,7 @@ L21:
 
 
         Dim file As Object
-        file = System.IO.File.OpenWrite(TheFFN)
+        file = System.IO.File.Create(TheFFN)
 
         Try
             Dim xml As New XmlSerializer(_ippRealmOAuthProfile.GetType())

@@ -125,6 +125,16 @@ Public Class OnlineCompanyTests
     Assert.Null(QBAPIV3Cl.TheDataService)
   End Sub
 
+  ' A profile saved again over a longer one (a renewed token) reads back and connects.
+  <Fact>
+  Public Sub ProfileSavedOverALongerOneConnects()
+    SaveSignInProfile("earlier-and-longer-" & Token & Token)
+    SaveSignInProfile(Token)
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+    Assert.Equal(Token, qbCommonQBOV3._ippRealmOAuthProfile.accessToken)
+  End Sub
+
   <Fact>
   Public Sub InvoiceWithItemNotInCompanyIsRefused()
     SaveSignInProfile(Token)
