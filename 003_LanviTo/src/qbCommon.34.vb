@@ -158,7 +158,6 @@ Partial Module qbCommon
 goforloop:
 
         fnDebug("SalesOrder Query Sub count=" & SalesOrderRetList.Count, 5, False, True, True)
-        Cnt = 0
         For I = 0 To SalesOrderRetList.Count - 1
             fnDebug("Orderndx=" & I, 5)
             SalesOrderRet = SalesOrderRetList.GetAt(I)
@@ -199,6 +198,7 @@ goforloop:
             End If
             '-----------------------------
             If Not (SalesOrderRet.ORSalesOrderLineRetList Is Nothing) Then
+                Cnt = 0
 getnextlineitem:
                 For pX = 0 To SalesOrderRet.ORSalesOrderLineRetList.Count - 1 'ID of JobRep
                     If SalesOrderRet.ORSalesOrderLineRetList.Count <= 0 Or pX < 0 Then
@@ -229,8 +229,8 @@ getnextlineitem:
                         QtyStr = ""
 
                     End If 'orsale... nothing
-                    ' Cnt counts lines across every order and is never reset per order, so more
-                    ' than 30000 lines in one response ends the whole program through End.
+                    ' Cnt counts the lines of the current order, so more than 30000 lines in one
+                    ' order ends the whole program through End.
                     Cnt = Cnt + 1
                     If Cnt > 30000 Then
                         Msg = "SalesOrder Query Sub Next Line Loop encountered"

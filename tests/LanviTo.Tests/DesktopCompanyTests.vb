@@ -255,6 +255,20 @@ Public Class DesktopCompanyTests
     Assert.Equal("C1", CStr(memo.RefNumber.GetValue))
   End Sub
 
+  ' A date-range sales order query over two orders of 15001 lines each: both orders are read.
+  <Fact>
+  Public Sub SalesOrderDateRangeQueryReadsOrdersOfManyLines()
+    Dim line As XElement = <ORSalesOrderLineRet><SalesOrderLineRet><TxnLineID>1-L</TxnLineID></SalesOrderLineRet></ORSalesOrderLineRet>
+    For Each d As String In {"2025-03-01", "2025-03-02"}
+      AddToStore(<SalesOrderRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate><%= d %></TxnDate>
+                   <ORSalesOrderLineRetList><%= Enumerable.Repeat(line, 15001) %></ORSalesOrderLineRetList></SalesOrderRet>)
+    Next
+    OpenCompany(CompanyFile)
+    Dim orders As Object = New Collection
+    Assert.True(qbCommon.SalesOrderQuerySub(pFromDate:="2025-03-01", pToDate:="2025-03-31", pColTrns:=orders))
+    Assert.Equal(2, orders.Count)
+  End Sub
+
   ' A bill query in pages: the bills after the first page are read too.
   <Fact>
   Public Sub BillQueryReadsEveryPage()
