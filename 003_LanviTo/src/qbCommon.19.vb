@@ -181,7 +181,7 @@ ErrorHandler:
             AmtRem = -AmtRem
 
             If (.optRPApplyAutoBySPL.Checked = True) Then 'adds a deposit in QBs
-                ReceivePaymentAddSub("", "", CommonM.TheDate, "", "", PaymentMethod, pMemo, "", False, True, "", False, True, pARAccnt)
+                ReceivePaymentLineAddSub = ReceivePaymentAddSub(pName, "", CommonM.TheDate, "", AmtRem, PaymentMethod, pMemo, pDepositTo, False, True, "", False, True, pARAccnt)
                 Exit Function
             End If
 

@@ -244,6 +244,26 @@ Public Class DesktopCompanyTests
     Assert.Equal(txnId, pmt.Descendants("AppliedToTxnRet").Single().Element("TxnID").Value)
   End Sub
 
+  ' With payments auto-applied by split line: the line's negative amount starts an auto-applied
+  ' payment of that amount from the customer.
+  <Fact>
+  Public Sub AutoApplyBySplitLineStartsTheCustomersPayment()
+    OpenCompany(CompanyFile)
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim reason As String = ""
+    Try
+      f.optRPApplyAutoBySPL.Checked = True
+      QBCommonBoth.Doing = ""
+      Assert.True(qbCommon.ReceivePaymentLineAddSub(-18.0, "", "", True, "", "Bayside Dental", "2025-04-15"))
+      Assert.True(qbCommon.qbDoRequest("Payment", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Finally
+      f.optRPApplyAuto.Checked = True
+    End Try
+    Dim pmt As XElement = StoreRecords("ReceivePaymentRet").Single()
+    Assert.Equal("Bayside Dental", pmt.Element("CustomerRef").Element("FullName").Value)
+    Assert.Equal(18D, CDec(pmt.Element("TotalAmount").Value))
+  End Sub
+
   ' As the payment by credit memo asks for the customer's open memos: the used-up one is left out.
   <Fact>
   Public Sub OpenCreditMemosOfTheCustomerAreFound()
