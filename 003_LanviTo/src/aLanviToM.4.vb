@@ -144,7 +144,7 @@ Partial Module aLanviToM
                     GoTo BypassAll
                 Else
                     Call qbCommon.ReceivePaymentLineAddSub(pAmt _
-                                                 , "", "", True, "", "", "", "", pMemo _
+                                                 , "", "", True, "", CustName, "", "", pMemo _
                                                  , QBCommonBoth.Accnt2, UsePaymentARAccnt)
                 End If
                 ' EndRecvPmt sets the payment total to the running total and keeps the payment
