@@ -245,7 +245,7 @@ ErrorHandler:
                         For Each wbA In ExcelAppObj.Workbooks
                             If s = UCase(wbA.Name) Then
                                 pWB = wbA
-                                pWS = pWB.Worksheets(i)
+                                pWS = pWB.Worksheets(If(IsNumeric(i), CObj(Val(i)), i))
                                 ssOpened = True
                                 openSS = ssOpened
                                 ssDoCloseSave = False

@@ -107,6 +107,27 @@ Public Class ExcelInputTests
     ReadThroughPass1("March.xls")
   End Sub
 
+  ' The billing workbook already open in Excel: the import attaches to it and takes its first sheet.
+  <Fact>
+  Public Sub WorkbookAlreadyOpenIsAttachedWithItsFirstSheet()
+    WriteBillingFile(New NPOI.XSSF.UserModel.XSSFWorkbook(), "April.xlsx")
+    ' As the program names it: the folder, "\" and the file name.
+    Dim ffn As String = VB6CommonM.SlashAdd(Dir) & "April.xlsx"
+    If ExcelStuffM.ExcelAppObj Is Nothing Then ExcelStuffM.ExcelAppObj = New Microsoft.Office.Interop.Excel.ApplicationClass
+    Dim open As Microsoft.Office.Interop.Excel.Workbook = ExcelStuffM.ExcelAppObj.Workbooks.Open(ffn)
+    Dim wb As Microsoft.Office.Interop.Excel.Workbook = Nothing, ws As Microsoft.Office.Interop.Excel.Worksheet = Nothing
+    Dim how As String = "", reason As String = ""
+    Try
+      Err.Clear()
+      Assert.True(ExcelStuffM.openSS(ffn, wb, ws, "1", False, "I", how, reason), reason)
+      Assert.Equal("I", how)
+      Assert.Equal("Billing", ws.Name)
+    Finally
+      ExcelStuffM.ssOpened = False
+      open.Close(False)
+    End Try
+  End Sub
+
   <Fact>
   Public Sub TemplateCopyStaysAtItsTarget()
     If CommonM.SysFileObj Is Nothing Then CommonM.SysFileObj = CreateObject("Scripting.FileSystemObject")
