@@ -475,9 +475,9 @@ UnitOfMeasureQuerySub_Error:
 
         Else
             For i = 0 To UOMNdx - 1
-                ' HadName is always True here, so the set name never narrows this search. The
-                ' first row whose base name or base abbreviation matches is returned.
-                If ((HadName) Or (UCase(UOMSetNameAR(i)) Like rUCSetname)) Then
+                ' As above, the set name narrows the search (an empty one matches any set), and
+                ' the first row whose base name or base abbreviation matches is returned.
+                If (UCase(UOMSetNameAR(i)) Like rUCSetname) Then
                     If (UCase(UOMSetBaseAR(i)) Like rUCRelname) _
                                                       Or UCase(UOMSetBaseAbvAR(i)) Like rUCRelname Then
                         r = i

@@ -149,6 +149,18 @@ Public Class DesktopCompanyTests
     Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
   End Sub
 
+  ' Two sets with the same base unit: the unit asked for within a set comes from that set's row.
+  <Fact>
+  Public Sub UnitOfMeasureIsFoundInTheSetNamed()
+    AddToStore(<UnitOfMeasureSetRet><Name>Toner</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Paper</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub())
+    Dim row As Integer = qbCommon.UOMFind("ea", "Toner")
+    Assert.Equal("Toner", qbCommon.UOMSetNameAR(row))
+  End Sub
+
   ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
   ' goes with its own item.
   <Fact>
