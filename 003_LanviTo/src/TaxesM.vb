@@ -512,10 +512,10 @@ ErrorHandler:
                 End If
             End If
 
-            ' When the chosen item is already the customer's item, the non-tax item is used
-            ' instead.
+            ' When the chosen item is already the customer's item, the item is left empty so
+            ' the customer is left as is.
             If UseCustTaxItem <> "" And UseCustTaxItem = CustTaxItem Then
-                UseCustTaxItem = .cboNonTaxItem.Text
+                UseCustTaxItem = ""
                 Call fnDebug("Set Tax setting use cust tax code=" & UseCustTaxItem, 5, False, True, True, False)
             End If
             S = True

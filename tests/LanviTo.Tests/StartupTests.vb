@@ -200,6 +200,29 @@ Public Class StartupTests
     Assert.Equal({"Accounts Payable", "Accounts Receivable", "Copier Income", "Service Calls", "Toner and Parts"}, names(s.cboAccntAsset))
   End Sub
 
+  ' Tax amounts and item tax code decide (the legacy tax entry), a taxed transaction for the
+  ' customer chosen in the window, who already has the tax item: the customer's item is left as it is.
+  <Fact>
+  Public Sub TaxedTransactionLeavesTheCustomersOwnTaxItem()
+    Dim f As frmMain = Started.Main
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    Dim was As RadioButton = s.fraTaxes.Controls.OfType(Of RadioButton).FirstOrDefault(Function(o) o.Checked)
+    Dim cust As ComboBox = f.cboCustomer(f.chkCustomerSorted.CheckState)
+    qbCommon.PaySalesTax = 0
+    s.cboTaxItem.Text = "State Tax" : s.cboNonTaxItem.Text = "Out of State"
+    TaxesM.CustTaxItem = "State Tax"
+    TaxesM.TotalTaxDblAR = {1.25, 0, 0, 1.25} : TaxesM.ThisTaxNdx = 0
+    Try
+      s.optTaxAmtAndCodeDecide.Checked = True
+      cust.Text = "Bayside Dental"
+      Assert.True(TaxesM.SetTaxStuffForTrans("A"))
+      Assert.Equal("", TaxesM.UseCustTaxItem)
+    Finally
+      cust.Text = ""
+      If was IsNot Nothing Then was.Checked = True
+    End Try
+  End Sub
+
   ' Switching editions (the General tab's online box): ticking it and answering Yes twice saves the
   ' online edition and starts the program again ("LanviTo.exe restarting"); the next start runs
   ' online (connected with a sign-in saved earlier), and unticking there restarts it in the
