@@ -220,7 +220,7 @@ ErrorHandler:
         End If
 
         If pNdx < 0 Then
-            HoldNdx = UBound(pAR) ' short
+            HoldNdx = UBound(pAR) + 1 ' short; the element count, as a given pNdx is
         End If
         UpAR = Trim(pFnd)
         If UpAR = "" Then

@@ -111,6 +111,12 @@ Public Class DatabaseTests
     Assert.Contains("Customers=1 Pools=1", f.lblMsg.Text)
   End Sub
 
+  ' A column name asked for in another case is found, in the last column too.
+  <Fact>
+  Public Sub ColumnNameInAnyCaseIsFoundUpToTheLastColumn()
+    Assert.True(aLanviToM.IsInAR("serialno", {"CustomerName", "SerialNo"}))
+  End Sub
+
   ''' <summary>GetPrices for device XRX100 on an invoice ending pInvoiceEnd; args(3) holds the prices, args(12) the reason.</summary>
   Private Function PriceDevice(ByVal pInvoiceEnd As String, ByRef pArgs As Object()) As Boolean
     Dim f As frmMain = aLanviToM.FormMain
