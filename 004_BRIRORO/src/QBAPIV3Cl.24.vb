@@ -232,7 +232,7 @@ Partial Public Class QBAPIV3Cl
             Dim sVendId As String = pVendorId
             If String.IsNullOrEmpty(sVendId) Then
                 Dim vvv As Vendor = Nothing
-                Dim avv = QBAPIVendorQuerySub(pName, Nothing, "", "", "", "", "", "", vvv, "")
+                Dim avv = QBAPIVendorQuerySub(pVendor, Nothing, "", "", "", "", "", "", vvv, "")
                 If avv IsNot Nothing AndAlso avv.Count > 0 Then sVendId = avv(0).Id
                 sVendId = avv(0).Id
             End If

@@ -116,6 +116,16 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemAdd_PreferredVendorByNameOnly_UsesThatVendor()
+    Dim sReason As String = "", sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim vend As Vendor = Nothing, itm As Item = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Paper Supplier " & sTag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Assert.True(QBAPIV3Cl.QBAPIItemAddSub(itm, "Paper " & sTag, ItemTypeEnum.Service, AddIncomeAccount(), pVendor:="Paper Supplier " & sTag, pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, itm.PrefVendorRef.Value)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceAdd_SubItem_AddsItsParentFirst()
     Dim sReason As String = ""
     Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
