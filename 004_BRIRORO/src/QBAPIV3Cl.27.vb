@@ -44,6 +44,7 @@ Partial Public Class QBAPIV3Cl
         Dim lQueryService As QueryService(Of VendorCredit)
         Dim qr As Object
         Dim lSQL2 As String
+        Dim lVendorName As String = ""
 
         pOutReason = ""
         lOutList = New List(Of VendorCredit)
@@ -59,8 +60,9 @@ Partial Public Class QBAPIV3Cl
 
         Try
             ' Only one filter group is applied, in this order of priority: Id, DocNumber,
-            ' transaction dates, creation dates, modification dates, then no filter. Later groups
-            ' are ignored once an earlier one matches.
+            ' transaction dates, creation dates, modification dates, then no filter, where a name
+            ' alone keeps that vendor's credits. Later groups are ignored once an earlier one
+            ' matches.
             If pId <> "" Then
                 lSQL = "SELECT * FROM VendorCredit WHERE Id = '" & EscapeQBOFld(pId) & "' "
                 ' An empty limit leaves out both MaxResults and STARTPOSITION.
@@ -162,8 +164,11 @@ Partial Public Class QBAPIV3Cl
                         lSQL &= lPref & " MetaData.LastUpdatedTime <='" & Replace(Format(lSince, "yyyy-MM-dd HH:mm:ss"), " ", "T") & "' "
                         lPref = " AND "
                     End If
-                ElseIf aIsNil(pName) AndAlso aIsNil(pId) AndAlso aIsNil(pDocNum) Then
+                ElseIf aIsNil(pId) AndAlso aIsNil(pDocNum) Then
                     lSQL = "SELECT * FROM VendorCredit "
+                    ' A name alone is the vendor's: every page is read and only that vendor's
+                    ' credits are kept below.
+                    If Not aIsNil(pName) Then lVendorName = pName
                 Else
                 End If
                 If pPaidStatus <> enPaidStatus.psAll Then
@@ -208,6 +213,7 @@ Partial Public Class QBAPIV3Cl
                 If qr Is Nothing OrElse Not qr.count > 0 Then Exit For
 
                 For Each lCreditMemo In qr
+                    If lVendorName <> "" AndAlso (lCreditMemo.VendorRef Is Nothing OrElse lCreditMemo.VendorRef.name <> lVendorName) Then Continue For
                     lOutList.Add(lCreditMemo)
                     ' These outputs are overwritten for every record, so after the loops they hold
                     ' the last record returned, not the first.

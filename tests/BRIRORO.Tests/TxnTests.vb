@@ -231,6 +231,19 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub VendorCreditQuerySub_ByVendorNameOnly_ReturnsThatVendorsCredits()
+    Dim sReason As String = ""
+    Dim vend As Vendor = Nothing, other As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Plumber " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Painter " & Tag, pOutVendor:=other, pOutReason:=sReason), sReason)
+    Dim c1 = QBAPIV3Cl.TheDataService.Add(New VendorCredit With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    QBAPIV3Cl.TheDataService.Add(New VendorCredit With {.VendorRef = New ReferenceType With {.Value = other.Id}})
+
+    Assert.True(aQBCom.VendorCreditQuerySub("Plumber " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal({c1.Id}, aQBCom.VendorCreditRetList.Select(Function(c) c.Id).ToArray())
+  End Sub
+
+  <Fact>
   Public Sub GetAccntTypeFromArray_NameInOtherCase_GivesItsTypeAndSlot()
     AddAccount("Meter Costs " & Tag, AccountTypeEnum.Expense)
     Dim ndx As Integer
