@@ -274,6 +274,7 @@ ExitTry:
         Dim lQueryService As QueryService(Of CreditMemo) = New QueryService(Of CreditMemo)(theContext)
         Dim qr As Object
         Dim lSQL2 As String
+        Dim lCustName As String = ""
 
         pOutReason = ""
         ' All outputs are cleared first, so they stay empty when nothing matches.
@@ -369,6 +370,11 @@ ExitTry:
                     lMyList = Join(pIDAR, ",")         '("'123','123'")
                     lSQL = "SELECT * FROM CreditMemo WHERE ID IN (" & lMyList & ")"
                 Else
+                    ' A name alone is the customer's: every page is read and only that customer's
+                    ' memos are kept below.
+                    lSQL = "SELECT * FROM CreditMemo "
+                    lLimit = QBOGetLimit
+                    lCustName = pName
                 End If
             End If
 
@@ -404,6 +410,7 @@ ExitTry:
                 If qr Is Nothing OrElse Not qr.count > 0 Then Exit For
 
                 For Each lCreditMemo In qr
+                    If lCustName <> "" AndAlso (lCreditMemo.CustomerRef Is Nothing OrElse lCreditMemo.CustomerRef.name <> lCustName) Then Continue For
                     lOutList.Add(lCreditMemo)
                     pOutRetObj = lCreditMemo
                     pOutID = lCreditMemo.Id

@@ -377,4 +377,17 @@ Public Class TxnTests
     Assert.Contains(memo.Id, ret.Select(Function(m) m.Id))
   End Sub
 
+  <Fact>
+  Public Sub CreditMemoQuerySub_ByCustomerNameOnly_ReturnsThatCustomersMemos()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing, other As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Refunded " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Assert.True(aQBCom.CustomerAddSub("Charged " & Tag, pOutCustomer:=other, pOutReason:=sReason), sReason)
+    Dim memo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = other.Id}})
+
+    Assert.True(aQBCom.CreditMemoQuerySub("Refunded " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal({memo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
+  End Sub
+
 End Class
