@@ -417,8 +417,8 @@ getExit:
             If aIsNothingOrEmpty(CommonStubNew.V) OrElse TaxRateNmAR Is Nothing Then GoTo getExit
         End If
 
-        ' The ID is searched in the name list itself, so a hit returns the same string as pId.
-        pOutNdx = Array.IndexOf(TaxRateNmAR, pId)
+        ' TaxRateIdAR and TaxRateNmAR share indexes.
+        pOutNdx = Array.IndexOf(TaxRateIdAR, pId)
         If pOutNdx > -1 Then
             vRetAns = TaxRateNmAR(pOutNdx)
         End If

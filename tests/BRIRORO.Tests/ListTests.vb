@@ -219,4 +219,13 @@ Public Class ListTests
     Assert.True(QBAPIV3Cl.GetTaxCodeNdx("", False, "999999") < 0)
   End Sub
 
+  <Fact>
+  Public Sub GetTaxRateNameFromId_GivesTheRatesName()
+    Dim sReason As String = "", sName = "VAT " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+    Dim rate = QBAPIV3Cl.TheDataService.Add(New TaxRate With {.Name = sName, .Active = True, .ActiveSpecified = True, .RateValue = 7.5D, .RateValueSpecified = True})
+    Assert.NotEmpty(QBAPIV3Cl.QBAPITaxRateQuerySub("", Nothing, sReason))
+
+    Assert.Equal(sName, New QBAPIV3Cl().GetTaxRateNameFromId(rate.Id))
+  End Sub
+
 End Class
