@@ -114,7 +114,7 @@ Partial Public Class QBAPIV3Cl
                     WhereAt = "GTCN,  NotInList Qed "
                     ThisCustomerQueriedBol = pThisCust
                     DidQueryBol = True
-                    pOutCustomersLO = QBAPICustomerQuerySub(pName, Nothing, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
+                    pOutCustomersLO = QBAPICustomerQuerySub(pName, pListID, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
                     If aIsNothingOrEmpty(pOutCustomersLO, "") = False Then
                         ThisCustomerListID = CustomerRet.Id
                         ThisCustomerEditSequence = CustomerRet.SyncToken
@@ -149,7 +149,7 @@ Partial Public Class QBAPIV3Cl
                         WhereAt = "GTCN, This Cust not Qed "
                         ThisCustomerQueriedBol = pThisCust
                         DidQueryBol = True
-                        pOutCustomersLO = QBAPICustomerQuerySub(pName, Nothing, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
+                        pOutCustomersLO = QBAPICustomerQuerySub(pName, pListID, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
                         If aIsNothingOrEmpty(pOutCustomersLO, "") = False Then
                             ThisCustomerListID = CustomerRet.Id
                             ThisCustomerEditSequence = CustomerRet.SyncToken
@@ -173,7 +173,7 @@ GetCustEndFast:
             ' token is written only when the row has just been added.
             If pDoQueryAlways = True AndAlso DidQueryBol = False Then
                 WhereAt = "GTCN, 18028"
-                pOutCustomersLO = QBAPICustomerQuerySub(pName, Nothing, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
+                pOutCustomersLO = QBAPICustomerQuerySub(pName, pListID, CustomerRet, "", "", pEmail, pOutCnt, Date.MinValue, Date.MinValue, pDoStartingWith, False, Date.MinValue, pOutReason)
 
                 If aIsNothingOrEmpty(pOutCustomersLO, "") = False Then
                     ThisCustomerEditSequence = CustomerRet.SyncToken

@@ -45,6 +45,19 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub GetThisCustomerNdx_ByIdNotInTheCache_QueriesThatCustomer()
+    Dim sReason As String = "", cust As Customer = Nothing, sId As String = "", sST As String = ""
+    For Each sName In {"Tenant A " & Guid.NewGuid().ToString("N").Substring(0, 6), "Tenant B " & Guid.NewGuid().ToString("N").Substring(0, 6)}
+      Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutListID:=sId, pOutEditSequence:=sST, pAddToARandCol:=False, pOutReason:=sReason), sReason)
+    Next
+
+    Dim ndx = New QBAPIV3Cl().GetThisCustomerNdx("", pListID:=sId, pDoQueryIfNotInList:=True, pOutReason:=sReason)
+
+    Assert.True(ndx > -1, sReason)
+    Assert.Equal(sId, QBAPIV3Cl.CustomerIDAR(ndx))
+  End Sub
+
+  <Fact>
   Public Sub EntityQuerySub_Customer_ReturnsItsIdAndSyncToken()
     Dim sReason As String = "", cust As Customer = Nothing, sType As String = "", sEditSeq As String = "", sListId As String = ""
     Dim sName As String = "Tenant " & Guid.NewGuid().ToString("N").Substring(0, 6)
