@@ -113,7 +113,8 @@ JustLeave:
                                  Optional ByVal pDoStartingWith As Boolean = False,
                                  Optional ByRef pOutIsProject As Boolean = False,
                                  Optional ByVal pToCreateDate As Date = Nothing,
-                                 Optional ByRef pOutReason As String = "") As List(Of Intuit.Ipp.Data.Customer)
+                                 Optional ByRef pOutReason As String = "",
+                                 Optional ByVal pToModDate As Date = Nothing) As List(Of Intuit.Ipp.Data.Customer)
         Dim SQL As String
         Dim ThisSQL As String = ""
         Dim Msg As String = ""
@@ -166,6 +167,10 @@ JustLeave:
         End If
         If pFromModDate > Date.MinValue Then
             SQL &= Chr & " MetaData.LastUpdatedTime >= '" & Format(pFromModDate, "yyyy-MM-ddTHH:mm:ss") & "' "
+            Chr = " AND "
+        End If
+        If pToModDate > Date.MinValue Then
+            SQL &= Chr & " MetaData.LastUpdatedTime <= '" & Format(pToModDate, "yyyy-MM-ddTHH:mm:ss") & "' "
             Chr = " AND "
         End If
         If GetAll Then SQL &= " STARTPOSITION %start% "

@@ -20,6 +20,7 @@ Partial Public Class QBCommonCL
         Dim Reopn As Boolean, tmpName$
         Dim TestMsg$, NumFound%
         Dim FromModDateTime As Date
+        Dim ToModDateTime As Date
         Dim TmpOutName$
         Dim tmpStrDate$                    'Bug 5648, iter=false
 
@@ -104,6 +105,8 @@ NxtTime:
                     FromModDateTime = CDate(dto.ToString("yyyy-MM-dd") & " " & CDate(pFromModTime).ToString("HH:mm:ss"))
                 End If
             End If
+            ' The upper bound is joined the same way, from pToModDate and pToModTime.
+            If pToModDate <> "" AndAlso pToModTime <> "" Then ToModDateTime = CDate(CDate(pToModDate).ToString("yyyy-MM-dd") & " " & CDate(pToModTime).ToString("HH:mm:ss"))
 
             'Bug 5441
             If pName <> "" AndAlso pListID = "" AndAlso pEndingWildCard <> "" AndAlso pName.EndsWith(pEndingWildCard) Then
@@ -114,7 +117,7 @@ NxtTime:
                 pName = Left(pName, pName.Length - pEndingWildCard.Length)
             End If
 
-            CustomerRetList = QBAPICustomerQuerySub(pName, pListID, Nothing, "", "", pEmail, 0, pFromCreateDateTime, FromModDateTime, pDoStartingWith, False, pToCreateDateTime, pOutReason)
+            CustomerRetList = QBAPICustomerQuerySub(pName, pListID, Nothing, "", "", pEmail, 0, pFromCreateDateTime, FromModDateTime, pDoStartingWith, False, pToCreateDateTime, pOutReason, ToModDateTime)
 
             ' A Nothing list means the lookup failed; pOutReason carries the reason it set.
             If CustomerRetList Is Nothing Then   'Flagged as an error

@@ -190,6 +190,23 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub CustomerQuerySub_ToModDateAndTime_LeavesOutLaterChanges()
+    Dim sReason As String = "", cust As Customer = Nothing
+    Dim sEarly As String = "Early " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim sLate As String = "Late " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sEarly, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim dTo As Date = Date.Now
+    Threading.Thread.Sleep(1100)
+    Assert.True(aQBCom.CustomerAddSub(sLate, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Dim custCol As New Collection
+    Assert.True(aQBCom.CustomerQuerySub("", "", "", "", "", "", dTo.ToString("yyyy-MM-dd"), dTo.ToString("HH:mm:ss"), True, 500, custCol, pOutReason:=sReason), sReason)
+    Dim names = custCol.Cast(Of Customer)().Select(Function(c) c.FullyQualifiedName).ToList()
+    Assert.Contains(sEarly, names)
+    Assert.DoesNotContain(sLate, names)
+  End Sub
+
+  <Fact>
   Public Sub DepartmentQuerySub_NameEndingWithBackslash_FindsIt()
     Dim sReason As String = ""
     Dim sName As String = "Dock " & Guid.NewGuid().ToString("N").Substring(0, 6) & "\"
