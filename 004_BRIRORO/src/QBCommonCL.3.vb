@@ -55,6 +55,7 @@ Partial Public Class QBCommonCL
         Dim sItemFN As String
         Dim sItemName As String
         Dim sIteratorID As String
+        Dim ListIDSQL As String = ""
 
         Dim ItemColl As Collection = Nothing
         Dim blDoColl As Boolean
@@ -151,10 +152,12 @@ Partial Public Class QBCommonCL
             'Check if they're looking for a specific ID
             If pListID <> "" Then
                 ItemQuery.Id = pListID
-            ElseIf Len(pListIDAR) Then
+            ElseIf pListIDAR IsNot Nothing AndAlso pListIDAR.Length > 0 Then
+                ' Several IDs go to the query as one IN list.
                 For i = 0 To UBound(pListIDAR)
-                    ItemQuery.Id = pListIDAR(i)
+                    ListIDSQL &= If(i = 0, "SELECT * FROM Item WHERE Id IN (", ",") & "'" & EscapeQBOFld(pListIDAR(i)) & "'"
                 Next i
+                ListIDSQL &= ") "
             ElseIf pName <> "" AndAlso pMatchCriteria < 0 Then
                 ItemQuery.FullyQualifiedName = pName
             ElseIf pNameStartsWith = "" AndAlso pNameEndsWith = "" AndAlso (pMatchCriteria < 0 OrElse pName = "") Then
@@ -184,8 +187,8 @@ Partial Public Class QBCommonCL
             ' reports no remaining items.
             Do While iItemQuerySub <> 0
                 ' Only the from-created date goes to the query. The to-created bound is applied
-                ' per item below.
-                ItemsRet = (QBAPIItemQuerySub(pName, pListID, "", , pType,
+                ' per item below. A list of IDs goes as its own IN query, without the other filters.
+                ItemsRet = (QBAPIItemQuerySub(pName, pListID, ListIDSQL, , pType,
                     pNameTypeStr, Nothing, , , , , , , , , , Nothing, , , , , , pAddToARandCollection,
                     , , , , , , pFromCreatedDate, , , , , , pOutReason))
 

@@ -176,6 +176,20 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemQuerySub_ListOfIds_ReturnsThoseItems()
+    Dim sReason As String = "", sAccnt = AddIncomeAccount(), sIds As New List(Of String)
+    For Each sItem In {"Paper", "Ink", "Staples"}
+      Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+      Assert.True(aQBCom.ItemServiceAddSub(sItem & " " & Guid.NewGuid().ToString("N").Substring(0, 6), sItem, "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+      sIds.Add(sId)
+    Next
+
+    Dim found As List(Of Item) = Nothing
+    Assert.True(aQBCom.ItemQuerySub(pListIDAR:={sIds(0), sIds(2)}, pOutItemsLO:=found, pOutReason:=sReason), sReason)
+    Assert.Equal({sIds(0), sIds(2)}, found.Select(Function(i) i.Id).OrderBy(Function(s) CInt(s)))
+  End Sub
+
+  <Fact>
   Public Sub CustomerQuerySub_AsLanviToCallsIt_ReturnsTheCustomer()
     Dim sReason As String = ""
     Dim cust As Customer = Nothing
