@@ -186,11 +186,12 @@ Partial Public Class QBCommonCL
             ' The loop always runs at least once. It repeats only when paging, until the iterator
             ' reports no remaining items.
             Do While iItemQuerySub <> 0
-                ' Only the from-created date goes to the query. The to-created bound is applied
-                ' per item below. A list of IDs goes as its own IN query, without the other filters.
+                ' The modified-date bounds and the from-created date go to the query. The to-created
+                ' bound is applied per item below. A list of IDs goes as its own IN query, without
+                ' the other filters.
                 ItemsRet = (QBAPIItemQuerySub(pName, pListID, ListIDSQL, , pType,
                     pNameTypeStr, Nothing, , , , , , , , , , Nothing, , , , , , pAddToARandCollection,
-                    , , , , , , pFromCreatedDate, , , , , , pOutReason))
+                    , , pFromModDate, pFromModTime, pToModDate, pToModTime, pFromCreatedDate, , , , , , pOutReason))
 
                 ' The iterator ID and remaining count come from the shared Response after each
                 ' call.

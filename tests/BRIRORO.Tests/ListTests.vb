@@ -190,6 +190,20 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemQuerySub_FromModDateAndTime_LeavesOutEarlierChanges()
+    Dim sReason As String = "", sAccnt = AddIncomeAccount(), itm As Item = Nothing, sOldId As String = "", sNewId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub("Old " & Guid.NewGuid().ToString("N").Substring(0, 6), "Old", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sOldId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+    Threading.Thread.Sleep(1100)
+    Dim dFrom As Date = Date.Now
+    Assert.True(aQBCom.ItemServiceAddSub("New " & Guid.NewGuid().ToString("N").Substring(0, 6), "New", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sNewId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Dim found As List(Of Item) = Nothing
+    Assert.True(aQBCom.ItemQuerySub(pFromModDate:=dFrom.ToString("yyyy-MM-dd"), pFromModTime:=dFrom.ToString("HH:mm:ss"), pOutItemsLO:=found, pOutReason:=sReason), sReason)
+    Assert.Contains(sNewId, found.Select(Function(i) i.Id))
+    Assert.DoesNotContain(sOldId, found.Select(Function(i) i.Id))
+  End Sub
+
+  <Fact>
   Public Sub CustomerQuerySub_AsLanviToCallsIt_ReturnsTheCustomer()
     Dim sReason As String = ""
     Dim cust As Customer = Nothing
