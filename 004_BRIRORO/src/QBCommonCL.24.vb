@@ -290,8 +290,8 @@ derror:
     End Function
 
     ''' <summary>
-    ''' Builds an Item from the Id and SyncToken alone. The SyncToken must match the service's
-    ''' current one, or the service rejects the update.
+    ''' Sends the values given as a sparse update of the item; blank ones leave its fields as they
+    ''' are. The SyncToken must match the service's current one, or the service rejects the update.
     ''' </summary>
     Public Function ItemInventoryModSub(ByVal pListID As String, ByVal pEditSequence As String, _
              Optional ByVal pName As String = "", Optional ByVal pParent As String = "", Optional ByVal pDesc As String = "", Optional ByVal pPrice As String = "", Optional ByVal pAccnt As String = "", Optional ByVal pAccntCOGS As String = Nothing, Optional ByVal pAccntAsset As String = "", Optional ByVal pTax As String = "", Optional ByRef pOutReason As String = "") As Boolean
@@ -309,11 +309,13 @@ derror:
             .Id = pListID
             .SyncToken = pEditSequence
 
-            doItemInventoryCommon(ItemInventoryMod, "", "", "", "", 1, "")
-
         End With
 
-        ItemInventoryModSub = qbDoRequest(ModName, False, RequestMsgSetI, ResponseMsgSetI, False, True, Nothing, False, False, False, "", "", "", False, False, False, pOutReason)
+        ' As the service item modify does, through the online update. The type is left out, so
+        ' the quantity on hand and its start date are not reset; taxable is set only when pTax is given.
+        ItemInventoryModSub = aQB.QBAPIItemModSub(ItemInventoryMod, Nothing, CType(-1, Intuit.Ipp.Data.ItemTypeEnum), pName, pAccnt, "", pAccntCOGS, "", pDesc, "", pPrice, "", pTax,
+                                                  "", "", "", "", If(pTax = "", Nothing, CStr(UCase(pTax) = "TAX" OrElse QBCountry <> "US")),
+                                                  , , , , pParent, , , , True, pListID, pEditSequence, pAccntAsset, , , , pOutReason)
         cMsg = "Item Inventory Mod Sub Exit " & CStr(ItemInventoryModSub) & " " & pOutReason
         fnDebug(cMsg, 5, False, True, True, False, False)
         Exit Function

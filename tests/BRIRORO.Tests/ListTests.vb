@@ -139,6 +139,21 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemInventoryMod_SendsTheNewNameDescriptionAndPrice()
+    Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
+    Dim sItem = "Drum " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.ItemInventoryAddSub(sItem, "", "Drum unit", "", "10.00", AddIncomeAccount(), pQty:="5", pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.ItemInventoryModSub(sId, sST, sItem & " black", pDesc:="Drum unit, black", pPrice:="12.50", pOutReason:=sReason), sReason)
+
+    Dim modded = New Intuit.Ipp.QueryFilter.QueryService(Of Item)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Item WHERE Id = '" & sId & "'")(0)
+    Assert.Equal(sItem & " black", modded.Name)
+    Assert.Equal("Drum unit, black", modded.Description)
+    Assert.Equal(12.5D, modded.UnitPrice)
+    Assert.Equal(5D, modded.QtyOnHand)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceAdd_SubItem_AddsItsParentFirst()
     Dim sReason As String = ""
     Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
