@@ -309,6 +309,8 @@ derror:
             .Id = pListID
             .SyncToken = pEditSequence
 
+            doItemInventoryCommon(ItemInventoryMod, "", "", "", "", 1, "")
+
         End With
 
         ' As the service item modify does, through the online update. The type is left out, so
