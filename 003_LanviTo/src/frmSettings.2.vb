@@ -67,9 +67,9 @@ Partial Friend Class frmSettings
                 ' Only Yes starts the timer. With No the box stays checked and monitoring stays
                 ' stopped.
                 If retB = vbYes Then
-                    ' The seconds text is converted implicitly to milliseconds, so "30" gives
-                    ' 30000.
-                    TimerRunningLng = txtFolderMonitoringSecs.Text * 1000
+                    ' The seconds are read with Val, as Timer1's tick reads them, so "30" gives
+                    ' 30000 (milliseconds) and a blank box 0.
+                    TimerRunningLng = Val(txtFolderMonitoringSecs.Text) * 1000
                     mFm.Timer1.Enabled = True
                     mFm.mnuFolderMonitorStart.Enabled = False
                     ' The Stop menu is always the opposite of the Start menu.
@@ -113,7 +113,7 @@ Partial Friend Class frmSettings
     End Sub
     Private Sub txtPartNoSep_Validating(ByVal eventSender As System.Object, ByVal eventArgs As System.ComponentModel.CancelEventArgs) Handles txtPartNoSep.Validating
         Dim Cancel As Boolean = eventArgs.Cancel
-        txtPartNoSep.Text = txtPartNoSep.Text & vbLf
+        txtPartNoSep.Text = VB.Replace(txtPartNoSep.Text, vbLf, "")
 		eventArgs.Cancel = Cancel
 	End Sub
     ''' <summary>

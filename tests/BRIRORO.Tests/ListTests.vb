@@ -45,6 +45,19 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub GetThisCustomerNdx_ByIdNotInTheCache_QueriesThatCustomer()
+    Dim sReason As String = "", cust As Customer = Nothing, sId As String = "", sST As String = ""
+    For Each sName In {"Tenant A " & Guid.NewGuid().ToString("N").Substring(0, 6), "Tenant B " & Guid.NewGuid().ToString("N").Substring(0, 6)}
+      Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutListID:=sId, pOutEditSequence:=sST, pAddToARandCol:=False, pOutReason:=sReason), sReason)
+    Next
+
+    Dim ndx = New QBAPIV3Cl().GetThisCustomerNdx("", pListID:=sId, pDoQueryIfNotInList:=True, pOutReason:=sReason)
+
+    Assert.True(ndx > -1, sReason)
+    Assert.Equal(sId, QBAPIV3Cl.CustomerIDAR(ndx))
+  End Sub
+
+  <Fact>
   Public Sub EntityQuerySub_Customer_ReturnsItsIdAndSyncToken()
     Dim sReason As String = "", cust As Customer = Nothing, sType As String = "", sEditSeq As String = "", sListId As String = ""
     Dim sName As String = "Tenant " & Guid.NewGuid().ToString("N").Substring(0, 6)
@@ -116,6 +129,31 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemAdd_PreferredVendorByNameOnly_UsesThatVendor()
+    Dim sReason As String = "", sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim vend As Vendor = Nothing, itm As Item = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Paper Supplier " & sTag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+
+    Assert.True(QBAPIV3Cl.QBAPIItemAddSub(itm, "Paper " & sTag, ItemTypeEnum.Service, AddIncomeAccount(), pVendor:="Paper Supplier " & sTag, pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, itm.PrefVendorRef.Value)
+  End Sub
+
+  <Fact>
+  Public Sub ItemInventoryMod_SendsTheNewNameDescriptionAndPrice()
+    Dim sReason As String = "", itm As Item = Nothing, sId As String = "", sST As String = ""
+    Dim sItem = "Drum " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.ItemInventoryAddSub(sItem, "", "Drum unit", "", "10.00", AddIncomeAccount(), pQty:="5", pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Assert.True(aQBCom.ItemInventoryModSub(sId, sST, sItem & " black", pDesc:="Drum unit, black", pPrice:="12.50", pOutReason:=sReason), sReason)
+
+    Dim modded = New Intuit.Ipp.QueryFilter.QueryService(Of Item)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Item WHERE Id = '" & sId & "'")(0)
+    Assert.Equal(sItem & " black", modded.Name)
+    Assert.Equal("Drum unit, black", modded.Description)
+    Assert.Equal(12.5D, modded.UnitPrice)
+    Assert.Equal(5D, modded.QtyOnHand)
+  End Sub
+
+  <Fact>
   Public Sub ItemServiceAdd_SubItem_AddsItsParentFirst()
     Dim sReason As String = ""
     Dim sTag = Guid.NewGuid().ToString("N").Substring(0, 6)
@@ -153,6 +191,34 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub ItemQuerySub_ListOfIds_ReturnsThoseItems()
+    Dim sReason As String = "", sAccnt = AddIncomeAccount(), sIds As New List(Of String)
+    For Each sItem In {"Paper", "Ink", "Staples"}
+      Dim itm As Item = Nothing, sId As String = "", sST As String = ""
+      Assert.True(aQBCom.ItemServiceAddSub(sItem & " " & Guid.NewGuid().ToString("N").Substring(0, 6), sItem, "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+      sIds.Add(sId)
+    Next
+
+    Dim found As List(Of Item) = Nothing
+    Assert.True(aQBCom.ItemQuerySub(pListIDAR:={sIds(0), sIds(2)}, pOutItemsLO:=found, pOutReason:=sReason), sReason)
+    Assert.Equal({sIds(0), sIds(2)}, found.Select(Function(i) i.Id).OrderBy(Function(s) CInt(s)))
+  End Sub
+
+  <Fact>
+  Public Sub ItemQuerySub_FromModDateAndTime_LeavesOutEarlierChanges()
+    Dim sReason As String = "", sAccnt = AddIncomeAccount(), itm As Item = Nothing, sOldId As String = "", sNewId As String = "", sST As String = ""
+    Assert.True(aQBCom.ItemServiceAddSub("Old " & Guid.NewGuid().ToString("N").Substring(0, 6), "Old", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sOldId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+    Threading.Thread.Sleep(1100)
+    Dim dFrom As Date = Date.Now
+    Assert.True(aQBCom.ItemServiceAddSub("New " & Guid.NewGuid().ToString("N").Substring(0, 6), "New", "1.00", sAccnt, pOutItemRet:=itm, pOutId:=sNewId, pOutSyncToken:=sST, pOutReason:=sReason), sReason)
+
+    Dim found As List(Of Item) = Nothing
+    Assert.True(aQBCom.ItemQuerySub(pFromModDate:=dFrom.ToString("yyyy-MM-dd"), pFromModTime:=dFrom.ToString("HH:mm:ss"), pOutItemsLO:=found, pOutReason:=sReason), sReason)
+    Assert.Contains(sNewId, found.Select(Function(i) i.Id))
+    Assert.DoesNotContain(sOldId, found.Select(Function(i) i.Id))
+  End Sub
+
+  <Fact>
   Public Sub CustomerQuerySub_AsLanviToCallsIt_ReturnsTheCustomer()
     Dim sReason As String = ""
     Dim cust As Customer = Nothing
@@ -164,6 +230,23 @@ Public Class ListTests
                 custCol, False, "", False, sListId, "", foundCust, False, "", "", False, "",
                 Date.MinValue, Date.MinValue, "", False, sReason), sReason)
     Assert.Equal(cust.Id, foundCust.Id)
+  End Sub
+
+  <Fact>
+  Public Sub CustomerQuerySub_ToModDateAndTime_LeavesOutLaterChanges()
+    Dim sReason As String = "", cust As Customer = Nothing
+    Dim sEarly As String = "Early " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Dim sLate As String = "Late " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sEarly, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim dTo As Date = Date.Now
+    Threading.Thread.Sleep(1100)
+    Assert.True(aQBCom.CustomerAddSub(sLate, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+
+    Dim custCol As New Collection
+    Assert.True(aQBCom.CustomerQuerySub("", "", "", "", "", "", dTo.ToString("yyyy-MM-dd"), dTo.ToString("HH:mm:ss"), True, 500, custCol, pOutReason:=sReason), sReason)
+    Dim names = custCol.Cast(Of Customer)().Select(Function(c) c.FullyQualifiedName).ToList()
+    Assert.Contains(sEarly, names)
+    Assert.DoesNotContain(sLate, names)
   End Sub
 
   <Fact>
@@ -207,6 +290,15 @@ Public Class ListTests
     Assert.NotEmpty(QBAPIV3Cl.QBAPITaxCodeQuerySub("", Nothing, sReason))
 
     Assert.True(QBAPIV3Cl.GetTaxCodeNdx("", False, "999999") < 0)
+  End Sub
+
+  <Fact>
+  Public Sub GetTaxRateNameFromId_GivesTheRatesName()
+    Dim sReason As String = "", sName = "VAT " & Guid.NewGuid().ToString("N").Substring(0, 6).ToUpper()
+    Dim rate = QBAPIV3Cl.TheDataService.Add(New TaxRate With {.Name = sName, .Active = True, .ActiveSpecified = True, .RateValue = 7.5D, .RateValueSpecified = True})
+    Assert.NotEmpty(QBAPIV3Cl.QBAPITaxRateQuerySub("", Nothing, sReason))
+
+    Assert.Equal(sName, New QBAPIV3Cl().GetTaxRateNameFromId(rate.Id))
   End Sub
 
 End Class

@@ -231,6 +231,19 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub VendorCreditQuerySub_ByVendorNameOnly_ReturnsThatVendorsCredits()
+    Dim sReason As String = ""
+    Dim vend As Vendor = Nothing, other As Vendor = Nothing
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Plumber " & Tag, pOutVendor:=vend, pOutReason:=sReason), sReason)
+    Assert.True(QBAPIV3Cl.QBAPIVendorAddSub("Painter " & Tag, pOutVendor:=other, pOutReason:=sReason), sReason)
+    Dim c1 = QBAPIV3Cl.TheDataService.Add(New VendorCredit With {.VendorRef = New ReferenceType With {.Value = vend.Id}})
+    QBAPIV3Cl.TheDataService.Add(New VendorCredit With {.VendorRef = New ReferenceType With {.Value = other.Id}})
+
+    Assert.True(aQBCom.VendorCreditQuerySub("Plumber " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal({c1.Id}, aQBCom.VendorCreditRetList.Select(Function(c) c.Id).ToArray())
+  End Sub
+
+  <Fact>
   Public Sub GetAccntTypeFromArray_NameInOtherCase_GivesItsTypeAndSlot()
     AddAccount("Meter Costs " & Tag, AccountTypeEnum.Expense)
     Dim ndx As Integer
@@ -362,6 +375,19 @@ Public Class TxnTests
     Dim ret = QBAPIV3Cl.QBAPICreditMemoQuerySub(pModDateFrom:=sToday, pModDateTo:=sToday, pOutReason:=sReason)
 
     Assert.Contains(memo.Id, ret.Select(Function(m) m.Id))
+  End Sub
+
+  <Fact>
+  Public Sub CreditMemoQuerySub_ByCustomerNameOnly_ReturnsThatCustomersMemos()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing, other As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Refunded " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Assert.True(aQBCom.CustomerAddSub("Charged " & Tag, pOutCustomer:=other, pOutReason:=sReason), sReason)
+    Dim memo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = other.Id}})
+
+    Assert.True(aQBCom.CreditMemoQuerySub("Refunded " & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal({memo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
   End Sub
 
 End Class

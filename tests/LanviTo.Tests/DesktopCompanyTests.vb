@@ -149,6 +149,18 @@ Public Class DesktopCompanyTests
     Assert.Equal("Length", qbCommon.UOMSetNameAR(0))
   End Sub
 
+  ' Two sets with the same base unit: the unit asked for within a set comes from that set's row.
+  <Fact>
+  Public Sub UnitOfMeasureIsFoundInTheSetNamed()
+    AddToStore(<UnitOfMeasureSetRet><Name>Toner</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Paper</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub())
+    Dim row As Integer = qbCommon.UOMFind("ea", "Toner")
+    Assert.Equal("Toner", qbCommon.UOMSetNameAR(row))
+  End Sub
+
   ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
   ' goes with its own item.
   <Fact>
@@ -194,6 +206,23 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' Custom fields queued for an invoice, then sent by a send-only add with the default clear: both are written.
+  <Fact>
+  Public Sub QueuedInvoiceCustomFieldsAreSentBySendOnlyAdd()
+    AddToStore(<DataExtDefRet><OwnerID>0</OwnerID><DataExtName>Meter ID</DataExtName><DataExtType>STR255TYPE</DataExtType></DataExtDefRet>,
+               <DataExtDefRet><OwnerID>0</OwnerID><DataExtName>Reading</DataExtName><DataExtType>STR255TYPE</DataExtType></DataExtDefRet>)
+    OpenCompany(CompanyFile)
+    Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31"))
+    Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="1200", pPrice:="0.015", pDoTax:=False))
+    Dim txnId As String = "", reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+    Assert.True(qbCommon.DataExtAddTxnSub("Meter ID", "M-17", txnId, pDoNow:=False))
+    Assert.True(qbCommon.DataExtAddTxnSub("Reading", "1200", txnId, pDoNow:=False, pClear:=False))
+    Assert.True(qbCommon.DataExtAddTxnSub("Reading", "1200", txnId, pDoOnly:=True))
+    Dim values = StoreRecords("InvoiceRet").Single().Descendants("DataExtValue").Select(Function(v) v.Value)
+    Assert.Equal({"M-17", "1200"}, values)
+  End Sub
+
   ' A credit card credit's expense line marked not billable, in the charge line's True/False form.
   <Fact>
   Public Sub CreditCardCreditLineKeepsTheBillableStatusAskedFor()
@@ -227,6 +256,26 @@ Public Class DesktopCompanyTests
     Assert.Equal(txnId, pmt.Descendants("AppliedToTxnRet").Single().Element("TxnID").Value)
   End Sub
 
+  ' With payments auto-applied by split line: the line's negative amount starts an auto-applied
+  ' payment of that amount from the customer.
+  <Fact>
+  Public Sub AutoApplyBySplitLineStartsTheCustomersPayment()
+    OpenCompany(CompanyFile)
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim reason As String = ""
+    Try
+      f.optRPApplyAutoBySPL.Checked = True
+      QBCommonBoth.Doing = ""
+      Assert.True(qbCommon.ReceivePaymentLineAddSub(-18.0, "", "", True, "", "Bayside Dental", "2025-04-15"))
+      Assert.True(qbCommon.qbDoRequest("Payment", False, Nothing, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Finally
+      f.optRPApplyAuto.Checked = True
+    End Try
+    Dim pmt As XElement = StoreRecords("ReceivePaymentRet").Single()
+    Assert.Equal("Bayside Dental", pmt.Element("CustomerRef").Element("FullName").Value)
+    Assert.Equal(18D, CDec(pmt.Element("TotalAmount").Value))
+  End Sub
+
   ' As the payment by credit memo asks for the customer's open memos: the used-up one is left out.
   <Fact>
   Public Sub OpenCreditMemosOfTheCustomerAreFound()
@@ -236,6 +285,20 @@ Public Class DesktopCompanyTests
     Assert.True(qbCommon.CreditMemoQuerySub("Bayside Dental", "", "", "", "", "", "", True))
     Dim memo As Object = Assert.Single(QBCommonBoth.CreditMemoCollection.Cast(Of Object)())
     Assert.Equal("C1", CStr(memo.RefNumber.GetValue))
+  End Sub
+
+  ' A date-range sales order query over two orders of 15001 lines each: both orders are read.
+  <Fact>
+  Public Sub SalesOrderDateRangeQueryReadsOrdersOfManyLines()
+    Dim line As XElement = <ORSalesOrderLineRet><SalesOrderLineRet><TxnLineID>1-L</TxnLineID></SalesOrderLineRet></ORSalesOrderLineRet>
+    For Each d As String In {"2025-03-01", "2025-03-02"}
+      AddToStore(<SalesOrderRet><CustomerRef><FullName>Bayside Dental</FullName></CustomerRef><TxnDate><%= d %></TxnDate>
+                   <ORSalesOrderLineRetList><%= Enumerable.Repeat(line, 15001) %></ORSalesOrderLineRetList></SalesOrderRet>)
+    Next
+    OpenCompany(CompanyFile)
+    Dim orders As Object = New Collection
+    Assert.True(qbCommon.SalesOrderQuerySub(pFromDate:="2025-03-01", pToDate:="2025-03-31", pColTrns:=orders))
+    Assert.Equal(2, orders.Count)
   End Sub
 
   ' A bill query in pages: the bills after the first page are read too.

@@ -469,6 +469,20 @@ Public Class JobsTests
     End Try
   End Sub
 
+  <Fact>
+  Public Sub OutputFolderPickerTellsWhetherTheFolderChanged()
+    Dim f As frmMain = aLanviToM.FormMain
+    f.lblExternFileFolder.Text = ""
+    Try
+      Assert.True(f.doFolderDiaglog())
+      Assert.Equal(OSCommon.DataPath, f.lblExternFileFolder.Text)
+      Assert.False(f.doFolderDiaglog()) ' the same folder again
+      Assert.Equal(2, Answers.Seen.Count)
+    Finally
+      f.lblExternFileFolder.Text = ""
+    End Try
+  End Sub
+
   ''' <summary>After the import the program named for the external file is started on it.</summary>
   <Fact>
   Public Sub ExternalProgramIsStartedOnTheFile()
@@ -516,6 +530,23 @@ Public Class JobsTests
       Dim left As String() = f.SSTab1.TabPages.Cast(Of TabPage).Select(Function(t) t.Text.ToLower).ToArray()
       Assert.Contains("general", left)
       Assert.DoesNotContain(left, Function(t) t.StartsWith("tab ") OrElse t.StartsWith("tabpage") OrElse t.StartsWith("internal") OrElse t.Contains("not used"))
+    Finally
+      f.SSTab1.TabPages.Clear()
+      f.SSTab1.TabPages.AddRange(pages)
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub ShowTabsPutsBackTheClearedTabs()
+    Dim f As frmMain = aLanviToM.FormMain
+    Dim pages As TabPage() = f.SSTab1.TabPages.Cast(Of TabPage).ToArray()
+    Dim spare As New TabPage("Tab spare")
+    f.SSTab1.TabPages.Add(spare)
+    Try
+      GetType(frmMain).GetMethod("cmdClearTabs_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdClearTabs, EventArgs.Empty})
+      Assert.DoesNotContain(spare, f.SSTab1.TabPages.Cast(Of TabPage))
+      GetType(frmMain).GetMethod("cmdShowTabs_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.cmdShowTabs, EventArgs.Empty})
+      Assert.Contains(spare, f.SSTab1.TabPages.Cast(Of TabPage))
     Finally
       f.SSTab1.TabPages.Clear()
       f.SSTab1.TabPages.AddRange(pages)

@@ -158,6 +158,38 @@ Public Class StartupTests
   End Sub
 
   <Fact>
+  Public Sub XtraSettingsStartMonitoringWithTheSecondsBoxLeftBlank()
+    ' A blank box never entered is never checked; Yes to Start Now reads it as the tick does.
+    Dim s As frmSettings = aLanviToM.FormSettings
+    s.optDispMoveFile.Checked = True
+    s.txtDispMoveToFolder.Text = Started.Home
+    s.txtFolderMonitoringSecs.Text = ""
+    Try
+      Using answers As New PromptAnswerer(Function(t) If(t.EndsWith("Start Now?"), "Yes", ""))
+        s.chkFolderMonitoringActive.CheckState = CheckState.Checked ' as a click sets it
+        Assert.Single(answers.Seen)
+      End Using
+      Assert.True(Started.Main.Timer1.Enabled)
+      Assert.False(Started.Main.mnuFolderMonitorStart.Enabled)
+    Finally
+      s.chkFolderMonitoringActive.CheckState = CheckState.Unchecked ' stops Timer1
+      s.txtFolderMonitoringSecs.Text = "600"
+      s.optDispRenameFileDont.Checked = True
+      s.txtDispMoveToFolder.Text = ""
+    End Try
+  End Sub
+
+  <Fact>
+  Public Sub XtraSettingsKeepThePartNumberSeparatorWhenLeft()
+    Dim s As frmSettings = aLanviToM.FormSettings
+    Dim leave As MethodInfo = GetType(frmSettings).GetMethod("txtPartNoSep_Validating", BindingFlags.Instance Or BindingFlags.NonPublic)
+    s.txtPartNoSep.Text = "/"
+    leave.Invoke(s, {s.txtPartNoSep, New System.ComponentModel.CancelEventArgs()})
+    leave.Invoke(s, {s.txtPartNoSep, New System.ComponentModel.CancelEventArgs()})
+    Assert.Equal("/", s.txtPartNoSep.Text)
+  End Sub
+
+  <Fact>
   Public Sub XtraSettingsListTheCompanyAccountsByType()
     ' Each entry is the account's name, padding, "~" and its type; the blank entry left aside.
     Dim names As Func(Of ComboBox, String()) = Function(c) c.Items.Cast(Of Object).Select(Function(x) Trim(Split(CStr(x), "~")(0))).Where(Function(x) x <> "").ToArray()
@@ -166,6 +198,29 @@ Public Class StartupTests
     Assert.Equal({"Service Calls", "Toner and Parts"}, names(s.cboAccntCOGS))
     ' Every account but the bank's.
     Assert.Equal({"Accounts Payable", "Accounts Receivable", "Copier Income", "Service Calls", "Toner and Parts"}, names(s.cboAccntAsset))
+  End Sub
+
+  ' Tax amounts and item tax code decide (the legacy tax entry), a taxed transaction for the
+  ' customer chosen in the window, who already has the tax item: the customer's item is left as it is.
+  <Fact>
+  Public Sub TaxedTransactionLeavesTheCustomersOwnTaxItem()
+    Dim f As frmMain = Started.Main
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    Dim was As RadioButton = s.fraTaxes.Controls.OfType(Of RadioButton).FirstOrDefault(Function(o) o.Checked)
+    Dim cust As ComboBox = f.cboCustomer(f.chkCustomerSorted.CheckState)
+    qbCommon.PaySalesTax = 0
+    s.cboTaxItem.Text = "State Tax" : s.cboNonTaxItem.Text = "Out of State"
+    TaxesM.CustTaxItem = "State Tax"
+    TaxesM.TotalTaxDblAR = {1.25, 0, 0, 1.25} : TaxesM.ThisTaxNdx = 0
+    Try
+      s.optTaxAmtAndCodeDecide.Checked = True
+      cust.Text = "Bayside Dental"
+      Assert.True(TaxesM.SetTaxStuffForTrans("A"))
+      Assert.Equal("", TaxesM.UseCustTaxItem)
+    Finally
+      cust.Text = ""
+      If was IsNot Nothing Then was.Checked = True
+    End Try
   End Sub
 
   ' Switching editions (the General tab's online box): ticking it and answering Yes twice saves the
