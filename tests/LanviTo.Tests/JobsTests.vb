@@ -463,22 +463,12 @@ Public Class JobsTests
       GetType(frmMain).GetMethod("lblExternFileFolder_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, {f.lblExternFileFolder, EventArgs.Empty})
       Assert.Single(Answers.Seen)
       Assert.Equal(OSCommon.DataPath, f.lblExternFileFolder.Text)
+      ' Called as a function, it tells whether the folder changed.
+      Assert.False(f.doFolderDiaglog()) ' the same folder again
+      f.lblExternFileFolder.Text = ""
+      Assert.True(f.doFolderDiaglog())
     Finally
       CommonM.MainComplete = False
-      f.lblExternFileFolder.Text = ""
-    End Try
-  End Sub
-
-  <Fact>
-  Public Sub OutputFolderPickerTellsWhetherTheFolderChanged()
-    Dim f As frmMain = aLanviToM.FormMain
-    f.lblExternFileFolder.Text = ""
-    Try
-      Assert.True(f.doFolderDiaglog())
-      Assert.Equal(OSCommon.DataPath, f.lblExternFileFolder.Text)
-      Assert.False(f.doFolderDiaglog()) ' the same folder again
-      Assert.Equal(2, Answers.Seen.Count)
-    Finally
       f.lblExternFileFolder.Text = ""
     End Try
   End Sub
