@@ -366,7 +366,7 @@ L0:
         Dim sNum As String
         Dim iLen As Integer
         Dim sVal As String
-        Dim slot As Short
+        Dim slot As Short = 1 ' slot 1 takes a key, slot 2 its value; slot 0 is not used
         Dim Cnt As Short 'number of elements in this array
         Dim sub1str As String 'one sub array string 
         Dim sEndingParenthesisPos As Integer
@@ -483,6 +483,7 @@ L0:
                         ' character after it.
                         k = sEndingParenthesisPos + 2 '    move the pointer past the  value's ending parenthlesis  + ; characters
                         i = i
+                        Exit While ' an array is this element's value
 
                     Case "s"
                         ' For s:5:"hello"; k moves from "s" to the length digits; the value then
@@ -511,7 +512,7 @@ L0:
                         pOutPHPComplexAR(p + j, slot) = sVal
                         pOutSimpleAR(al) = sVal
                         al = al + 1
-                        slot = 1
+                        If slot = 1 Then slot = 2 Else slot = 1 : Exit While ' key in slot 1, its value in slot 2, then the next element
 
                     Case "i", "d"
                         '_____________ an integer or float use these values
@@ -528,7 +529,7 @@ L0:
                         pOutSimpleAR(al) = sVal
                         al = al + 1
                         k = i + 1
-                        slot = 1
+                        If slot = 1 Then slot = 2 Else slot = 1 : Exit While
 
                     Case Else
                         i = InStr(k, sPS, ";")

@@ -112,4 +112,12 @@ Public Class WiringTests
       CommonM.MainComplete = savedComplete
     End Try
   End Sub
+
+  <Fact>
+  Public Sub SerializedArrayKeepsEachElementInItsOwnRow()
+    ' A serialized array's elements land one per row: the key in slot 1, its value in slot 2.
+    Dim complex As Object = Nothing, simple As Object = Nothing
+    Assert.True(CommonM.ParsePHPArray("a:2:{i:0;s:5:""hello"";i:1;s:5:""world"";}", complex, simple))
+    Assert.Equal(New Object() {"0", "hello", "1", "world"}, New Object() {complex(0, 1), complex(0, 2), complex(1, 1), complex(1, 2)})
+  End Sub
 End Class
