@@ -235,10 +235,10 @@ ErrorHandler:
 
         ' go fast try exact first
         L = Array.IndexOf(pAR, Trim(pFnd))
-        If L >= 0 Then IsInAR = True : Exit Function
+        If L >= 0 Then pOutNdx = L : IsInAR = True : Exit Function
         If pCase Then L = Array.IndexOf(pAR, UpAR)
         If L > -1 Then
-            IsInAR = True : Exit Function
+            pOutNdx = L : IsInAR = True : Exit Function
         End If
 
         For pOutNdx = 0 To HoldNdx - 1

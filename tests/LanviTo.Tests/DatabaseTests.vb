@@ -115,6 +115,10 @@ Public Class DatabaseTests
   <Fact>
   Public Sub ColumnNameInAnyCaseIsFoundUpToTheLastColumn()
     Assert.True(aLanviToM.IsInAR("serialno", {"CustomerName", "SerialNo"}))
+    ' A name found as given also tells where it was found.
+    Dim at As Short = -3
+    Assert.True(aLanviToM.IsInAR("SerialNo", {"CustomerName", "SerialNo"}, True, -3, at))
+    Assert.Equal(1S, at)
   End Sub
 
   ''' <summary>GetPrices for device XRX100 on an invoice ending pInvoiceEnd; args(3) holds the prices, args(12) the reason.</summary>
