@@ -307,9 +307,8 @@ Label0:
                     Next
                 End If
                 If Not IsNothing(UnitOfMeasureSetRet.RelatedUnitList) Then
-                    ' This flag is reassigned for every set, so after the loop it holds the
-                    ' value for the last set returned. UOMFind uses that single value to
-                    ' choose how it searches every row.
+                    ' This flag is reassigned for every set and tells the block below whether
+                    ' this set took its rows from its related units.
                     UOMIsUsingItemSets = True
                     For Row = 0 To UnitOfMeasureSetRet.RelatedUnitList.Count - 1
 
@@ -357,6 +356,9 @@ Label0:
                     Next
                 Else
                     UOMIsUsingItemSets = False
+                    ' The set's row carries no related unit, so UOMFind matches it by its base.
+                    UOMRelNameAR(UOMNdx) = ""
+                    UOMRelAbvAR(UOMNdx) = ""
                 End If
 
                 ' A set without related units takes exactly one row. Blank fields are filled
@@ -457,27 +459,28 @@ UnitOfMeasureQuerySub_Error:
         rUCSetname = UCase(pSetName)
         If rUCSetname = "" Then rUCSetname = "*"
 
-        If UOMIsUsingItemSets Then
-
-            For i = 0 To UOMNdx - 1
-                ' Both sides are upper-cased, so matching ignores case. The stored value is
-                ' tested with Like against the caller's text, so "*", "?", "#" and "[...]" in
-                ' the argument act as wildcards. An empty set name becomes "*" and matches any
-                ' set. The first matching row wins.
-                If (UCase(UOMSetNameAR(i)) Like rUCSetname) Then
-                    If (UCase(UOMRelNameAR(i)) Like rUCRelname) _
-                                                      Or UCase(UOMRelAbvAR(i)) Like rUCRelname Then
-                        r = i
-                        Exit For
-                    End If
+        ' Rows of sets with related units are searched by related name or abbreviation, then
+        ' rows of sets without them by base name or abbreviation.
+        For i = 0 To UOMNdx - 1
+            ' Both sides are upper-cased, so matching ignores case. The stored value is
+            ' tested with Like against the caller's text, so "*", "?", "#" and "[...]" in
+            ' the argument act as wildcards. An empty set name becomes "*" and matches any
+            ' set. The first matching row wins.
+            If (UCase(UOMSetNameAR(i)) Like rUCSetname) Then
+                If (UCase(UOMRelNameAR(i)) Like rUCRelname) _
+                                                  Or UCase(UOMRelAbvAR(i)) Like rUCRelname Then
+                    r = i
+                    Exit For
                 End If
-            Next
+            End If
+        Next
 
-        Else
+        If r < 0 Then
             For i = 0 To UOMNdx - 1
                 ' As above, the set name narrows the search (an empty one matches any set), and
-                ' the first row whose base name or base abbreviation matches is returned.
-                If (UCase(UOMSetNameAR(i)) Like rUCSetname) Then
+                ' the first row without a related unit whose base name or base abbreviation
+                ' matches is returned.
+                If (UCase(UOMSetNameAR(i)) Like rUCSetname) And UOMRelNameAR(i) = "" Then
                     If (UCase(UOMSetBaseAR(i)) Like rUCRelname) _
                                                       Or UCase(UOMSetBaseAbvAR(i)) Like rUCRelname Then
                         r = i

@@ -161,6 +161,19 @@ Public Class DesktopCompanyTests
     Assert.Equal("Toner", qbCommon.UOMSetNameAR(row))
   End Sub
 
+  ' A set with a related unit read together with a set without: each set's unit is found.
+  <Fact>
+  Public Sub UnitOfMeasureIsFoundInSetsWithAndWithoutRelatedUnits()
+    AddToStore(<UnitOfMeasureSetRet><Name>Paper</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>sheet</Name><Abbreviation>sh</Abbreviation></BaseUnit>
+                 <RelatedUnitList><RelatedUnit><Name>ream</Name><Abbreviation>rm</Abbreviation><ConversionRatio>500</ConversionRatio><Type>Count</Type></RelatedUnit></RelatedUnitList></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Toner</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub())
+    Assert.Equal(500.0, qbCommon.UOMGetConvByRelName("rm", "Paper"))
+    Assert.Equal("Toner", qbCommon.UOMSetNameAR(qbCommon.UOMFind("ea", "Toner")))
+  End Sub
+
   ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
   ' goes with its own item.
   <Fact>
