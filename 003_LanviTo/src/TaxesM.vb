@@ -699,8 +699,8 @@ ErrorHandler:
                     TestTaxableValue = pTaxCode
                     If TestTaxableValue = "" Then TestTaxableValue = qbCommon.DefaultTaxableSalesTaxCode
                     On Error Resume Next
-                    Call QBSetVal(qbCommon.InvoiceLineAdd.SalesTaxCodeRef.FullName, qbCommon.DefaultNonTaxableSalesTaxCode, False, False, False, "")
-                    Call QBSetVal(CObj(qbCommon.InvoiceLineAdd).TaxCodeRef.FullName, qbCommon.DefaultTaxableSalesTaxCode, False, False, False, "")
+                    Call QBSetVal(pLineObj.SalesTaxCodeRef.FullName, qbCommon.DefaultNonTaxableSalesTaxCode, False, False, False, "")
+                    Call QBSetVal(pLineObj.TaxCodeRef.FullName, qbCommon.DefaultNonTaxableSalesTaxCode, False, False, False, "")
                     On Error GoTo ErrorHandler
                 End If
             End If

@@ -199,6 +199,27 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' Settings' set-line-non-tax option with an item that is not taxable: the invoice line gets the
+  ' non-taxable code in both of its tax code references.
+  <Fact>
+  Public Sub SetLineNonTaxMarksTheInvoiceLineNonTaxable()
+    AddToStore(<SalesTaxCodeRet><Name>Non</Name><IsTaxable>false</IsTaxable></SalesTaxCodeRet>)
+    OpenCompany(CompanyFile)
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    qbCommon.PaySalesTax = 0 : qbCommon.DefaultTaxableSalesTaxCode = "Tax" : qbCommon.DefaultNonTaxableSalesTaxCode = "Non"
+    Dim txnId As String = "", reason As String = ""
+    Try
+      s.chkTaxDoLineSetNonTax(aLanviToM.chkTaxDoLineSetNonTaxEn).Checked = True
+      Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31"))
+      Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="10", pPrice:="1", pDoTax:=True))
+      Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+    Finally
+      s.chkTaxDoLineSetNonTax(aLanviToM.chkTaxDoLineSetNonTaxEn).Checked = False
+    End Try
+    Dim line As XElement = StoreRecords("InvoiceRet").Single().Descendants("InvoiceLineRet").Single()
+    Assert.Equal({"Non", "Non"}, {line.Element("SalesTaxCodeRef").Element("FullName").Value, line.Element("TaxCodeRef").Element("FullName").Value})
+  End Sub
+
   ' The tax table keyed by postal code, with the billing address chosen: a bill address without a
   ' postal code falls back to the shipping one, as the state does.
   <Fact>
