@@ -208,9 +208,10 @@ ErrExit:
 
     ''' <summary>
     ''' Builds one bill payment by credit card in RequestMsgSetPayments, reading values through the
-    ''' field index arrays.
+    ''' field index arrays. pAccntPayable is the payables account of the bills paid; left empty, the
+    ''' company's own payables account is used.
     ''' </summary>
-    Function BillPaymentCreditCardAddSub(Optional ByRef pAutoApply = False) As Boolean
+    Function BillPaymentCreditCardAddSub(Optional ByRef pAutoApply = False, Optional ByRef pAccntPayable = "") As Boolean
         Dim fldVal As String, docNum As String
         Dim f As frmMain = aLanviToM.FormMain
         On Error GoTo ErrExit
@@ -249,7 +250,7 @@ ErrExit:
         On Error GoTo ErrExit
         ' Source Account
         QBSetValNdx(BillPaymentCreditCardAdd.CreditCardAccountRef.FullName, fACCNT, False, False)
-        QBSetValNdx(BillPaymentCreditCardAdd.APAccountRef.FullName, fACCNT, False, False)
+        QBSetVal(BillPaymentCreditCardAdd.APAccountRef.FullName, pAccntPayable, False, False, False, "")
         BillPaymentCreditCardAddSub = True
         f = Nothing
         WhichRequestMsgSet = RequestMsgSetPayments

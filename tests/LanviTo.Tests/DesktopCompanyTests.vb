@@ -266,6 +266,31 @@ Public Class DesktopCompanyTests
     Assert.Equal(CInt(Interop.QBFC16.ENBillableStatus.bsNotBillable), CInt(qbCommon.ExpenseLineAdd.BillableStatus.GetValue))
   End Sub
 
+  ' A bill paid by credit card from its TRNS row: the card is the source account and is not sent as
+  ' the payables account.
+  <Fact>
+  Public Sub CreditCardBillPaymentSendsTheCardOnlyAsItsSource()
+    AddToStore(<AccountRet><Name>Visa</Name><AccountType>atCreditCard</AccountType></AccountRet>,
+               <VendorRet><Name>Harbor Toner Co</Name></VendorRet>,
+               <BillRet><VendorRef><FullName>Harbor Toner Co</FullName></VendorRef><TxnDate>2025-03-01</TxnDate><RefNumber>B1</RefNumber></BillRet>)
+    OpenCompany(CompanyFile)
+    Dim billId As String = StoreRecords("BillRet").Single().Element("TxnID").Value
+    ' The row's columns by heading; a heading the row doesn't have reads the empty last column.
+    CommonHeaderIIFM.CommonHeaderHouseKeeperIIF()
+    Dim map As Integer() = Enumerable.Repeat(4, 1001).ToArray()
+    map(CommonHeaderIIFM.fACCNT) = 1 : map(CommonHeaderIIFM.fNAME) = 2 : map(CommonHeaderIIFM.fAMOUNT) = 3
+    CommonHeaderIIFM.sNdxAR = map : CommonHeaderIIFM.tNdxAR = map : CommonHeadingsM.TheNdxAR = map
+    CommonM.Flds = {"TRNS", "Visa", "Harbor Toner Co", "-25.00", ""}
+    CommonHeaderIIFM.TrnsFlds = CommonM.Flds
+    aLanviToM.RPDoing = ""
+    Assert.True(qbCommon.BillPaymentLineAddSub("-25.00", billId, pByCreditCard:=True))
+    Dim reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("BillPaymentCreditCard", False, qbCommon.RequestMsgSetPayments, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Dim pmt As XElement = StoreRecords("BillPaymentCreditCardRet").Single()
+    Assert.Equal("Visa", pmt.Element("CreditCardAccountRef").Element("FullName").Value)
+    Assert.Null(pmt.Element("APAccountRef"))
+  End Sub
+
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
   ' payment for that amount, applied to the invoice.
   <Fact>
