@@ -42,9 +42,10 @@ Partial Module qbCommon
         With pVendorAddModObj
             WhereAT = "CAMSCH - NOT  QB OE"
 
-            ' Without an address array the vendor name becomes the only address line.
+            ' Without an address array the vendor name becomes the first address line, unless
+            ' the caller already filled that line from an address object.
             If IsNothing(pBAddrAR) Then
-                Call QBSetVal(.VendorAddress.Addr1, pName, False, False, False, "")
+                If Not .VendorAddress.Addr1.IsSet Then Call QBSetVal(.VendorAddress.Addr1, pName, False, False, False, "")
             Else
                 ' An array shorter than 17 elements raises an index error that ErrExit does not
                 ' resume, so the user gets the internal-error prompt.

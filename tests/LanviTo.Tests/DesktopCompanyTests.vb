@@ -123,6 +123,25 @@ Public Class DesktopCompanyTests
     Assert.Equal(vendor.Element("ListID").Value, listId)
   End Sub
 
+  ' A missing payee added as a vendor, with the address of the check that named it: the vendor
+  ' keeps that address's first line.
+  <Fact>
+  Public Sub VendorAddedFromAnAddressKeepsItsFirstLine()
+    OpenCompany(CompanyFile)
+    Dim chk As Object = New Interop.QBFC16.QBSessionManagerClass().CreateMsgSetRequest("US", 16, 0).AppendCheckAddRq()
+    chk.Address.Addr1.SetValue("9 Quay St") : chk.Address.City.SetValue("Bayport")
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    CommonM.Ern = 0
+    Try
+      s.optAddIfErrVendor.Checked = True
+      Assert.True(qbCommon.AddTheName("Harbor Toner Co", chk))
+    Finally
+      s.optAddIfErrNone.Checked = True
+    End Try
+    Dim addr As XElement = StoreRecords("VendorRet").Single().Element("VendorAddress")
+    Assert.Equal({"9 Quay St", "Bayport"}, {addr.Element("Addr1").Value, addr.Element("City").Value})
+  End Sub
+
   ' As the payroll item list is loaded for its drop-down: every wage item, active or not.
   <Fact>
   Public Sub PayrollWageItemsAreLoadedActiveAndInactive()
