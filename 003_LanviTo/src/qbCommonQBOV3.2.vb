@@ -1341,7 +1341,7 @@ QBDone:
         ' For QBOE, deposits are sent under the journal-entry name.
         If DoingTrns = "Deposit" Then
             If DoingQBOE Then
-                DoingTrns = "Journal Entry"
+                DoingTrns = "JOURNAL ENTRY"
             End If
 
         End If

@@ -151,6 +151,32 @@ Public Class OnlineCompanyTests
     Assert.Empty(StoreFiles("Invoice"))
   End Sub
 
+  ' A deposit posted online goes in as a journal entry (the older post routine renames it).
+  <Fact>
+  Public Sub DepositIsPostedAsAJournalEntry()
+    SaveSignInProfile(Token)
+    Dim sReason As String = ""
+    Assert.True(qbCommon.QBOpen("", Interop.QBFC16.ENOpenMode.omDontCare, "", sReason), sReason)
+    Dim savedDoing As String = CommonM.DoingTrns
+    Try
+      CommonM.DoingTrns = "Deposit"
+      qbCommonQBOV3.JournalEntryAdd = New Intuit.Ipp.Data.JournalEntry()
+      qbCommonQBOV3.IPPLineAR = New List(Of Intuit.Ipp.Data.Line)
+      For Each posting As Intuit.Ipp.Data.PostingTypeEnum In {Intuit.Ipp.Data.PostingTypeEnum.Debit, Intuit.Ipp.Data.PostingTypeEnum.Credit}
+        qbCommonQBOV3.IPPLineAR.Add(New Intuit.Ipp.Data.Line With {.Amount = 25D, .AmountSpecified = True,
+          .DetailType = Intuit.Ipp.Data.LineDetailTypeEnum.JournalEntryLineDetail, .DetailTypeSpecified = True,
+          .AnyIntuitObject = New Intuit.Ipp.Data.JournalEntryLineDetail With {.PostingType = posting, .PostingTypeSpecified = True,
+            .AccountRef = New Intuit.Ipp.Data.ReferenceType With {.Value = "1"}}})
+      Next
+      Dim retObj As Object = Nothing
+      Assert.True(qbCommonQBOV3.qbDoRequestV3Old(pOutRetObj:=retObj, pOutReason:=sReason), "not posted: " & sReason)
+      Assert.Single(StoreFiles("JournalEntry"))
+    Finally
+      CommonM.DoingTrns = savedDoing
+      qbCommonQBOV3.JournalEntryAdd = New Intuit.Ipp.Data.JournalEntry()
+    End Try
+  End Sub
+
   ' The connected program's lists as the load reads them (QBInit) from the company as seeded (an
   ' item file without FullyQualifiedName or MetaData, as the README seeds them): customers, items
   ' and tax codes load and nothing is logged as an error.
