@@ -1264,10 +1264,9 @@ L0:
                 pOutReason = "QB Do Requested failed doing a " & TransType & " " & ex.Message & " Record#=" & InCnt & " Name=" & TheName & " Ref#=" & TheRefNo & " Date=" & TheDate & vbCrLf
                 Dim IdsEx As Intuit.Ipp.Exception.IdsException
                 Dim exObj As Object = ex
-                ' Only exceptions with an inner exception are treated as IdsException, which adds
-                ' the service detail to pOutReason. A plain exception just reports its own
-                ' message.
-                If ex.InnerException IsNot Nothing Then
+                ' Only an IdsException with an inner exception adds the service detail to
+                ' pOutReason. Any other exception just reports its own message.
+                If TypeOf ex Is Intuit.Ipp.Exception.IdsException AndAlso ex.InnerException IsNot Nothing Then
                     IdsEx = ex
                     If MyTesting Then Stop
                     If result IsNot Nothing Then
