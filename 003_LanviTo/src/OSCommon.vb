@@ -903,8 +903,8 @@ derrTrap:
 
                     Return
                 End If
-                'If key is not present then set the key 
-                If String.IsNullOrEmpty(FindAppkey) Then
+                'If key is not present or holds another version then set the key 
+                If FindAppkey <> pMSIEVer Then
                     fnDebug("Set IE Key for Web Browser Control Application key being set ", 5, False, True, True, False)
                     ' Val turns the version text into the DWORD, e.g. "11000" gives 11000.
                     Regkey.SetValue(appName, CInt(Val(pMSIEVer)), RegistryValueKind.DWord)

@@ -200,6 +200,34 @@ Public Class StartupTests
     Assert.Equal({"Accounts Payable", "Accounts Receivable", "Copier Income", "Service Calls", "Toner and Parts"}, names(s.cboAccntAsset))
   End Sub
 
+  ' The start's web control setting (Base Settings' old web control method): a browser emulation
+  ' value an earlier version left for the program is brought up to the version set, with no box.
+  <Fact>
+  Public Sub StartRaisesAnOlderWebControlVersion()
+    Dim key As String = If(Environment.Is64BitOperatingSystem, "SOFTWARE\Wow6432Node\Microsoft\Internet Explorer\MAIN", "SOFTWARE\Microsoft\Internet Explorer\Main") & "\FeatureControl\FEATURE_BROWSER_EMULATION"
+    Dim app As String = Process.GetCurrentProcess().ProcessName & ".exe"
+    Dim b As frmSettingsBase = aLanviToM.FormSettingsBase
+    Dim was As Boolean = b.chkUseOldWebControlMethod.Checked
+    Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(key)
+      k.SetValue(app, 9000, Microsoft.Win32.RegistryValueKind.DWord)
+    End Using
+    Try
+      b.chkUseOldWebControlMethod.Checked = True
+      Using answers As New PromptAnswerer()
+        OSCommon.SetIE8KeyforWebBrowserControl("", b.txtQBOIEVer.Text)
+        Assert.Empty(answers.Seen)
+      End Using
+      Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(key)
+        Assert.Equal(11000, CInt(k.GetValue(app)))
+      End Using
+    Finally
+      b.chkUseOldWebControlMethod.Checked = was
+      Using k As Microsoft.Win32.RegistryKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(key, True)
+        k.DeleteValue(app, False)
+      End Using
+    End Try
+  End Sub
+
   ' Tax amounts and item tax code decide (the legacy tax entry), a taxed transaction for the
   ' customer chosen in the window, who already has the tax item: the customer's item is left as it is.
   <Fact>
