@@ -249,15 +249,14 @@ Partial Public Class frmMain
                     ' This gives Notepad a second to open the copy before the log is reopened for
                     ' appending.
                     Sleep(1000)
-
-
-                    If ErrLogWasOpen Then
-                        OpenErrLog("APPEND", True, True, "")
-                    End If
                 Else
 
-                    retB = ShellExecute(0, vbNullString, TheErrFFN, vbNullString, AaaTeXEXEPath, 1)
+                    retB = ShellExecute(0, vbNullString, sFFNdest, vbNullString, AaaTeXEXEPath, 1)
                 End If
+            End If
+
+            If ErrLogWasOpen Then
+                OpenErrLog("APPEND", True, True, "")
             End If
 
 

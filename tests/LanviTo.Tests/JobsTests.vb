@@ -153,12 +153,15 @@ Public Class JobsTests
   ' ---- See Log ----
   <Fact>
   Public Sub SeeLogCopiesTheLogAndOpensTheCopy()
-    ErrorMsgProcessing.WriteErr("INFO" & vbTab & "jobs see log", False)
-    LanviTo.My.MyProject.Forms.frmSettings.optViewLogDefault.Checked = True
-    aLanviToM.FormMain.mnuHelpSeeLog_Click(Nothing, EventArgs.Empty)
-    Dim copy As String = InDir("~" & CommonM.TheErrFn)
-    Assert.True(File.Exists(copy), copy)
-    Assert.Contains("jobs see log", File.ReadAllText(copy))
+    For Each viewer As RadioButton In {LanviTo.My.MyProject.Forms.frmSettings.optViewLogDefault, LanviTo.My.MyProject.Forms.frmSettings.optViewLogExcel}
+      ErrorMsgProcessing.WriteErr("INFO" & vbTab & "jobs see log " & viewer.Name, False)
+      viewer.Checked = True
+      aLanviToM.FormMain.mnuHelpSeeLog_Click(Nothing, EventArgs.Empty)
+      Dim copy As String = InDir("~" & CommonM.TheErrFn)
+      Assert.True(File.Exists(copy), copy)
+      Assert.Contains("jobs see log " & viewer.Name, File.ReadAllText(copy))
+      Assert.True(CommonM.ErrLogOpened, viewer.Name) ' logging goes on
+    Next
     Assert.Empty(Answers.Seen)
   End Sub
 
