@@ -235,6 +235,27 @@ Public Class DatabaseTests
     Assert.Equal(0.0, Pooling.PoolOverDblAR(1, ndx))
   End Sub
 
+  ''' <summary>Create Pooling on a database without pools: PoolName goes into the customer items, and the
+  ''' pools table it creates holds one row per pool name.</summary>
+  <Fact>
+  Public Sub CreatePoolingMakesAPoolsTableKeyedByPoolName()
+    Using cn = OpenDb()
+      Insert(cn, "DROP TABLE Pools")
+      Insert(cn, "ALTER TABLE CustomerItems DROP COLUMN PoolName")
+    End Using
+    Dim f As frmMain = aLanviToM.FormMain
+    Using answers As New PromptAnswerer(Function(t) "No")
+      GetType(frmMain).GetMethod("cmdCreatePooling_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdCreatePooling, EventArgs.Empty})
+      Assert.Empty(answers.Seen)
+    End Using
+    ODBCm.ODBCDBClose("")
+    Assert.Equal(0L, ReadOne("SELECT COUNT(*) FROM CustomerItems WHERE PoolName IS NOT NULL"))
+    Using cn = OpenDb()
+      Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool")
+      Assert.ThrowsAny(Of DbException)(Sub() Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool"))
+    End Using
+  End Sub
+
   <Fact>
   Public Sub UntickingTheExcelInterfaceLetsTheProgramGoOn()
     Dim f As frmMain = aLanviToM.FormMain
