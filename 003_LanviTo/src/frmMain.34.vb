@@ -268,7 +268,7 @@ L1:
             If retB <> MsgBoxResult.Yes Then Exit Sub
         End If
 
-        sSqlCustD = "CREATE TABLE " & DBTabNamePools & " (PoolId COUNTER, " & "PoolName CHAR CONSTRAINT PoolName UNIQUE, CustomerName CHAR, Activate CHAR, " & "MonoInclQty CHAR, ColorInclyQty CHAR, Color1InclQty CHAR, Color2InclQty CHAR, Color3InclQty CHAR, " & "MonoOverPriceQty CHAR, ColorOverPriceyQty CHAR, Color1OverPriceQty CHAR, Color2OverPriceQty CHAR, Color3OverPriceQty CHAR) "
+        sSqlCustD = "CREATE TABLE " & DBTabNamePools & " (PoolId COUNTER, " & "PoolName CHAR CONSTRAINT PoolName UNIQUE, CustomerName CHAR, Active CHAR, " & "MonoInclQty CHAR, ColorInclyQty CHAR, Color1InclQty CHAR, Color2InclQty CHAR, Color3InclQty CHAR, " & "MonoOverPrice CHAR, ColorOverPriceyQty CHAR, Color1OverPriceQty CHAR, Color2OverPriceQty CHAR, Color3OverPriceQty CHAR) "
         If ODBCSQLExec(ODBCCon, sSqlCustD, -1, ODBCRSCustomerItems, 2, -1, True, sMsg) = False Then
             sMsg = "Failed to create PoolName in " & DBTabNameCustomerItems & ". Continue with Creating table?" & vbCrLf & sMsg
             ErrorMsgProcessing.DoErrorsNoReturn(sMsg, "ERROR" & vbTab & vbTab & vbTab & sMsg, "", MsgBoxStyle.YesNo, -4, True, False, True, False)

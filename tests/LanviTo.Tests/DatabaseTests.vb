@@ -236,7 +236,7 @@ Public Class DatabaseTests
   End Sub
 
   ''' <summary>Create Pooling on a database without pools: PoolName goes into the customer items, and the
-  ''' pools table it creates holds one row per pool name.</summary>
+  ''' pools table it creates holds one row per pool name and loads as the import loads pools.</summary>
   <Fact>
   Public Sub CreatePoolingMakesAPoolsTableKeyedByPoolName()
     Using cn = OpenDb()
@@ -253,7 +253,16 @@ Public Class DatabaseTests
     Using cn = OpenDb()
       Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool")
       Assert.ThrowsAny(Of DbException)(Sub() Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool"))
+      Insert(cn, "INSERT INTO Pools (PoolName, Active, MonoInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3)", "Old pool", "N", "100", "0.05")
+      Insert(cn, "UPDATE Pools SET Active = @p0, MonoInclQty = @p1, MonoOverPrice = @p2 WHERE PoolName = @p3", "Y", "5000", "0.01", "Dental pool")
     End Using
+    aLanviToM.PoolNamesFieldsNdx = 0 ' the load takes this table's column list, not an earlier one's
+    Dim reason As String = ""
+    Assert.True(CBool(Pooling.PoolBuildArrays(reason)), reason)
+    Dim ndx As Integer = Array.IndexOf(Pooling.PoolNamesAR, "DENTAL POOL")
+    Assert.InRange(ndx, 0, Pooling.PoolNdx - 1)
+    Assert.Equal(0.01, Pooling.PoolOverDblAR(0, ndx))
+    Assert.Equal(-1, Array.IndexOf(Pooling.PoolNamesAR, "OLD POOL")) ' inactive
   End Sub
 
   <Fact>
