@@ -111,9 +111,10 @@ Partial Public Class QBAPIV3Cl
 			FoundAccounts = QBAPIAccountQuerySub("", pAccnt, Nothing, Nothing, Nothing, Nothing, Nothing, "", "", False, False, Nothing, "true", pOutReason)
 
 			If Not aIsNothingOrEmpty(FoundAccounts, "") Then
-				'add to collect
-				AccountCollection.Add(AccountRet, AccountRet.FullyQualifiedName)
-				AccountsListOf.Add(AccountRet)
+				AccountRet = FoundAccounts(0)
+				'add to collect (the query has usually cached it already)
+				If Not AccountCollection.Contains(AccountRet.FullyQualifiedName) Then AccountCollection.Add(AccountRet, AccountRet.FullyQualifiedName)
+				If Not AccountsListOf.Contains(AccountRet) Then AccountsListOf.Add(AccountRet)
 
 				' Grow the arrays when the next slot is past their end; the requested size is
 				' AccountNdx + 10, e.g. AccountNdx 100 asks for 110.

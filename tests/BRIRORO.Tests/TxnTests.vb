@@ -252,6 +252,16 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub GetAccntTypeFromArray_AccountOnlyOnline_QueriesItsTypeAndSlot()
+    AddAccount("Rates " & Tag, AccountTypeEnum.Expense)
+    ' Seeded straight through the SDK, so only the query can find it.
+    QBAPIV3Cl.TheDataService.Add(New Account With {.Name = "Rent " & Tag, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True})
+    Dim ndx As Integer, sReason As String = ""
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Rent " & Tag, "", ndx, False, True, False, sReason))
+    Assert.Equal("Rent " & Tag, QBAPIV3Cl.AccountFNAR(ndx), ignoreCase:=True)
+  End Sub
+
+  <Fact>
   Public Sub JournalEntryAddSub_WithDepartment_PutsItOnTheEntry()
     Dim sReason As String = "", je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
     Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = "Yard " & Tag})
