@@ -138,7 +138,8 @@ Partial Public Class QBAPIV3Cl
 				GetAccntTypeFromArray = AccountTypeAR(MaxNdx)
 				pOutNdx = MaxNdx
 				pOutAccntTypeStr = AccountTypeStrAR(MaxNdx)
-				If pOutNdx > -1 Then
+				' A new account in the next free slot moves AccountNdx on, unless the query already did.
+				If MaxNdx <> AccountNdx Then
 					X += 0 'Do nothing
 				Else
 					AccountNdx += 1

@@ -262,6 +262,21 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub GetAccntTypeFromArray_TwoSubAccountsByName_EachKeepsItsSlot()
+    Dim sReason As String = "", sListId As String = ""
+    Dim parentId = AddAccount("Services " & Tag, AccountTypeEnum.Expense)
+    For Each sName In {"Water " & Tag, "Power " & Tag}
+      QBAPIV3Cl.TheDataService.Add(New Account With {.Name = sName, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True,
+                                                      .ParentRef = New ReferenceType With {.Value = parentId}})
+      Assert.True(aQBCom.AccountQuerySub(New Collection, "Services " & Tag & ":" & sName, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
+    Next
+    Dim ndxWater As Integer, ndxPower As Integer
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Water " & Tag, "", ndxWater, False, True, False, sReason))
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Power " & Tag, "", ndxPower, False, True, False, sReason))
+    Assert.Equal("Services " & Tag & ":Water " & Tag, QBAPIV3Cl.AccountFNAR(ndxWater), ignoreCase:=True)
+  End Sub
+
+  <Fact>
   Public Sub JournalEntryAddSub_WithDepartment_PutsItOnTheEntry()
     Dim sReason As String = "", je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
     Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = "Yard " & Tag})
