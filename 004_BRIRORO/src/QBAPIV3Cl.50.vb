@@ -296,11 +296,11 @@ ehE:
 				' pOutReason.
 				If Not QBAPIDeleteObjectSub(itm, pFormat, TypStr) Then
 					pOutReason &= TypStr & " "
+					pOutNotDelCnt += 1
 					If pStopOnFirstErr Then
 
-						pOutReason = ferr
+						Exit For
 					End If
-					pOutNotDelCnt += 1
 				Else
 					pResultAR(X) = True
 					pOutDelCnt += 1
@@ -308,7 +308,8 @@ ehE:
 ExitNextLine:
 				X += 1
 			Next
-			' True means the loop finished; per-item outcomes are in the counts and pResultAR.
+			' True means the loop ended without an exception; per-item outcomes are in the counts
+			' and pResultAR.
 			RetB = True
 		Catch ex As Exception
 			Ern = Err.Number

@@ -200,6 +200,20 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub DeleteFromList_StopOnFirstError_StopsAndKeepsTheReason()
+    Dim sReason As String = ""
+    Dim east = QBAPIV3Cl.TheDataService.Add(New [Class] With {.Name = "East " & Tag})
+    Dim west = QBAPIV3Cl.TheDataService.Add(New [Class] With {.Name = "West " & Tag})
+    east.SyncToken = "9"
+
+    Dim done() As Boolean = Nothing, nDone As Integer, nErr As Integer
+    aQB.QBAPIDeleteFromListSub(New List(Of Object) From {east, west}, , True, done, nDone, nErr, Nothing, sReason)
+
+    Assert.Contains("Stale", sReason)
+    Assert.True(New Intuit.Ipp.QueryFilter.QueryService(Of [Class])(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Class WHERE Id = '" & west.Id & "'")(0).Active)
+  End Sub
+
+  <Fact>
   Public Sub ItemBasedExpenseLine_WithoutAmountPriceOrQty_IsRefused()
     Dim sReason As String = ""
     Dim sIncome = "Parts Sales " & Tag
