@@ -361,10 +361,10 @@ ExitNextLine:
 				End If
 				If Not QBAPIDeleteObjectSub(obitm, pFormat, TypStr) Then
 					pOutReason &= TypStr & " "
-					If pStopOnFirstErr Then
-						pOutReason = ferr
-					End If
 					pOutNotDelCnt += 1
+					If pStopOnFirstErr Then
+						Exit For
+					End If
 				Else
 					pResultAR(X) = True
 					pOutDelCnt += 1

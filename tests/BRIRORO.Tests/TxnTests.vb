@@ -214,6 +214,22 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub DeleteFromTxn_StopOnFirstError_StopsAndKeepsTheReason()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Mover " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim first = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    Dim second = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    first.SyncToken = "9"
+
+    Dim done() As Boolean = Nothing, nDone As Integer, nErr As Integer
+    aQB.QBAPIDeleteFromTxnSub(New List(Of Object) From {first, second}, , True, done, nDone, nErr, , sReason)
+
+    Assert.Contains("Stale", sReason)
+    Assert.Single(New Intuit.Ipp.QueryFilter.QueryService(Of CreditMemo)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM CreditMemo WHERE Id = '" & second.Id & "'"))
+  End Sub
+
+  <Fact>
   Public Sub ItemBasedExpenseLine_WithoutAmountPriceOrQty_IsRefused()
     Dim sReason As String = ""
     Dim sIncome = "Parts Sales " & Tag
