@@ -462,13 +462,12 @@ Partial Public Class QBAPIV3Cl
             pTimeActivityAdd.BreakHoursSpecified = (pBreakHrs > 0)
             pTimeActivityAdd.BreakMinutesSpecified = (pBreakMins > 0)
 
-            ' Only Nothing skips these refs. An empty Id string still creates a ref with an empty
-            ' Value.
-            If Not tmpClassId Is Nothing Then
+            ' A class or department without an Id is not sent.
+            If Not String.IsNullOrEmpty(tmpClassId) Then
                 pTimeActivityAdd.ClassRef = New ReferenceType()
                 pTimeActivityAdd.ClassRef.Value = tmpClassId
             End If
-            If Not tmpDepartmentId Is Nothing Then
+            If Not String.IsNullOrEmpty(tmpDepartmentId) Then
                 pTimeActivityAdd.DepartmentRef = New ReferenceType()
                 pTimeActivityAdd.DepartmentRef.Value = tmpDepartmentId
             End If

@@ -339,6 +339,17 @@ Public Class TxnTests
     Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
   End Sub
 
+  <Fact>
+  Public Sub TimeActivityAdd_WithoutClassOrDepartment_IsAdded()
+    Dim sReason As String = "", ta As TimeActivity = Nothing
+    AddAccount("Service Sales " & Tag, AccountTypeEnum.Income)
+    Dim sItemId = AddServiceItem("Servicing " & Tag, "Service Sales " & Tag)
+    Dim emp = QBAPIV3Cl.TheDataService.Add(New Employee With {.DisplayName = "Fitter " & Tag})
+
+    Assert.True(QBAPIV3Cl.QBAPITimeActivityAddSub(#12/1/2026#, Nothing, Nothing, 2, 30, pEmployeeId:=emp.Id, pItemId:=sItemId, pOutRetObj:=ta, pOutReason:=sReason), sReason)
+    Assert.Null(ta.ClassRef)
+  End Sub
+
   Private Function AddSalesReceipt(pTxnDate As Date) As SalesReceipt
     Dim cust As Customer = Nothing, sReason As String = ""
     Assert.True(aQBCom.CustomerAddSub("Cash Buyer " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
