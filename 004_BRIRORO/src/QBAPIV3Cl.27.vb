@@ -378,9 +378,9 @@ ExitTry:
                 End If
             End If
 
-            ' After uppercasing, a value starting with T, Y or 1 selects fully paid memos (Balance
-            ' 0), and anything else selects open ones. For example, "yes" gives paid and "no"
-            ' gives open. This filter is added on top of whichever filter group was chosen.
+            ' After uppercasing, a value starting with T, Y or 1 selects open memos (Balance not
+            ' 0), and anything else selects fully paid ones. For example, "yes" gives open and "no"
+            ' gives paid. This filter is added on top of whichever filter group was chosen.
             If pOpenStr <> "" Then
                 pOpenStr = pOpenStr.ToUpper
                 B = pOpenStr.StartsWith("T") OrElse pOpenStr.StartsWith("Y") OrElse pOpenStr.StartsWith("1")
@@ -388,9 +388,9 @@ ExitTry:
                 ' otherwise.
                 lPref = If(InStr(lSQL, " WHERE ") > 0, " AND ", " WHERE ")
                 If B Then
-                    lSQL &= lPref & " Balance = '0' "
-                Else
                     lSQL &= lPref & " Balance <> '0' "
+                Else
+                    lSQL &= lPref & " Balance = '0' "
                 End If
             End If
             lSQL2 = ""

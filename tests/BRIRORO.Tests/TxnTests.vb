@@ -456,4 +456,16 @@ Public Class TxnTests
     Assert.Equal({memo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
   End Sub
 
+  <Fact>
+  Public Sub CreditMemoQuerySub_Opened_ReturnsOnlyOpenMemos()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Owed " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim openMemo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TotalAmt = 10D, .TotalAmtSpecified = True})
+    QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TotalAmt = 0D, .TotalAmtSpecified = True})
+
+    Assert.True(aQBCom.CreditMemoQuerySub("Owed " & Tag, pOpenedStr:="true", pOutReason:=sReason), sReason)
+    Assert.Equal({openMemo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
+  End Sub
+
 End Class
