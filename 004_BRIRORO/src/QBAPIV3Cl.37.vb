@@ -454,8 +454,8 @@ GetOut:
 
             If GetVendorNdx < 0 Then
                 If pDoQueryIfNotInNdx Then
-                    ' This query uses the name only and passes no id.
-                    MyVendorL = QBAPIVendorQuerySub(pName, Nothing, "", "", "", "", "", "", Nothing, pOutReason)
+                    ' A given id goes to the query as well; it wins over the name there.
+                    MyVendorL = QBAPIVendorQuerySub(pName, pId, "", "", "", "", "", "", Nothing, pOutReason)
                     If aIsNothingOrEmpty(MyVendorL, "") = True Then
                         GetVendorNdx = ListLookedUpAndFailedCon
                         GoTo GetOut

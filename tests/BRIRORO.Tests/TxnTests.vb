@@ -390,6 +390,21 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub BillAndVendorCreditAdd_VendorListIdOnly_UseThatVendor()
+    Dim sReason As String = ""
+    ' Seeded straight through the SDK, so the vendors are not in the cache.
+    QBAPIV3Cl.TheDataService.Add(New Vendor With {.DisplayName = "Aaa First " & Tag})
+    Dim vend = QBAPIV3Cl.TheDataService.Add(New Vendor With {.DisplayName = "Zed Pumps " & Tag})
+
+    Dim bill As Bill = Nothing
+    Assert.True(aQBCom.BillAddSub(bill, "", vend.Id, "2026-12-01", "I-" & Tag, "Pump", pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, bill.VendorRef?.Value)
+    Dim vc As VendorCredit = Nothing
+    Assert.True(aQBCom.VendorCreditAddSub(vc, "", vend.Id, "2026-12-01", "C-" & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, vc.VendorRef?.Value)
+  End Sub
+
+  <Fact>
   Public Sub RefundReceiptAdd_RefNoOfAReceiptWithoutCustomer_IsADuplicate()
     Dim sReason As String = ""
     QBAPIV3Cl.TheDataService.Add(New RefundReceipt With {.DocNumber = "R-" & Tag})
