@@ -101,12 +101,16 @@ NxtTime:
                     Dim dto As DateTime = CDate(pFromModDate)   'Bug 6002 msg 7/21/2016
                     ' Joins the date part of pFromModDate with the time of day of pFromModTime;
                     ' for example "5/11/2010" and "12:01 AM" give 2010-05-11 00:01:00. With no
-                    ' from time, FromModDateTime keeps its default Date value.
+                    ' from time, the from date is taken as it is (a bare date is its midnight).
                     FromModDateTime = CDate(dto.ToString("yyyy-MM-dd") & " " & CDate(pFromModTime).ToString("HH:mm:ss"))
+                Else
+                    FromModDateTime = CDate(pFromModDate)
                 End If
             End If
-            ' The upper bound is joined the same way, from pToModDate and pToModTime.
+            ' The upper bound is joined the same way, from pToModDate and pToModTime; a to date
+            ' with no time takes in the whole of that day.
             If pToModDate <> "" AndAlso pToModTime <> "" Then ToModDateTime = CDate(CDate(pToModDate).ToString("yyyy-MM-dd") & " " & CDate(pToModTime).ToString("HH:mm:ss"))
+            If pToModDate <> "" AndAlso pToModTime = "" Then ToModDateTime = CDate(CDate(pToModDate).ToString("yyyy-MM-dd") & " 23:59:59")
 
             'Bug 5441
             If pName <> "" AndAlso pListID = "" AndAlso pEndingWildCard <> "" AndAlso pName.EndsWith(pEndingWildCard) Then

@@ -250,6 +250,23 @@ Public Class ListTests
   End Sub
 
   <Fact>
+  Public Sub CustomerQuerySub_ModDatesWithoutTime_FilterByTheDay()
+    Dim sReason As String = "", cust As Customer = Nothing
+    Dim sName As String = "Dated " & Guid.NewGuid().ToString("N").Substring(0, 6)
+    Assert.True(aQBCom.CustomerAddSub(sName, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim Names = Function(pFrom As String, pTo As String)
+                  Dim custCol As New Collection
+                  ' None found is False with no reason.
+                  Assert.True(aQBCom.CustomerQuerySub("", "", "", "", pFrom, "", pTo, "", True, 500, custCol, pOutReason:=sReason) OrElse sReason = "", sReason)
+                  Return custCol.Cast(Of Customer)().Select(Function(c) c.FullyQualifiedName).ToList()
+                End Function
+
+    Assert.Contains(sName, Names(Today.ToString("yyyy-MM-dd"), Today.ToString("yyyy-MM-dd")))
+    Assert.DoesNotContain(sName, Names(Today.AddDays(1).ToString("yyyy-MM-dd"), ""))
+    Assert.DoesNotContain(sName, Names("", Today.AddDays(-1).ToString("yyyy-MM-dd")))
+  End Sub
+
+  <Fact>
   Public Sub DepartmentQuerySub_NameEndingWithBackslash_FindsIt()
     Dim sReason As String = ""
     Dim sName As String = "Dock " & Guid.NewGuid().ToString("N").Substring(0, 6) & "\"
