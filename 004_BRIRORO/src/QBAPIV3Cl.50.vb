@@ -111,9 +111,10 @@ Partial Public Class QBAPIV3Cl
 			FoundAccounts = QBAPIAccountQuerySub("", pAccnt, Nothing, Nothing, Nothing, Nothing, Nothing, "", "", False, False, Nothing, "true", pOutReason)
 
 			If Not aIsNothingOrEmpty(FoundAccounts, "") Then
-				'add to collect
-				AccountCollection.Add(AccountRet, AccountRet.FullyQualifiedName)
-				AccountsListOf.Add(AccountRet)
+				AccountRet = FoundAccounts(0)
+				'add to collect (the query has usually cached it already)
+				If Not AccountCollection.Contains(AccountRet.FullyQualifiedName) Then AccountCollection.Add(AccountRet, AccountRet.FullyQualifiedName)
+				If Not AccountsListOf.Contains(AccountRet) Then AccountsListOf.Add(AccountRet)
 
 				' Grow the arrays when the next slot is past their end; the requested size is
 				' AccountNdx + 10, e.g. AccountNdx 100 asks for 110.
@@ -137,7 +138,8 @@ Partial Public Class QBAPIV3Cl
 				GetAccntTypeFromArray = AccountTypeAR(MaxNdx)
 				pOutNdx = MaxNdx
 				pOutAccntTypeStr = AccountTypeStrAR(MaxNdx)
-				If pOutNdx > -1 Then
+				' A new account in the next free slot moves AccountNdx on, unless the query already did.
+				If MaxNdx <> AccountNdx Then
 					X += 0 'Do nothing
 				Else
 					AccountNdx += 1
@@ -294,11 +296,11 @@ ehE:
 				' pOutReason.
 				If Not QBAPIDeleteObjectSub(itm, pFormat, TypStr) Then
 					pOutReason &= TypStr & " "
+					pOutNotDelCnt += 1
 					If pStopOnFirstErr Then
 
-						pOutReason = ferr
+						Exit For
 					End If
-					pOutNotDelCnt += 1
 				Else
 					pResultAR(X) = True
 					pOutDelCnt += 1
@@ -306,7 +308,8 @@ ehE:
 ExitNextLine:
 				X += 1
 			Next
-			' True means the loop finished; per-item outcomes are in the counts and pResultAR.
+			' True means the loop ended without an exception; per-item outcomes are in the counts
+			' and pResultAR.
 			RetB = True
 		Catch ex As Exception
 			Ern = Err.Number
@@ -358,10 +361,10 @@ ExitNextLine:
 				End If
 				If Not QBAPIDeleteObjectSub(obitm, pFormat, TypStr) Then
 					pOutReason &= TypStr & " "
-					If pStopOnFirstErr Then
-						pOutReason = ferr
-					End If
 					pOutNotDelCnt += 1
+					If pStopOnFirstErr Then
+						Exit For
+					End If
 				Else
 					pResultAR(X) = True
 					pOutDelCnt += 1

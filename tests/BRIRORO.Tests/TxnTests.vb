@@ -200,6 +200,36 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub DeleteFromList_StopOnFirstError_StopsAndKeepsTheReason()
+    Dim sReason As String = ""
+    Dim east = QBAPIV3Cl.TheDataService.Add(New [Class] With {.Name = "East " & Tag})
+    Dim west = QBAPIV3Cl.TheDataService.Add(New [Class] With {.Name = "West " & Tag})
+    east.SyncToken = "9"
+
+    Dim done() As Boolean = Nothing, nDone As Integer, nErr As Integer
+    aQB.QBAPIDeleteFromListSub(New List(Of Object) From {east, west}, , True, done, nDone, nErr, Nothing, sReason)
+
+    Assert.Contains("Stale", sReason)
+    Assert.True(New Intuit.Ipp.QueryFilter.QueryService(Of [Class])(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM Class WHERE Id = '" & west.Id & "'")(0).Active)
+  End Sub
+
+  <Fact>
+  Public Sub DeleteFromTxn_StopOnFirstError_StopsAndKeepsTheReason()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Mover " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim first = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    Dim second = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}})
+    first.SyncToken = "9"
+
+    Dim done() As Boolean = Nothing, nDone As Integer, nErr As Integer
+    aQB.QBAPIDeleteFromTxnSub(New List(Of Object) From {first, second}, , True, done, nDone, nErr, , sReason)
+
+    Assert.Contains("Stale", sReason)
+    Assert.Single(New Intuit.Ipp.QueryFilter.QueryService(Of CreditMemo)(QBAPIV3Cl.theContext).ExecuteIdsQuery("SELECT * FROM CreditMemo WHERE Id = '" & second.Id & "'"))
+  End Sub
+
+  <Fact>
   Public Sub ItemBasedExpenseLine_WithoutAmountPriceOrQty_IsRefused()
     Dim sReason As String = ""
     Dim sIncome = "Parts Sales " & Tag
@@ -252,6 +282,31 @@ Public Class TxnTests
   End Sub
 
   <Fact>
+  Public Sub GetAccntTypeFromArray_AccountOnlyOnline_QueriesItsTypeAndSlot()
+    AddAccount("Rates " & Tag, AccountTypeEnum.Expense)
+    ' Seeded straight through the SDK, so only the query can find it.
+    QBAPIV3Cl.TheDataService.Add(New Account With {.Name = "Rent " & Tag, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True})
+    Dim ndx As Integer, sReason As String = ""
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Rent " & Tag, "", ndx, False, True, False, sReason))
+    Assert.Equal("Rent " & Tag, QBAPIV3Cl.AccountFNAR(ndx), ignoreCase:=True)
+  End Sub
+
+  <Fact>
+  Public Sub GetAccntTypeFromArray_TwoSubAccountsByName_EachKeepsItsSlot()
+    Dim sReason As String = "", sListId As String = ""
+    Dim parentId = AddAccount("Services " & Tag, AccountTypeEnum.Expense)
+    For Each sName In {"Water " & Tag, "Power " & Tag}
+      QBAPIV3Cl.TheDataService.Add(New Account With {.Name = sName, .AccountType = AccountTypeEnum.Expense, .AccountTypeSpecified = True,
+                                                      .ParentRef = New ReferenceType With {.Value = parentId}})
+      Assert.True(aQBCom.AccountQuerySub(New Collection, "Services " & Tag & ":" & sName, "", pOutListID:=sListId, pOutReason:=sReason), sReason)
+    Next
+    Dim ndxWater As Integer, ndxPower As Integer
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Water " & Tag, "", ndxWater, False, True, False, sReason))
+    Assert.Equal(AccountTypeEnum.Expense, aQB.GetAccntTypeFromArray("Power " & Tag, "", ndxPower, False, True, False, sReason))
+    Assert.Equal("Services " & Tag & ":Water " & Tag, QBAPIV3Cl.AccountFNAR(ndxWater), ignoreCase:=True)
+  End Sub
+
+  <Fact>
   Public Sub JournalEntryAddSub_WithDepartment_PutsItOnTheEntry()
     Dim sReason As String = "", je As JournalEntry = Nothing, lines As List(Of Line) = Nothing
     Dim dept = QBAPIV3Cl.TheDataService.Add(New Department With {.Name = "Yard " & Tag})
@@ -282,6 +337,17 @@ Public Class TxnTests
     Assert.True(QBAPIV3Cl.QBAPIAddSalesLine(Nothing, lines, "Meter " & Tag, sItemId, "Meter", "", "1", "1,234.50", pAmtIncludesTax:=True, pOutReason:=sReason), sReason)
 
     Assert.Equal(1234.5D, CType(lines(0).AnyIntuitObject, SalesItemLineDetail).TaxInclusiveAmt)
+  End Sub
+
+  <Fact>
+  Public Sub TimeActivityAdd_WithoutClassOrDepartment_IsAdded()
+    Dim sReason As String = "", ta As TimeActivity = Nothing
+    AddAccount("Service Sales " & Tag, AccountTypeEnum.Income)
+    Dim sItemId = AddServiceItem("Servicing " & Tag, "Service Sales " & Tag)
+    Dim emp = QBAPIV3Cl.TheDataService.Add(New Employee With {.DisplayName = "Fitter " & Tag})
+
+    Assert.True(QBAPIV3Cl.QBAPITimeActivityAddSub(#12/1/2026#, Nothing, Nothing, 2, 30, pEmployeeId:=emp.Id, pItemId:=sItemId, pOutRetObj:=ta, pOutReason:=sReason), sReason)
+    Assert.Null(ta.ClassRef)
   End Sub
 
   Private Function AddSalesReceipt(pTxnDate As Date) As SalesReceipt
@@ -321,6 +387,21 @@ Public Class TxnTests
     Dim bill As Bill = Nothing
     Assert.True(aQBCom.BillAddSub(bill, "Pump Co " & Tag, "", "2026-12-01", "P-" & Tag, "Pump", pAccntPayableListId:=sAPId, pOutReason:=sReason), sReason)
     Assert.Equal(sAPId, bill.APAccountRef?.Value)
+  End Sub
+
+  <Fact>
+  Public Sub BillAndVendorCreditAdd_VendorListIdOnly_UseThatVendor()
+    Dim sReason As String = ""
+    ' Seeded straight through the SDK, so the vendors are not in the cache.
+    QBAPIV3Cl.TheDataService.Add(New Vendor With {.DisplayName = "Aaa First " & Tag})
+    Dim vend = QBAPIV3Cl.TheDataService.Add(New Vendor With {.DisplayName = "Zed Pumps " & Tag})
+
+    Dim bill As Bill = Nothing
+    Assert.True(aQBCom.BillAddSub(bill, "", vend.Id, "2026-12-01", "I-" & Tag, "Pump", pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, bill.VendorRef?.Value)
+    Dim vc As VendorCredit = Nothing
+    Assert.True(aQBCom.VendorCreditAddSub(vc, "", vend.Id, "2026-12-01", "C-" & Tag, pOutReason:=sReason), sReason)
+    Assert.Equal(vend.Id, vc.VendorRef?.Value)
   End Sub
 
   <Fact>
@@ -388,6 +469,18 @@ Public Class TxnTests
 
     Assert.True(aQBCom.CreditMemoQuerySub("Refunded " & Tag, pOutReason:=sReason), sReason)
     Assert.Equal({memo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
+  End Sub
+
+  <Fact>
+  Public Sub CreditMemoQuerySub_Opened_ReturnsOnlyOpenMemos()
+    Dim sReason As String = ""
+    Dim cust As Customer = Nothing
+    Assert.True(aQBCom.CustomerAddSub("Owed " & Tag, pOutCustomer:=cust, pOutReason:=sReason), sReason)
+    Dim openMemo = QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TotalAmt = 10D, .TotalAmtSpecified = True})
+    QBAPIV3Cl.TheDataService.Add(New CreditMemo With {.CustomerRef = New ReferenceType With {.Value = cust.Id}, .TotalAmt = 0D, .TotalAmtSpecified = True})
+
+    Assert.True(aQBCom.CreditMemoQuerySub("Owed " & Tag, pOpenedStr:="true", pOutReason:=sReason), sReason)
+    Assert.Equal({openMemo.Id}, aQBCom.CreditMemoRetList.Select(Function(m) m.Id).ToArray())
   End Sub
 
 End Class

@@ -115,6 +115,10 @@ Public Class DatabaseTests
   <Fact>
   Public Sub ColumnNameInAnyCaseIsFoundUpToTheLastColumn()
     Assert.True(aLanviToM.IsInAR("serialno", {"CustomerName", "SerialNo"}))
+    ' A name found as given also tells where it was found.
+    Dim at As Short = -3
+    Assert.True(aLanviToM.IsInAR("SerialNo", {"CustomerName", "SerialNo"}, True, -3, at))
+    Assert.Equal(1S, at)
   End Sub
 
   ''' <summary>GetPrices for device XRX100 on an invoice ending pInvoiceEnd; args(3) holds the prices, args(12) the reason.</summary>
@@ -229,6 +233,36 @@ Public Class DatabaseTests
     Assert.Equal(0.02, Pooling.PoolOverDblAR(0, ndx))
     Assert.Equal(300, Pooling.PoolInclAR(1, ndx))
     Assert.Equal(0.0, Pooling.PoolOverDblAR(1, ndx))
+  End Sub
+
+  ''' <summary>Create Pooling on a database without pools: PoolName goes into the customer items, and the
+  ''' pools table it creates holds one row per pool name and loads as the import loads pools.</summary>
+  <Fact>
+  Public Sub CreatePoolingMakesAPoolsTableKeyedByPoolName()
+    Using cn = OpenDb()
+      Insert(cn, "DROP TABLE Pools")
+      Insert(cn, "ALTER TABLE CustomerItems DROP COLUMN PoolName")
+    End Using
+    Dim f As frmMain = aLanviToM.FormMain
+    Using answers As New PromptAnswerer(Function(t) "No")
+      GetType(frmMain).GetMethod("cmdCreatePooling_Click", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(f, New Object() {f.cmdCreatePooling, EventArgs.Empty})
+      Assert.Empty(answers.Seen)
+    End Using
+    ODBCm.ODBCDBClose("")
+    Assert.Equal(0L, ReadOne("SELECT COUNT(*) FROM CustomerItems WHERE PoolName IS NOT NULL"))
+    Using cn = OpenDb()
+      Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool")
+      Assert.ThrowsAny(Of DbException)(Sub() Insert(cn, "INSERT INTO Pools (PoolName) VALUES (@p0)", "Dental pool"))
+      Insert(cn, "INSERT INTO Pools (PoolName, Active, MonoInclQty, MonoOverPrice) VALUES (@p0, @p1, @p2, @p3)", "Old pool", "N", "100", "0.05")
+      Insert(cn, "UPDATE Pools SET Active = @p0, MonoInclQty = @p1, MonoOverPrice = @p2 WHERE PoolName = @p3", "Y", "5000", "0.01", "Dental pool")
+    End Using
+    aLanviToM.PoolNamesFieldsNdx = 0 ' the load takes this table's column list, not an earlier one's
+    Dim reason As String = ""
+    Assert.True(CBool(Pooling.PoolBuildArrays(reason)), reason)
+    Dim ndx As Integer = Array.IndexOf(Pooling.PoolNamesAR, "DENTAL POOL")
+    Assert.InRange(ndx, 0, Pooling.PoolNdx - 1)
+    Assert.Equal(0.01, Pooling.PoolOverDblAR(0, ndx))
+    Assert.Equal(-1, Array.IndexOf(Pooling.PoolNamesAR, "OLD POOL")) ' inactive
   End Sub
 
   <Fact>

@@ -123,6 +123,25 @@ Public Class DesktopCompanyTests
     Assert.Equal(vendor.Element("ListID").Value, listId)
   End Sub
 
+  ' A missing payee added as a vendor, with the address of the check that named it: the vendor
+  ' keeps that address's first line.
+  <Fact>
+  Public Sub VendorAddedFromAnAddressKeepsItsFirstLine()
+    OpenCompany(CompanyFile)
+    Dim chk As Object = New Interop.QBFC16.QBSessionManagerClass().CreateMsgSetRequest("US", 16, 0).AppendCheckAddRq()
+    chk.Address.Addr1.SetValue("9 Quay St") : chk.Address.City.SetValue("Bayport")
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    CommonM.Ern = 0
+    Try
+      s.optAddIfErrVendor.Checked = True
+      Assert.True(qbCommon.AddTheName("Harbor Toner Co", chk))
+    Finally
+      s.optAddIfErrNone.Checked = True
+    End Try
+    Dim addr As XElement = StoreRecords("VendorRet").Single().Element("VendorAddress")
+    Assert.Equal({"9 Quay St", "Bayport"}, {addr.Element("Addr1").Value, addr.Element("City").Value})
+  End Sub
+
   ' As the payroll item list is loaded for its drop-down: every wage item, active or not.
   <Fact>
   Public Sub PayrollWageItemsAreLoadedActiveAndInactive()
@@ -161,6 +180,19 @@ Public Class DesktopCompanyTests
     Assert.Equal("Toner", qbCommon.UOMSetNameAR(row))
   End Sub
 
+  ' A set with a related unit read together with a set without: each set's unit is found.
+  <Fact>
+  Public Sub UnitOfMeasureIsFoundInSetsWithAndWithoutRelatedUnits()
+    AddToStore(<UnitOfMeasureSetRet><Name>Paper</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>sheet</Name><Abbreviation>sh</Abbreviation></BaseUnit>
+                 <RelatedUnitList><RelatedUnit><Name>ream</Name><Abbreviation>rm</Abbreviation><ConversionRatio>500</ConversionRatio><Type>Count</Type></RelatedUnit></RelatedUnitList></UnitOfMeasureSetRet>,
+               <UnitOfMeasureSetRet><Name>Toner</Name><UnitOfMeasureType>uomtCount</UnitOfMeasureType><BaseUnit><Name>each</Name><Abbreviation>ea</Abbreviation></BaseUnit></UnitOfMeasureSetRet>)
+    OpenCompany(CompanyFile)
+    qbCommon.CheckUOMBounds(True, 100, 1000)
+    Assert.True(qbCommon.UnitOfMeasureQuerySub())
+    Assert.Equal(500.0, qbCommon.UOMGetConvByRelName("rm", "Paper"))
+    Assert.Equal("Toner", qbCommon.UOMSetNameAR(qbCommon.UOMFind("ea", "Toner")))
+  End Sub
+
   ' Settings' taxes-off and taxes-on options, for a new customer and for a transaction: each code
   ' goes with its own item.
   <Fact>
@@ -184,6 +216,27 @@ Public Class DesktopCompanyTests
     Finally
       s.optTaxesNewCust(TaxesM.ChksTaxesOffEn).Checked = False : s.optTaxesNewCust(TaxesM.ChksTaxesOnEn).Checked = False
     End Try
+  End Sub
+
+  ' Settings' set-line-non-tax option with an item that is not taxable: the invoice line gets the
+  ' non-taxable code in both of its tax code references.
+  <Fact>
+  Public Sub SetLineNonTaxMarksTheInvoiceLineNonTaxable()
+    AddToStore(<SalesTaxCodeRet><Name>Non</Name><IsTaxable>false</IsTaxable></SalesTaxCodeRet>)
+    OpenCompany(CompanyFile)
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    qbCommon.PaySalesTax = 0 : qbCommon.DefaultTaxableSalesTaxCode = "Tax" : qbCommon.DefaultNonTaxableSalesTaxCode = "Non"
+    Dim txnId As String = "", reason As String = ""
+    Try
+      s.chkTaxDoLineSetNonTax(aLanviToM.chkTaxDoLineSetNonTaxEn).Checked = True
+      Assert.True(qbCommon.InvoiceAddSub("Bayside Dental", "2025-03-31"))
+      Assert.True(qbCommon.InvoiceLineAddSub("Bayside Dental", pItem:="Copies", pQty:="10", pPrice:="1", pDoTax:=True))
+      Assert.True(qbCommon.qbDoRequest("Invoice", False, Nothing, Nothing, True, False, Nothing, False, "", txnId, "", False, Nothing, reason), reason)
+    Finally
+      s.chkTaxDoLineSetNonTax(aLanviToM.chkTaxDoLineSetNonTaxEn).Checked = False
+    End Try
+    Dim line As XElement = StoreRecords("InvoiceRet").Single().Descendants("InvoiceLineRet").Single()
+    Assert.Equal({"Non", "Non"}, {line.Element("SalesTaxCodeRef").Element("FullName").Value, line.Element("TaxCodeRef").Element("FullName").Value})
   End Sub
 
   ' The tax table keyed by postal code, with the billing address chosen: a bill address without a
@@ -230,6 +283,31 @@ Public Class DesktopCompanyTests
     QBCommonBoth.Doing = ""
     Assert.True(qbCommon.CreditCardCreditLineAddSub("25", "", "Copier Income", pCustomer:="Bayside Dental", pAccntTrns:="Visa", pDate:="2025-03-31", pBillable:="False"))
     Assert.Equal(CInt(Interop.QBFC16.ENBillableStatus.bsNotBillable), CInt(qbCommon.ExpenseLineAdd.BillableStatus.GetValue))
+  End Sub
+
+  ' A bill paid by credit card from its TRNS row: the card is the source account and is not sent as
+  ' the payables account.
+  <Fact>
+  Public Sub CreditCardBillPaymentSendsTheCardOnlyAsItsSource()
+    AddToStore(<AccountRet><Name>Visa</Name><AccountType>atCreditCard</AccountType></AccountRet>,
+               <VendorRet><Name>Harbor Toner Co</Name></VendorRet>,
+               <BillRet><VendorRef><FullName>Harbor Toner Co</FullName></VendorRef><TxnDate>2025-03-01</TxnDate><RefNumber>B1</RefNumber></BillRet>)
+    OpenCompany(CompanyFile)
+    Dim billId As String = StoreRecords("BillRet").Single().Element("TxnID").Value
+    ' The row's columns by heading; a heading the row doesn't have reads the empty last column.
+    CommonHeaderIIFM.CommonHeaderHouseKeeperIIF()
+    Dim map As Integer() = Enumerable.Repeat(4, 1001).ToArray()
+    map(CommonHeaderIIFM.fACCNT) = 1 : map(CommonHeaderIIFM.fNAME) = 2 : map(CommonHeaderIIFM.fAMOUNT) = 3
+    CommonHeaderIIFM.sNdxAR = map : CommonHeaderIIFM.tNdxAR = map : CommonHeadingsM.TheNdxAR = map
+    CommonM.Flds = {"TRNS", "Visa", "Harbor Toner Co", "-25.00", ""}
+    CommonHeaderIIFM.TrnsFlds = CommonM.Flds
+    aLanviToM.RPDoing = ""
+    Assert.True(qbCommon.BillPaymentLineAddSub("-25.00", billId, pByCreditCard:=True))
+    Dim reason As String = ""
+    Assert.True(qbCommon.qbDoRequest("BillPaymentCreditCard", False, qbCommon.RequestMsgSetPayments, Nothing, True, False, Nothing, False, "", "", "", False, Nothing, reason), reason)
+    Dim pmt As XElement = StoreRecords("BillPaymentCreditCardRet").Single()
+    Assert.Equal("Visa", pmt.Element("CreditCardAccountRef").Element("FullName").Value)
+    Assert.Null(pmt.Element("APAccountRef"))
   End Sub
 
   ' As the payment import applies a payment by transaction: the line's negative amount starts the
