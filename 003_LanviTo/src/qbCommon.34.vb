@@ -158,6 +158,7 @@ Partial Module qbCommon
 goforloop:
 
         fnDebug("SalesOrder Query Sub count=" & SalesOrderRetList.Count, 5, False, True, True)
+        Cnt = 0
         For I = 0 To SalesOrderRetList.Count - 1
             fnDebug("Orderndx=" & I, 5)
             SalesOrderRet = SalesOrderRetList.GetAt(I)
