@@ -371,9 +371,9 @@ CalcTax:
                         End If
                     Else
                         For I = 0 To .cboItemTax.Count - 1
-                            ' The outputs are cleared on every pass, so they end empty when no row
-                            ' matches, whatever was set before the loop.
-                            pOutTaxItem = "" : pOutTaxCode = "" 'need to reset for each item, just in case a mixed bag
+                            ' Only a matching row replaces the non-taxable default that a foreign
+                            ' address set above; with no match it stays.
+                            If pOutTaxCode <> qbCommon.DefaultNonTaxableSalesTaxCode Then pOutTaxItem = "" : pOutTaxCode = "" 'need to reset for each item, just in case a mixed bag
                             If .txtSalesTaxState(I).Enabled And .txtSalesTaxState(I).Text <> "" Then
                                 If StCode = UCase$(.txtSalesTaxState(I).Text) Then
                                     pOutTaxItem = .cboItemTax(I).Text
@@ -729,8 +729,8 @@ ErrorHandler:
         If qbCommon.QBCountry <> "US" And TotalTaxDblAR(0) <> 0 And Not Result Then 'Total tax
             TrvCode3 = frmSettings.cboTaxCodeNZ.Text
             ' True is passed as the string "True". When nothing matches in the table or drop-down,
-            ' DoTransSalesTaxBy falls back to the default taxable code. An empty result means the
-            ' QB-does or PaySalesTax branch set nothing.
+            ' DoTransSalesTaxBy keeps a foreign address's non-taxable code, else falls back to the
+            ' default taxable code. An empty result means the QB-does or PaySalesTax branch set nothing.
             Call DoTransSalesTaxBy(pAddObj, xOutTaxItem, TrvCode3, True, False, "")
             If TrvCode3 <> "" Then 'nothing found in table to correspond to empty category selection, as opposed to not found at all
                 pLineObj.IsTaxable.setValue(True)

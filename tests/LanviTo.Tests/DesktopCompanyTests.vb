@@ -259,6 +259,27 @@ Public Class DesktopCompanyTests
     End Try
   End Sub
 
+  ' The drop-down state rows with the shipping address chosen: a foreign address that matches no row
+  ' keeps the non-taxable code, though the line has tax.
+  <Fact>
+  Public Sub ForeignAddressMatchingNoStateRowStaysNonTaxable()
+    Dim s As frmSettings = LanviTo.My.MyProject.Forms.frmSettings
+    Dim inv As Object = New Interop.QBFC16.QBSessionManagerClass().CreateMsgSetRequest("US", 16, 0).AppendInvoiceAddRq()
+    inv.ShipAddress.State.SetValue("ON") : inv.ShipAddress.Country.SetValue("Canada")
+    qbCommon.PaySalesTax = 0 : qbCommon.DefaultTaxableSalesTaxCode = "Tax" : qbCommon.DefaultNonTaxableSalesTaxCode = "Non"
+    s.cboTaxItem.Text = "State Tax" : s.cboNonTaxItem.Text = "Out of State"
+    Dim item As String = "", code As String = "", state As String = s.txtSalesTaxState(0).Text, stateCode As String = s.cboTaxCode(0).Text
+    Try
+      s.optTaxesNewCust(TaxesM.ChksTaxesShippingEn).Checked = True
+      s.txtSalesTaxState(0).Text = "MA" : s.cboTaxCode(0).Text = "MA"
+      TaxesM.DoTransSalesTaxBy(inv, item, code, "True")
+      Assert.Equal({"Non", "Out of State"}, {code, item})
+    Finally
+      s.optTaxesNewCust(TaxesM.ChksTaxesShippingEn).Checked = False
+      s.txtSalesTaxState(0).Text = state : s.cboTaxCode(0).Text = stateCode
+    End Try
+  End Sub
+
   ' Custom fields queued for an invoice, then sent by a send-only add with the default clear: both are written.
   <Fact>
   Public Sub QueuedInvoiceCustomFieldsAreSentBySendOnlyAdd()
