@@ -443,9 +443,8 @@ zz:
         n = UBound(mSQLAR)
 
         i = i
-        ' This runs before SQLReplacements, so every % in the main statement is already a single
-        ' quote when placeholders are replaced.
-        SQLString = Replace(SQLString, "%", "'") & " "
+        ' The main statement keeps its % placeholders for SQLReplacements and its LIKE wildcards.
+        SQLString = SQLString & " "
         ' The space added above lets a statement ending in "AND" be trimmed. For example "WHERE
         ' x=1 AND" becomes "WHERE x=1 AND " and then "WHERE x=1".
         If Right(SQLString, Len(AndCon)) = AndCon Then SQLString = Left(SQLString, Len(SQLString) - Len(AndCon))

@@ -265,6 +265,24 @@ Public Class DatabaseTests
     Assert.Equal(-1, Array.IndexOf(Pooling.PoolNamesAR, "OLD POOL")) ' inactive
   End Sub
 
+  ''' <summary>A download whose main query has a LIKE wildcard: the query runs as written, and matches
+  ''' no customer here.</summary>
+  <Fact>
+  Public Sub DownloadMainQueryKeepsItsLikeWildcard()
+    ReDim CommonM.TheCountsAR(20)
+    Dim fileNo As Integer = FreeFile()
+    FileOpen(fileNo, Path.Combine(Dir, "download.txt"), OpenMode.Output)
+    Dim cnt As Short = -1
+    Try
+      Using answers As New PromptAnswerer(Function(t) "Yes") ' no store map is loaded here: its lookups are said
+        Assert.True(ODBCm.DoODBCNotUsed(CShort(fileNo), cnt, pSQL:="SELECT CustomerName FROM Customers WHERE CustomerName LIKE '%Clinic'"))
+      End Using
+    Finally
+      FileClose(fileNo)
+    End Try
+    Assert.Equal(0S, cnt)
+  End Sub
+
   <Fact>
   Public Sub UntickingTheExcelInterfaceLetsTheProgramGoOn()
     Dim f As frmMain = aLanviToM.FormMain
